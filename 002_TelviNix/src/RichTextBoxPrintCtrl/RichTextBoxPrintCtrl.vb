@@ -1,0 +1,101 @@
+Option Strict Off
+Option Explicit On
+
+Imports VB = Microsoft.VisualBasic
+
+Namespace RichTextBoxPrintCtrl
+Public Class RichTextBoxPrintCtrl
+    Inherits System.Windows.Forms.RichTextBox
+
+    ' struct's
+    Private Structure CHARRANGE
+        Dim cpMin As Integer
+        Dim cpMax As Integer
+    End Structure
+
+    Private Structure FORMATRANGE
+        Dim hdc As IntPtr
+        Dim hdcTarget As IntPtr
+        Dim rc As RECT
+        Dim rcPage As RECT
+        Dim chrg As CHARRANGE
+    End Structure
+
+    Private Structure RECT
+        Dim Left As Integer
+        Dim Top As Integer
+        Dim Right As Integer
+        Dim Bottom As Integer
+    End Structure
+
+    ' constants
+    Private Const AnInch As Double = 14.4
+    Private Const WM_USER As Integer = &H400
+    Private Const EM_FORMATRANGE As Integer = WM_USER + 57
+
+    ' win32 api's
+    Private Declare Ansi Function SendMessage Lib "USER32" Alias "SendMessageA" (ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wp As IntPtr, ByVal lp As IntPtr) As IntPtr
+
+    Public Overloads Function RenderToBitmap(ByRef l_Bitmap As System.Drawing.Bitmap, x As Long, y As Long, Wi As Long, He As Long) As Int32
+        ' characters
+        Dim chrg As CHARRANGE
+        chrg.cpMin = 0
+        chrg.cpMax = Len(Text)
+
+        Dim rcByUnits As RECT
+        rcByUnits.Top = (y * AnInch)
+        rcByUnits.Bottom = (y + He) * AnInch
+        rcByUnits.Left = (x) * AnInch
+        rcByUnits.Right = (x + Wi) * AnInch
+
+        Dim rcPgByUnits As RECT
+        rcPgByUnits.Top = (y) * AnInch
+        rcPgByUnits.Bottom = (y + He) * AnInch
+        rcPgByUnits.Left = (x) * AnInch
+        rcPgByUnits.Right = (x + Wi) * AnInch
+
+        Dim pGraph2D As Graphics = Graphics.FromImage(l_Bitmap)
+
+
+        ' get device context of the graphics object
+        Dim hdc As System.IntPtr = pGraph2D.GetHdc
+        ' fill in the formatrange struct
+        Dim frData As FORMATRANGE
+        frData.chrg = chrg
+        frData.hdc = hdc
+        ' Target and output are the same device, so text is laid out for the bitmap it is drawn
+        ' into.
+        frData.hdcTarget = hdc
+        frData.rc = rcByUnits
+        frData.rcPage = rcPgByUnits
+
+        ' set return to zero
+        Dim lResult As IntPtr = IntPtr.Zero
+        ' set wParam to zero or one, if RTB should actually render the text.
+        ' render from 1 -> 1
+        Dim wParam As New System.IntPtr(1)
+
+        ' allocate memory for the struct and copy the data in that memory
+        Dim lParam As IntPtr = IntPtr.Zero
+        lParam = Runtime.InteropServices.Marshal.AllocCoTaskMem(Runtime.InteropServices.Marshal.SizeOf(frData))
+        Runtime.InteropServices.Marshal.StructureToPtr(frData, lParam, False)
+
+        ' render rtb text into bitmap
+        lResult = SendMessage(Handle, EM_FORMATRANGE, wParam, lParam)
+
+        ' free allocated memory
+        Runtime.InteropServices.Marshal.FreeCoTaskMem(lParam)
+
+        ' release the device context
+        pGraph2D.ReleaseHdc(hdc)
+
+        ' return the last printed character
+        If Environment.Is64BitProcess Then
+            Return lResult.ToInt64
+        Else
+            Return lResult.ToInt32
+        End If
+    End Function
+
+End Class
+End Namespace
