@@ -1,0 +1,35 @@
+#!/usr/bin/env bash
+# ./build.sh        builds every project in PhotoPosPro3.slnx and runs the tests under Mono
+# ./build.sh start  builds, then starts the program under Xvfb and Mono
+set -u
+cd "$(dirname "$0")"
+export MONO_IOMAP=all
+dotnet build PhotoPosPro3.slnx -nologo -v q -clp:ErrorsOnly || exit 1
+if [ "${1:-}" = "start" ]; then
+  if [ -z "${DISPLAY:-}" ]; then
+    Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+    export DISPLAY=:99
+    sleep 1
+  fi
+  exec mono 004_PhotoPosPro3/src/bin/Debug/net48/PhotoPosPro3.exe "${@:2}"
+fi
+if [ -z "${DISPLAY:-}" ]; then
+  Xvfb :98 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  xvfb=$!
+  trap 'kill $xvfb 2>/dev/null' EXIT
+  export DISPLAY=:98
+  sleep 1
+fi
+runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+passed=0; failed=0; rc=0
+for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
+  out=$(mono "$runner" "$dll" -noshadow -parallel none 2>&1) || rc=1
+  echo "$out" | grep -vE "^\s*$"
+  sum=$(echo "$out" | grep -E "Total: [0-9]+" | tail -1)
+  t=$(echo "$sum" | sed -E 's/.*Total: ([0-9]+).*/\1/'); f=$(echo "$sum" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
+  e=$(echo "$sum" | sed -E 's/.*Errors: ([0-9]+).*/\1/')
+  [ -n "$sum" ] || { rc=1; f=1; t=1; e=0; }
+  passed=$((passed + t - f - e)); failed=$((failed + f + e))
+done
+echo "$passed passed, $failed failed"
+exit $rc
