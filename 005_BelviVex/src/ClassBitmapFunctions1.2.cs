@@ -745,13 +745,13 @@ namespace BelviVex
         /// </summary>
         public int MagicWandSelectBrightnessLMask(Bitmap bmpSel, Bitmap bmpPic, Bitmap bmpMsk, int x, int y, int level = 0, int tolLevel = 0, int r = 0, int g = 0, int b = 0, int tolR = 0, int tolG = 0, int tolB = 0, int hue = -999, int tolHue = 0, int mx = 0, int my = 0)
         {
-            return MagicWandScan(bmpSel, bmpPic, bmpMsk, x, y, mx, my, true, WandTest(level, tolLevel, r, g, b, tolR, tolG, tolB, hue, tolHue));
+            return MagicWandScan(bmpSel, bmpPic, bmpMsk, x, y, mx, my, true, WandTest(level, tolLevel, r, g, b, tolR, tolG, tolB, hue, tolHue), Math.Max(Math.Max(tolLevel, tolHue), Math.Max(tolR, Math.Max(tolG, tolB))));
         }
 
         /// <summary>As MagicWandSelectBrightnessLMask, over all pixels of the picture, joined or not.</summary>
         public int MagicWandSelectBrightnessLMaskAll(Bitmap bmpSel, Bitmap bmpPic, Bitmap bmpMsk, int x, int y, int level = 0, int tolLevel = 0, int r = 0, int g = 0, int b = 0, int tolR = 0, int tolG = 0, int tolB = 0, int hue = -999, int tolHue = 0, int mx = 0, int my = 0)
         {
-            return MagicWandScan(bmpSel, bmpPic, bmpMsk, x, y, mx, my, false, WandTest(level, tolLevel, r, g, b, tolR, tolG, tolB, hue, tolHue));
+            return MagicWandScan(bmpSel, bmpPic, bmpMsk, x, y, mx, my, false, WandTest(level, tolLevel, r, g, b, tolR, tolG, tolB, hue, tolHue), Math.Max(Math.Max(tolLevel, tolHue), Math.Max(tolR, Math.Max(tolG, tolB))));
         }
 
         /// <summary>
@@ -801,7 +801,7 @@ namespace BelviVex
             };
         }
 
-        private int MagicWandScan(Bitmap bmpSel, Bitmap bmpPic, Bitmap bmpMsk, int x, int y, int mx, int my, bool joined, WandPixelTest test, int tolAlpha = -1)
+        private int MagicWandScan(Bitmap bmpSel, Bitmap bmpPic, Bitmap bmpMsk, int x, int y, int mx, int my, bool joined, WandPixelTest test, int tolAlpha)
         {
             int count = 0;
             using (LockSet ls = new LockSet())
@@ -812,7 +812,7 @@ namespace BelviVex
                 {
                     if (!test(p.Data, from, p.At(px, py))) return false;
                     if (a0 < 0 || !m.Inside(px + mx, py + my)) return true;
-                    return Math.Abs(m.Data[m.At(px + mx, py + my)] - a0) <= Math.Max(0, tolAlpha);
+                    return Math.Abs(m.Data[m.At(px + mx, py + my)] - a0) <= tolAlpha;
                 };
                 Action<int, int> mark = (px, py) =>
                 {
