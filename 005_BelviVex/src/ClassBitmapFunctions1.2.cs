@@ -14,9 +14,10 @@ namespace BelviVex
 
     /// <summary>
     /// The routines the editor calls. Conventions: a pixel is B,G,R[,A] as LockBits gives it (24
-    /// or 32 bpp; other formats are locked as 32 bpp ARGB). A channel number is the byte in the
-    /// pixel: 0 blue, 1 green, 2 red; -1 means all three. A mask keeps its value in the blue
-    /// channel: 0 hides, 255 shows. Rectangles are clipped to every bitmap they touch.
+    /// or 32 bpp; other formats are locked as 32 bpp ARGB). A channel number follows the
+    /// editor's ChannelMask: 0 all three colour channels, 1 blue, 2 green, 3 red. A mask keeps
+    /// its value in the blue channel: 0 hides, 255 shows. Rectangles are clipped to every bitmap
+    /// they touch.
     /// </summary>
     public partial class ClassBitmapFunctions1
     {
@@ -80,6 +81,14 @@ namespace BelviVex
             }
         }
 
+        /// <summary>First and last byte of a channel number (see the class summary).</summary>
+        private static void Channels(int channel, out int c0, out int c1)
+        {
+            bool one = channel >= 1 && channel <= 3;
+            c0 = one ? channel - 1 : 0;
+            c1 = one ? channel - 1 : 2;
+        }
+
         private static int Clamp(int v) { return v < 0 ? 0 : (v > 255 ? 255 : v); }
 
         private static int Clamp(double v) { return v < 0 ? 0 : (v > 255 ? 255 : (int)(v + 0.5)); }
@@ -97,7 +106,8 @@ namespace BelviVex
         {
             byte[] lut = new byte[256];
             for (int v = 0; v < 256; v++) lut[v] = (byte)Clamp(f(v));
-            int c0 = channel < 0 ? 0 : channel, c1 = channel < 0 ? 2 : channel;
+            int c0, c1;
+            Channels(channel, out c0, out c1);
             Pixels p = new Pixels(bmp);
             for (int y = 0; y < p.H; y++)
                 for (int x = 0; x < p.W; x++)
@@ -124,7 +134,8 @@ namespace BelviVex
         private static int Combine(Bitmap des, Bitmap src, int x, int y, int w, int h, int sx, int sy, int channel, Func<int, int, int> op)
         {
             if (des == null || src == null) return 0;
-            int c0 = channel < 0 ? 0 : channel, c1 = channel < 0 ? 2 : channel;
+            int c0, c1;
+            Channels(channel, out c0, out c1);
             using (LockSet ls = new LockSet())
             {
                 Pixels d = ls.Get(des), s = ls.Get(src);
@@ -520,7 +531,7 @@ namespace BelviVex
             return 1;
         }
 
-        public int NegativeBitmap(Bitmap bmp, int channel = -1)
+        public int NegativeBitmap(Bitmap bmp, int channel = 0)
         {
             MapChannels(bmp, channel, v => 255 - v);
             return 1;
@@ -639,17 +650,18 @@ namespace BelviVex
             return 1;
         }
 
-        /// <summary>Thresholds a channel at the middle of its lowest and highest value.</summary>
+        /// <summary>Thresholds a channel at the middle of its lowest and highest value (for all channels, of blue).</summary>
         public int ApplayMaskChannelAutoTH(Bitmap bmp, int channel)
         {
-            int c = channel < 0 ? 0 : channel, lo = 255, hi = 0;
+            int c, c1, lo = 255, hi = 0;
+            Channels(channel, out c, out c1);
             ForEachPixel(bmp, (p, x, y, i) => { lo = Math.Min(lo, p.Data[i + c]); hi = Math.Max(hi, p.Data[i + c]); });
             if (lo >= hi) return 0;
             return ApplayMaskChannelCustomTH(bmp, channel, (lo + hi + 1) / 2);
         }
 
         /// <summary>Cuts the low end of a channel: values below th become 0.</summary>
-        public int ApplayChannelCutDownTH(Bitmap bmp, int channel = -1, int th = 0)
+        public int ApplayChannelCutDownTH(Bitmap bmp, int channel = 0, int th = 0)
         {
             MapChannels(bmp, channel, v => v < th ? 0 : v);
             return 1;
@@ -1020,10 +1032,12 @@ namespace BelviVex
             return 1;
         }
 
-        public int FastRegularBlurImage(Bitmap bmp, int x, int y, int wid, int hgt, int size, int channel = -1)
+        public int FastRegularBlurImage(Bitmap bmp, int x, int y, int wid, int hgt, int size, int channel = 0)
         {
             Pixels p = new Pixels(bmp);
-            byte[] res = Window(p, size, size, WindowKind.Mean, x, y, wid, hgt, channel < 0 ? 0 : channel, channel < 0 ? 2 : channel);
+            int c0, c1;
+            Channels(channel, out c0, out c1);
+            byte[] res = Window(p, size, size, WindowKind.Mean, x, y, wid, hgt, c0, c1);
             Array.Copy(res, p.Data, res.Length);
             p.Release();
             return 1;
@@ -1049,7 +1063,7 @@ namespace BelviVex
         /// Contour of width size: with inline 1 the inner one (value minus the window minimum),
         /// with 0 the outer one (window maximum minus value).
         /// </summary>
-        public int FastEdgeDetectImage(Bitmap bmp, int x, int y, int wid, int hgt, int size, int inline, int channel = -1)
+        public int FastEdgeDetectImage(Bitmap bmp, int x, int y, int wid, int hgt, int size, int inline, int channel = 0)
         {
             return Edges(bmp, x, y, wid, hgt, size, size, inline, channel);
         }
@@ -1057,12 +1071,13 @@ namespace BelviVex
         /// <summary>As FastEdgeDetectImage, with a window along the rows only.</summary>
         public int FastEdgeDetectImage_Horizontal(Bitmap bmp, int x, int y, int wid, int hgt, int size, int inline)
         {
-            return Edges(bmp, x, y, wid, hgt, size, 1, inline, -1);
+            return Edges(bmp, x, y, wid, hgt, size, 1, inline, 0);
         }
 
         private static int Edges(Bitmap bmp, int x, int y, int wid, int hgt, int fw, int fh, int inline, int channel)
         {
-            int c0 = channel < 0 ? 0 : channel, c1 = channel < 0 ? 2 : channel;
+            int c0, c1;
+            Channels(channel, out c0, out c1);
             Pixels p = new Pixels(bmp);
             byte[] ext = Window(p, fw, fh, inline == 0 ? WindowKind.Max : WindowKind.Min, x, y, wid, hgt, c0, c1);
             for (int j = Math.Max(0, y); j < Math.Min(p.H, y + hgt); j++)

@@ -49,7 +49,7 @@ namespace BelviVex.Tests
             Bitmap b = Bmp(1, 1, Color.FromArgb(10, 100, 200));
             f.NegativeBitmap(b);
             Assert.Equal(Color.FromArgb(245, 155, 55).ToArgb(), b.GetPixel(0, 0).ToArgb());
-            f.NegativeBitmap(b, 0);
+            f.NegativeBitmap(b, 1);
             Assert.Equal(Color.FromArgb(245, 155, 200).ToArgb(), b.GetPixel(0, 0).ToArgb());
             f.GrayScale(b);
             Color g = b.GetPixel(0, 0);
