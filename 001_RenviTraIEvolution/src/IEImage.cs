@@ -280,10 +280,16 @@ namespace RenviTra.IEvolution
 
 		/// <summary>
 		/// Shows the image in a print preview, fitted to the page margins, from which it can be
-		/// printed. Returns false when no printer can be used.
+		/// printed. Without a printer there is no page to preview: the user is told and false is
+		/// returned.
 		/// </summary>
 		public bool PrintPreviewDialog(PrintDialogs dialogType, string taskName, bool printAnnotations, string caption)
 		{
+			if (PrinterSettings.InstalledPrinters.Count == 0)
+			{
+				MessageBox.Show("No printers are installed.", caption, MessageBoxButtons.OK, MessageBoxIcon.Error);
+				return false;
+			}
 			using (Bitmap bmp = CreateBitmap())
 			using (PrintDocument doc = new PrintDocument())
 			using (PrintPreviewDialog dlg = new PrintPreviewDialog())
@@ -297,14 +303,7 @@ namespace RenviTra.IEvolution
 				};
 				dlg.Document = doc;
 				dlg.Text = caption;
-				try
-				{
-					dlg.ShowDialog();
-				}
-				catch (InvalidPrinterException)
-				{
-					return false;
-				}
+				dlg.ShowDialog();
 				return true;
 			}
 		}

@@ -93,7 +93,8 @@ namespace RenviTra.IEvolution.Tests
 			img.SaveImage(old, IEFileFormats.TIFF);
 			img.Dispose();
 			img = new IEImage();
-			img.LoadImageInfo(old);
+			// the editor builds its backup paths with '\'
+			img.LoadImageInfo(old.Replace('/', '\\'));
 			using (Bitmap bmp = TwoColours()) img.CopyFromImage(bmp);
 			img.SaveImage(path, (IEFileFormats)(-1));
 			img.Dispose();
