@@ -538,6 +538,7 @@ Namespace Jam.Shell
             If l_Info Is Nothing Then Exit Sub
             Try
                 l_Info.MoveTo(IO.Path.Combine(l_Path, e.Label))
+                BeginInvoke(New MethodInvoker(AddressOf FillItems))
             Catch ex As Exception
                 e.CancelEdit = True
             End Try
