@@ -203,7 +203,8 @@ Partial Public Class CtlPPPImager
         Loop
     End Function
     ''' <summary>
-    ''' Same probing as GeneratePasteObjectKey, against group keys.
+    ''' Same probing as GeneratePasteObjectKey, against group keys. GetGroupRef answers Nothing
+    ''' for a free key.
     ''' </summary>
     Private Function GeneratePasteGroupKey() As String
         Dim newCurAddedCounter As Integer = 0
@@ -211,7 +212,7 @@ Partial Public Class CtlPPPImager
             newCurAddedCounter += 1
             Dim KeyID As String = "Pated_GroupInnerCollectionKey-" & newCurAddedCounter
             Try
-                PPPImgActiveFrame.GetGroupRef(KeyID)
+                If PPPImgActiveFrame.GetGroupRef(KeyID) Is Nothing Then Return KeyID
             Catch ex As Exception 'Not found
                 Return KeyID
             End Try
