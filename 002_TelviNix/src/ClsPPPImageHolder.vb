@@ -394,8 +394,10 @@ Public Class ClsPPPImageHolder
     Public Sub RenderImageIntoBitmap(ByRef OutBmp As Bitmap, Optional ByVal RealX As Long = 0, Optional ByVal RealY As Long = 0, Optional ByVal RealWidth As Long = -1, Optional ByVal RealHeight As Long = -1, Optional ByVal AbsZoom As Long = 1, Optional ByVal RenderTransparentBG As Boolean = False, Optional ByVal ModeMaskRender As Boolean = False, Optional ByVal RenderSelectedObjectsOnly As Boolean = False, Optional ByVal RenderFullOpacity As Boolean = False, Optional ByVal RenderLayersIDXs As String = "", Optional ByVal BorderFix As Integer = 0)
         If RealWidth < 0 Then RealWidth = l_ImageRealWidth
         If RealHeight < 0 Then RealHeight = l_ImageRealHeight
-        Dim l_ZoomRatio As Double = 1
-        If AbsZoom <= -2 Then l_ZoomRatio = 1 / Math.Abs(AbsZoom)
+        ' Only a zoom below -1 shrinks; the view enlarges the map buffer itself.
+        Dim l_Shrink As Long = 1
+        If AbsZoom <= -2 Then l_Shrink = Math.Abs(AbsZoom)
+        Dim l_ZoomRatio As Double = 1 / l_Shrink
         If OutBmp Is Nothing Then
             OutBmp = New Bitmap(CInt(Math.Max(1, Int(RealWidth * l_ZoomRatio))), CInt(Math.Max(1, Int(RealHeight * l_ZoomRatio))), PixelFormat.Format24bppRgb)
         End If
@@ -446,20 +448,15 @@ Public Class ClsPPPImageHolder
                 PopedPicBfr = True : PopedMskBfr = True
             End If
 
-            ' Where the layer starts right of or below the rectangle, drawing starts that far into
-            ' OutBmp and the layer is read from 0; otherwise the layer is read from the offset.
+            ' Map pixel (i, j) of OutBmp shows real pixel (RealX + i * n, RealY + j * n). A layer
+            ' that starts inside the rectangle is drawn from the first map pixel at or right of
+            ' its edge and read from the real pixel that map pixel shows.
             Dim xSrcScr As Long = RealX - Ocvh.bmScreenLeft
             Dim ySrcScr As Long = RealY - Ocvh.bmScreenTop
-            Dim RenderSrcX As Long = 0
-            Dim RenderSrcY As Long = 0
-            If xSrcScr < 0 Then RenderSrcX = -xSrcScr : xSrcScr = 0
-            If ySrcScr < 0 Then RenderSrcY = -ySrcScr : ySrcScr = 0
-            If AbsZoom < -1 Then
-                ' The layer is read from a multiple of the shrink factor, so every pixel of the
-                ' map buffer stands for the same real pixels whatever the layer's place.
-                xSrcScr = -Int(-xSrcScr / Math.Abs(AbsZoom)) * Math.Abs(AbsZoom)
-                ySrcScr = -Int(-ySrcScr / Math.Abs(AbsZoom)) * Math.Abs(AbsZoom)
-            End If
+            Dim RenderDesX As Long = 0
+            Dim RenderDesY As Long = 0
+            If xSrcScr < 0 Then RenderDesX = -Int(xSrcScr / l_Shrink) : xSrcScr = xSrcScr + RenderDesX * l_Shrink
+            If ySrcScr < 0 Then RenderDesY = -Int(ySrcScr / l_Shrink) : ySrcScr = ySrcScr + RenderDesY * l_Shrink
 
             Dim l_Sprite As Bitmap = VMscBuffer
             Dim l_BlendMode As Long = Ocvh.BlendModePOS24_API_VALUE
@@ -473,7 +470,7 @@ Public Class ClsPPPImageHolder
             Dim l_Opacity As Long = 255
             If Not RenderFullOpacity Then l_Opacity = LimitValue(Ocvh.FillOpacity * 255 / 100, 0, 255)
 
-            h.PosAlphaMaskBlt24_WithZoom(OutBmp, OutBmp, l_Sprite, VMskBuffer, RenderSrcX, RenderSrcY, RealWidth, RealHeight, xSrcScr, ySrcScr, xSrcScr, ySrcScr, l_BlendMode, AbsZoom, False, l_Opacity, l_Highlight)
+            h.PosAlphaMaskBlt24_WithZoom(OutBmp, OutBmp, l_Sprite, VMskBuffer, RenderDesX, RenderDesY, OutBmp.Width - RenderDesX, OutBmp.Height - RenderDesY, xSrcScr, ySrcScr, xSrcScr, ySrcScr, l_BlendMode, IIf(l_Shrink > 1, -l_Shrink, 1), False, l_Opacity, l_Highlight)
 
             If ModeMaskRender Then l_Sprite.Dispose()
             If PopedPicBfr And VMscBuffer IsNot Nothing Then VMscBuffer.Dispose()
