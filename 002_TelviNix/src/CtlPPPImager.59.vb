@@ -362,6 +362,9 @@ Partial Public Class CtlPPPImager
 
         Action_ImageScroll = 300
 
+        ' Set by PicImgV_MouseUp while it redraws the view once the action is finished.
+        MouseUp = 400
+
     End Enum
 
 

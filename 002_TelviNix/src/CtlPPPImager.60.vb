@@ -129,6 +129,64 @@ Partial Public Class CtlPPPImager
         CircularCoordinates = 5026
         Stampe1_Transform = 5100
         Stampe2_Transform = 5101
+        ' Other names the novice effect stacks and the raster dialog give the members above.
+        icAutoLevel = AutoBrightness
+        icAutoContrast = AutoContrast
+        icAutoCorrectDark = AutoCorrectDarkPicture
+        icFixOverBrightBurned = ExpStretch
+        icAdjustBrightness = BrightnessContrast
+        icAdjustContrast = BrightnessContrast
+        icHistogramStretch = BrightnessContrast
+        icAutoWhiteBalance = AutoWhiteBalance
+        icHistogramWhiteBalance = IEWhiteBalanceGrayWorld
+        icBlackWhitePointWhiteBalance = IEAutoBlackWhiteBalance
+        icTemperatureBalance = IEAutoWhiteBalance
+        icAdjustTemperature2 = ColdWarm
+        icAdjustTemperature = IEAdjustTemperature
+        icAutoSharp = Sharp_Medium
+        icAutoMacroEnhance = Sharp_AutoMacroEnhance
+        icHistogramEqualize = HistogramAutoEqualize
+        icHistogramSatLumAdjust = HistogramAdjustsSaturationAndLuminance
+        icAdjustGamma = Gamma
+        icAdjustSaturationLum = HSL
+        icSharp = Sharp_Custom
+        icGaussianBlur = Blur_Gaussian
+        icWrapShift = ShearXY_Transform
+        icAffineShift = Spin_Transfrom
+        icSpinWave = SpinWave_Transfrom
+        icWaveFlag = WaveFlag_Transform
+        icTriangleWave = WaveTriangular_Transform
+        icPinch = Pinch_Transform
+        icRandom = Random_Transform
+        icOffset = Offset_Transform
+        icBlackWhite1 = BlackAndWhitePhotograph
+        icBlackWhite = GrayScale
+        icNoiseEffect = Noise_Add
+        icColorize = Colorize
+        icPosterize = Posterize
+        icColorFlip = Solarize
+        icFadeGrayscale = FadeToGray
+        IEMetalize = Metalize
+        IEDuotone = Duotone
+        icSepia = Sepia
+        icNeonLight2 = NeonLight
+        icLensDistort = Lens1_Transform
+        icSphere = Sphere_Transform
+        icThinFat = CelenderX_Transform
+        icShortTall = CelenderY_Transform
+        icPixelate = MosiacPixelete
+        icFisheye = FishEye_Transform
+        RndNoiseFilter = Noise_Add
+        RndNoise_Binary = NoiseBinary_Add
+        RndNoise_Uniform = NoiseUniform_Add
+        RndNoise_RGB = NoiseRGB_Add
+        ' The raster dialog's style-picker actions: the picker is made only for the Magical effects.
+        CustomColorReplace = Magical_Sparkels
+        SepiaToningCustom = Magical_OnFire
+        ConversionToDoutone = Magical_Stars
+        ConversionToColor1 = Magical_StarDust
+        ReflectionCurves = Magical_Fireworks
+        ColorCurves = Magical_Bubbles
     End Enum
 
     ''' <summary>

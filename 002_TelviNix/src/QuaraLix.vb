@@ -728,6 +728,7 @@ End Enum
 ''' </summary>
 Public Enum VObj_BlendMode
     VObj_Blend_Normal = 0
+    icNormal = VObj_Blend_Normal
 
     VObj_Blend_Darker = 1
     VObj_Blend_Lighter = 2
