@@ -259,7 +259,7 @@ Partial Public Class CtlPPPPStarterInterface
                                               "Duo Tone~DuoToneIcon~" & 22 & "," & _
                                               "Neon Light~NeonLightIcon~" & 27)
 
-                Case WorkingFunctionsGroup.PhotoEffects
+                Case WorkingFunctionsGroup.PhotoEffects, WorkingFunctionsGroup.MiscEffects
                     LoadFunctionPropertyPages("Dramatic~DramaticOverlayIcon~" & 12001 & "," & _
                                               "Magical~MagicalOverlayIcon~" & 12002 & "," & _
                                               "Paint Overlay~PaintOverlayIcon~" & 12003 & "," & _
@@ -284,6 +284,12 @@ Partial Public Class CtlPPPPStarterInterface
                                               "Radial~RadialBlurIcon~" & 1204 & "," & _
                                               "Spiral~SpiralBlurIcon~" & 1205 & "," & _
                                               "Flow~FlowBlurIcon~" & 15006)
+
+                Case WorkingFunctionsGroup.MagicalEffects
+                    LoadFunctionPropertyPages("Magical~MagicalOverlayIcon~" & 12002)
+
+                Case WorkingFunctionsGroup.Noise
+                    LoadFunctionPropertyPages("Noise~NoiseIcon~" & 1240)
 
                 Case WorkingFunctionsGroup.Frames
                     LoadFunctionPropertyPages("Colored Frames~ColoredFramesIcon~" & 16001 & "," & _
@@ -412,6 +418,16 @@ Partial Public Class CtlPPPPStarterInterface
         TopToolbar_UncheckAllTools()
         LeftToolbar_UncheckAllTools()
         CurrentMainWorkingFunctionsGroup = WorkingFunctionsGroup.MiscEffects
+
+        RadLabelElement1.Text = Replace(Msg_FunctionSelect, "~", Trim(sender.Text), 1)
+
+    End Sub
+
+    Private Sub TSBtnNoise_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBtnNoise.Click
+
+        TopToolbar_UncheckAllTools()
+        LeftToolbar_UncheckAllTools()
+        CurrentMainWorkingFunctionsGroup = WorkingFunctionsGroup.Noise
 
         RadLabelElement1.Text = Replace(Msg_FunctionSelect, "~", Trim(sender.Text), 1)
 

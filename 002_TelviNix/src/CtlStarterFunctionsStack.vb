@@ -88,6 +88,7 @@ Public Class CtlStarterFunctionsStack
         ColoredShadowFrames = 16002
         ColoredInnerShadowFrames = 16003
         RealisticFrames = 16004
+        Noise = 1240
     End Enum
 
     ''' <summary>
@@ -319,6 +320,9 @@ Public Class CtlStarterFunctionsStack
 
             Case StackFunction.RealisticFrames
                 InitMiscFrames(ThumbBmp)
+            Case StackFunction.Noise
+                AddSourceImage(ThumbBmp)
+                InitNoise(ThumbBmp)
         End Select
 
         l_PPPImg.Dispose()
@@ -973,6 +977,19 @@ Public Class CtlStarterFunctionsStack
         For i = 10 To 100 Step 10
             l_StackFunctionCtl = New CtlStarterFunctionThumb
             l_StackFunctionCtl.InitControl(l_PrevImage, CtlPPPImager.RasterActionType.icNoiseEffect, Nothing, "Black & White Photo", Nothing, VObj_BlendMode.icNormal, False, 255, i, 5, 0, 0, 0, 0, Nothing, Nothing, True, True, 0, 0, 0, 0, 1, 1, 1, 1, 1, 1)
+            AddFuncControlToStack(l_StackFunctionCtl)
+            l_StackFunctionCtl = Nothing
+        Next
+    End Function
+
+    ''' <summary>
+    ''' 10 thumbs of uniform noise, from 10 to 100 by 10.
+    ''' </summary>
+    Private Function InitNoise(ByRef l_PrevImage As Bitmap)
+        Dim l_StackFunctionCtl As CtlStarterFunctionThumb
+        For i = 10 To 100 Step 10
+            l_StackFunctionCtl = New CtlStarterFunctionThumb
+            l_StackFunctionCtl.InitControl(l_PrevImage, CtlPPPImager.RasterActionType.Noise_Add, Nothing, "Noise +" & i, Nothing, VObj_BlendMode.icNormal, False, 255, i, 0, 0, 0, 0, 0, Nothing, Nothing, True, True, 1, 0, 0, 0, 1, 1, 1, 1, 1, 1)
             AddFuncControlToStack(l_StackFunctionCtl)
             l_StackFunctionCtl = Nothing
         Next
