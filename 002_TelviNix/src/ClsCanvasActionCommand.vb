@@ -8,7 +8,7 @@ Public Class ClsCanvasActionCommand
     
     Public CanvasAction As TelviNix.CanvasActionCommandMode
     Public SizeMode As TelviNix.MdlDeclare1.ImageSizingMode
-    Public Units As IEKernelITF.EnumUnitsName
+    Public Units As EnumUnitsName
     Public DesWi As Double
     Public DesHe As Double
     Public OutAlign As TelviNix.MdlDeclare1.PPPContentAlignment
@@ -32,7 +32,7 @@ Public Class ClsCanvasActionCommand
     ''' here.
     ''' </summary>
     Public Sub SetActionCommand(ByVal l_ActionName As String, ByVal l_ActionDescription As String,
-                                ByVal l_ActionCommandCode As TelviNix.CanvasActionCommandMode, ByVal l_SizeMode As TelviNix.MdlDeclare1.ImageSizingMode, ByVal l_Units As IEKernelITF.EnumUnitsName, ByVal l_DesWi As Double, ByVal l_DesHe As Double,
+                                ByVal l_ActionCommandCode As TelviNix.CanvasActionCommandMode, ByVal l_SizeMode As TelviNix.MdlDeclare1.ImageSizingMode, ByVal l_Units As EnumUnitsName, ByVal l_DesWi As Double, ByVal l_DesHe As Double,
                                 Optional ByVal l_OutAlign As TelviNix.MdlDeclare1.PPPContentAlignment = TelviNix.MdlDeclare1.PPPContentAlignment.MiddleCenter, Optional ByVal l_OffX As Long = 0, Optional ByVal l_OffY As Long = 0, Optional ByVal l_NewDPI As Long = 0, Optional ByVal l_ExpandBGLayer As Boolean = False,
                                 Optional ByRef l_BorderBGStyle As TelviNix.Cls2010Styles = Nothing,
                                 Optional ByVal l_SrcWi As Double = 0, Optional ByVal l_SrcHe As Double = 0, Optional ByVal l_DesResizeType As RenderPreviewImageMode = RenderPreviewImageMode.ModeEntireImage, Optional ByVal l_DesResizeBitmapAlgorithm As Integer = 0, Optional ByVal l_DesResizeVectorialRelateds As Boolean = False, Optional ByVal l_DesResizeTextFonts As Boolean = False, Optional ByVal l_DesResizeEffectsLevel As Boolean = False)

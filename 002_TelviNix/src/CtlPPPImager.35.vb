@@ -11,7 +11,6 @@ Imports System.Runtime.InteropServices
 Partial Public Class CtlPPPImager
     Inherits System.Windows.Forms.UserControl
 
-    Dim PPPSelectedAreas_Group As ClsGroupVObj ' This cls include the user selected areas and some properities used with them
 
 #Region "SelectAreaMethod Region"
 
@@ -20,7 +19,7 @@ Partial Public Class CtlPPPImager
     ''' into the selection according to its mode. With AddSelectActionToHistory False, no entries
     ''' are added here.
     ''' </summary>
-    Public Sub SelectShapedArea(ByRef l_ActionCommand As ClsSelectShapedAreaAction, Optional AddSelectActionToHistory As Boolean = True)
+    Public Overloads Sub SelectShapedArea(ByRef l_ActionCommand As ClsSelectShapedAreaAction, Optional AddSelectActionToHistory As Boolean = True)
 
 
         Dim Pl_X As Integer = l_ActionCommand.l_SelectAreaActionInfo.SizeAndLocation.X

@@ -254,10 +254,10 @@ Partial Public Class CtlPPPImager
         'But keep the current object x,y cord's
         DrawnObjPrev.CloneTo(VObjRef, True, True, True, True)
 
-        If FillStyle.TorbenixStyle_RelatedEffectsBuffer_Enabled Then
+        If FillStyle.PosStyle_RelatedEffectsBuffer_Enabled Then
 
-            If FillStyle.TorbenixStyle_RelatedEffectsBuffer IsNot Nothing Then
-                FillStyle.TorbenixStyle_RelatedEffectsBuffer.CloneTo(VObjRef.VObjEffects, True)
+            If FillStyle.PosStyle_RelatedEffectsBuffer IsNot Nothing Then
+                FillStyle.PosStyle_RelatedEffectsBuffer.CloneTo(VObjRef.VObjEffects, True)
             End If
 
         End If

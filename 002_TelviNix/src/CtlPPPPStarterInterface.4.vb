@@ -12,13 +12,6 @@ Partial Public Class CtlPPPPStarterInterface
 
 #Region "Control Events (Custom Functions Stack Messgaes)"
 
-    ''' <summary>
-    ''' The "~" marks where the chosen group's button text is inserted.
-    ''' </summary>
-    Public Const Msg_FunctionSelect As String = _
-                                "Select the desired ~ function/option and click on the best preview thumbnail " & _
-                                "that best fits to your needs from the list. Once selected the best preview " & _
-                                "click Accept to ally the function to the image"
 
 
 #End Region

@@ -23,8 +23,6 @@ Imports ScrollBars = TelviNix.CtlPPPImager.ScrollBars
 Partial Public Class CtlPPPPStarterInterface
     Inherits UserControl
 
-    Public Const Str_PromptToSaveFile1 = "~ has been modified" & vbCrLf & "Save changes?"
-    Public Const Str_PromptToSaveFile2 = "~ has been modified, You have to save the image before switch to PRO interface, " & vbCrLf & "Save changes?"
 
     Public Delegate Sub ButtonClickedEventHandler(ByVal l_BtnName As String)
     Public Delegate Sub ImageTitleTextChangedEventHandler(ByVal NewTitleText As String)

@@ -480,7 +480,7 @@ Partial Class CtlTexturePatternBrowser
         Me.CtlPPPImager1.Switch_ShowRulers = False
         Me.CtlPPPImager1.TabIndex = 0
         Me.CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.NoExtraInterface
-        Me.CtlPPPImager1.Units = IEvolution2.EnumUnitsName.Pixels
+        Me.CtlPPPImager1.Units = EnumUnitsName.Pixels
         Me.CtlPPPImager1.VScroll_Value = 0
         Me.CtlPPPImager1.XScroll = 0
         Me.CtlPPPImager1.YScroll = 0

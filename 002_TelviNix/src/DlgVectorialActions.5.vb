@@ -17,10 +17,6 @@ Partial Public Class DlgVectorialActions
 #Enable Warning BC42105 ' Function doesn't return a value on all code paths
     Private l_BtnOKClicked As Boolean = False
 
-    ''' <summary>
-    ''' This selects the one effect that UpdateEffects applies.
-    ''' </summary>
-    Public Property [DefEffectToEdit] As VectorialEffectTypes
 
 #End Region
 

@@ -40,14 +40,14 @@ Partial Class FrmAddNewLayer
         Me.Label1 = New System.Windows.Forms.Label()
         Me.CmbSizeMode = New System.Windows.Forms.ComboBox()
         Me.PicReplace = New System.Windows.Forms.PictureBox()
-        Me.CtlHeVal = New TelviNix.ClsTorbenixNumTBox()
-        Me.CtlWiVal = New TelviNix.ClsTorbenixNumTBox()
+        Me.CtlHeVal = New TelviNix.ClsPosNumTBox()
+        Me.CtlWiVal = New TelviNix.ClsPosNumTBox()
         Me.CtlUnitsCombo1 = New TelviNix.CtlUnitsCombo()
         Me.LblHe = New System.Windows.Forms.Label()
         Me.LblWi = New System.Windows.Forms.Label()
         Me.LblUnits = New System.Windows.Forms.Label()
         Me.GBResolution = New System.Windows.Forms.GroupBox()
-        Me.CtlDPIVal = New TelviNix.ClsTorbenixNumTBox()
+        Me.CtlDPIVal = New TelviNix.ClsPosNumTBox()
         Me.BtnCancel = New TelviNix.SolmeBexCancelBtn()
         Me.BtnHelp = New TelviNix.SolmeBexHelpBtn()
         Me.BtnOK = New TelviNix.SolmeBexOKBtn()
@@ -457,13 +457,13 @@ Partial Class FrmAddNewLayer
     Friend WithEvents BtnHelp As TelviNix.SolmeBexHelpBtn
     Friend WithEvents BtnOK As TelviNix.SolmeBexOKBtn
     Friend WithEvents GBImageStyle As System.Windows.Forms.GroupBox
-    Friend WithEvents CtlDPIVal As TelviNix.ClsTorbenixNumTBox
+    Friend WithEvents CtlDPIVal As TelviNix.ClsPosNumTBox
     Friend WithEvents ChkPreserveAspectRatio As System.Windows.Forms.CheckBox
-    Friend WithEvents CtlHeVal As TelviNix.ClsTorbenixNumTBox
+    Friend WithEvents CtlHeVal As TelviNix.ClsPosNumTBox
     Friend WithEvents PicReplace As System.Windows.Forms.PictureBox
     Friend WithEvents lBLResolution As System.Windows.Forms.Label
     Friend WithEvents GBDimensions As System.Windows.Forms.GroupBox
-    Friend WithEvents CtlWiVal As TelviNix.ClsTorbenixNumTBox
+    Friend WithEvents CtlWiVal As TelviNix.ClsPosNumTBox
     Friend WithEvents CtlUnitsCombo1 As TelviNix.CtlUnitsCombo
     Friend WithEvents LblHe As System.Windows.Forms.Label
     Friend WithEvents LblWi As System.Windows.Forms.Label

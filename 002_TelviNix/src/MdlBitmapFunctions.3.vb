@@ -89,11 +89,11 @@ Partial Public Module MdlBitmapFunctions
     ''' Applies one RasterAction to l_Bmp, either in place or through a copy blended back with the
     ''' mask, blend mode and opacity.
     ''' </summary>
-    Private Function ApplyRasterEffectToBitmap_Old15102014(ByVal RasterAction As CtlPPPImager.RasterActionType, ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional BlendMode As POSPROZOBJCTL_LIB.VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1, Optional ByVal Parm1 As Double = 0, Optional ByVal Parm2 As Double = 0, Optional ByVal Parm3 As Double = 0, Optional ByVal Parm4 As Double = 0, Optional ByVal Parm5 As Double = 0, Optional ByVal Parm6 As Double = 0, Optional ByVal AdditionalAdvancedParams As Object = Nothing, Optional ByVal ExtraModeParam1 As Double = 0, Optional ByVal ExtraModeParam2 As Double = 0, Optional ByVal ExtraModeParam3 As Double = 0, Optional ByVal ExtraHQParam As Double = 0)
+    Private Function ApplyRasterEffectToBitmap_Old15102014(ByVal RasterAction As CtlPPPImager.RasterActionType, ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1, Optional ByVal Parm1 As Double = 0, Optional ByVal Parm2 As Double = 0, Optional ByVal Parm3 As Double = 0, Optional ByVal Parm4 As Double = 0, Optional ByVal Parm5 As Double = 0, Optional ByVal Parm6 As Double = 0, Optional ByVal AdditionalAdvancedParams As Object = Nothing, Optional ByVal ExtraModeParam1 As Double = 0, Optional ByVal ExtraModeParam2 As Double = 0, Optional ByVal ExtraModeParam3 As Double = 0, Optional ByVal ExtraHQParam As Double = 0)
         Dim BITMAP_FUNC_Class As New BelviVex.ClassBitmapFunctions1
         ' The effect goes straight into l_Bmp only when there is no mask, the blend is Normal and
         ' opacity is the full 255. Any other combination renders into a copy and blends it back.
-        If l_Msk Is Nothing And BlendMode = POSPROZOBJCTL_LIB.VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
+        If l_Msk Is Nothing And BlendMode = VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
             Select Case RasterAction
                 Case CtlPPPImager.RasterActionType.NegativeBitmap
                     BITMAP_FUNC_Class.NegativeBitmap(l_Bmp)
@@ -211,13 +211,13 @@ Partial Public Module MdlBitmapFunctions
     ''' around them. The result is limited by mask, blend mode and opacity in the same way as the
     ''' other effects.
     ''' </summary>
-    Public Function ApplyRGBLutToBitmap_15102014(ByRef l_Bmp As Bitmap, ByRef Rlut() As Byte, ByRef Glut() As Byte, ByRef Blut() As Byte, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional BlendMode As POSPROZOBJCTL_LIB.VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1, Optional ByVal ApplyGrayScaleBeforeLUT As Boolean = False, Optional ByVal ApplyBasicBlurBeforeLUT As Integer = 0, Optional ByVal ApplyGaussianBlurBeforeLUT As Integer = 0, Optional ByVal ApplyHueBeforeLUT As Integer = 0, Optional ByVal ApplySatBeforeLUT As Integer = 0, Optional ByVal ApplyLumBeforeLUT As Integer = 0, Optional ByVal ApplyHueAfterLUT As Integer = 0, Optional ByVal ApplySatAfterLUT As Integer = 0, Optional ByVal ApplyLumAfterLUT As Integer = 0) As RGBLut
+    Public Function ApplyRGBLutToBitmap_15102014(ByRef l_Bmp As Bitmap, ByRef Rlut() As Byte, ByRef Glut() As Byte, ByRef Blut() As Byte, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1, Optional ByVal ApplyGrayScaleBeforeLUT As Boolean = False, Optional ByVal ApplyBasicBlurBeforeLUT As Integer = 0, Optional ByVal ApplyGaussianBlurBeforeLUT As Integer = 0, Optional ByVal ApplyHueBeforeLUT As Integer = 0, Optional ByVal ApplySatBeforeLUT As Integer = 0, Optional ByVal ApplyLumBeforeLUT As Integer = 0, Optional ByVal ApplyHueAfterLUT As Integer = 0, Optional ByVal ApplySatAfterLUT As Integer = 0, Optional ByVal ApplyLumAfterLUT As Integer = 0) As RGBLut
 
         Dim BITMAP_FUNC_Class As New BelviVex.ClassBitmapFunctions1
         Dim lpR As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(Rlut, 0)
         Dim lpG As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(Glut, 0)
         Dim lpB As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(Blut, 0)
-        If l_Msk Is Nothing And BlendMode = POSPROZOBJCTL_LIB.VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
+        If l_Msk Is Nothing And BlendMode = VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
             ' Steps run in a fixed order: grayscale, blur, HSL before the LUT, the LUT, then HSL
             ' after. Reordering changes the result.
             If ApplyGrayScaleBeforeLUT = True Then BITMAP_FUNC_Class.GrayScale(l_Bmp)
@@ -262,14 +262,14 @@ Partial Public Module MdlBitmapFunctions
     ''' Lays a gray, optionally posterized and contrast-adjusted copy of l_Bmp over it. The strength
     ''' is set by EffectLevel.
     ''' </summary>
-    Public Function ApplyFadeToGray_15102014(ByRef l_Bmp As Bitmap, Optional ByVal EffectLevel As Integer = 128, Optional ByVal EffectIntensity As Integer = 50, Optional ByVal EffectTH As Integer = 8, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional BlendMode As POSPROZOBJCTL_LIB.VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
+    Public Function ApplyFadeToGray_15102014(ByRef l_Bmp As Bitmap, Optional ByVal EffectLevel As Integer = 128, Optional ByVal EffectIntensity As Integer = 50, Optional ByVal EffectTH As Integer = 8, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
 
         Dim BITMAP_FUNC_Class As New BelviVex.ClassBitmapFunctions1
         ' Inputs are clamped: level to 0–255, intensity to 0–100, and posterize levels to 1–8.
         EffectLevel = LimitValue(EffectLevel, 0, 255)
         EffectIntensity = LimitValue(EffectIntensity, 0, 100)
         EffectTH = LimitValue(EffectTH, 1, 8)
-        If l_Msk Is Nothing And BlendMode = POSPROZOBJCTL_LIB.VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
+        If l_Msk Is Nothing And BlendMode = VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
             ' make a gray image of l_Bmp
             Dim grayBuiltImage As Bitmap = l_Bmp.Clone
             ApplyGrayscale(grayBuiltImage)
@@ -320,12 +320,12 @@ Partial Public Module MdlBitmapFunctions
     ''' <summary>
     ''' Runs an fw by fh convolution kernel from fmatrix, with k and bias, over l_Bmp.
     ''' </summary>
-    Public Function ApplyFilterToBitmap_15102014(ByRef l_Bmp As Bitmap, ByVal fw As Integer, ByVal fh As Integer, ByRef fmatrix As Single(), ByVal k As Single, ByVal bias As Single, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional BlendMode As POSPROZOBJCTL_LIB.VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
+    Public Function ApplyFilterToBitmap(ByRef l_Bmp As Bitmap, ByVal fw As Integer, ByVal fh As Integer, ByRef fmatrix As Single(), ByVal k As Single, ByVal bias As Single, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
 
 
         Dim BITMAP_FUNC_Class As New BelviVex.ClassBitmapFunctions1
         Dim fmatrix_LUT As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(fmatrix, 0)
-        If l_Msk Is Nothing And BlendMode = POSPROZOBJCTL_LIB.VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
+        If l_Msk Is Nothing And BlendMode = VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
             Dim tmpParamBmap As Bitmap = l_Bmp.Clone
             BITMAP_FUNC_Class.AppalyFilter(l_Bmp, tmpParamBmap, fw, fh, fmatrix_LUT, k, bias)
             ' l_Bmp is ByRef, so the caller's variable now refers to the filtered clone. The

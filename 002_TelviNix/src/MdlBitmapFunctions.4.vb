@@ -15,7 +15,7 @@ Partial Module MdlBitmapFunctions
     ''' Blurs l_Bmp in place. Without a mask, with normal blending and with full opacity, the filter
     ''' runs directly on l_Bmp. Otherwise a blurred copy is blended back through the mask.
     ''' </summary>
-    Public Function ApplyRasterBlur_15102014(ByRef l_Bmp As Bitmap, ByVal BlurLevel As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
+    Public Function ApplyRasterBlur(ByRef l_Bmp As Bitmap, ByVal BlurLevel As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
 
         Dim MBlur As Bitmap
 
@@ -68,10 +68,10 @@ Partial Module MdlBitmapFunctions
     End Function
 
     ''' <summary>
-    ''' Same flow as ApplyRasterBlur_15102014, but with a Gaussian blur. BlurLevel is clamped to
+    ''' Same flow as ApplyRasterBlur, but with a Gaussian blur. BlurLevel is clamped to
     ''' 1..1000 and passed on plus 2.
     ''' </summary>
-    Public Function ApplyRasterGaussian_15102014(ByRef l_Bmp As Bitmap, ByVal BlurLevel As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
+    Public Function ApplyRasterGaussian(ByRef l_Bmp As Bitmap, ByVal BlurLevel As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
 
         Dim MBlur As Bitmap
 
@@ -114,9 +114,9 @@ Partial Module MdlBitmapFunctions
 
     ''' <summary>
     ''' Sharpens l_Bmp in place, or blends a sharpened copy through the mask, as in
-    ''' ApplyRasterBlur_15102014.
+    ''' ApplyRasterBlur.
     ''' </summary>
-    Public Function ApplyRasterSharp_Standard_15102014(ByRef l_Bmp As Bitmap, ByVal SharpLevel As Integer, Optional ByVal Harshness As Integer = 2, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
+    Public Function ApplyRasterSharp_Standard(ByRef l_Bmp As Bitmap, ByVal SharpLevel As Integer, Optional ByVal Harshness As Integer = 2, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
 
         Dim MSh As Bitmap
         Dim ShWidth As Integer
@@ -170,7 +170,7 @@ Partial Module MdlBitmapFunctions
     ''' Applies one of four sharpening algorithms, directly or through the mask blend. Level is
     ''' passed through without clamping.
     ''' </summary>
-    Public Function ApplyRasterSharp_Special_15102014(ByRef l_Bmp As Bitmap, Optional ByVal SpecialSharpAlgorithm As SharpSpecialAlgorithm = SharpSpecialAlgorithm.UnSharpMask, Optional ByVal Level As Integer = 60, Optional ByVal FilterSize As Integer = 60, Optional ByVal FilterTH As Integer = 10, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
+    Public Function ApplyRasterSharp_Special(ByRef l_Bmp As Bitmap, Optional ByVal SpecialSharpAlgorithm As SharpSpecialAlgorithm = SharpSpecialAlgorithm.UnSharpMask, Optional ByVal Level As Integer = 60, Optional ByVal FilterSize As Integer = 60, Optional ByVal FilterTH As Integer = 10, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1) As RGBLut
 
         Dim MSh As Bitmap
 

@@ -1,6 +1,60 @@
 Imports System.Drawing.Imaging
 Imports BelviVex
-Partial Module MdlBitmapFunctions
+Public Partial Module MdlBitmapFunctions
+
+    Public Enum FilterQuality
+        LowestQuality
+        DrafQuality
+        LowQuality
+        MediumQuality
+        HighQuality
+        HighestQuality
+    End Enum
+
+    Public Enum EdgeDetectFilterAlgorithm
+        AutoSelect
+        Laplacian
+        BoxBlur
+        Gussian
+    End Enum
+
+    Public Enum ChannelMask
+        All_Channels
+        Blue_Channel
+    End Enum
+
+    Public Enum CommonBitmapFunctionName
+        ApplyTmpAlphaChannelOpacity
+        ApplyTmpAnuRlOpacity
+        ApplyConstAlphaChannelValue
+        GrayScale
+        Negative
+        BCls
+    End Enum
+
+    Public Enum SharpSpecialAlgorithm
+        UnSharpMask
+        MacroSharp
+        ColorSharp
+        SuperSharp
+    End Enum
+
+    Public Enum PPPNoiseReduceAlgorithm
+        DirectReduce_PPPMedian
+        DirectReduce_Auto1
+        DirectReduce_AutoSuper1
+        DirectReduce_MaskedPPPMedian
+    End Enum
+
+    Public Enum PPPClassicEdgesDetectionMode
+        AllEdges
+        HorizontalEdges
+        VerticalEdges
+    End Enum
+
+    Public Enum NoiseType
+        Noise_Uniform
+    End Enum
 
     ''' <summary>
     ''' Works in place on the bytes of l_Bmp, which GDI+ lays out per pixel as B, G, R and, for

@@ -7,7 +7,7 @@ Imports System.IO
 Imports System.Math
 Imports System.Runtime.InteropServices
 
-Module MdlMain
+Public Module MdlMain
     Public StamMone As Long
     Public ClsStyles_Counter_For_Debug As Long
     Public ClsPatternTexture_Counter_For_Debug As Long

@@ -24,6 +24,16 @@ Partial Module MdlPaths
         PathForInnerUse = 1000
     End Enum
 
+    Public Class ShapeLibFiled
+        Public ShapeLib_Id As pathType
+        Public ShapeLib_ItemsCount As Long
+        Public ShapeLib_Caption As String
+
+        Public Overrides Function ToString() As String
+            Return ShapeLib_Caption
+        End Function
+    End Class
+
     Public Sub Load_ShapesLibList()
         ' Bound 14 gives exactly the 15 slots filled below. Adding a library needs this bound
         ' raised, or its assignment goes out of range.

@@ -2,42 +2,42 @@ Imports System.Drawing.Drawing2D
 Imports System.Drawing.Imaging
 Imports System.Web
 
-Public Module MdlTorbenixStyler
+Public Module MdlPosStyler
 
     ''' <summary>
     ''' The members take the implicit values 0 to 7, so Transparent is what an unassigned
     ''' variable holds.
     ''' </summary>
-    Public Enum TorbenixStyleType
-        TorbenixStyleType_Transparent = 0
-        TorbenixStyleType_SolidColor
-        TorbenixStyleType_ForeGroundColor
-        TorbenixStyleType_BackGroundColor
-        TorbenixStyleType_Custom_Gradient
-        TorbenixStyleType_Custom_Pattern
-        TorbenixStyleType_Defualt_Pattern
-        TorbenixStyleType_Custom_Image
+    Public Enum PosStyleType
+        PosStyleType_Transparent = 0
+        PosStyleType_SolidColor
+        PosStyleType_ForeGroundColor
+        PosStyleType_BackGroundColor
+        PosStyleType_Custom_Gradient
+        PosStyleType_Custom_Pattern
+        PosStyleType_Defualt_Pattern
+        PosStyleType_Custom_Image
     End Enum
 
-    Public Enum TorbenixStyleDefualtParmChanged
-        TorbenixStyleDefualtParmChanged_ForeColor
-        TorbenixStyleDefualtParmChanged_BackColor
-        TorbenixStyleDefualtParmChanged_DefTexture
-        TorbenixStyleDefualtParmChanged_DefPattern
-        TorbenixStyleDefualtParmChanged_DefGrad
+    Public Enum PosStyleDefualtParmChanged
+        PosStyleDefualtParmChanged_ForeColor
+        PosStyleDefualtParmChanged_BackColor
+        PosStyleDefualtParmChanged_DefTexture
+        PosStyleDefualtParmChanged_DefPattern
+        PosStyleDefualtParmChanged_DefGrad
     End Enum
 
-    Public Enum TorbenixStyleGradColorsType
-        TorbenixStyleGradColorsType_2ColorsGrad = 0
-        TorbenixStyleGradColorsType_3ColorsGrad
-        TorbenixStyleGradColorsType_TransparentFade
-        TorbenixStyleGradColorsType_CustomColors
-        TorbenixStyleGradColorsType_Defualt
+    Public Enum PosStyleGradColorsType
+        PosStyleGradColorsType_2ColorsGrad = 0
+        PosStyleGradColorsType_3ColorsGrad
+        PosStyleGradColorsType_TransparentFade
+        PosStyleGradColorsType_CustomColors
+        PosStyleGradColorsType_Defualt
     End Enum
 
-    Public Enum TorbenixStyleGradBackColorMode
-        TorbenixStyleGradBackColorMode_Auto = 0
-        TorbenixStyleGradBackColorMode_Custom
+    Public Enum PosStyleGradBackColorMode
+        PosStyleGradBackColorMode_Auto = 0
+        PosStyleGradBackColorMode_Custom
     End Enum
 
     ''' <summary>
@@ -45,18 +45,19 @@ Public Module MdlTorbenixStyler
     ''' Circular (1) into CGdiPDraw_GradMode_Shape, and Shape (3) into a value that enum does
     ''' not define.
     ''' </summary>
-    Public Enum TorbenixStyleGradShapeMode
-        TorbenixStyleGradShapeMode_GradMode_Linear = 0
-        TorbenixStyleGradShapeMode_GradMode_Circular = 1
-        TorbenixStyleGradShapeMode_GradMode_Rectangular = 2
-        TorbenixStyleGradShapeMode_GradMode_Shape = 3
-        TorbenixStyleGradShapeMode_GradMode_Radial = 4
+    Public Enum PosStyleGradShapeMode
+        PosStyleGradShapeMode_GradMode_Linear = 0
+        PosStyleGradShapeMode_GradMode_Circular = 1
+        PosStyleGradShapeMode_GradMode_Rectangular = 2
+        PosStyleGradShapeMode_GradMode_Shape = 3
+        PosStyleGradShapeMode_GradMode_Radial = 4
+        PosStyleGradShapeMode_GradMode_None = -1
     End Enum
 
-    Public Enum TorbenixStyleTexture
-        TorbenixStyleTexture_NoTexture = 0
-        TorbenixStyleTexture_CustomTexture
-        TorbenixStyleTexture_DefaultTexture
+    Public Enum PosStyleTexture
+        PosStyleTexture_NoTexture = 0
+        PosStyleTexture_CustomTexture
+        PosStyleTexture_DefaultTexture
     End Enum
 
     Public Enum AutoSoftwareColors

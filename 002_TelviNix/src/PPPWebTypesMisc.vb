@@ -1,7 +1,7 @@
 Imports System.IO
 Imports TelviNix.ImgFX
 
-Module PPPWebTypesMisc
+Public Module PPPWebTypesMisc
 
     ''' <summary>
     ''' These numbers are sent as the request value, so they must keep matching the service.
@@ -12,6 +12,16 @@ Module PPPWebTypesMisc
         PPPStyle = 3
         PPPActionScript = 4
         FlatImageFile = 100
+    End Enum
+
+    ''' <summary>
+    ''' The cloud sub-categories the style picker browses; sent as ReqItemsTypes / SubCategoryID.
+    ''' </summary>
+    Public Enum PPPWebMainItemConst
+        Categor_GradientMasks = 1
+        Categor_Gradients
+        Categor_Patterns
+        Categor_Styles
     End Enum
     Public Structure PPPWebItem
         Dim PPPWebItemID As Integer

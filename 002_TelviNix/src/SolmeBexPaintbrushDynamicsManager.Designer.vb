@@ -29,7 +29,7 @@ Partial Class SolmeBexPaintbrushDynamicsManager
         Me.Label1 = New System.Windows.Forms.Label()
         Me.LstProperties = New System.Windows.Forms.CheckedListBox()
         Me.GBGraph = New System.Windows.Forms.GroupBox()
-        Me.CtlPPPCurveEdit1 = New IEvolution2.CtlPPPCurveEdit()
+        Me.CtlPPPCurveEdit1 = New CtlPPPCurveEdit()
         Me.GBPropertySetting = New System.Windows.Forms.GroupBox()
         Me.CtlStrokeRandomChange = New TelviNix.CtlCombSilder()
         Me.Label5 = New System.Windows.Forms.Label()
@@ -459,7 +459,7 @@ Partial Class SolmeBexPaintbrushDynamicsManager
     Friend WithEvents Label2 As Label
     Friend WithEvents CtlRandomChange As CtlCombSilder
     Friend WithEvents Label3 As Label
-    Friend WithEvents CtlPPPCurveEdit1 As IEvolution2.CtlPPPCurveEdit
+    Friend WithEvents CtlPPPCurveEdit1 As CtlPPPCurveEdit
     Friend WithEvents GroupBox3 As GroupBox
     Friend WithEvents ChkEnableBrushDynamics As CheckBox
     Friend WithEvents GBGraph As GroupBox

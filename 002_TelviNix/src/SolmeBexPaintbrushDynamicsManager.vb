@@ -155,12 +155,12 @@ Public Class SolmeBexPaintbrushDynamicsManager
     End Sub
 
 
-    Private Sub CtlPPPCurveEdit1_CurveUpdatedStable(ByRef ChangedCurve As IEvolution2.ClsPPPCustomCurve) Handles CtlPPPCurveEdit1.CurveUpdatedStable
+    Private Sub CtlPPPCurveEdit1_CurveUpdatedStable(ByRef ChangedCurve As ClsPPPCustomCurve) Handles CtlPPPCurveEdit1.CurveUpdatedStable
         ' CloneTo copies into the property's existing curve object. This stable-update path does
         ' not auto-enable the property.
         ChangedCurve.CloneTo(SelectedDynamicProperty.pCurve)
     End Sub
-    Private Sub CtlPPPCurveEdit1_CurvePointMoveEnded2(ByRef ChangedCurve As IEvolution2.ClsPPPCustomCurve) Handles CtlPPPCurveEdit1.CurvePointMoveEnded2
+    Private Sub CtlPPPCurveEdit1_CurvePointMoveEnded2(ByRef ChangedCurve As ClsPPPCustomCurve) Handles CtlPPPCurveEdit1.CurvePointMoveEnded2
         ChangedCurve.CloneTo(SelectedDynamicProperty.pCurve)
         AutoEnableDynamics()
     End Sub

@@ -145,14 +145,14 @@ End Class
 Public Class ClsSelectFreeAreaAction
     Inherits ClsActionCommand
 
-    Public l_SelectAreaActionInfo As CustomSelectionProperties
+    Public l_SelectAreaActionInfo As CtlPPPImager.CustomSelectionProperties
 
 
     Public Sub New()
 
     End Sub
 
-    Public Sub SetActionCommand(ByVal SelectAreaActionInfo As CustomSelectionProperties)
+    Public Sub SetActionCommand(ByVal SelectAreaActionInfo As CtlPPPImager.CustomSelectionProperties)
 
         ' set name descript. and code
         ActionName = "Selecte Area"
@@ -278,10 +278,10 @@ End Class
 Public Class ClsMagicWandSelectAreaAction
     Inherits ClsActionCommand
 
-    Public MagicWand_Properties As MagicWandSelectionToolProperties
+    Public MagicWand_Properties As CtlPPPImager.MagicWandSelectionToolProperties
     Public WHit_RealX As Long
     Public WHit_RealY As Long
-    Public W_SelMode As SelectAreaMode
+    Public W_SelMode As CtlPPPImager.SelectAreaMode
 
 
     Public Sub New()
@@ -291,7 +291,7 @@ Public Class ClsMagicWandSelectAreaAction
     ''' <summary>
     ''' ActionCommandCode is not set here; it keeps whatever value it already has.
     ''' </summary>
-    Public Sub SetActionCommand(ByVal MagicWand_SelectProperties As MagicWandSelectionToolProperties, ByVal WandHit_RealX As Long, ByVal WandHit_RealY As Long, ByVal MagicWand_SelMode As SelectAreaMode)
+    Public Sub SetActionCommand(ByVal MagicWand_SelectProperties As CtlPPPImager.MagicWandSelectionToolProperties, ByVal WandHit_RealX As Long, ByVal WandHit_RealY As Long, ByVal MagicWand_SelMode As CtlPPPImager.SelectAreaMode)
 
         ' set name descript. and code
         ActionName = "Magic Wand"
