@@ -65,5 +65,44 @@ Public Class FrmCombineFromRGB
         Me.Hide()
     End Sub
 
+    ''' <summary>
+    ''' Shows in PicOutputPrev the red channel of the red preview, the green of the green preview and
+    ''' the blue of the blue preview. It waits until all three previews hold an image.
+    ''' </summary>
+    Private Sub PreviewImage()
+        If PicPrevR.Image Is Nothing Or PicPrevG.Image Is Nothing Or PicPrevB.Image Is Nothing Then Exit Sub
+        PicOutputPrev.Image = CombineChannels(PicPrevR.Image, PicPrevG.Image, PicPrevB.Image)
+    End Sub
+
+    ''' <summary>
+    ''' Builds an opaque image from the red channel of l_R, the green of l_G and the blue of l_B, cut
+    ''' to the size the three have in common.
+    ''' </summary>
+    Public Shared Function CombineChannels(ByVal l_R As Bitmap, ByVal l_G As Bitmap, ByVal l_B As Bitmap) As Bitmap
+        Dim l_Wi As Integer = Math.Min(l_R.Width, Math.Min(l_G.Width, l_B.Width))
+        Dim l_He As Integer = Math.Min(l_R.Height, Math.Min(l_G.Height, l_B.Height))
+        ' 32bpp ARGB keeps each pixel as the bytes B, G, R, A.
+        Dim l_Px() As Byte = GetArgbBytes(l_B, l_Wi, l_He)
+        Dim l_GPx() As Byte = GetArgbBytes(l_G, l_Wi, l_He)
+        Dim l_RPx() As Byte = GetArgbBytes(l_R, l_Wi, l_He)
+        For i As Integer = 0 To l_Px.Length - 4 Step 4
+            l_Px(i + 1) = l_GPx(i + 1)
+            l_Px(i + 2) = l_RPx(i + 2)
+            l_Px(i + 3) = 255
+        Next
+        Dim l_Out As New Bitmap(l_Wi, l_He, Imaging.PixelFormat.Format32bppArgb)
+        Dim l_Data As Imaging.BitmapData = l_Out.LockBits(New Rectangle(0, 0, l_Wi, l_He), Imaging.ImageLockMode.WriteOnly, Imaging.PixelFormat.Format32bppArgb)
+        Runtime.InteropServices.Marshal.Copy(l_Px, 0, l_Data.Scan0, l_Px.Length)
+        l_Out.UnlockBits(l_Data)
+        Return l_Out
+    End Function
+
+    Private Shared Function GetArgbBytes(ByVal l_Bmp As Bitmap, ByVal l_Wi As Integer, ByVal l_He As Integer) As Byte()
+        Dim l_Data As Imaging.BitmapData = l_Bmp.LockBits(New Rectangle(0, 0, l_Wi, l_He), Imaging.ImageLockMode.ReadOnly, Imaging.PixelFormat.Format32bppArgb)
+        Dim l_Px(l_Wi * l_He * 4 - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(l_Data.Scan0, l_Px, 0, l_Px.Length)
+        l_Bmp.UnlockBits(l_Data)
+        Return l_Px
+    End Function
 
 End Class

@@ -360,7 +360,7 @@ Partial Class FrmCreateTemplateBasedImage
         Me.SolmeBexBrowser1.Size = New System.Drawing.Size(782, 489)
         Me.SolmeBexBrowser1.TabIndex = 3
         Me.SolmeBexBrowser1.TabStyleAppearance = System.Windows.Forms.TabAppearance.Normal
-        Me.SolmeBexBrowser1.ViewThumbSize = TelviNix.FixedThumbSize.FixedSize150
+        Me.SolmeBexBrowser1.ViewThumbSize = TelviNix.FixedThumbSize.Thumb_Medium
         '
         'CtlStageTitle1
         '
@@ -378,7 +378,7 @@ Partial Class FrmCreateTemplateBasedImage
         Me.BtnPrev.ButtonMouseDownColor = System.Drawing.SystemColors.MenuHighlight
         Me.BtnPrev.ButtonMouseOverColor = System.Drawing.SystemColors.Highlight
         Me.BtnPrev.ButtonNormalColor = System.Drawing.SystemColors.ActiveCaptionText
-        Me.BtnPrev.ButtonType = TelviNix.CtlNextPrevBtn_ButtonType.Previous
+        Me.BtnPrev.ButtonType = TelviNix.CtlNextPrevBtn_ButtonType.ButtonType_Back
         Me.BtnPrev.Location = New System.Drawing.Point(4, 7)
         Me.BtnPrev.Name = "BtnPrev"
         Me.BtnPrev.Size = New System.Drawing.Size(53, 73)
@@ -391,7 +391,7 @@ Partial Class FrmCreateTemplateBasedImage
         Me.BtnNext.ButtonMouseDownColor = System.Drawing.SystemColors.MenuHighlight
         Me.BtnNext.ButtonMouseOverColor = System.Drawing.SystemColors.Highlight
         Me.BtnNext.ButtonNormalColor = System.Drawing.SystemColors.ActiveCaptionText
-        Me.BtnNext.ButtonType = TelviNix.CtlNextPrevBtn_ButtonType.Next
+        Me.BtnNext.ButtonType = TelviNix.CtlNextPrevBtn_ButtonType.ButtonType_Next
         Me.BtnNext.Location = New System.Drawing.Point(733, 7)
         Me.BtnNext.Name = "BtnNext"
         Me.BtnNext.Size = New System.Drawing.Size(53, 73)

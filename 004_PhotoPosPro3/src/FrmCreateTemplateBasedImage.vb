@@ -95,7 +95,7 @@ Public Class FrmCreateTemplateBasedImage
     Private Sub TimerStartBrowse_Tick(sender As Object, e As EventArgs) Handles TimerStartBrowse.Tick
         ' Disabled first so the browse setup runs only once.
         TimerStartBrowse.Enabled = False
-        SolmeBexBrowser1.BrowserPPPWebItemsDir(PPPWebType.WebTemplate_CollageTemplate_Type, ProductRootURL.LinkURL, AppGlobalRegEntryKey & "_FrmCreateTemplateBasedImage")
+        SolmeBexBrowser1.BrowserPPPWebItemsDir(PPPWebType.PPPTemplateFile, ProductRootURL.LinkURL, AppGlobalRegEntryKey & "_FrmCreateTemplateBasedImage")
         SolmeBexBrowser1.ActiveDir = l_ActiveDir
         SolmeBexBrowser1.SelectedIndex = 0
         SetStage(1)

@@ -33,7 +33,7 @@ Partial Class FrmFullScreenPreview
         '
         'CtlPPPImager1
         '
-        Me.CtlPPPImager1.ActiveEditingTool = TelviNix.CtlPPPImager.EditingToolType.None
+        Me.CtlPPPImager1.ActiveEditingTool = TelviNix.CtlPPPImager.EditingToolType.ToolPointer
         Me.CtlPPPImager1.AllowDrop = True
         Me.CtlPPPImager1.BackColor = System.Drawing.SystemColors.Control
         Me.CtlPPPImager1.ControlIsInFocus = True
@@ -43,13 +43,13 @@ Partial Class FrmFullScreenPreview
         Me.CtlPPPImager1.HScroll_Value = 0
         Me.CtlPPPImager1.Location = New System.Drawing.Point(0, 0)
         Me.CtlPPPImager1.Name = "CtlPPPImager1"
-        Me.CtlPPPImager1.OptionalMouseMoveOrTransformAction = TelviNix.ObjectResizeAndMoveModeEnum.None
+        Me.CtlPPPImager1.OptionalMouseMoveOrTransformAction = TelviNix.ObjectResizeAndMoveModeEnum.NoResizeOrMoveAction
         Me.CtlPPPImager1.PPPImgActiveFrame_ActiveObject_DrawMoveResizeRotateInterface = False
         Me.CtlPPPImager1.ScrollBarsVisible = True
         Me.CtlPPPImager1.Shift_Pressed = False
         Me.CtlPPPImager1.Size = New System.Drawing.Size(292, 266)
         Me.CtlPPPImager1.TabIndex = 0
-        Me.CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.None
+        Me.CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.NoExtraInterface
         Me.CtlPPPImager1.Units = TelviNix.EnumUnitsName.Pixels
         Me.CtlPPPImager1.VScroll_Value = 0
         Me.CtlPPPImager1.XScroll = CType(0, Long)

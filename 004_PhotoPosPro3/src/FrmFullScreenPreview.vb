@@ -55,8 +55,8 @@ Public Class FrmFullScreenPreview
             CtlPPPImager1.CreateNewImage(pFrmImg.CtlPPPImager1.GetEntireImageFlatView)
             pFrmImg = Nothing
             CtlPPPImager1.AutoFit()
-            CtlPPPImager1.ActiveEditingTool = TelviNix.CtlPPPImager.EditingToolType.None 'make sure none is selected to prevent deleting shapes from the image
-            CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.RotatePictureMagnifyPicture
+            CtlPPPImager1.ActiveEditingTool = TelviNix.CtlPPPImager.EditingToolType.ToolPointer 'make sure none is selected to prevent deleting shapes from the image
+            CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.ScrollImage
         End If
     End Function
 

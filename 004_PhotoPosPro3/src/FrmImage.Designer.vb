@@ -90,10 +90,10 @@ Partial Class FrmImage
         '
         'CtlPPPImager1
         '
-        Me.CtlPPPImager1.ActiveEditingTool = TelviNix.CtlPPPImager.EditingToolType.BrushErasersTool
+        Me.CtlPPPImager1.ActiveEditingTool = TelviNix.CtlPPPImager.EditingToolType.ToolGeoEraser
         Me.CtlPPPImager1.AllowDrop = True
         Me.CtlPPPImager1.BackColor = System.Drawing.SystemColors.Control
-        Me.CtlPPPImager1.CommonSelectionToolsTransformMode = TelviNix.CtlPPPImager.SelectedAreasTransformMode.RotationResizeMode
+        Me.CtlPPPImager1.CommonSelectionToolsTransformMode = TelviNix.CtlPPPImager.SelectedAreasTransformMode.TransformSelection_Without_Content
         Me.CtlPPPImager1.ControlIsInFocus = True
         Me.CtlPPPImager1.Ctrl_Pressed = False
         Me.CtlPPPImager1.Dock = System.Windows.Forms.DockStyle.Fill
@@ -103,7 +103,7 @@ Partial Class FrmImage
         Me.CtlPPPImager1.ImageChangedSinceLastSave = False
         Me.CtlPPPImager1.Location = New System.Drawing.Point(0, 0)
         Me.CtlPPPImager1.Name = "CtlPPPImager1"
-        Me.CtlPPPImager1.OptionalMouseMoveOrTransformAction = TelviNix.ObjectResizeAndMoveModeEnum.MoveMode
+        Me.CtlPPPImager1.OptionalMouseMoveOrTransformAction = TelviNix.ObjectResizeAndMoveModeEnum.MoveObject
         Me.CtlPPPImager1.PPPImageFilePW = Nothing
         Me.CtlPPPImager1.PPPImgActiveFilePath = Nothing
         Me.CtlPPPImager1.PPPImgActiveFrame_ActiveObject_DrawMoveResizeRotateInterface = False
@@ -111,14 +111,14 @@ Partial Class FrmImage
         Me.CtlPPPImager1.Shift_Pressed = False
         Me.CtlPPPImager1.Size = New System.Drawing.Size(552, 399)
         Me.CtlPPPImager1.Switch_AxisLines = False
-        Me.CtlPPPImager1.Switch_DrawLinesCuvesMode = TelviNix.CtlPPPImager.DrawToolMode.Draw_Lines_Auto_Create_Mode
-        Me.CtlPPPImager1.Switch_DrawShapesMode = TelviNix.CtlPPPImager.DrawToolMode.Draw_Lines_Auto_Create_Mode
+        Me.CtlPPPImager1.Switch_DrawLinesCuvesMode = TelviNix.CtlPPPImager.DrawToolMode.DrawAsVectorObject
+        Me.CtlPPPImager1.Switch_DrawShapesMode = TelviNix.CtlPPPImager.DrawToolMode.DrawAsVectorObject
         Me.CtlPPPImager1.Switch_ShowBrushEraserShade = True
         Me.CtlPPPImager1.Switch_ShowGrid = False
         Me.CtlPPPImager1.Switch_ShowRulers = False
         Me.CtlPPPImager1.TabIndex = 2
-        Me.CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.MoveRotateResizeTool
-        Me.CtlPPPImager1.Units = TelviNix.EnumUnitsName.PixelsUnits
+        Me.CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.NoExtraInterface
+        Me.CtlPPPImager1.Units = TelviNix.EnumUnitsName.Pixels
         Me.CtlPPPImager1.VScroll_Value = 0
         Me.CtlPPPImager1.XScroll = CType(0, Long)
         Me.CtlPPPImager1.YScroll = CType(0, Long)

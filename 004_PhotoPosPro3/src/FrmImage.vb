@@ -134,11 +134,11 @@ Public Class FrmImage
     Private Sub CtlPPPImager1_WiHeChanged(l_clsUnitsWiHe As ClsGeometricUnits) Handles CtlPPPImager1.WiHeChanged
         ' Pixel sizes are shown unformatted. Other units get three decimals, so a width of 2.5
         ' shows as 2.500.
-        ToolStripStatusLabelInfo1.Text = "Size: (" & IIf(l_clsUnitsWiHe.Units = EnumUnitsName.PixelsUnits, l_clsUnitsWiHe.x_InCurrentUnits, Format(l_clsUnitsWiHe.x_InCurrentUnits, "0.000")) & " x " & IIf(l_clsUnitsWiHe.Units = EnumUnitsName.PixelsUnits, l_clsUnitsWiHe.y_InCurrentUnits, Format(l_clsUnitsWiHe.y_InCurrentUnits, "0.000")) & ") " & l_clsUnitsWiHe.UnitsName & "," & l_clsUnitsWiHe.DPI & " dpi"
+        ToolStripStatusLabelInfo1.Text = "Size: (" & IIf(l_clsUnitsWiHe.Units = EnumUnitsName.Pixels, l_clsUnitsWiHe.x_InCurrentUnits, Format(l_clsUnitsWiHe.x_InCurrentUnits, "0.000")) & " x " & IIf(l_clsUnitsWiHe.Units = EnumUnitsName.Pixels, l_clsUnitsWiHe.y_InCurrentUnits, Format(l_clsUnitsWiHe.y_InCurrentUnits, "0.000")) & ") " & l_clsUnitsWiHe.UnitsName & "," & l_clsUnitsWiHe.DPI & " dpi"
 
     End Sub
     Private Sub CtlPPPImager1_XYCoardsChanged(l_clsUnits As ClsGeometricUnits) Handles CtlPPPImager1.XYCoardsChanged
-        ToolStripStatusLabelInfo2.Text = "x=" & IIf(l_clsUnits.Units = EnumUnitsName.PixelsUnits, l_clsUnits.x_InCurrentUnits, Format(l_clsUnits.x_InCurrentUnits, "0.000")) & ",y=" & IIf(l_clsUnits.Units = EnumUnitsName.PixelsUnits, l_clsUnits.y_InCurrentUnits, Format(l_clsUnits.y_InCurrentUnits, "0.000")) & " " & l_clsUnits.UnitsName
+        ToolStripStatusLabelInfo2.Text = "x=" & IIf(l_clsUnits.Units = EnumUnitsName.Pixels, l_clsUnits.x_InCurrentUnits, Format(l_clsUnits.x_InCurrentUnits, "0.000")) & ",y=" & IIf(l_clsUnits.Units = EnumUnitsName.Pixels, l_clsUnits.y_InCurrentUnits, Format(l_clsUnits.y_InCurrentUnits, "0.000")) & " " & l_clsUnits.UnitsName
     End Sub
 
     Private Sub CtlPPPImager1_ColorSamplerPreview(PickedColor As Color) Handles CtlPPPImager1.ColorSamplerPreview

@@ -50,7 +50,7 @@ Partial Class FrmMsgFreewareFilesizeLimit
         '
         Me.BtnUpgradeNow.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.BtnUpgradeNow.Font = New System.Drawing.Font("Microsoft Sans Serif", 8.25!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(177, Byte))
-        Me.BtnUpgradeNow.Image = My.Resources.Resources.Accept_Yoni_16
+        Me.BtnUpgradeNow.Image = My.Resources.Resources.Accept_Veldaria_16
         Me.BtnUpgradeNow.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BtnUpgradeNow.Location = New System.Drawing.Point(722, 162)
         Me.BtnUpgradeNow.Name = "BtnUpgradeNow"

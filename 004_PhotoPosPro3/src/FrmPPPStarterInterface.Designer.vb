@@ -43,7 +43,7 @@ Partial Class FrmPPPStarterInterface
         'CtlPPPPStarterInterface1
         '
         Me.CtlPPPPStarterInterface1.AllowDrop = True
-        Me.CtlPPPPStarterInterface1.CurrentMainWorkingTool = TelviNix.CtlPPPImager.EditingToolType.BrushTool
+        Me.CtlPPPPStarterInterface1.CurrentMainWorkingTool = TelviNix.CtlPPPImager.EditingToolType.ToolGeoPaintBrush
         Me.CtlPPPPStarterInterface1.Dock = System.Windows.Forms.DockStyle.Fill
         Me.CtlPPPPStarterInterface1.Location = New System.Drawing.Point(0, 0)
         Me.CtlPPPPStarterInterface1.Name = "CtlPPPPStarterInterface1"

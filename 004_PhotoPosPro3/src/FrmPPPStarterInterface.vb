@@ -27,7 +27,7 @@ Public Class FrmPPPStarterInterface
         ' The limit is always passed in, but only applies while LimitSavedFileSize is True, which
         ' is set for the freeware edition.
         CtlPPPPStarterInterface1.SavedFileSizeWiHeLimitation = Freeware_MaxSaveWiHe
-        If SoftwareVersionType = SoftwareVersionTypeEnum.FreewareVersion = True Then
+        If SoftwareVersionType = PhotoPosProVersionType.Free_Version Then
             CtlPPPPStarterInterface1.LimitSavedFileSize = True
         Else
             CtlPPPPStarterInterface1.LimitSavedFileSize = False
@@ -43,6 +43,7 @@ Public Class FrmPPPStarterInterface
     Private Sub FrmPPPStarterInterface_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
 
         e.Cancel = CtlPPPPStarterInterface1.CancelShutDown()
+        If e.Cancel Then Exit Sub
 
         SaveFormSizeAndLocation(Me)
 

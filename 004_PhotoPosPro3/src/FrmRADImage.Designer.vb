@@ -61,7 +61,7 @@ Partial Class FrmRADImage
         '
         'CtlPPPImager1
         '
-        Me.CtlPPPImager1.ActiveEditingTool = TelviNix.CtlPPPImager.EditingToolType.MoveRotateResizeTool
+        Me.CtlPPPImager1.ActiveEditingTool = TelviNix.CtlPPPImager.EditingToolType.ToolMoveRotateResize
         Me.CtlPPPImager1.AllowDrop = True
         Me.CtlPPPImager1.BackColor = System.Drawing.SystemColors.Control
         Me.CtlPPPImager1.ControlIsInFocus = True
@@ -71,13 +71,13 @@ Partial Class FrmRADImage
         Me.CtlPPPImager1.HScroll_Value = 0
         Me.CtlPPPImager1.Location = New System.Drawing.Point(0, 0)
         Me.CtlPPPImager1.Name = "CtlPPPImager1"
-        Me.CtlPPPImager1.OptionalMouseMoveOrTransformAction = TelviNix.ObjectResizeAndMoveModeEnum.NormalRectangle
+        Me.CtlPPPImager1.OptionalMouseMoveOrTransformAction = TelviNix.ObjectResizeAndMoveModeEnum.NoResizeOrMoveAction
         Me.CtlPPPImager1.PPPImgActiveFrame_ActiveObject_DrawMoveResizeRotateInterface = False
         Me.CtlPPPImager1.ScrollBarsVisible = True
         Me.CtlPPPImager1.Shift_Pressed = False
         Me.CtlPPPImager1.Size = New System.Drawing.Size(435, 298)
         Me.CtlPPPImager1.TabIndex = 1
-        Me.CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.Pattern
+        Me.CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = TelviNix.CtlPPPImager.ExtraVObjectInterfaceType.EditStyleInterface
         Me.CtlPPPImager1.Units = TelviNix.EnumUnitsName.Pixels
         Me.CtlPPPImager1.VScroll_Value = 0
         Me.CtlPPPImager1.XScroll = CType(0, Long)

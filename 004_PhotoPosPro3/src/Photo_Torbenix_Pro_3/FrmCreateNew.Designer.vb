@@ -28,15 +28,15 @@ Partial Class FrmCreateNew
         Me.GBDimensions = New System.Windows.Forms.GroupBox()
         Me.ChkPreserveAspectRatio = New System.Windows.Forms.CheckBox()
         Me.PicReplace = New System.Windows.Forms.PictureBox()
-        Me.CtlHeVal = New TelviNix.ClsTorbenixNumTBox()
-        Me.CtlWiVal = New TelviNix.ClsTorbenixNumTBox()
+        Me.CtlHeVal = New TelviNix.ClsPosNumTBox()
+        Me.CtlWiVal = New TelviNix.ClsPosNumTBox()
         Me.CtlUnitsCombo1 = New TelviNix.CtlUnitsCombo()
         Me.LblHe = New System.Windows.Forms.Label()
         Me.LblWi = New System.Windows.Forms.Label()
         Me.LblUnits = New System.Windows.Forms.Label()
         Me.ChkCreateAsVectorial = New System.Windows.Forms.CheckBox()
         Me.GBResolution = New System.Windows.Forms.GroupBox()
-        Me.CtlDPIVal = New TelviNix.ClsTorbenixNumTBox()
+        Me.CtlDPIVal = New TelviNix.ClsPosNumTBox()
         Me.lBLResolution = New System.Windows.Forms.Label()
         Me.GBImageStyle = New System.Windows.Forms.GroupBox()
         Me.CtlCombinedPicker1 = New TelviNix.CtlCombinedPicker()
@@ -388,9 +388,9 @@ Partial Class FrmCreateNew
     Friend WithEvents GBResolution As System.Windows.Forms.GroupBox
     Friend WithEvents lBLResolution As System.Windows.Forms.Label
     Friend WithEvents CtlUnitsCombo1 As TelviNix.CtlUnitsCombo
-    Friend WithEvents CtlHeVal As TelviNix.ClsTorbenixNumTBox
-    Friend WithEvents CtlWiVal As TelviNix.ClsTorbenixNumTBox
-    Friend WithEvents CtlDPIVal As TelviNix.ClsTorbenixNumTBox
+    Friend WithEvents CtlHeVal As TelviNix.ClsPosNumTBox
+    Friend WithEvents CtlWiVal As TelviNix.ClsPosNumTBox
+    Friend WithEvents CtlDPIVal As TelviNix.ClsPosNumTBox
     Friend WithEvents GBImageStyle As System.Windows.Forms.GroupBox
     Friend WithEvents BtnHelp As TelviNix.SolmeBexHelpBtn
     Friend WithEvents BtnCancel As TelviNix.SolmeBexCancelBtn

@@ -1,0 +1,480 @@
+Imports TelviNix
+
+''' <summary>
+''' The Pro editor: an MDI window whose FrmImage children each hold one CtlPPPImager. Its menus and
+''' tool strip reach the forms, dialogs, tools and panels that only the main window opens.
+''' </summary>
+Public Class FrmMain
+
+    ' The tool settings each new FrmImage copies into its canvas on Load. They start as a fresh
+    ' CtlPPPImager has them, and the Tools menu changes the current tool.
+    Private ToolDefaults As New CtlPPPImager
+    Public ViewUnits As EnumUnitsName = ToolDefaults.Units
+    Public CurrentMainWorkingTool As CtlPPPImager.EditingToolType = ToolDefaults.ActiveEditingTool
+    Public CurrentMainWorkingToolExtraInterface As CtlPPPImager.ExtraVObjectInterfaceType = ToolDefaults.ToolMoveRotateResizeTool_ExtraInterface
+    Public Properties_StandardSelection As CtlPPPImager.StandardSelectionToolProperties = ToolDefaults.Tool_StandardSelection_Propetries
+    Public Properties_CustomAreaSelection As CtlPPPImager.CustomSelectionProperties = ToolDefaults.Tool_CustomAreaSelection_Propetries
+    Public Propetries_BrushAreaSelection As CtlPPPImager.BitmapBasedSelectionToolProperties = ToolDefaults.Tool_SelectionBrush_Propetries
+    Public Properties_MagicEarser As CtlPPPImager.BitmapBasedSelectionToolProperties = ToolDefaults.Tool_MagicEraser_Propetries
+    Public Properties_MagicWand As CtlPPPImager.MagicWandSelectionToolProperties = ToolDefaults.Tool_MagicWandSelection_Propetries
+    Public Properties_SuperWand As CtlPPPImager.MagicWandSelectionToolProperties = ToolDefaults.Tool_SuperWandSelection_Propetries
+    Public Properties_FloodFill As CtlPPPImager.MagicWandSelectionToolProperties = ToolDefaults.Tool_FloodFill_Propetries
+    Public Properties_MagicFill As CtlPPPImager.MagicWandSelectionToolProperties = ToolDefaults.Tool_MagicFill_Propetries
+    Public Propetries_SelectionCommonTransformMode As CtlPPPImager.SelectedAreasTransformMode = ToolDefaults.CommonSelectionToolsTransformMode
+    Public Properties_DrawObjectRectInterface As Boolean = ToolDefaults.Switch_DrawSelectedVObjSouroundRect
+    Public Properties_RenderEffectsDuringStyleTransform As Boolean = ToolDefaults.Switch_RenderEffectsDuringStyleTransform
+    Public Properties_DragOnNoneEmptyControlMode As CtlPPPImager.DragIntoNoneEmptyControlMode = ToolDefaults.Switch_DragOnNoneEmptyControlMode
+    Public Properties_StyleTransformViaInterfaceMode As CtlPPPImager.TransformStyleViaInterfaceMode = ToolDefaults.Switch_StyleTransformViaInterfaceMode
+    Public Properties_DrawLinesCuvesMode As CtlPPPImager.DrawToolMode = ToolDefaults.Switch_DrawLinesCuvesMode
+    Public Properties_DrawShapesCuvesMode As CtlPPPImager.DrawToolMode = ToolDefaults.Switch_DrawShapesMode
+    Public Properties_Sampler As CtlPPPImager.SamplerToolProperties = ToolDefaults.Tool_Sampler_Properties
+    Public Properties_Brush As CtlPPPImager.BrushToolExtraProperties = ToolDefaults.BrushToolProperties
+    Public Properties_Earser As CtlPPPImager.BrushToolExtraProperties = ToolDefaults.EraserToolProperties
+    Public HideSelectionAreaMarks As Boolean = ToolDefaults.HideSelectionAreaMarks
+    Public SwitchProperties_ShowGrid As Boolean = ToolDefaults.Switch_ShowGrid
+    Public SwitchProperties_ShowRulers As Boolean = ToolDefaults.Switch_ShowRulers
+    Public SwitchProperties_AxisLines As Boolean = ToolDefaults.Switch_AxisLines
+    Public SwitchProperties_ShowBrushEraserShade As Boolean = ToolDefaults.Switch_ShowBrushEraserShade
+
+    ''' <summary>
+    ''' The canvas of the active FrmImage; FrmImage sets it when it is hooked or activated.
+    ''' </summary>
+    Public ActiveCtlPPPImage As CtlPPPImager
+    ''' <summary>
+    ''' Set by a closing FrmImage when the user answered Yes or No to its save prompt.
+    ''' </summary>
+    Public ContinueShutDown As Boolean
+
+    Private l_ProgramEnding As Boolean = False
+
+    ''' <summary>
+    ''' Called once by FrmStartup while the welcome screen shows. Sets the globals, then shows the
+    ''' Pro window or the novice one as NovicProInterfaceType says, and opens the files named on
+    ''' the command line (or l_FilesToOpen when given). The vendor's web services (WatchDog,
+    ''' GetPPP3_ServerVars, LogPPPToServer, ads and tips) are not called here, so the start works
+    ''' offline.
+    ''' </summary>
+    Public Sub StartUpPPPEditor(ByRef l_FrmWelcome As FrmWelcomeScreen, Optional ByVal l_FilesToOpen As IEnumerable(Of String) = Nothing)
+        FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Temp")
+        AppInterfaceType = AppInterfacesType.MDIForms
+        AppBrandName = Application.ProductName
+        Text = AppBrandName
+        Icon = My.Resources.MainFormIcon
+        If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 30
+
+        ' The server root: a watchdog answer would set ProductRootURL first.
+        If ProductRootURL.LinkURL = "" Then ProductRootURL.LinkURL = Glbl_ProductRootURL
+        Glbl_ProductRootURL = ProductRootURL.LinkURL
+        SetProductLinks(ProductRootURL.LinkURL & "/PhotoPosPro_FreePhotoEditor_v3")
+
+        relatedEXE_SoftwareVersionType = SoftwareVersionType
+        relatedEXE_MacAdrr = getMacAddress()
+        relatedEXE_FrmMsmUpgradeToPremium = FrmRegApp
+        If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 60
+
+        BuildMenus()
+        SetFormDefSizeAndLocation(Me)
+        LoadFormSizeAndLocation(Me)
+
+        If l_FilesToOpen Is Nothing Then l_FilesToOpen = Environment.GetCommandLineArgs().Skip(1)
+        If NovicProInterfaceType = AppTypeNoviceProInterface.Novice Then
+            PPPNoviceEditorFrm.Show()
+            For Each l_File As String In l_FilesToOpen
+                PPPNoviceEditorFrm.OpenImageFile(l_File)
+            Next
+        Else
+            Show()
+            For Each l_File As String In l_FilesToOpen
+                OpenImageFromFile(l_File, True)
+            Next
+        End If
+        If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 100
+    End Sub
+
+    ''' <summary>
+    ''' Fills the product links under the server root l_Root. Links that callers extend with
+    ''' "&amp;Param1=" go through the main router with a LinkID; the help pages take "?..." after them.
+    ''' </summary>
+    Private Sub SetProductLinks(ByVal l_Root As String)
+        ProductMainRouterURL.LinkText = "Main Router"
+        ProductMainRouterURL.LinkURL = l_Root & "/cgi-bin/MainRouter1.aspx"
+        Glbl_ProductMainRouterURL = ProductMainRouterURL.LinkURL
+        SetRouterLink(ProductDonateURL, "Donate", "Donate")
+        SetRouterLink(ProductBuyNowURL, "Buy Now", "BuyNow")
+        SetRouterLink(ProductBuyNowDirectURL, "Buy Now", "BuyNowDirect")
+        SetRouterLink(ProductWhatsNewURL, "What's New", "WhatsNew")
+        SetRouterLink(ProductTutorialsURL, "Tutorials", "Tutorials")
+        SetRouterLink(SupportForumURL, "Support Forum", "SupportForum")
+        SetRouterLink(UpdateSoftwareURL, "Update Software", "UpdateSoftware")
+        SetRouterLink(FreewareSaveLimitGetFreeKey, "Get a Free Key", "FreewareSaveLimitGetFreeKey")
+        SetRouterLink(TemplatesDownloadLink1, "Download More Templates", "TemplatesDownload")
+        SetRouterLink(TemplatesHelpLink1, "(Help)", "TemplatesHelp")
+        PhotoPosProAPI1_aspx.LinkText = "API"
+        PhotoPosProAPI1_aspx.LinkURL = l_Root & "/cgi-bin/PhotoPosProAPI1.aspx"
+        ProductUsersGuideURL.LinkText = "User's Guide"
+        ProductUsersGuideURL.LinkURL = l_Root & "/Help/UsersGuide.aspx"
+        HelpDefURL = l_Root & "/Help/Help.aspx"
+    End Sub
+
+    Private Sub SetRouterLink(ByRef l_Link As LinkToUrl, ByVal l_Text As String, ByVal l_LinkID As String)
+        l_Link.LinkText = l_Text
+        l_Link.LinkURL = ProductMainRouterURL.LinkURL & "?LinkID=" & l_LinkID
+    End Sub
+
+    ''' <summary>
+    ''' Adds the menu items and tool strip buttons. Items that act on an image do nothing while no
+    ''' image is open. The effect, tool and selection lists follow CtlPPPImager's enums.
+    ''' </summary>
+    Private Sub BuildMenus()
+        MenuFile.DropDownItems.Add("&New...", Nothing, AddressOf MenuNew_Click)
+        MenuFile.DropDownItems.Add("New from &Template...", Nothing, AddressOf MenuNewFromTemplate_Click)
+        MenuFile.DropDownItems.Add("&Open...", Nothing, AddressOf MenuOpen_Click)
+        MenuFile.DropDownItems.Add("&Save", Nothing, Sub() SaveImage())
+        MenuFile.DropDownItems.Add("Save &As...", Nothing, Sub() SaveImageAs())
+        MenuFile.DropDownItems.Add("Image from Stock...", Nothing, Sub() FrmDownloadPXBimage.SearchPXBstock(Me))
+        MenuFile.DropDownItems.Add("Combine from RGB Channels...", Nothing, AddressOf MenuCombineFromRGB_Click)
+        MenuFile.DropDownItems.Add("Select Scanner Source...", Nothing, Sub() IEvSelectTwainSource())
+        MenuFile.DropDownItems.Add("Scan...", Nothing, Sub() CreateBitmapBasedImageFile(IEvAquire(), 100))
+        MenuFile.DropDownItems.Add("File &Password...", Nothing, OnImage(Sub(c) c.PPPImageFilePW = New FrmAddFilePassword().SetOrRemovePassword(c.PPPImageFilePW)))
+        MenuFile.DropDownItems.Add("&Print...", Nothing, OnImage(Sub(c) PrintImage(c.GetEntireImageFlatView)))
+        MenuFile.DropDownItems.Add("Batch Resize...", Nothing, AddressOf MenuBatchResize_Click)
+        MenuFile.DropDownItems.Add("E&xit", Nothing, Sub() Close())
+
+        MenuEdit.DropDownItems.Add("&Undo", Nothing, OnImage(Sub(c) c.HistoryUndo()))
+        MenuEdit.DropDownItems.Add("&Redo", Nothing, OnImage(Sub(c) c.HistoryRedo()))
+        MenuEdit.DropDownItems.Add("Cu&t", Nothing, OnImage(Sub(c) c.Cut()))
+        MenuEdit.DropDownItems.Add("&Copy", Nothing, OnImage(Sub(c) c.Copy()))
+        MenuEdit.DropDownItems.Add("Copy &Merged", Nothing, OnImage(Sub(c) c.CopyMerged()))
+        MenuEdit.DropDownItems.Add("&Paste", Nothing, OnImage(Sub(c) c.PasteIntoCurrentImage()))
+        MenuEdit.DropDownItems.Add("Paste as New Selection", Nothing, OnImage(Sub(c) c.PasteAsNewOutlinedSelection()))
+        MenuEdit.DropDownItems.Add("Paste into Selection", Nothing, OnImage(Sub(c) c.PasteIntoCurrentSelectedArea()))
+        MenuEdit.DropDownItems.Add("&Delete", Nothing, OnImage(Sub(c) c.PreformDefualtDeleteAction()))
+
+        MenuImage.DropDownItems.Add("&Resize...", Nothing, OnImage(Sub(c) c.Resize_ViaUserInterface()))
+        MenuImage.DropDownItems.Add("&Canvas Size and Resolution...", Nothing, OnImage(Sub(c) c.AdjustBoardSizeAndResolution_ViaUserInterface()))
+        MenuImage.DropDownItems.Add("R&otate...", Nothing, OnImage(Sub(c) c.ApplyActionWithMiniPreviewViaUserInterface(MiniPreviewOnlyActionType.Rotate)))
+        MenuImage.DropDownItems.Add("&Full Screen Preview", Nothing, AddressOf MenuFullScreenPreview_Click)
+
+        MenuLayer.DropDownItems.Add("&New Layer...", Nothing, OnImage(Sub(c) c.CreateNewLayer(ForeStyle:=Nothing)))
+        MenuLayer.DropDownItems.Add("New Alpha &Mask...", Nothing, OnImage(Sub(c) c.CreateNewMask()))
+        MenuLayer.DropDownItems.Add("Layer &Info...", Nothing, OnImage(Sub(c) c.EditActiveLayerInfo()))
+        AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(c, v) c.ApplyVectorialActionViaUserInterface(v))
+
+        MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))
+        MenuSelect.DropDownItems.Add("&None", Nothing, OnImage(Sub(c) c.SelectNoneArea()))
+        MenuSelect.DropDownItems.Add("&Invert", Nothing, OnImage(Sub(c) c.SelectionInvert()))
+        AddEnumItems(MenuSelect.DropDownItems.Add("&Modify"), GetType(SelecionCommandInterfaceType), Sub(c, v) c.RunSelectionCommandViaUserInterface(v))
+
+        AddEnumItems(MenuEffects, GetType(CtlPPPImager.RasterActionType), Sub(c, v) c.ApplyRasterActionViaUserInterface(v))
+
+        For Each l_Tool As CtlPPPImager.EditingToolType In [Enum].GetValues(GetType(CtlPPPImager.EditingToolType))
+            Dim l_ThisTool As CtlPPPImager.EditingToolType = l_Tool
+            MenuTools.DropDownItems.Add(l_Tool.ToString, Nothing, Sub() SetWorkingTool(l_ThisTool))
+        Next
+        MenuTools.DropDownItems.Add("Brush &Dynamics...", Nothing, OnImage(Sub(c) Call New FrmBrushDynamics().EditDynaicPropertiesSet(c.BrushVObj)))
+
+        MenuView.DropDownItems.Add("&Panels", Nothing, Sub() TabControlPanels.Visible = Not TabControlPanels.Visible)
+        MenuView.DropDownItems.Add("&Home Screen", Nothing, AddressOf MenuHomeScreen_Click)
+        MenuView.DropDownItems.Add("&Tip of the Day", Nothing, Sub() FrmTipOfTheDay.ShowTips(Me))
+        MenuView.DropDownItems.Add("&Log", Nothing, AddressOf MenuLog_Click)
+
+        MenuWindow.DropDownItems.Add("&Cascade", Nothing, Sub() LayoutMdi(MdiLayout.Cascade))
+        MenuWindow.DropDownItems.Add("&Tile", Nothing, Sub() LayoutMdi(MdiLayout.TileVertical))
+
+        MenuHelp.DropDownItems.Add("&Help", Nothing, Sub() Process.Start(HelpDefURL))
+        MenuHelp.DropDownItems.Add("&Premium Subscription...", Nothing, AddressOf MenuPremiumSubscription_Click)
+        MenuHelp.DropDownItems.Add("&About...", Nothing, AddressOf MenuAbout_Click)
+        MenuHelp.DropDownItems.Add("Tests", Nothing, Sub() FrmTests1.Show())
+        MenuHelp.DropDownItems.Add("Web Tests", Nothing, Sub() FrmWebTests.Show())
+        MenuHelp.DropDownItems.Add("RAD Image Window", Nothing, Sub() Call New FrmRADImage().Show())
+
+        For Each l_Item As ToolStripItem In {MenuFile.DropDownItems(0), MenuFile.DropDownItems(2), MenuFile.DropDownItems(3), MenuEdit.DropDownItems(0), MenuEdit.DropDownItems(1), MenuEdit.DropDownItems(2), MenuEdit.DropDownItems(3), MenuEdit.DropDownItems(5), MenuFile.DropDownItems(10)}
+            ToolStripMain.Items.Add(Replace(l_Item.Text, "&", ""), Nothing, Sub() l_Item.PerformClick())
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Wraps an action on the active canvas as a click handler.
+    ''' </summary>
+    Private Function OnImage(ByVal l_Action As Action(Of CtlPPPImager)) As EventHandler
+        Return Sub(sender, e)
+                   If ActiveCtlPPPImage IsNot Nothing Then l_Action(ActiveCtlPPPImage)
+               End Sub
+    End Function
+
+    ''' <summary>
+    ''' One item per value of the enum l_EnumType under l_Menu; a click runs l_Action on the active
+    ''' canvas with that value.
+    ''' </summary>
+    Private Sub AddEnumItems(ByVal l_Menu As ToolStripMenuItem, ByVal l_EnumType As Type, ByVal l_Action As Action(Of CtlPPPImager, Object))
+        For Each l_Value As Object In [Enum].GetValues(l_EnumType)
+            Dim l_ThisValue As Object = l_Value
+            l_Menu.DropDownItems.Add(l_Value.ToString, Nothing, OnImage(Sub(c) l_Action(c, l_ThisValue)))
+        Next
+    End Sub
+
+    Private Sub SetWorkingTool(ByVal l_Tool As CtlPPPImager.EditingToolType)
+        CurrentMainWorkingTool = l_Tool
+        If ActiveCtlPPPImage IsNot Nothing Then ActiveCtlPPPImage.ActiveEditingTool = l_Tool
+    End Sub
+
+    ''' <summary>
+    ''' A new FrmImage child of this window. Setting MdiParent hooks it (FrmImage.HookToParent), so
+    ''' its Load copies this window's tool settings.
+    ''' </summary>
+    Private Function NewImageForm(ByVal l_Title As String) As FrmImage
+        Dim l_Frm As New FrmImage
+        l_Frm.MdiParent = Me
+        l_Frm.Text = l_Title
+        AddHandler l_Frm.CtlPPPImager1.PremiumFeatureRequested, AddressOf CtlPPPImager_PremiumFeatureRequested
+        l_Frm.Show()
+        Return l_Frm
+    End Function
+
+    ''' <summary>
+    ''' Opens l_FilePath in a new FrmImage; the form is closed again when the file can't be loaded.
+    ''' </summary>
+    Public Function OpenImageFromFile(ByVal l_FilePath As String, Optional ByVal AutoFitImage As Boolean = True) As Boolean
+        Dim l_Frm As FrmImage = NewImageForm(FileIO.FileSystem.GetName(l_FilePath))
+        l_Frm.AutoFitImageAfterLoad = AutoFitImage
+        If l_Frm.CtlPPPImager1.LoadImageFromFile(l_FilePath) Then Return True
+        l_Frm.Close()
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Opens l_Bmp as a new, never saved image shown at l_ZoomPercent.
+    ''' </summary>
+    Public Function CreateBitmapBasedImageFile(ByVal l_Bmp As Bitmap, ByVal l_ZoomPercent As Double) As Boolean
+        If l_Bmp Is Nothing Then Return False
+        Dim l_Frm As FrmImage = NewImageForm("Untitled")
+        l_Frm.NewImageNeverSaved = True
+        If l_Frm.CtlPPPImager1.CreateNewImage(l_Bmp) Then
+            l_Frm.CtlPPPImager1.Zoom = l_ZoomPercent
+            Return True
+        End If
+        l_Frm.Close()
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Saves the active image to its own file; an image never saved goes to Save As. The freeware
+    ''' size limit applies first.
+    ''' </summary>
+    Public Sub SaveImage()
+        If ActiveCtlPPPImage Is Nothing Then Exit Sub
+        If CType(ActiveCtlPPPImage.ParentForm, FrmImage).NewImageNeverSaved OrElse ActiveCtlPPPImage.InEditFilePath = "" Then
+            SaveImageAs()
+        ElseIf FreewareSaveAllowed() Then
+            ActiveCtlPPPImage.SaveImageToFile(ActiveCtlPPPImage.InEditFilePath)
+        End If
+    End Sub
+
+    Private Sub SaveImageAs()
+        If ActiveCtlPPPImage Is Nothing OrElse Not FreewareSaveAllowed() Then Exit Sub
+        Dim l_Frm As FrmImage = ActiveCtlPPPImage.ParentForm
+        Dim l_Path As String = ActiveCtlPPPImage.InEditFilePath
+        If l_Frm.NewImageNeverSaved OrElse l_Path = "" Then l_Path = Glbl_SavePath & "\" & l_Frm.Text
+        If ActiveCtlPPPImage.SaveAsImageToFile(l_Path) Then
+            l_Frm.NewImageNeverSaved = False
+            l_Frm.Text = FileIO.FileSystem.GetName(ActiveCtlPPPImage.InEditFilePath)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The free version saves images up to Freeware_MaxSaveWiHe on each side. A larger one is
+    ''' saved only after FrmMsgFreewareFilesizeLimit's "resize and save" shrank it to fit.
+    ''' </summary>
+    Private Function FreewareSaveAllowed() As Boolean
+        Dim l_Img As CtlPPPImager = ActiveCtlPPPImage
+        If SoftwareVersionType = PhotoPosProVersionType.Premium_Version Then Return True
+        If l_Img.ActiveFrameWidthPx <= Freeware_MaxSaveWiHe And l_Img.ActiveFrameHeightPx <= Freeware_MaxSaveWiHe Then Return True
+        Select Case New FrmMsgFreewareFilesizeLimit().ShowFreewareFilesizeLimitDialod(Me)
+            Case "ResizeAndSave"
+                ' The longer side becomes the limit and the aspect ratio is kept.
+                Dim l_Scale As Double = Freeware_MaxSaveWiHe / Math.Max(l_Img.ActiveFrameWidthPx, l_Img.ActiveFrameHeightPx)
+                l_Img.ResizeActiveFrame(CLng(l_Img.ActiveFrameWidthPx * l_Scale), CLng(l_Img.ActiveFrameHeightPx * l_Scale))
+                Return True
+            Case "PromptForKey"
+                FrmRegApp.ShowDialog(Me)
+        End Select
+        Return False
+    End Function
+
+    ''' <summary>
+    ''' Hooks the panels to the canvas FrmImage has just made active.
+    ''' </summary>
+    Public Sub ChiledFormActivated()
+        CtlLayersManage1.HookToPPPImgCtl(ActiveCtlPPPImage)
+        CtlHistoryManage1.HookToPPPImgCtl(ActiveCtlPPPImage)
+        SolmeBexActionsManager1.HookToPPPImgCtl(ActiveCtlPPPImage)
+    End Sub
+
+    Private Sub FrmMain_MdiChildActivate(sender As Object, e As EventArgs) Handles Me.MdiChildActivate
+        If ActiveMdiChild Is Nothing AndAlso ActiveCtlPPPImage IsNot Nothing Then
+            ActiveCtlPPPImage = Nothing
+            ChiledFormActivated()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The free version allows a premium feature only when the server enabled it for freeware
+    ''' (FreewareEnable_ values, 0 until GetPPP3_ServerVars sets them).
+    ''' </summary>
+    Private Sub CtlPPPImager_PremiumFeatureRequested(ByVal FeatureName As String, ByRef AllowFeature As Boolean)
+        If SoftwareVersionType = PhotoPosProVersionType.Premium_Version Then Exit Sub
+        Select Case FeatureName
+            Case "GroupLayers"
+                AllowFeature = FreewareEnable_GroupLayers = 1
+            Case "CommandActionsEnabled"
+                AllowFeature = FreewareEnable_CommandActionsEnabled = 1
+            Case "FunctionModeRunOnMask"
+                AllowFeature = FreewareEnable_FunctionModeRunOnMask = 1
+        End Select
+        If Not AllowFeature Then relatedEXE_FrmMsmUpgradeToPremium.ShowDialog(Me)
+    End Sub
+
+    ''' <summary>
+    ''' Closes every image (each asks to save its changes) and ends the program. Returns False,
+    ''' and leaves the program running, when the user cancelled a save prompt.
+    ''' </summary>
+    Public Function EndProgram() As Boolean
+        If l_ProgramEnding Then Return True
+        For Each l_Frm As Form In MdiChildren
+            l_Frm.Close()
+            If Not l_Frm.IsDisposed Then Return False
+        Next
+        l_ProgramEnding = True
+        SaveFormSizeAndLocation(Me)
+        Application.Exit()
+        Return True
+    End Function
+
+    Private Sub FrmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        e.Cancel = Not EndProgram()
+    End Sub
+
+    Public Sub MenuAbout_Click(sender As Object, e As EventArgs)
+        FrmAboutBox1.ShowDialog()
+    End Sub
+
+    Public Sub MenuPremiumSubscription_Click(sender As Object, e As EventArgs)
+        FrmRegApp.ShowDialog()
+    End Sub
+
+    Private Sub MenuNew_Click(sender As Object, e As EventArgs)
+        Dim l_Props As NewImageProperties
+        If Not New Photo_Torbenix_Pro_3.FrmCreateNew().CreateNewImage(New Cls2010Styles(True), New Cls2010Styles(True), l_Props, Me) Then Exit Sub
+        Dim l_Frm As FrmImage = NewImageForm("Untitled")
+        l_Frm.NewImageNeverSaved = True
+        l_Frm.CtlPPPImager1.CreateNewImage(l_Props.Dimenstions.X_InPixels, l_Props.Dimenstions.Y_InPixels, l_Props.Style, "", l_Props.CreateAsVectorialIfPossible)
+    End Sub
+
+    ''' <summary>
+    ''' The wizard loads the template into a new image, which then takes the size chosen in it.
+    ''' </summary>
+    Private Sub MenuNewFromTemplate_Click(sender As Object, e As EventArgs)
+        Dim l_Props As NewTemplateBasedImageProperties
+        Dim l_Frm As FrmImage = NewImageForm("Untitled")
+        Dim l_Img As CtlPPPImager = l_Frm.CtlPPPImager1
+        l_Frm.NewImageNeverSaved = True
+        If FrmCreateTemplateBasedImage.CreateTemplateBasedImage(AppDataRoot, "", l_Props, l_Img) Then
+            l_Img.ResizeActiveFrame(CLng(l_Props.Dimenstions.X_InPixels), CLng(l_Props.Dimenstions.Y_InPixels))
+        Else
+            l_Frm.Close()
+        End If
+    End Sub
+
+    Private Sub MenuOpen_Click(sender As Object, e As EventArgs)
+        Dim l_Files() As String = New ClsShellRelateds().FileOpenWithPreview(Glbl_SavePath, True, FileOpenDialogWP_GraphicFilterType.All_SupportedGraphicsAndProjects, 10, GlblSavePropertiesKey1)
+        If l_Files Is Nothing Then Exit Sub
+        For Each l_File As String In l_Files
+            If l_File <> "" Then OpenImageFromFile(l_File, True)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Makes a new image from the red channel of the first chosen image, the green of the second
+    ''' and the blue of the third.
+    ''' </summary>
+    Private Sub MenuCombineFromRGB_Click(sender As Object, e As EventArgs)
+        Dim l_Chosen As Collection = New FrmCombineFromRGB().CombineFromRGB(Me)
+        If l_Chosen Is Nothing Then Exit Sub
+        Dim l_Channels(2) As Bitmap
+        For i As Integer = 0 To 2
+            l_Channels(i) = CType(Application.OpenForms(l_Chosen(i + 1).Value), FrmImage).CtlPPPImager1.GetEntireImageFlatView
+        Next
+        CreateBitmapBasedImageFile(FrmCombineFromRGB.CombineChannels(l_Channels(0), l_Channels(1), l_Channels(2)), 100)
+    End Sub
+
+    ''' <summary>
+    ''' One item per open image: its title, with the form's Name as the value.
+    ''' </summary>
+    Public Sub FillOpenFilesCombo(ByRef l_Combo As ComboBox)
+        l_Combo.Items.Clear()
+        For Each l_Frm As Form In MdiChildren
+            l_Combo.Items.Add(New ClsPPPComboItem(l_Frm.Text, l_Frm.Name))
+        Next
+    End Sub
+
+    Private Sub MenuFullScreenPreview_Click(sender As Object, e As EventArgs)
+        If MdiChildren.Length = 0 Then Exit Sub
+        Dim l_Images() As Object = MdiChildren
+        Call New FrmFullScreenPreview().FullScreenPreview(l_Images, ActiveMdiChild)
+    End Sub
+
+    Private Sub MenuBatchResize_Click(sender As Object, e As EventArgs)
+        Dim l_Frm As New Form With {.Text = "Batch Resize", .Size = New Size(920, 640), .Icon = Icon}
+        Dim l_Batch As New SolmeBexBasicBatch With {.Dock = DockStyle.Fill}
+        l_Frm.Controls.Add(l_Batch)
+        l_Frm.Show(Me)
+        l_Batch.InitControl(SolmeBexBasicBatch.SimpleBatchAction.BatchResize)
+    End Sub
+
+    Private Sub MenuLog_Click(sender As Object, e As EventArgs)
+        If Glbl_FrmLogViewer Is Nothing OrElse Glbl_FrmLogViewer.IsDisposed Then Glbl_FrmLogViewer = New FrmLogViewer
+        Glbl_FrmLogViewer.Show()
+    End Sub
+
+    Private Sub MenuHomeScreen_Click(sender As Object, e As EventArgs)
+        If Glbl_FrmHomeScreen Is Nothing OrElse Glbl_FrmHomeScreen.IsDisposed Then Glbl_FrmHomeScreen = New FrmHomeScreen
+        Glbl_FrmHomeScreen.Show(Me)
+    End Sub
+
+    Private Sub SolmeBexActionsManager1_NeedScriptsInitPath(ByRef SctiprsInitPath As String) Handles SolmeBexActionsManager1.NeedScriptsInitPath
+        SctiprsInitPath = AppScriptsPath
+    End Sub
+
+    Private Sub CtlLayersManage1_CreateNewLayerFromImageFileClicked() Handles CtlLayersManage1.CreateNewLayerFromImageFileClicked
+        Dim l_Files() As String = New ClsShellRelateds().FileOpenWithPreview(Glbl_SavePath, False)
+        If l_Files IsNot Nothing AndAlso l_Files(0) <> "" Then ActiveCtlPPPImage.CreateNewLayer(l_Files(0))
+    End Sub
+
+    Private Sub CtlLayersManage1_CreateFromImageStockClicked() Handles CtlLayersManage1.CreateFromImageStockClicked
+        FrmDownloadPXBimage.SearchPXBstock(Me, True)
+    End Sub
+
+    Private Sub CtlLayersManage1_CreateNewLayerClicked() Handles CtlLayersManage1.CreateLayerNewEmptyLayerClicked, CtlLayersManage1.CreateNewLayerCustomizedClicked
+        ActiveCtlPPPImage.CreateNewLayer(ForeStyle:=Nothing)
+    End Sub
+
+    Private Sub CtlLayersManage1_CreateLayerMaskButtonClicked() Handles CtlLayersManage1.CreateLayerMaskButtonClicked
+        If ActiveCtlPPPImage IsNot Nothing Then ActiveCtlPPPImage.CreateNewMask()
+    End Sub
+
+    Private Sub CtlLayersManage1_DeleteLayerMaskButtonClicked() Handles CtlLayersManage1.DeleteLayerMaskButtonClicked
+        If ActiveCtlPPPImage IsNot Nothing Then ActiveCtlPPPImage.SetObjectAlphaMaskRemove()
+    End Sub
+
+    Private Sub CtlLayersManage1_EditEffect(ByVal l_Effect As VectorialEffectTypes) Handles CtlLayersManage1.EditEffect
+        If ActiveCtlPPPImage IsNot Nothing Then ActiveCtlPPPImage.ApplyVectorialActionViaUserInterface(l_Effect)
+    End Sub
+
+    Private Sub CtlLayersManage1_ObjectCommonPropertiesChanged(ByVal PropertyChange As ClsChangeObjectPropertiesActionCommand.ObjectPropertyType) Handles CtlLayersManage1.ObjectCommonPropertiesChanged
+        If ActiveCtlPPPImage Is Nothing Then Exit Sub
+        Dim l_Command As New ClsChangeObjectPropertiesActionCommand
+        l_Command.SetActionCommand(PropertyChange, Nothing)
+        ActiveCtlPPPImage.SetObjectCommonProperties(l_Command)
+    End Sub
+
+End Class
