@@ -62,7 +62,9 @@ Public Class FrmMain
         Icon = My.Resources.MainFormIcon
         If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 30
 
-        ' The server root: a watchdog answer would set ProductRootURL first.
+        ' The server root. The vendor's web services join here: WatchDogInitPPPRootURL sets
+        ' ProductRootURL, then GetPPP3_ServerVars and LogPPPToServer; the free edition's ads and
+        ' the tip of the day go after the window is shown.
         If ProductRootURL.LinkURL = "" Then ProductRootURL.LinkURL = Glbl_ProductRootURL
         Glbl_ProductRootURL = ProductRootURL.LinkURL
         SetProductLinks(ProductRootURL.LinkURL & "/PhotoPosPro_FreePhotoEditor_v3")
@@ -219,27 +221,35 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' A new FrmImage child of this window. Setting MdiParent hooks it (FrmImage.HookToParent), so
-    ''' its Load copies this window's tool settings.
+    ''' A new FrmImage child of this window, whose canvas l_Fill loads or creates the image. Setting
+    ''' MdiParent hooks it (FrmImage.HookToParent), so its Load copies this window's tool settings.
+    ''' Returns Nothing, and closes the form again, when l_Fill fails.
     ''' </summary>
-    Private Function NewImageForm(ByVal l_Title As String) As FrmImage
+    Private Function NewImageForm(ByVal l_Title As String, ByVal l_NeverSaved As Boolean, ByVal l_Fill As Func(Of CtlPPPImager, Boolean)) As FrmImage
         Dim l_Frm As New FrmImage
         l_Frm.MdiParent = Me
         l_Frm.Text = l_Title
+        l_Frm.NewImageNeverSaved = l_NeverSaved
+        l_Frm.AutoFitImageAfterLoad = True
         AddHandler l_Frm.CtlPPPImager1.PremiumFeatureRequested, AddressOf CtlPPPImager_PremiumFeatureRequested
         l_Frm.Show()
-        Return l_Frm
+        If l_Fill(l_Frm.CtlPPPImager1) Then
+            ChiledFormActivated()
+            Return l_Frm
+        End If
+        l_Frm.Close()
+        Return Nothing
     End Function
 
     ''' <summary>
-    ''' Opens l_FilePath in a new FrmImage; the form is closed again when the file can't be loaded.
+    ''' Opens l_FilePath in a new FrmImage, fitted to the window when AutoFitImage is True.
     ''' </summary>
     Public Function OpenImageFromFile(ByVal l_FilePath As String, Optional ByVal AutoFitImage As Boolean = True) As Boolean
-        Dim l_Frm As FrmImage = NewImageForm(FileIO.FileSystem.GetName(l_FilePath))
-        l_Frm.AutoFitImageAfterLoad = AutoFitImage
-        If l_Frm.CtlPPPImager1.LoadImageFromFile(l_FilePath) Then Return True
-        l_Frm.Close()
-        Return False
+        Return NewImageForm(FileIO.FileSystem.GetName(l_FilePath), False,
+                            Function(c)
+                                CType(c.ParentForm, FrmImage).AutoFitImageAfterLoad = AutoFitImage
+                                Return c.LoadImageFromFile(l_FilePath)
+                            End Function) IsNot Nothing
     End Function
 
     ''' <summary>
@@ -247,14 +257,11 @@ Public Class FrmMain
     ''' </summary>
     Public Function CreateBitmapBasedImageFile(ByVal l_Bmp As Bitmap, ByVal l_ZoomPercent As Double) As Boolean
         If l_Bmp Is Nothing Then Return False
-        Dim l_Frm As FrmImage = NewImageForm("Untitled")
-        l_Frm.NewImageNeverSaved = True
-        If l_Frm.CtlPPPImager1.CreateNewImage(l_Bmp) Then
-            l_Frm.CtlPPPImager1.Zoom = l_ZoomPercent
-            Return True
-        End If
-        l_Frm.Close()
-        Return False
+        Dim l_Frm As FrmImage = NewImageForm("Untitled", True, Function(c) c.CreateNewImage(l_Bmp))
+        If l_Frm Is Nothing Then Return False
+        l_Frm.AutoFitImageAfterLoad = False
+        l_Frm.CtlPPPImager1.Zoom = l_ZoomPercent
+        Return True
     End Function
 
     ''' <summary>
@@ -305,6 +312,8 @@ Public Class FrmMain
     ''' Hooks the panels to the canvas FrmImage has just made active.
     ''' </summary>
     Public Sub ChiledFormActivated()
+        ' The layers panel reads the active layer, so a canvas still empty is not hooked yet.
+        If ActiveCtlPPPImage IsNot Nothing AndAlso ActiveCtlPPPImage.ActiveVObjRef Is Nothing Then Exit Sub
         CtlLayersManage1.HookToPPPImgCtl(ActiveCtlPPPImage)
         CtlHistoryManage1.HookToPPPImgCtl(ActiveCtlPPPImage)
         SolmeBexActionsManager1.HookToPPPImgCtl(ActiveCtlPPPImage)
@@ -365,9 +374,7 @@ Public Class FrmMain
     Private Sub MenuNew_Click(sender As Object, e As EventArgs)
         Dim l_Props As NewImageProperties
         If Not New Photo_Torbenix_Pro_3.FrmCreateNew().CreateNewImage(New Cls2010Styles(True), New Cls2010Styles(True), l_Props, Me) Then Exit Sub
-        Dim l_Frm As FrmImage = NewImageForm("Untitled")
-        l_Frm.NewImageNeverSaved = True
-        l_Frm.CtlPPPImager1.CreateNewImage(l_Props.Dimenstions.X_InPixels, l_Props.Dimenstions.Y_InPixels, l_Props.Style, "", l_Props.CreateAsVectorialIfPossible)
+        NewImageForm("Untitled", True, Function(c) c.CreateNewImage(l_Props.Dimenstions.X_InPixels, l_Props.Dimenstions.Y_InPixels, l_Props.Style, "", l_Props.CreateAsVectorialIfPossible))
     End Sub
 
     ''' <summary>
@@ -375,14 +382,11 @@ Public Class FrmMain
     ''' </summary>
     Private Sub MenuNewFromTemplate_Click(sender As Object, e As EventArgs)
         Dim l_Props As NewTemplateBasedImageProperties
-        Dim l_Frm As FrmImage = NewImageForm("Untitled")
-        Dim l_Img As CtlPPPImager = l_Frm.CtlPPPImager1
-        l_Frm.NewImageNeverSaved = True
-        If FrmCreateTemplateBasedImage.CreateTemplateBasedImage(AppDataRoot, "", l_Props, l_Img) Then
-            l_Img.ResizeActiveFrame(CLng(l_Props.Dimenstions.X_InPixels), CLng(l_Props.Dimenstions.Y_InPixels))
-        Else
-            l_Frm.Close()
-        End If
+        NewImageForm("Untitled", True, Function(c)
+                                           If Not FrmCreateTemplateBasedImage.CreateTemplateBasedImage(AppDataRoot, "", l_Props, c) Then Return False
+                                           c.ResizeActiveFrame(CLng(l_Props.Dimenstions.X_InPixels), CLng(l_Props.Dimenstions.Y_InPixels))
+                                           Return True
+                                       End Function)
     End Sub
 
     Private Sub MenuOpen_Click(sender As Object, e As EventArgs)
