@@ -531,6 +531,28 @@ namespace BelviVex
             return 1;
         }
 
+        /// <summary>
+        /// White point for the auto white balance: the mean colour of the brightest pixels (the
+        /// top 1%, at least one). It is stored in pointRef and returned as packed ARGB; no
+        /// channel is below 1.
+        /// </summary>
+        public int GetAutoWhiteBalancePointRef(Bitmap bmp, ref Color pointRef)
+        {
+            int[] count = new int[256];
+            ForEachPixel(bmp, (p, x, y, i) => count[Brightness(p.Data[i], p.Data[i + 1], p.Data[i + 2])]++);
+            int level = 255, seen = 0, wanted = Math.Max(1, bmp.Width * bmp.Height / 100);
+            while (level > 0 && seen + count[level] < wanted) seen += count[level--];
+            long r = 0, g = 0, b = 0, n = 0;
+            ForEachPixel(bmp, (p, x, y, i) =>
+            {
+                if (Brightness(p.Data[i], p.Data[i + 1], p.Data[i + 2]) < level) return;
+                b += p.Data[i]; g += p.Data[i + 1]; r += p.Data[i + 2]; n++;
+            });
+            n = Math.Max(1, n);
+            pointRef = Color.FromArgb(255, (int)Math.Max(1, r / n), (int)Math.Max(1, g / n), (int)Math.Max(1, b / n));
+            return pointRef.ToArgb();
+        }
+
         public int NegativeBitmap(Bitmap bmp, int channel = 0)
         {
             MapChannels(bmp, channel, v => 255 - v);

@@ -44,6 +44,16 @@ namespace BelviVex.Tests
         }
 
         [Fact]
+        public void AutoWhiteBalanceTakesTheBrightestPixels()
+        {
+            Bitmap b = Bmp(10, 10, Color.FromArgb(40, 40, 40));
+            b.SetPixel(3, 3, Color.FromArgb(250, 240, 200));
+            Color c = Color.Empty;
+            Assert.Equal(Color.FromArgb(250, 240, 200).ToArgb(), f.GetAutoWhiteBalancePointRef(b, ref c));
+            Assert.Equal(Color.FromArgb(250, 240, 200).ToArgb(), c.ToArgb());
+        }
+
+        [Fact]
         public void NegativeClearAndGrayScale()
         {
             Bitmap b = Bmp(1, 1, Color.FromArgb(10, 100, 200));
