@@ -931,24 +931,28 @@ namespace BelviVex
             int x0 = Math.Max(0, x), y0 = Math.Max(0, y), x1 = Math.Min(s.W, x + w), y1 = Math.Min(s.H, y + h);
             for (int pass = 0; pass < 2; pass++)
             {
+                // Pass 0 walks the rows, pass 1 the columns; the mean keeps a running sum.
                 byte[] from = pass == 0 ? s.Data : tmp, to = pass == 0 ? tmp : res;
-                int r = pass == 0 ? fw / 2 : fh / 2;
-                for (int j = y0; j < y1; j++)
-                    for (int i = x0; i < x1; i++)
-                        for (int c = c0; c <= c1; c++)
+                int r = pass == 0 ? fw / 2 : fh / 2, lo = pass == 0 ? x0 : y0, hi = pass == 0 ? x1 : y1;
+                for (int line = pass == 0 ? y0 : x0; line < (pass == 0 ? y1 : x1); line++)
+                    for (int c = c0; c <= c1; c++)
+                    {
+                        int ln = line, ch = c, pa = pass;
+                        Func<int, int> at = pos => (pa == 0 ? s.At(pos, ln) : s.At(ln, pos)) + ch;
+                        int sum = 0, n = 0;
+                        for (int k = lo; k < Math.Min(hi, lo + r); k++) { sum += from[at(k)]; n++; }
+                        for (int pos = lo; pos < hi; pos++)
                         {
-                            int v = kind == WindowKind.Max ? 0 : 255, sum = 0, n = 0;
-                            for (int k = -r; k <= r; k++)
-                            {
-                                int xi = pass == 0 ? i + k : i, yj = pass == 0 ? j : j + k;
-                                if (xi < x0 || yj < y0 || xi >= x1 || yj >= y1) continue;
-                                int b = from[s.At(xi, yj) + c];
-                                v = kind == WindowKind.Max ? Math.Max(v, b) : Math.Min(v, b);
-                                sum += b;
-                                n++;
-                            }
-                            to[s.At(i, j) + c] = (byte)(kind == WindowKind.Mean ? (sum + n / 2) / n : v);
+                            if (pos + r < hi) { sum += from[at(pos + r)]; n++; }
+                            if (pos - r - 1 >= lo) { sum -= from[at(pos - r - 1)]; n--; }
+                            int v = kind == WindowKind.Max ? 0 : 255;
+                            if (kind == WindowKind.Mean) v = (sum + n / 2) / n;
+                            else
+                                for (int k = Math.Max(lo, pos - r); k <= Math.Min(hi - 1, pos + r); k++)
+                                    v = kind == WindowKind.Max ? Math.Max(v, from[at(k)]) : Math.Min(v, from[at(k)]);
+                            to[at(pos)] = (byte)v;
                         }
+                    }
             }
             return res;
         }

@@ -141,7 +141,7 @@ namespace BelviVex.Tests
         }
 
         [Fact]
-        public void MinimumMaximumAndMedianFilters()
+        public void MinimumMaximumMedianAndBoxFilters()
         {
             Bitmap src = Bmp(5, 5, Color.FromArgb(100, 100, 100));
             src.SetPixel(2, 2, Color.White);
@@ -158,6 +158,11 @@ namespace BelviVex.Tests
             f.AppalyMedianFilterWithTH(src, des, 3, 3, 40, 40);
             Assert.Equal(100, des.GetPixel(2, 2).R);
             Assert.Equal(120, des.GetPixel(0, 0).R);
+            Bitmap blur = Bmp(5, 5, Color.Black);
+            blur.SetPixel(2, 2, Color.White);
+            f.FastRegularBlurImage(blur, 0, 0, 5, 5, 3, 1);
+            Assert.Equal(Color.FromArgb(0, 0, 28).ToArgb(), blur.GetPixel(1, 1).ToArgb());
+            Assert.Equal(Color.FromArgb(255, 255, 28).ToArgb(), blur.GetPixel(2, 2).ToArgb());
         }
 
         [Fact]
