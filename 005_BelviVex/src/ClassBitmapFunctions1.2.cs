@@ -343,9 +343,12 @@ namespace BelviVex
             return 1;
         }
 
+        // The HSL routines take the editor's HSL dialog values: hue -360..360 degrees,
+        // saturation and lightness -255..255. No change leaves the pixels as they are.
+
         /// <summary>
-        /// Shifts hue by phue degrees, scales saturation by (100 + psat)%, and moves lightness
-        /// plum percent of the way to white (or, negative, to black). No change leaves the pixels.
+        /// Turns the hue by phue degrees, scales saturation by (255 + psat)/255, and moves
+        /// lightness plum/255 of the way to white (or, negative, to black).
         /// </summary>
         public int ApplayHSL(Bitmap bmp, int phue, int psat, int plum, FuncProgress pProgress)
         {
@@ -353,25 +356,27 @@ namespace BelviVex
             return MapHSL(bmp, pProgress, (ref float h, ref float s, ref float l) =>
             {
                 h = ((h + phue) % 360 + 360) % 360;
-                s = Math.Min(100, Math.Max(0, s * (100 + psat) / 100));
-                l = ShiftLightness(l, plum);
+                s = Math.Min(100, Math.Max(0, s * (255 + psat) / 255));
+                l = ShiftLightness(l, plum * 100f / 255);
             });
         }
 
-        /// <summary>Colourises: every pixel gets hue phue and saturation psat; lightness moves as in ApplayHSL.</summary>
+        /// <summary>Turns the hue by phue degrees and adds psat and plum (on 0..255) to saturation and lightness.</summary>
         public int ApplayHSLabs(Bitmap bmp, int phue, int psat, int plum, FuncProgress pProgress)
         {
+            if (phue == 0 && psat == 0 && plum == 0) return 1;
             return MapHSL(bmp, pProgress, (ref float h, ref float s, ref float l) =>
             {
-                h = ((phue % 360) + 360) % 360;
-                s = Math.Min(100, Math.Max(0, psat));
-                l = ShiftLightness(l, plum);
+                h = ((h + phue) % 360 + 360) % 360;
+                s = Math.Min(100, Math.Max(0, s + psat * 100f / 255));
+                l = Math.Min(100, Math.Max(0, l + plum * 100f / 255));
             });
         }
 
-        private static float ShiftLightness(float l, int plum)
+        /// <summary>Moves lightness (percent) percent of the way to white, or for a negative percent to black.</summary>
+        private static float ShiftLightness(float l, float percent)
         {
-            float n = plum >= 0 ? l + (100 - l) * plum / 100 : l * (100 + plum) / 100;
+            float n = percent >= 0 ? l + (100 - l) * percent / 100 : l * (100 + percent) / 100;
             return Math.Min(100, Math.Max(0, n));
         }
 
@@ -415,30 +420,31 @@ namespace BelviVex
         }
 
         /// <summary>
-        /// Replaces a colour: pixels whose hue lies within tol degrees of srcHue (and, when a
-        /// source colour r,g,b is given instead of -999, whose saturation and lightness lie within
-        /// tol percent of it) change fully; up to edge degrees further they change partly. The
-        /// change is as ApplayHSL with phue, psat, plum, or with mode 1 as ApplayHSLabs.
+        /// Replaces a colour: pixels whose hue lies within tol degrees of srcHue change fully, up
+        /// to edge degrees further partly; greys have no hue and stay. With a source colour r,g,b
+        /// (not -999, the "Hue + RGB" match) the largest channel difference to it counts as well,
+        /// 255 levels weighing as 180 degrees. The hue turns by phue degrees; with mode 0
+        /// (percentage) saturation scales by (100 + psat)% and lightness moves plum percent of
+        /// the way to white or black, with mode 1 (absolute) psat (on 0..255) and plum (percent)
+        /// are added.
         /// </summary>
         public unsafe int ColorAnuReplace(Bitmap bmp, int phue, int psat, int plum, int srcHue, int tol, int edge, int r, int b, int g, double mode)
         {
             bool useColor = r != -999;
-            float h0 = srcHue, s0 = 0, l0 = 0;
-            if (useColor) PixelHSL(r, g, b, out h0, out s0, out l0);
             int count = 0;
             ForEachPixel(bmp, (p, x, y, i) =>
             {
                 float h, s, l;
                 PixelHSL(p.Data[i + 2], p.Data[i + 1], p.Data[i], out h, out s, out l);
-                if (s == 0 && !useColor) return;
-                float d = HueDistance(h, h0);
-                if (useColor) d = Math.Max(d, Math.Max(Math.Abs(s - s0), Math.Abs(l - l0)));
+                if (s == 0) return;
+                float d = HueDistance(h, srcHue);
+                if (useColor)
+                    d = Math.Max(d, Math.Max(Math.Abs(p.Data[i + 2] - r), Math.Max(Math.Abs(p.Data[i + 1] - g), Math.Abs(p.Data[i] - b))) * 180f / 255);
                 float w = d <= tol ? 1 : (edge > 0 && d < tol + edge ? (tol + edge - d) / edge : 0);
                 if (w <= 0) return;
-                if (mode == 1) h = ((phue % 360) + 360) % 360; else h = ((h + phue) % 360 + 360) % 360;
-                s = mode == 1 ? psat : s * (100 + psat) / 100;
-                s = Math.Min(100, Math.Max(0, s));
-                l = ShiftLightness(l, plum);
+                h = ((h + phue) % 360 + 360) % 360;
+                s = Math.Min(100, Math.Max(0, mode == 1 ? s + psat * 100f / 255 : s * (100 + psat) / 100));
+                l = mode == 1 ? Math.Min(100, Math.Max(0, l + plum)) : ShiftLightness(l, plum);
                 int nr, ng, nb;
                 GetRGBfromHSL(h, s, l, &nr, &ng, &nb);
                 p.Data[i] = (byte)(p.Data[i] + (nb - p.Data[i]) * w);

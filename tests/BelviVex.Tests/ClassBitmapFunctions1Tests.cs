@@ -30,17 +30,17 @@ namespace BelviVex.Tests
             Bitmap b = Bmp(2, 1, Color.FromArgb(255, 0, 0));
             b.SetPixel(1, 0, Color.FromArgb(37, 140, 201));
             f.ApplayHSL(b, 0, 0, 0);
+            f.ApplayHSLabs(b, 0, 0, 0);
             Assert.Equal(Color.FromArgb(37, 140, 201).ToArgb(), b.GetPixel(1, 0).ToArgb());
             f.ApplayHSL(b, 120, 0, 0);
             Near(Color.FromArgb(0, 255, 0), b.GetPixel(0, 0));
-            f.ApplayHSL(b, 0, -100, 0);
+            f.ApplayHSLabs(b, 120, 0, -64);
+            Near(Color.FromArgb(0, 0, 128), b.GetPixel(0, 0));
+            f.ApplayHSL(b, 0, -255, 0);
             Color grey = b.GetPixel(1, 0);
             Assert.True(grey.R == grey.G && grey.G == grey.B);
-            f.ApplayHSL(b, 0, 0, 100);
+            f.ApplayHSL(b, 0, 0, 255);
             Near(Color.White, b.GetPixel(0, 0));
-            Bitmap c = Bmp(1, 1, Color.FromArgb(200, 60, 60));
-            f.ApplayHSLabs(c, 240, 100, 0);
-            Near(Color.FromArgb(8, 8, 255), c.GetPixel(0, 0), 3);
         }
 
         [Fact]
