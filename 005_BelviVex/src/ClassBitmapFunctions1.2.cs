@@ -456,9 +456,9 @@ namespace BelviVex
         }
 
         /// <summary>
-        /// Marks red-eye pixels in the mask: hue within hueTH degrees of red, saturation and
-        /// lightness at least satTH and lumTH percent. The mark's strength is the reduction
-        /// (0..99) on 0..255; the mask keeps the higher value.
+        /// Marks red-eye pixels in the mask: hue within hueTH degrees of red, saturation at least
+        /// satTH percent and lightness at most lumTH percent (so skin highlights stay out). The
+        /// mark's strength is the reduction (0..99) on 0..255; the mask keeps the higher value.
         /// </summary>
         public int ApplayRedEyeFilterPPP2_Mak(Bitmap bmp, Bitmap bmpMsk, int hueTH, int satTH, int lumTH, int reduction)
         {
@@ -473,7 +473,7 @@ namespace BelviVex
                         int i = p.At(x, y);
                         float h, s, l;
                         PixelHSL(p.Data[i + 2], p.Data[i + 1], p.Data[i], out h, out s, out l);
-                        if (s == 0 || HueDistance(h, 0) > hueTH || s < satTH || l < lumTH) continue;
+                        if (s == 0 || HueDistance(h, 0) > hueTH || s < satTH || l > lumTH) continue;
                         int mi = m.At(x, y);
                         for (int c = 0; c < 3; c++) m.Data[mi + c] = (byte)Math.Max(m.Data[mi + c], mark);
                         count++;
@@ -1150,13 +1150,17 @@ namespace BelviVex
             return 1;
         }
 
-        /// <summary>Grey noise for effect masks: each pixel loses the same random amount, 0 to amount, on every channel.</summary>
+        /// <summary>
+        /// Grey noise for effect masks: each pixel loses the same random amount on every channel,
+        /// up to amount/5000 of the full range (the editor passes its 0..100 level times 50).
+        /// </summary>
         public int GenerateEffectsMaskNoise(Bitmap bmp, int amount)
         {
             Random rnd = new Random();
+            int most = Clamp(amount * 255 / 5000);
             ForEachPixel(bmp, (p, x, y, i) =>
             {
-                int n = rnd.Next(Math.Max(0, amount) + 1);
+                int n = rnd.Next(most + 1);
                 for (int c = 0; c < 3; c++) p.Data[i + c] = (byte)Clamp(p.Data[i + c] - n);
             });
             return 1;
