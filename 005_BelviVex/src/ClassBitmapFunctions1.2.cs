@@ -163,23 +163,24 @@ namespace BelviVex
         /// Blends the sprite (from sx,sy) into the destination (at x,y) through the mask (from
         /// mx,my), scaled by opacity/255. bmode is the editor's blend mode value (its
         /// GET_BlendModePOS24_API_VALUE); 200 is the normal blend onto a layer whose own alpha
-        /// is in bmpSrc, as the brush uses when it may paint into transparent areas. A zoom
-        /// below -1 reads every n-th sprite and mask pixel, one above 1 repeats each n times.
-        /// viewmsk shows the mask in grey instead; highlight lightens the blended pixels.
+        /// is in bmpSrc, as the brush uses when it may paint into transparent areas. A zoom of
+        /// -n (below -1) reads every n-th sprite and mask pixel, for a view zoomed out; other
+        /// zooms read 1:1, since the editor enlarges the map buffer itself. viewmsk shows the
+        /// mask in grey instead; highlight lightens the blended pixels.
         /// </summary>
         public int PosAlphaMaskBlt24_WithZoom(Bitmap bmpDes, Bitmap bmpSrc, Bitmap bmpSpr, Bitmap bmpMsk, int x = 0, int y = 0, int wid = 0, int hgt = 0, int sx = 0, int sy = 0, int mx = 0, int my = 0, int bmode = 0, int abszoom = 0, int viewmsk = 0, int opacity = 255, int highlight = 0)
         {
             if (bmpDes == null || bmpSpr == null || bmpMsk == null) return 0;
-            int step = abszoom < -1 ? -abszoom : 1, grow = abszoom > 1 ? abszoom : 1;
+            int step = abszoom < -1 ? -abszoom : 1;
             using (LockSet ls = new LockSet())
             {
                 Pixels d = ls.Get(bmpDes), s = ls.Get(bmpSrc), p = ls.Get(bmpSpr), m = ls.Get(bmpMsk);
                 for (int j = 0; j < hgt; j++)
                 {
-                    int dy = y + j, oy = j * step / grow;
+                    int dy = y + j, oy = j * step;
                     for (int i = 0; i < wid; i++)
                     {
-                        int dx = x + i, ox = i * step / grow;
+                        int dx = x + i, ox = i * step;
                         if (!d.Inside(dx, dy) || !p.Inside(sx + ox, sy + oy) || !m.Inside(mx + ox, my + oy)) continue;
                         int di = d.At(dx, dy), pi = p.At(sx + ox, sy + oy), mv = m.Data[m.At(mx + ox, my + oy)];
                         if (viewmsk != 0)
