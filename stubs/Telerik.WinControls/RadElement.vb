@@ -93,6 +93,8 @@ Namespace Telerik.WinControls
                 Return l_AutoSize
             End Get
             Set(value As Boolean)
+                ' Turning AutoSize off keeps the size the element had.
+                If l_AutoSize AndAlso Not value AndAlso l_Size.IsEmpty Then l_Size = GetPreferredSize()
                 l_AutoSize = value
                 Invalidate()
             End Set
