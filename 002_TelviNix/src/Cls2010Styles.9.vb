@@ -10,6 +10,8 @@ Imports TelviNix.MdlBitmapFunctions
 
 Partial Public Class Cls2010Styles
     Implements System.IDisposable
+    ' The linear gradient, the shape whose stretch GradScale stores shifted.
+    Private Const PosStyleType_GradSingle As PosStyleGradShapeMode = PosStyleGradShapeMode.PosStyleGradShapeMode_GradMode_Linear
 
 
     Public Sub SetAllPathaValuesWithoutLoadPathStrings(ByVal s_PosStyleType_ShapePath_Lib As MdlPaths.pathType, ByVal s_PosStyleType_ShapePath_Type As Long, ByVal s_PosStyleType_GradShapePath_Lib As MdlPaths.pathType, ByVal s_PosStyleType_GradShapePath_Type As Long, ByVal s_PosStyleType_GradRadialPath_Lib As MdlPaths.pathType, ByVal s_PosStyleType_GradRadialPath_Type As Long)

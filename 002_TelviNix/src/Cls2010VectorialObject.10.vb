@@ -586,6 +586,7 @@ Partial Public Class Cls2010VectorialObject
         Never_Buufer = 0
         Always_Buffer = 1
         Auto_Buffer = 2
+        enumBufferedFalse = Never_Buufer
     End Enum
 
     Public Enum vObjBufferMemoryConsts As Integer

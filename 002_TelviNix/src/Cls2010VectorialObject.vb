@@ -188,7 +188,7 @@ Partial Public Class Cls2010VectorialObject : Implements IDisposable
         Me.HTML_OnMouseDown_Effects = New Cls2010VObjEffects()
         Me.VObjRasterEffects = New Cls2010RasterEffects1()
         ' There is no Case Else, so any other memory mode leaves Buffered at its field default.
-        Select Case MemoryHadnlingMode
+        Select Case VObjMemoryManage.MemoryHadnlingMode
             Case VObjMemoryHadnlingMode.Fast_ModeFullBuffering
                 Me.Buffered = vObjBufferConsts.Always_Buffer
             Case VObjMemoryHadnlingMode.Slow_ModeAutoBeffering

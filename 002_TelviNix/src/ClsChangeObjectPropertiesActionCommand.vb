@@ -97,6 +97,8 @@ Public Class ClsChangeObjectPropertiesActionCommand
     Public Enum ObjectChangeMode
         RelativeChange = 0
         AbsoluteChange = 1
+        ChangeByDeltaValue = RelativeChange
+        ChangeByAbsoluteValue = AbsoluteChange
     End Enum
     ''' <summary>
     ''' These values equal the matching ObjectPropertyType values, so the group overload can store

@@ -179,6 +179,56 @@ Public Class CtlPPPGraph
         TimerCurveChangedStable.Enabled = True
     End Sub
 
+    ''' <summary>
+    ''' Redraws the linked curve into PicGraph: grid, axes, curve and control points. A curve value
+    ''' (X, Y) lands at GraphX + (X - X_AxisMin) * xRatio across and GraphY + (Y - Y_AxisMin) *
+    ''' yRatio up from the bottom edge, the mapping the mouse handlers invert.
+    ''' </summary>
+    Public Sub RefreshGraph()
+        If RelatedCustomCurve Is Nothing OrElse PicGraph.Width <= GraphX + 10 OrElse PicGraph.Height <= GraphY + 10 Then Exit Sub
+        GraphWi = PicGraph.Width - GraphX - 8
+        GraphHe = PicGraph.Height - GraphY - 8
+        xRatio = GraphWi / (RelatedCustomCurve.X_AxisMax - RelatedCustomCurve.X_AxisMin)
+        yRatio = GraphHe / (RelatedCustomCurve.Y_AxisMax - RelatedCustomCurve.Y_AxisMin)
+        ControlPoints = RelatedCustomCurve.GetCurvePoints()
+        Dim l_Bottom As Integer = PicGraph.Height - GraphY
+        Dim l_Bmp As New Bitmap(PicGraph.Width, PicGraph.Height)
+        Using g As Graphics = Graphics.FromImage(l_Bmp)
+            g.Clear(Me.BackColor)
+            g.FillRectangle(New SolidBrush(GraphBodyBackColor), GraphX, l_Bottom - GraphHe, GraphWi, GraphHe)
+            For i As Integer = 1 To CInt(xAxisLines) - 1
+                Dim l_X As Integer = GraphX + CInt(GraphWi * i / xAxisLines)
+                g.DrawLine(New Pen(GraphBodyAxisXLinesColor), l_X, l_Bottom - GraphHe, l_X, l_Bottom)
+            Next
+            For i As Integer = 1 To CInt(yAxisLines) - 1
+                Dim l_Y As Integer = l_Bottom - CInt(GraphHe * i / yAxisLines)
+                g.DrawLine(New Pen(GraphBodyAxisYLinesColor), GraphX, l_Y, GraphX + GraphWi, l_Y)
+            Next
+            g.DrawLine(New Pen(GraphAxisXcolor), GraphX, l_Bottom, GraphX + GraphWi, l_Bottom)
+            g.DrawLine(New Pen(GraphAxisYcolor), GraphX, l_Bottom, GraphX, l_Bottom - GraphHe)
+            g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+            If RelatedCustomCurve.PPPCLSPathVectorial IsNot Nothing AndAlso RelatedCustomCurve.PPPCLSPathVectorial.ClsPath IsNot Nothing Then
+                Using l_Path As Drawing2D.GraphicsPath = CType(RelatedCustomCurve.PPPCLSPathVectorial.ClsPath.Clone, Drawing2D.GraphicsPath)
+                    l_Path.Transform(New Drawing2D.Matrix(CSng(xRatio), 0, 0, CSng(-yRatio), CSng(GraphX - RelatedCustomCurve.X_AxisMin * xRatio), CSng(l_Bottom + RelatedCustomCurve.Y_AxisMin * yRatio)))
+                    g.DrawPath(New Pen(GraphCurveColor, 2), l_Path)
+                End Using
+            End If
+            If ControlPoints IsNot Nothing Then
+                For idx As Integer = 0 To UBound(ControlPoints)
+                    Dim l_X As Single = CSng(GraphX + (ControlPoints(idx).X - RelatedCustomCurve.X_AxisMin) * xRatio)
+                    Dim l_Y As Single = CSng(l_Bottom - (ControlPoints(idx).Y - RelatedCustomCurve.Y_AxisMin) * yRatio)
+                    g.FillRectangle(New SolidBrush(IIf(idx = ActualActivePointIDX, GraphControlOuterActivePointColor, GraphControlOuterPointColor)), l_X - 4, l_Y - 4, 8, 8)
+                    g.FillRectangle(New SolidBrush(GraphControlInnerPointColor), l_X - 2, l_Y - 2, 4, 4)
+                Next
+            End If
+        End Using
+        If PicGraph.Image IsNot Nothing Then PicGraph.Image.Dispose()
+        PicGraph.Image = l_Bmp
+        LblTitle.Text = RelatedCustomCurve.CurveName
+        LblAxisX.Text = RelatedCustomCurve.X_AxisName
+        LblAxisY.Text = RelatedCustomCurve.Y_AxisName
+    End Sub
+
     Private Function GetIverseX(ByVal xSrc As Object) As Integer
         GetIverseX = PicGraph.Width = xSrc
     End Function

@@ -40,7 +40,7 @@ Partial Public Class CtlPPPImager
         ' undo has no copy of the pixels from before the crop.
         If AddSelectActionToHistory = True Then AddActionToHistory(HistoryAddActionType.Object_AllImageObjectsFULLDATA_Changed_B, "Crop Image", False, False)
         l_ActionCommand.p_CropFrameProperties.CloneTo(l_CropActionFrameProperties, False, False, False, False)
-        l_CropActionFrameProperties.AntiAlias = ClsEngineV2.SmoothingModeConstants.SmoothingModeDefault
+        l_CropActionFrameProperties.AntiAlias = Drawing2D.SmoothingMode.Default
         ' The crop frame is rendered before the loop because each pass of the loop reads its
         ' hDC_PicMsk.
         l_CropActionFrameProperties.RenderObjectToInnerBuffers(0, True, Nothing, False, False, False)

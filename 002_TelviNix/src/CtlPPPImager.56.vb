@@ -108,7 +108,7 @@ Partial Public Class CtlPPPImager
             ' Full view mode repaints everything and returns early, so the buffer copy and the
             ' partial refresh below are skipped.
             If l_HistoryFullViewRefreshMode = True Then
-                RefresfALLViewRect(RefreshFullIMAGEViewBufferAlso:=False, RefreshFullVectorObjectsAlso:=True, TriggerRuller:=False, TriggerRullerMode:=1)
+                RefresfALLViewRect(False, True, False, 1)
                 Exit Sub
             End If
 
@@ -504,7 +504,7 @@ Partial Public Class CtlPPPImager
         If RefreshScreen = True Then
 
             If l_HistoryFullViewRefreshMode = True Then
-                RefresfALLViewRect(RefreshFullIMAGEViewBufferAlso:=False, RefreshFullVectorObjectsAlso:=True, TriggerRuller:=False, TriggerRullerMode:=1)
+                RefresfALLViewRect(False, True, False, 1)
                 Exit Sub
             End If
 
@@ -573,7 +573,7 @@ Partial Public Class CtlPPPImager
             l_RefObj = PPPImgActiveFrame.GetLayerRef(1)
             ' Inner buffers are included as PNG, so this entry can be much larger than the rest of
             ' the snapshot.
-            l_Result = l_Result & "FullBGLayerDataStr" & HistoryInfoStringValueSplitter & l_RefObj.GetVObjDataToString(ExludeKeyID:=False, ExportBitmapObjectParamsFromInnerBufferAlso:=True, IncludeInnerBuffers:=True, ImageCompressionMode:=PPP_InnerFileCompresstionFormat.PPP_CompresstionFormat_PNG) & HistoryInfoStringItemSplitter
+            l_Result = l_Result & "FullBGLayerDataStr" & HistoryInfoStringValueSplitter & l_RefObj.GetVObjDataToString(IncludeBufferData:=True, VObjBitmapBuffersCompresstionFormat:=PPP_InnerFileCompresstionFormat.PPP_CompresstionFormat_PNG) & HistoryInfoStringItemSplitter
 
         Else
             l_Result = l_Result & "IncludeFullBGLayerData" & HistoryInfoStringValueSplitter & "No" & HistoryInfoStringItemSplitter

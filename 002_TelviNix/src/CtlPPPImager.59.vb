@@ -111,6 +111,14 @@ Partial Public Class CtlPPPImager
         'Eraser
         ToolGeoEraser = 90 'Geo eraser 1
         ToolMagicEraser = 91
+        ' Add/remove variants of the selection tools (Shift / Ctrl switch the mode).
+        Tool_Square_Select_AddTo = ToolStandardAreaSelection
+        Tool_Square_Select_RemoveFrom = ToolStandardAreaSelection
+        Tool_Circular_Select_AddTo = ToolStandardAreaSelection
+        Tool_CircularSelect_RemoveFrom = ToolStandardAreaSelection
+        Tool_MagicWand_AddToSelection = ToolMagicWandAreaSelection
+        Tool_MagicWand_RemoveFromSelection = ToolMagicWandAreaSelection
+        ToolImageScroll = ToolMoveRotateResize
     End Enum
 
     Public Enum EditingToolGroupType
@@ -197,6 +205,7 @@ Partial Public Class CtlPPPImager
         SelectArea_ByAutoDetectLayer = 0
         SelectArea_ByActiveOrSelectedLayers = 1
         SelectArea_WholePictureLayer = 2
+        SelectArea_ActiveLayer = SelectArea_ByActiveOrSelectedLayers
     End Enum
     Public Enum MagiWandMatchMode
         Mode_MatchBrightness = 0
@@ -362,6 +371,7 @@ Partial Public Class CtlPPPImager
 
         Action_ImageScroll = 300
 
+        MouseUp = 500
     End Enum
 
 
@@ -428,7 +438,7 @@ Partial Public Class CtlPPPImager
                 End If
 
 
-                If l_VObj.MaskLockMode = VObj_MaskLockMode.VObj_MaskLock_None Then
+                If l_VObj.MaskLockMode = MaskLockOptions.MaskIs_Unlocked Then
 
                     ' With Normal blending this branch passes the fixed value 200, while the
                     ' locked branch below always passes GET_BlendModePOS24_API_VALUE.
@@ -503,10 +513,10 @@ Partial Public Class CtlPPPImager
         TmpPaint = Nothing
         ' Refreshing is optional, so callers that apply many dabs can refresh once at the end.
         If RefreshView = True Then
-            RefresfALLViewRect(RefreshAllLayers:=False, _
-                               RefreshThumb:=True, _
-                               RefreshHistogram:=False, _
-                               RefreshQuality:=1)
+            RefresfALLViewRect(False, _
+                               True, _
+                               False, _
+                               1)
             PicImgV.Refresh()
         End If
     End Sub
@@ -568,10 +578,10 @@ Partial Public Class CtlPPPImager
         End If
         l_Vobj.Get_bmScreenRect()
         If RefreshView = True Then
-            RefresfALLViewRect(RefreshAllLayers:=False, _
-                               RefreshThumb:=True, _
-                               RefreshHistogram:=False, _
-                               RefreshQuality:=1)
+            RefresfALLViewRect(False, _
+                               True, _
+                               False, _
+                               1)
             PicImgV.Refresh()
         End If
 
@@ -595,7 +605,7 @@ Partial Public Class CtlPPPImager
         ' already rasterized state.
         If DoesObjectNeedToBeRaserizeBeforePaint() = True Then
 
-            RasterizeObjectsBeforePaint(AddRasterActionToHistory:=True)
+            RasterizeObjectsBeforePaint(True)
 
             SetONautoRunLastHistoryAction("") 'Deactivation of last paint stroke
 
@@ -637,10 +647,10 @@ Partial Public Class CtlPPPImager
 
             ''AFTER ALL OBJECTS WERE EMBEDDED WE REFRESH THE VIEW 
             If l_CommonActionsFullViewRefreshMode = True Then
-                RefresfALLViewRect(RefreshAllLayers:=False, _
-                              RefreshThumb:=True, _
-                              RefreshHistogram:=False, _
-                              RefreshQuality:=1)
+                RefresfALLViewRect(False, _
+                              True, _
+                              False, _
+                              1)
             Else
                 ' The old image is disposed and replaced by a copy of PicImgV_Image_Buffer before
                 ' the partial refresh. PicImgV_Image_Buffer must therefore be set on this path.
@@ -758,7 +768,7 @@ Partial Public Class CtlPPPImager
         ' image as it is.
         If ControlFirstShown = False Then
             ControlFirstShown = True
-            RefresfALLViewRect(RefreshAllLayers:=False, RefreshThumb:=True, RefreshHistogram:=False, RefreshQuality:=1)
+            RefresfALLViewRect(False, True, False, 1)
         End If
     End Sub
 

@@ -191,6 +191,7 @@ Partial Public Class CtlPPPImager
         NoTransformAllowed = 0
         TransformSelection_Without_Content = 1
         TransformSelection_WITH_Content = 2
+        TransformSelection_Canot_TransformSelection = NoTransformAllowed
     End Enum
 
     Public Delegate Sub SelectedObjectsCountChangedEventHandler(CurSelectedObjectCount As Integer)

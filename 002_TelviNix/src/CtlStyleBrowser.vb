@@ -207,7 +207,7 @@ Public Class CtlStyleBrowser
             ' tighter than Or, so the item is locked when it is premium-only unless the
             ' edition is Premium_Version and the subscription flag equals 1. A locked item
             ' shows the upgrade dialog and the event is not raised.
-            If Not (Not SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = RalteVelProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
+            If Not (Not SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = PhotoPosProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
                 relatedEXE_FrmMsmUpgradeToPremium.ShowDialog() : Exit Sub
             End If
         End If
@@ -218,7 +218,7 @@ Public Class CtlStyleBrowser
         ' The same gate applies on selection, so simply selecting a locked online item opens
         ' the upgrade dialog and skips the preview.
         If (LCase(SolmeBexThumbMultiView1.SelectedFilePath).StartsWith("http")) Then
-            If Not (Not SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = RalteVelProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
+            If Not (Not SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = PhotoPosProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
                 relatedEXE_FrmMsmUpgradeToPremium.ShowDialog() : Exit Sub
             End If
         End If
@@ -230,7 +230,7 @@ Public Class CtlStyleBrowser
 
     Private Sub SolmeBexThumbMultiView1_ThumbDoubleClick() Handles SolmeBexThumbMultiView1.ThumbDoubleClick
         If (LCase(SolmeBexThumbMultiView1.SelectedFilePath).StartsWith("http")) Then
-            If Not (Not SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = RalteVelProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
+            If Not (Not SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = PhotoPosProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
                 relatedEXE_FrmMsmUpgradeToPremium.ShowDialog() : Exit Sub
             End If
         End If
@@ -303,7 +303,7 @@ Public Class CtlStyleBrowser
 
     Private Sub TSBtnEditStyle_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSBtnEditStyle.Click
         If (LCase(SolmeBexThumbMultiView1.SelectedFilePath).StartsWith("http")) Then
-            If Not (Not SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = RalteVelProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
+            If Not (Not SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = PhotoPosProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
                 relatedEXE_FrmMsmUpgradeToPremium.ShowDialog() : Exit Sub
             End If
         End If

@@ -60,7 +60,7 @@ Public Class CtlTexturePatternBrowser
             Dim l_VObj As New Cls2010VectorialObject(False)
             ' The rectangle is 4 px larger than the view and placed at -2,-2, so its outline falls
             ' outside the visible area. For a 110x110 view, the shape spans -2..112 on each axis.
-            l_VObj.CreateVShape(Me.CtlPPPImager1.Width + 4, Me.CtlPPPImager1.Height + 4, 1, 100, 0, 100, 100, 1, VShapeType.vbShapeRectangle, MdlPaths.pathType.All, "0", l_DefStyle, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
+            l_VObj.CreateVShape(Me.CtlPPPImager1.Width + 4, Me.CtlPPPImager1.Height + 4, 1, 100, 0, 100, 100, 1, ShapeDrawStyle.psdsRectangle, MdlPaths.pathType.All, "0", l_DefStyle, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
             l_VObj.x1 = -2
             l_VObj.y1 = -2
             ' Locked so dragging in the preview cannot move, rotate or resize the shape.
@@ -80,7 +80,7 @@ Public Class CtlTexturePatternBrowser
             Dim l_style As PosStyleType = CtlPPPImager1.ActiveVObjRef.FillStyle.PosStyleType_SelectedStyle
             l_DefStyle.CloneStyleTo(CtlPPPImager1.ActiveVObjRef.FillStyle)
             CtlPPPImager1.ActiveVObjRef.FillStyle.PosStyleType_SelectedStyle = l_style
-            CtlPPPImager1.ActiveVObjRef.RenderObjectToInnerBuffers(MdlPosObjectStyle.VObj_RenderState.AllStatesShape, True, Nothing, False, False, False)
+            CtlPPPImager1.ActiveVObjRef.RenderObjectToInnerBuffers(VObj_RenderState.AllStatesShape, True, Nothing, False, False, False)
 
         End If
         l_DefStyle = Nothing
@@ -92,7 +92,7 @@ Public Class CtlTexturePatternBrowser
     ''' </summary>
     Private Sub RefreshPreview(Optional ByVal ReRenderObject As Boolean = False)
         If CtlPPPImager1.ImageIsLoadedInTheOntrol Then
-            If ReRenderObject Then CtlPPPImager1.ActiveVObjRef.RenderObjectToInnerBuffers(MdlPosObjectStyle.VObj_RenderState.AllStatesShape, True, Nothing, False, False, False)
+            If ReRenderObject Then CtlPPPImager1.ActiveVObjRef.RenderObjectToInnerBuffers(VObj_RenderState.AllStatesShape, True, Nothing, False, False, False)
             CtlPPPImager1.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMoveRotateResize
             CtlPPPImager1.ToolMoveRotateResizeTool_ExtraInterface = CtlPPPImager.ExtraVObjectInterfaceType.EditStyleInterface
             CtlPPPImager1.RefreshView(False)

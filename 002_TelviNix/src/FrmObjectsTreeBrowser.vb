@@ -54,7 +54,7 @@ Public Class FrmObjectsTreeBrowser
         ' Only selections whose path starts with "http" in any case are online items and need the
         ' premium check; local files are accepted directly.
         If LCase(Me.SolmeBexFilesExplorer1.SelectedFilePath).StartsWith("http") = True Then
-            If (Not Me.SolmeBexFilesExplorer1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly) Or (Me.SolmeBexFilesExplorer1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = RalteVelProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
+            If (Not Me.SolmeBexFilesExplorer1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly) Or (Me.SolmeBexFilesExplorer1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = PhotoPosProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1) Then
                 'OK
             Else
                 ' Exit Sub leaves the dialog open and l_BtnOK unchanged, so the user can pick

@@ -7,6 +7,8 @@ Public Class FrmStylePickerDropDown
         ''' </summary>
         Edit_ViaDropDown = 0
         Direct_Edit_ViaStyleType = 1
+        AllStylesModesAndTypes = Edit_ViaDropDown
+        OnlyStylesModes = Direct_Edit_ViaStyleType
     End Enum
     '####################################################################################
     '############################################TO AVOID FADDING EFFECTS################

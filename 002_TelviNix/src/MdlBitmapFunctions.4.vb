@@ -340,6 +340,14 @@ Partial Module MdlBitmapFunctions
                         End If
                     End If
 
+                Case CtlPPPImager.RasterActionType.IEFilter_MedianAuto
+                    MdlIEvolutionRelateds1.IEvMedianAuto(l_Bmp)
+                Case CtlPPPImager.RasterActionType.IEFilter_EdgeDetectShenCastan
+                    MdlIEvolutionRelateds1.IEvShenCastan(l_Bmp, Parm1, Parm2, Parm3, Parm4, Parm5 <> 0)
+                Case CtlPPPImager.RasterActionType.IEFilter_EdgeDetectSobel
+                    MdlIEvolutionRelateds1.IEvSobelEdgeDetect(l_Bmp)
+                Case CtlPPPImager.RasterActionType.IEMorphingFilter
+                    MdlIEvolutionRelateds1.IEvMorhpingFilter(l_Bmp, Parm1, Parm2)
             End Select
         Else
             ' The action works on a clone, so the blend below can mix it with the untouched l_Bmp.
@@ -382,6 +390,14 @@ Partial Module MdlBitmapFunctions
                             QualCtl.ClearBitmap(MBl)
                         End If
                     End If
+                Case CtlPPPImager.RasterActionType.IEFilter_MedianAuto
+                    MdlIEvolutionRelateds1.IEvMedianAuto(MBl)
+                Case CtlPPPImager.RasterActionType.IEFilter_EdgeDetectShenCastan
+                    MdlIEvolutionRelateds1.IEvShenCastan(MBl, Parm1, Parm2, Parm3, Parm4, Parm5 <> 0)
+                Case CtlPPPImager.RasterActionType.IEFilter_EdgeDetectSobel
+                    MdlIEvolutionRelateds1.IEvSobelEdgeDetect(MBl)
+                Case CtlPPPImager.RasterActionType.IEMorphingFilter
+                    MdlIEvolutionRelateds1.IEvMorhpingFilter(MBl, Parm1, Parm2)
             End Select
 
             If l_Msk Is Nothing Then
@@ -408,6 +424,51 @@ Partial Module MdlBitmapFunctions
         QualCtl = Nothing
 
     End Function
+
+    ' The IEvolution actions as CtlPPPImager's dispatcher calls them: through the mask, blend
+    ' mode and opacity of ApplyIERelatedRasterEffectToBitmap_15102014.
+    Public Sub ApplyIEAutoWhiteBalance(ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEAutoWhiteBalance, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    End Sub
+    Public Sub ApplyIEWhiteBalanceGrayWorld(ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEWhiteBalanceGrayWorld, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    End Sub
+    Public Sub ApplyIEAutoBlackWhiteBalance(ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEAutoBlackWhiteBalance, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    End Sub
+    Public Sub ApplyIEHSV(ByRef l_Bmp As Bitmap, ByVal Hue As Integer, ByVal Sat As Integer, ByVal lValue As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.HSV, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom, Hue, Sat, lValue)
+    End Sub
+    Public Sub ApplyIEAdjustTemperature(ByRef l_Bmp As Bitmap, ByVal KelvinTemperature As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEAdjustTemperature, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom, KelvinTemperature)
+    End Sub
+    Public Sub ApplyIEAutoConvertToBW(ByRef l_Bmp As Bitmap, ByVal DitherMode As IEConvertToBWMode, ByVal CustomTH As Integer, ByVal WinSize As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEConvertToBWCustom, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom, DitherMode, CustomTH, WinSize)
+    End Sub
+    Public Sub ApplyIECustomColorNumber(ByRef l_Bmp As Bitmap, ByVal NewColorNumber As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEConvertToCustomColorNum, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom, NewColorNumber)
+    End Sub
+    Public Sub ApplyIEHistogramView(ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.HistogramView, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    End Sub
+    Public Sub ApplyIEHistogramAutoEqualize(ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.HistogramAutoEqualize, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    End Sub
+    Public Sub ApplyIEHistogramAdjustsSaturationAndLuminance(ByRef l_Bmp As Bitmap, ByVal Sat As Double, ByVal Lum As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.HistogramAdjustsSaturationAndLuminance, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom, Sat, Lum)
+    End Sub
+    Public Sub IEMedianAuto(ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEFilter_MedianAuto, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    End Sub
+    Public Sub IEShenCastan(ByRef l_Bmp As Bitmap, ByVal ratio As Double, ByVal smooth As Double, ByVal windowSize As Integer, ByVal thinFactor As Integer, ByVal doHysteresis As Boolean, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEFilter_EdgeDetectShenCastan, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom, ratio, smooth, windowSize, thinFactor, IIf(doHysteresis, 1, 0))
+    End Sub
+    Public Sub IESobelEdgeDetect(ByRef l_Bmp As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEFilter_EdgeDetectSobel, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    End Sub
+    Public Sub IEMorhpingFilter(ByRef l_Bmp As Bitmap, ByVal FilterType As IEMorhpingFilterType, ByVal FilterSize As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyIERelatedRasterEffectToBitmap_15102014(CtlPPPImager.RasterActionType.IEMorphingFilter, l_Bmp, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom, FilterType, FilterSize)
+    End Sub
 
     ''' <summary>
     ''' Median-based noise reduction written into l_Bmp. The masked variants restrict filtering

@@ -70,6 +70,56 @@ Partial Public Module MdlBitmapFunctions
 
     End Sub
     ''' <summary>
+    ''' The motion family in place: MotionSteps copies of l_Bmp, each moved EffectLevel / MotionSteps
+    ''' pixels further along MotionAngle, turned MotionRotationSteps degrees and scaled
+    ''' MotionResizeStepsPre percent more about the centre, are averaged over it. OpacityFactor 3
+    ''' weighs every copy alike; higher values fade the far copies. MaskNoiseLevel (0-100) lets each
+    ''' row keep a random part of the original, which streaks the result like wind. InvertEffect
+    ''' runs the movement the other way.
+    ''' </summary>
+    Private Sub BlurEffects(ByRef l_Bmp As Bitmap, ByVal EffectLevel As Double, ByVal MotionSteps As Integer, ByVal OpacityFactor As Double, ByVal MotionAngle As Double,
+                            ByVal MotionRotationSteps As Double, ByVal MotionResizeStepsPre As Double, ByVal MaskNoiseLevel As Double, ByVal InvertEffect As Boolean, ByVal HighQualityMode As Boolean)
+        If MotionSteps < 1 Then MotionSteps = 1
+        Dim l_Dir As Integer = IIf(InvertEffect, -1, 1)
+        Dim l_Src As Bitmap = New Bitmap(l_Bmp)
+        Dim l_Acc As New Bitmap(l_Bmp.Width, l_Bmp.Height, Imaging.PixelFormat.Format32bppArgb)
+        Using g As Graphics = Graphics.FromImage(l_Acc)
+            g.InterpolationMode = IIf(HighQualityMode, Drawing2D.InterpolationMode.HighQualityBilinear, Drawing2D.InterpolationMode.Bilinear)
+            g.DrawImage(l_Src, 0, 0, l_Src.Width, l_Src.Height)
+            Dim l_WeightSum As Double = 1
+            For i As Integer = 1 To MotionSteps
+                Dim l_Weight As Double = 1 / (1 + (i - 1) * Math.Max(OpacityFactor - 3, 0) / 3)
+                l_WeightSum += l_Weight
+                g.ResetTransform()
+                g.TranslateTransform(l_Src.Width / 2, l_Src.Height / 2)
+                g.TranslateTransform(l_Dir * EffectLevel * i / MotionSteps * Math.Cos(MotionAngle * Math.PI / 180), -l_Dir * EffectLevel * i / MotionSteps * Math.Sin(MotionAngle * Math.PI / 180))
+                g.RotateTransform(l_Dir * MotionRotationSteps * i)
+                Dim l_Scale As Single = Math.Max(0.01, 1 + l_Dir * MotionResizeStepsPre * i / 100)
+                g.ScaleTransform(l_Scale, l_Scale)
+                g.TranslateTransform(-l_Src.Width / 2, -l_Src.Height / 2)
+                Dim l_Attr As New Imaging.ImageAttributes
+                l_Attr.SetColorMatrix(New Imaging.ColorMatrix With {.Matrix33 = CSng(l_Weight / l_WeightSum)})
+                g.DrawImage(l_Src, New Rectangle(0, 0, l_Src.Width, l_Src.Height), 0, 0, l_Src.Width, l_Src.Height, GraphicsUnit.Pixel, l_Attr)
+            Next
+            If MaskNoiseLevel > 0 Then
+                g.ResetTransform()
+                Dim l_Rnd As New Random(l_Bmp.Width * 7919 + l_Bmp.Height)
+                For y As Integer = 0 To l_Src.Height - 1
+                    Dim l_Attr As New Imaging.ImageAttributes
+                    l_Attr.SetColorMatrix(New Imaging.ColorMatrix With {.Matrix33 = CSng(l_Rnd.NextDouble * Math.Min(MaskNoiseLevel, 100) / 100)})
+                    g.DrawImage(l_Src, New Rectangle(0, y, l_Src.Width, 1), 0, y, l_Src.Width, 1, GraphicsUnit.Pixel, l_Attr)
+                Next
+            End If
+        End Using
+        Using g As Graphics = Graphics.FromImage(l_Bmp)
+            g.CompositingMode = Drawing2D.CompositingMode.SourceCopy
+            g.DrawImage(l_Acc, 0, 0, l_Bmp.Width, l_Bmp.Height)
+        End Using
+        l_Acc.Dispose()
+        l_Src.Dispose()
+    End Sub
+
+    ''' <summary>
     ''' Holds the red, green and blue tables, so callers can see which curve was applied.
     ''' </summary>
     Public Structure RGBLut

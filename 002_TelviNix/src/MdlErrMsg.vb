@@ -29,6 +29,9 @@ Public Module MdlErrMsg
 
     Public Const PPP_ERR_STRING_FORMAT_NOT_VALID As Int32 = -1002002
     Public Const PPP_ERR_STRING_FORMAT_NOT_VALID_MSG As String = "String format is not valid"
+    ' Older names of the same code, used by the readers' error handlers.
+    Public Const ERR_INVALIDPPPINPUTSTR As Int32 = PPP_ERR_STRING_FORMAT_NOT_VALID
+    Public Const ERR_COMMON_GET_PPP_STRINGDATA As Int32 = PPP_ERR_STRING_FORMAT_NOT_VALID
 
     'general conflig resolving messages  - 1003XXX
     Public Const PPP_ERR_STRING_CAN_NOT_DELETE_ALL_OBJECTS As Int32 = -1003001

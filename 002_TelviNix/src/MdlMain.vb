@@ -1440,6 +1440,16 @@ L0:
     End Function
 
     ''' <summary>
+    ''' The version an item string carries after its type name ("PPP_ClsStyles_Data" tag "V1.08"),
+    ''' read before its splitters are known, since those depend on it. 0 when none is found.
+    ''' </summary>
+    Public Function GetPPPAnyItemVersion(ByVal ItemStringData As String) As Double
+        Dim l_Match As System.Text.RegularExpressions.Match = System.Text.RegularExpressions.Regex.Match(Mid(ItemStringData, 1, 200), "V(\d+\.\d+)")
+        If Not l_Match.Success Then Return 0
+        Return Val(l_Match.Groups(1).Value)
+    End Function
+
+    ''' <summary>
     ''' Returns True after parsing. Raises -1002002 when the text does not start with
     ''' "PPP_INFO_STR_FORMAT_". The header must hold at least five splitter-separated fields,
     ''' because tTL(1) to tTL(4) are read without a bounds check.

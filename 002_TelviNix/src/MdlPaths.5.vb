@@ -22,6 +22,10 @@ Partial Module MdlPaths
         pathType_Animals_1
         pathType_Animals_2
         PathForInnerUse = 1000
+        All = Geometric
+        Default_Undefined = Geometric
+        PathType_NONE = Geometric
+        ptFreeHand = Geometric
     End Enum
 
     Public Class ShapeLibFiled

@@ -17,6 +17,7 @@ Public Enum ExecuteActionMode
     AllLayers
     SelectedLayres
     SelectedArea
+    ExecuteDefault = DefAutoExecute
 End Enum
 
 ''' <summary>
@@ -157,6 +158,7 @@ Public Enum FileOpenDialogWP_GraphicFilterType
     PPP2ObjectsOnly = 200
     PPP2ScriptsOnly = 300
     PPP2BrushesOnly = 400
+    ObjectsOnly = PPP2ObjectsOnly
 End Enum
 
 Public Enum IELoadLayers
@@ -185,6 +187,13 @@ Public Enum IEMorhpingFilterType
     Filter_Closing = 3
 End Enum
 #End Region
+
+''' <summary>
+''' Values of Cls2010VectorialObject.HighlightObject.
+''' </summary>
+Public Enum LayerLockModes
+    Layer_Nothing = 0
+End Enum
 
 Public Enum MaskLockOptions
     MaskIs_Unlocked
@@ -322,6 +331,12 @@ Public Enum PPPCustomCurveChannel
     'brush specifiec
     Intervals = 100
 
+    ' Names used for the plain all-channels curve.
+    PPPCustomCurveChannelBGR = Brightness
+    RGBChannels = Brightness
+    RGB_Channel = Brightness
+    PPPCC_RGB = Brightness
+    Uniform = Brightness
 End Enum
 ''' <summary>
 ''' Each object kind has its own thousand: line at 2000s, shape at 3000s, RTF text at 4000s and
@@ -398,6 +413,15 @@ Public Enum LineObjectProperyName
     'effects
     LineAntiAliasOFF = 2150
     LineAntiAliasON = 2151
+    'common object properties
+    PropDensity = 2200
+    PropFeather = 2201
+    PropNotSharpFeather = 2202
+    PropSharpFeather = 2203
+    PropBlendClipingsOrder = 2204
+    PropBlendClipingsOrderAfter = 2205
+    PropBlendAlphaMaskOrder = 2206
+    PropBlendAlphaMaskOrderAfter = 2207
 End Enum
 #End Region
 
@@ -422,6 +446,11 @@ Public Enum ShapeDrawStyle
     ShapeDrawStyle_FilledAndOutlined = 0
     ShapeDrawStyle_OutLined = 1
     ShapeDrawStyle_Filled = 2
+    Fill = ShapeDrawStyle_Filled
+    PhotoRectangle = ShapeDrawStyle_Filled
+    DrawStyle_Rectangle = ShapeDrawStyle_Filled
+    psdsRectangle = ShapeDrawStyle_Filled
+    WinLICompatibilityMode = ShapeDrawStyle_Filled
 End Enum
 #End Region
 
@@ -526,6 +555,36 @@ Public Enum ObjectResizeAndMoveModeEnum
     Rotate_CropArea_ObjectTopLeft = 600012
     Rotate_CropArea_ObjectBottomLeft = 600013
     Rotate_CropArea_ObjectBottomRight = 600014
+    ' Handle names the mouse-move code uses.
+    ScaleObjectTopLeft = ResizeObjectNW
+    ScaleObjectTopMiddle = ResizeObjectUp
+    ScaleObjectTopRight = ResizeObjectNE
+    ScaleObjectRightMiddle = ResizeObjectRight
+    ScaleObjectBottomRight = ResizeObjectSE
+    ScaleObjectBottomMiddle = ResizeObjectDown
+    ScaleObjectBottomLeft = ResizeObjectSW
+    ScaleObjectLeftMiddle = ResizeObjectLeft
+    RotateObjectBottomMiddle = RotateObject
+    RotateObjectLeftMiddle = 15
+    RotateObjectRightMiddle = 16
+    RotateObjectTopMiddle = 17
+    StrechObjectMiddleOrRotate = 40
+    StrechObjectOnMiddleX = 41
+    StrechObjectOnMiddleY = 42
+    StrechObjectTopMiddle = 43
+    StrechObjectTopRightter = 44
+    StrechObjectTopRightterCenter2 = 45
+    EditLine_Lx1y1ScaleX2Y2 = MoveLeftLineEdgePoint
+    EditLine_Lx1y1ScaleX1Y1 = MoveRightLineEdgePoint
+    EditCurevPoint_MoveX1Y1 = CurvePoint1
+    EditCurevPoint_MoveLeftX2Y2Ter = CurvePoint1000
+    Scale_SelectedArea_ObjectBottomLeft = Resize_SelectedArea_ObjectNW
+    Scale_SelectedArea_ObjectTopRight = Resize_SelectedArea_ObjectLeft
+    Rotate_SelecteAread_ObjectBottomLeft = Rotate_SelectedArea_Object
+    Crop_RealSize_ObjectBottomLeft = Resize_CropArea_ObjectNW
+    Crop_RealSize_ObjectTopRight = Resize_CropArea_ObjectLeft
+    Rotate_Crop_ObjectBottomLeft = Rotate_CropArea_Object
+    Rotate_Crop_ObjectTopLeft = Rotate_CropArea_ObjectTopLeft
 End Enum
 
 #Region "object render modes"
@@ -537,6 +596,7 @@ End Enum
 
 Public Enum MiniPreviewOnlyActionType
     Rotate
+    MiniPrevAction_Rotate = Rotate
 End Enum
 
 
@@ -770,6 +830,10 @@ Public Enum VObj_BlendMode
     VObj_Blend_BGReplaceBrighter = 700
     VObj_Blend_BGReplaceDarker = 701
     VObj_Blend_BGReplaceGreenScreenMode = 702
+
+    Pos24BlendMode_NORMAL = VObj_Blend_Normal
+    ' The last mode numbered alike in BlendMode and the blend API (see GET_BlendModePOS24_API_VALUE).
+    VObjBlendModeFullAlpha = VObj_Blend_Lighter
 End Enum
 
 ''' <summary>
@@ -779,6 +843,30 @@ Public Enum VObj_RenderState
     VObj_RenderNormal = 0
     VObj_RenderOnMouseOver
     VObj_RenderOnMouseDown
+    VObj_RenderMouseOver = VObj_RenderOnMouseOver
+    VObj_RenderMouseDown = VObj_RenderOnMouseDown
+    ' Only the mouse-over/down states change the render; every other named state renders normally.
+    RenderFilledObject = VObj_RenderNormal
+    Render_ALL = VObj_RenderNormal
+    Render_Perfect = VObj_RenderNormal
+    Rst_LowResolution = VObj_RenderNormal
+    VObj_HD_Image = VObj_RenderNormal
+    VObj_RenderOnly_Both = VObj_RenderNormal
+    VObj_RenderState_Busy = VObj_RenderNormal
+    VObj_RenderState_Rendered = VObj_RenderNormal
+    Passive = VObj_RenderNormal
+    RenderFinalImageBuffer = VObj_RenderNormal
+    RenderState_Design = VObj_RenderNormal
+    Render_HDIB_Bitmap_Processed_Only = VObj_RenderNormal
+    Render_HQ_RenderedContent = VObj_RenderNormal
+    VObj_BmRender = VObj_RenderNormal
+    Effect_Filters_Needs_Changed = VObj_RenderNormal
+    SELECTED_ACTIVE = VObj_RenderNormal
+    Normal = VObj_RenderNormal
+    VObj_Normal = VObj_RenderNormal
+    paint_AsUsual_W_PrevData = VObj_RenderNormal
+    VObj_Init = VObj_RenderNormal
+    AllStatesShape = VObj_RenderNormal
 End Enum
 
 
@@ -793,6 +881,7 @@ End Enum
 Public Enum ObjectItemRenderTiming
     RenderBeforeEffects
     RenderAfterEffects
+    RenderBeforEffects = RenderBeforeEffects
 End Enum
 
 
@@ -829,6 +918,19 @@ Public Enum PaintBrushRefineEffect
     RefineEffect_Blow = 9014
     RefineEffect_Hair = 9015
     RefineEffect_Pinch = 9016
+    RefineEffect_RedEyeReduction = RefineEffect_RedEyeReduce
+    RefineEffect_Brightness2 = RefineEffect_Contrast
+    RefineEffect_Saturation = RefineEffect_Sat
+    RefineEffect_Luminasity = RefineEffect_Lum
+    RefineEffect_SharpStrong = RefineEffect_Sharp
+    RefineEffect_Blur = RefineEffect_Soften
+    RefineEffect_Enhance = 9017
+    RefineEffect_Smooth = 9018
+    RefineEffect_MoveX = 9019
+    RefineEffect_MoveY = 9020
+    RefineEffect_ScaleX = 9021
+    RefineEffect_ScaleY = 9022
+    RefineEffect_DoubleFocus = 9023
 End Enum
 
 Public Structure CloneBrushSourceInfo
@@ -990,6 +1092,13 @@ Public Enum PPPCommonCurveTypes
     InvertOutputCurve
     CutoffTresholdCurve
     BrushDynamicDefualt
+    ' Names used for a custom curve; it starts as the straight line.
+    PPPCommonCurveTypesAll = OutEqualToIn
+    CurveByControlPoints = OutEqualToIn
+    Custom = OutEqualToIn
+    CustomCurve = OutEqualToIn
+    PPPCCT_RGB = OutEqualToIn
+    Custom_CurvesSet = OutEqualToIn
 End Enum
 
 #End Region

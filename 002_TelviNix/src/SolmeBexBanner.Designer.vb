@@ -62,7 +62,7 @@ Partial Class SolmeBexBanner
         '
         Me.PicClose.BackColor = System.Drawing.Color.White
         Me.PicClose.Cursor = System.Windows.Forms.Cursors.Hand
-        Me.PicClose.Image = My.Resources.Resources.Error_Yoni2
+        Me.PicClose.Image = My.Resources.Resources.Error_Veldaria2
         Me.PicClose.Location = New System.Drawing.Point(3, 3)
         Me.PicClose.Name = "PicClose"
         Me.PicClose.Size = New System.Drawing.Size(12, 12)

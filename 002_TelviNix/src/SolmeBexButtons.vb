@@ -8,7 +8,7 @@ Public Class SolmeBexOKBtn
     Dim l_SetAsAcceptAutomatically As Boolean = True
 
     Sub New()
-        Me.Image = My.Resources.Resources.Accept_Yoni_16
+        Me.Image = My.Resources.Resources.Accept_Veldaria_16
         Me.ImageAlign = Drawing.ContentAlignment.MiddleLeft
     End Sub
 
@@ -23,7 +23,7 @@ Public Class SolmeBexOKBtn
             Text = "OK"
         End If
 
-        Me.Image = My.Resources.Resources.Accept_Yoni_16
+        Me.Image = My.Resources.Resources.Accept_Veldaria_16
         Me.ImageAlign = Drawing.ContentAlignment.MiddleLeft
         SetAsAcceptButton()
 

@@ -141,7 +141,7 @@ Public Class SolmeBexFilesExplorer
             ' open. An online item is blocked when it is premium-only, unless the app is the
             ' premium version and the subscription flag equals exactly 1. A blocked item shows the
             ' upgrade dialog and raises no OpenFile.
-            If Not (Not Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or (Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = RalteVelProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1)) Then
+            If Not (Not Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or (Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = PhotoPosProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1)) Then
                 relatedEXE_FrmMsmUpgradeToPremium.ShowDialog()
                 Exit Sub
             End If
@@ -156,7 +156,7 @@ Public Class SolmeBexFilesExplorer
         If LCase(Me.SolmeBexThumbMultiView1.SelectedFilePath).StartsWith("http") Then
             ' This is the same premium gate as on the Download button. Because it runs on every
             ' selection change, each move onto a blocked item opens the upgrade dialog again.
-            If Not (Not Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or (Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = RalteVelProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1)) Then
+            If Not (Not Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or (Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = PhotoPosProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1)) Then
                 relatedEXE_FrmMsmUpgradeToPremium.ShowDialog()
                 Exit Sub
             End If
@@ -166,7 +166,7 @@ Public Class SolmeBexFilesExplorer
     Private Sub SolmeBexThumbMultiView1_ThumbDoubleClick() Handles SolmeBexThumbMultiView1.ThumbDoubleClick
         If LCase(Me.SolmeBexThumbMultiView1.SelectedFilePath).StartsWith("http") Then
             ' This is the same premium gate, applied to a double-click, which opens the file.
-            If Not (Not Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or (Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = RalteVelProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1)) Then
+            If Not (Not Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly Or (Me.SolmeBexThumbMultiView1.SelectedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly And relatedEXE_SoftwareVersionType = PhotoPosProVersionType.Premium_Version And relatedEXE_PremiumContentSubscriptionIsValid = 1)) Then
                 relatedEXE_FrmMsmUpgradeToPremium.ShowDialog()
                 Exit Sub
             End If

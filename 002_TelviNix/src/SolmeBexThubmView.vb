@@ -3,6 +3,7 @@ Imports TelviNix.SolmeBexThubmView_FileInfo
 Imports TelviNix.PPPWebTypesMisc
 Imports BelviVex
 Imports System.Net
+Imports Microsoft.VisualBasic.FileIO.FileSystem
 
 Public Class SolmeBexThubmView
     ''' <summary>

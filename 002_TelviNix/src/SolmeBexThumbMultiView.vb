@@ -46,6 +46,8 @@ Public Class SolmeBexThumbMultiView
         PPP2ObjectsOnly = 200
         PPP2ScriptsOnly = 300
         PPP2BrushesOnly = 400
+        ThumbMultiView_GraphicFilterType_ConvFilters = FiltersOnly
+        ThumbMultiView_GraphicFilterType_ColorsCurvesSet = CurvesOnly
     End Enum
 
     ''' <summary>
