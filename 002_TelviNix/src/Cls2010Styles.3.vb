@@ -173,7 +173,7 @@ Partial Public Class Cls2010Styles
 
             Case PosStyleType.PosStyleType_Custom_Gradient ' CUSTOM GRADIENT
 
-                Dim lGradMaskColors() As Color
+                Dim lGradMaskColors As PosStyleGradColorsType
                 Dim GradMode As CGdiPDraw_GradMode
                 Dim GradStyleMode As PosStyleGradShapeMode
 

@@ -351,7 +351,7 @@ Partial Public Class Cls2010Styles
             Else
                 ' Bitmap sizes must be positive, so an unset or zero preview width or height falls
                 ' back to 1 pixel.
-                l_StylePrevImage = New Bitmap(IIf(PrevImageW > 0, PrevImageW, 1), IIf(PrevImageH > 0, PrevImageH, 1), PixelFormat.Format24bppRgb)
+                l_StylePrevImage = New Bitmap(CInt(IIf(PrevImageW > 0, PrevImageW, 1)), CInt(IIf(PrevImageH > 0, PrevImageH, 1)), PixelFormat.Format24bppRgb)
                 ' The cached preview is 24bpp. Transparency comes only from the separate mask,
                 ' which is applied at the end.
                 Call SetPosStyler_Style_To_Bitmap(l_StylePrevImage, 0, 0, l_StylePrevImage.Width, l_StylePrevImage.Height, CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full, False, False, False, 0, -1, -1, InterpolationMode.NearestNeighbor, True)
@@ -368,7 +368,7 @@ Partial Public Class Cls2010Styles
             If (Not m_TestVObj Is Nothing And RenderStylesEffectsToo = True) Then
                 l_StylePrevImageMask = m_TestVObj.hDC_PicMsk.Clone
             Else
-                l_StylePrevImageMask = New Bitmap(IIf(PrevImageW > 0, PrevImageW, 1), IIf(PrevImageH > 0, PrevImageH, 1), PixelFormat.Format24bppRgb)
+                l_StylePrevImageMask = New Bitmap(CInt(IIf(PrevImageW > 0, PrevImageW, 1)), CInt(IIf(PrevImageH > 0, PrevImageH, 1)), PixelFormat.Format24bppRgb)
                 Call SetPosStyler_Mask_To_Bitmap(l_StylePrevImageMask, 0, 0, l_StylePrevImageMask.Width, l_StylePrevImageMask.Height, False, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full, False, False, False, 0, -1, -1, InterpolationMode.NearestNeighbor, True)
             End If
         End If

@@ -450,11 +450,11 @@ Partial Public Class CtlPPPImager
                 l_MMX = Math.Round(l_Units.x_InCurrentUnits, 2)
                 gX.DrawString(l_MMX, lf, sb, New Point(x + PicImgV.Left + 3, 1))
             ElseIf (x - fX) Mod l_MidGap = 0 Then
-                gX.DrawLine(p, x + PicImgV.Left, 0.6 * RulersWiHe, x + PicImgV.Left, RulersWiHe)
+                gX.DrawLine(p, x + PicImgV.Left, 0.6F * RulersWiHe, x + PicImgV.Left, RulersWiHe)
             ElseIf (x - fX) Mod l_SmallGap = 0 Then
-                gX.DrawLine(p, x + PicImgV.Left, 0.7 * RulersWiHe, x + PicImgV.Left, RulersWiHe)
+                gX.DrawLine(p, x + PicImgV.Left, 0.7F * RulersWiHe, x + PicImgV.Left, RulersWiHe)
             ElseIf (x - fX) Mod 2 = 0 Then
-                gX.DrawLine(p, x + PicImgV.Left, 0.8 * RulersWiHe, x + PicImgV.Left, RulersWiHe)
+                gX.DrawLine(p, x + PicImgV.Left, 0.8F * RulersWiHe, x + PicImgV.Left, RulersWiHe)
             End If
 
 
@@ -469,11 +469,11 @@ Partial Public Class CtlPPPImager
                 l_MMY = Math.Round(l_Units.y_InCurrentUnits, 2)
                 gY.DrawString(l_MMY, lf, sb, New Point(-2, y + PicImgV.Top + 3), sf)
             ElseIf (y - fY) Mod l_MidGap = 0 Then
-                gY.DrawLine(p, 0.6 * RulersWiHe, y + PicImgV.Top, RulersWiHe, y + PicImgV.Top)
+                gY.DrawLine(p, 0.6F * RulersWiHe, y + PicImgV.Top, RulersWiHe, y + PicImgV.Top)
             ElseIf (y - fY) Mod l_SmallGap = 0 Then
-                gY.DrawLine(p, 0.7 * RulersWiHe, y + PicImgV.Top, RulersWiHe, y + PicImgV.Top)
+                gY.DrawLine(p, 0.7F * RulersWiHe, y + PicImgV.Top, RulersWiHe, y + PicImgV.Top)
             ElseIf (y - fY) Mod 2 = 0 Then
-                gY.DrawLine(p, 0.8 * RulersWiHe, y + PicImgV.Top, RulersWiHe, y + PicImgV.Top)
+                gY.DrawLine(p, 0.8F * RulersWiHe, y + PicImgV.Top, RulersWiHe, y + PicImgV.Top)
             End If
 
         Next

@@ -633,7 +633,7 @@ Partial Public Class CtlPPPImager
                     ' This dashed line runs from the gradient centre to the middle of the box's
                     ' left edge, a 10 px horizontal stroke at the default 40 px box size.
                     G1.DrawLine(PolygonStyleGrapPen, l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_GradCenterPointX, l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_GradCenterPointY, _
-                    (l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_SquarePointsX(1, 1) + l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_SquarePointsX(1, 2)) / 2, (l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_SquarePointsY(1, 1) + l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_SquarePointsY(1, 2)) / 2)
+                    (l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_SquarePointsX(1, 1) + l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_SquarePointsX(1, 2)) / 2.0F, (l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_SquarePointsY(1, 1) + l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_SquarePointsY(1, 2)) / 2.0F)
                     PolygonStyleGrapPen.DashStyle = Drawing2D.DashStyle.Solid
                     '#########################################################################################################################
                     G1.FillEllipse(New SolidBrush(InterfaceColorSet.EditStyle_ExtraInterface_MoveResizePoint_Color1), l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_GradCenterPointX - InterfaceExtraSqrSize, l_Vobj.VObjVisualInterface.ExtraTransformInterface_Style_GradCenterPointY - InterfaceExtraSqrSize, InterfaceExtraSqrSize * 2, InterfaceExtraSqrSize * 2)

@@ -338,7 +338,7 @@ Partial Public Class CtlPPPImager
                 l_VObj.CreateVecBitmap(l_Style, Nothing, ActiveFrameWidthPx, ActiveFrameHeightPx)
 
             Else
-                l_VObj.CreateVecBitmap(l_Style)
+                l_VObj.CreateVecBitmap(l_Style, Nothing)
 
             End If
 
@@ -418,7 +418,7 @@ Partial Public Class CtlPPPImager
                 l_VObj.CreateVecBitmap(l_Style, Nothing, ActiveFrameWidthPx, ActiveFrameHeightPx)
 
             Else
-                l_VObj.CreateVecBitmap(l_Style)
+                l_VObj.CreateVecBitmap(l_Style, Nothing)
 
             End If
 

@@ -120,7 +120,7 @@ Partial Public Class CtlPPPImager
     Sub CopyProperties(Optional ByVal PropertiesCopyOption As CopyObjectPropertiesMode = CopyObjectPropertiesMode.CopyObjectPropertiesAll, _
                      Optional ByVal AddSelectActionToHistory As Boolean = True)
         Dim l_ActionCommand As New ClsActionCommand()
-        l_ActionCommand.SetActionCommand("Copy Properties", "Copy Properties", PropertiesCopyOption, ExecuteActionMode.DefAutoExecute, 0)
+        l_ActionCommand.SetActionCommand("Copy Properties", "Copy Properties", CType(PropertiesCopyOption, GeneralActionTypes), ExecuteActionMode.DefAutoExecute, 0)
         ' History is written only while actions are being recorded; otherwise
         ' AddSelectActionToHistory is ignored and nothing is written.
         CopyProperties_ViaAction(l_ActionCommand, IIf(l_RecordActions = True, AddSelectActionToHistory, False))

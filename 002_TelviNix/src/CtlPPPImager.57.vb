@@ -376,7 +376,7 @@ Partial Public Class CtlPPPImager
     Public Function SetObjectRTFTextProperties(PropertyToChange As RTFObjectPropertyName, NewPropertyValue1 As Long, NewPropertyValue2 As Long, Optional RefreshView As Boolean = True, Optional AddChangeToHistory As Boolean = True) As Boolean
         Dim l_HG As New ClsHourGlass
         Dim l_UpdateActionCommand As New ClsChangeObjectPropertiesActionCommand
-        l_UpdateActionCommand.SetActionCommand(PropertyToChange, NewPropertyValue1, NewPropertyValue2)
+        l_UpdateActionCommand.SetActionCommand(CType(PropertyToChange, ClsChangeObjectPropertiesActionCommand.ObjectPropertyType), NewPropertyValue1, NewPropertyValue2)
         ' The property change is wrapped in an action command so the same change can be stored in
         ' history and replayed.
         SetObjectRTFTextProperties = SetObjectRTFTextProperties(l_UpdateActionCommand, RefreshView, AddChangeToHistory)

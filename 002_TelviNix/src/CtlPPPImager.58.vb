@@ -505,7 +505,7 @@ Partial Public Class CtlPPPImager
         ' history by the overload below.
         Dim l_ActionCommand As New ClsChangeObjectPropertiesActionCommand()
 
-        l_ActionCommand.SetActionCommand(PropertyToChange, NewPropertyValue1, NewPropertyValue2)
+        l_ActionCommand.SetActionCommand(CType(PropertyToChange, ClsChangeObjectPropertiesActionCommand.ObjectPropertyType), NewPropertyValue1, NewPropertyValue2)
 
         'Change shape Properties
         SetObjectTextOverPathProperties = SetObjectTextOverPathProperties(l_ActionCommand, RefreshView, AddChangeToHistory)

@@ -134,7 +134,7 @@ Public Class CtlStarterFunctionThumb
             l_PPPCtlImg.ApplyRasterAction(RatsreAction, False, "", True, Ratser_TextureOrMaskStyle, Ratser_OutputBlendMode, True, Ratser_OutputOpacity, Ratser_Param1 * Param1_PreviewFactor, Ratser_Param2 * Param2_PreviewFactor, Ratser_Param3 * Param3_PreviewFactor, Ratser_Param4 * Param4_PreviewFactor, Ratser_Param5 * Param5_PreviewFactor, Ratser_Param6 * Param6_PreviewFactor, _
                                          Ratser_RunCommandMode, Ratser_AdditionalAdvancedParams, False, True, Ratser_ExtraModeParam1, Ratser_ExtraModeParam2, Ratser_ExtraModeParam3, Ratser_ExtraHQParam)
 
-            PicFunctionPrev.Image = l_PPPCtlImg.GetPreviewBitmap
+            PicFunctionPrev.Image = l_PPPCtlImg.GetPreviewBitmap(RenderPreviewImageMode.ModeEntireImage)
         Else
 
 

@@ -1440,6 +1440,68 @@ L0:
     End Function
 
     ''' <summary>
+    ''' The field or the settable property called l_Name on l_Obj or its base classes, public or
+    ''' not; Nothing when there is none.
+    ''' </summary>
+    Private Function FindDataMember(ByVal l_Obj As Object, ByVal l_Name As String) As System.Reflection.MemberInfo
+        Const l_Flags As System.Reflection.BindingFlags = System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.Public Or System.Reflection.BindingFlags.NonPublic Or System.Reflection.BindingFlags.DeclaredOnly
+        Dim l_Type As Type = l_Obj.GetType
+        Do While l_Type IsNot Nothing
+            Dim l_Field As System.Reflection.FieldInfo = l_Type.GetField(l_Name, l_Flags)
+            If l_Field IsNot Nothing Then Return l_Field
+            For Each l_Prop As System.Reflection.PropertyInfo In l_Type.GetProperties(l_Flags)
+                If l_Prop.Name = l_Name AndAlso l_Prop.CanWrite AndAlso l_Prop.GetIndexParameters.Length = 0 Then Return l_Prop
+            Next
+            l_Type = l_Type.BaseType
+        Loop
+        Return Nothing
+    End Function
+
+    ''' <summary>
+    ''' Sets the member named by MemberPath ("Name" or "Holder.Name") on l_Obj from its text as the
+    ''' data-string writers give it: colours as ARGB numbers, enums as numbers, bitmaps as image
+    ''' strings, other values as VB writes them. False when there is no such member or the text
+    ''' does not convert; the member then keeps its value.
+    ''' </summary>
+    Public Function SetMemberFromDataString(ByVal l_Obj As Object, ByVal MemberPath As String, ByVal ValueStr As String) As Boolean
+        If l_Obj Is Nothing Then Return False
+        Dim l_Dot As Integer = InStr(MemberPath, ".")
+        Dim l_Member As System.Reflection.MemberInfo = FindDataMember(l_Obj, IIf(l_Dot > 0, Left(MemberPath, Math.Max(l_Dot - 1, 0)), MemberPath))
+        If l_Member Is Nothing Then Return False
+        Try
+            If l_Dot > 0 Then
+                If TypeOf l_Member Is System.Reflection.FieldInfo Then
+                    Return SetMemberFromDataString(CType(l_Member, System.Reflection.FieldInfo).GetValue(l_Obj), Mid(MemberPath, l_Dot + 1), ValueStr)
+                End If
+                Return SetMemberFromDataString(CType(l_Member, System.Reflection.PropertyInfo).GetValue(l_Obj, Nothing), Mid(MemberPath, l_Dot + 1), ValueStr)
+            End If
+            Dim l_MemberType As Type = IIf(TypeOf l_Member Is System.Reflection.FieldInfo, CType(l_Member, System.Reflection.FieldInfo).FieldType, CType(l_Member, System.Reflection.PropertyInfo).PropertyType)
+            Dim l_Value As Object
+            If l_MemberType Is GetType(Color) Then
+                l_Value = Color.FromArgb(CInt(ValueStr))
+            ElseIf l_MemberType Is GetType(Bitmap) OrElse l_MemberType Is GetType(Image) Then
+                Dim l_Bmp As Bitmap = Nothing
+                If ValueStr <> "" Then SetImageFromString(l_Bmp, ValueStr)
+                l_Value = l_Bmp
+            ElseIf l_MemberType.IsEnum Then
+                l_Value = [Enum].ToObject(l_MemberType, CLng(ValueStr))
+            ElseIf l_MemberType Is GetType(String) OrElse l_MemberType.IsPrimitive OrElse l_MemberType Is GetType(Decimal) Then
+                l_Value = CompilerServices.Conversions.ChangeType(ValueStr, l_MemberType)
+            Else
+                Return False
+            End If
+            If TypeOf l_Member Is System.Reflection.FieldInfo Then
+                CType(l_Member, System.Reflection.FieldInfo).SetValue(l_Obj, l_Value)
+            Else
+                CType(l_Member, System.Reflection.PropertyInfo).SetValue(l_Obj, l_Value, Nothing)
+            End If
+        Catch ex As Exception
+            Return False
+        End Try
+        Return True
+    End Function
+
+    ''' <summary>
     ''' The version an item string carries after its type name ("PPP_ClsStyles_Data" tag "V1.08"),
     ''' read before its splitters are known, since those depend on it. 0 when none is found.
     ''' </summary>
