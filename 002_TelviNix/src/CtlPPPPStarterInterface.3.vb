@@ -28,7 +28,7 @@ Partial Public Class CtlPPPPStarterInterface
     ''' <summary>
     ''' The path ends with a separator, so icon file names are appended directly.
     ''' </summary>
-    Dim DynamicTabsIconPath As String = AppDataRoot & "\PhotoPosPhotographer\" & "InterfaceDynamicIcons\"
+    Public DynamicTabsIconPath As String = AppDataRoot & "\PhotoPosPhotographer\" & "InterfaceDynamicIcons\"
 
     Private l_CurrentMainWorkingFunctionsGroup As WorkingFunctionsGroup = WorkingFunctionsGroup.None
 

@@ -370,7 +370,7 @@ Public Module MdlIEvolutionRelateds1
                 If bmp.PixelFormat = Imaging.PixelFormat.Format32bppArgb Then
                     useMask = True
                     bmpMask = New Bitmap(bmp.Width, bmp.Height, Imaging.PixelFormat.Format24bppRgb)
-                    SetSrc32BitmapAlphaChannel_As_DesBitmap_CustomChannel(bmpMask, bmp, 0, 0, bmpMask.Width, bmpMask.Height)
+                    SetSrc32BitmapAlphaChannel_As_DesBitmap_CustomChannel(bmpMask, bmp, 0, 0, bmpMask.Width, bmpMask.Height, 0, 0)
                 Else
                     useMask = False
                     cStyles.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_SolidColor
