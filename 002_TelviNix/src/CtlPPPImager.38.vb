@@ -731,7 +731,7 @@ OEL_LocalReplacements:
         Dim hSglas As New ClsHourGlass
         ' Clears the content inside the selection on all layers, using normal blending at full
         ' opacity (255).
-        ApplyRasterAction(RasterActionType.App_B_Delete_Inside_Sel_VObj_Content_All_Layers, SaveActionToHistory, "Delete/Clear Selected Area", RefreshSelAreaMask, Nothing, VObj_BlendMode.Pos24BlendMode_NORMAL, False, 255, 0, 0, 0, 0, 0, 0, l_RunCommandMode, l_BGStyle, ShowRaterizeMessageAlert, RefreshView, 0, 0, 0, 0)
+        ApplyRasterAction(RasterActionType.ClearBitmapArea, SaveActionToHistory, "Delete/Clear Selected Area", RefreshSelAreaMask, Nothing, VObj_BlendMode.Pos24BlendMode_NORMAL, False, 255, 0, 0, 0, 0, 0, 0, l_RunCommandMode, l_BGStyle, ShowRaterizeMessageAlert, RefreshView, 0, 0, 0, 0)
     End Sub
 
 

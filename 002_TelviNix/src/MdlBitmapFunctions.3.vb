@@ -286,7 +286,7 @@ Partial Public Module MdlBitmapFunctions
             If EffectIntensity <> 0 Then
                 ApplyBrightnessContrast(grayBuiltImage, -EffectIntensity, EffectIntensity)
             End If
-            ApplyImageOverlay(l_Bmp, grayBuiltImage, , 0, 0, , , , , EffectLevel)
+            ApplyImageOverlay(l_Bmp, grayBuiltImage, Nothing, 0, 0, , , , , EffectLevel)
 
         Else
             Dim tmpParamBmap As Bitmap = l_Bmp.Clone
@@ -300,7 +300,7 @@ Partial Public Module MdlBitmapFunctions
             If EffectIntensity <> 0 Then
                 ApplyBrightnessContrast(grayBuiltImage, -EffectIntensity, EffectIntensity)
             End If
-            ApplyImageOverlay(tmpParamBmap, grayBuiltImage, , 0, 0, , , , , EffectLevel)
+            ApplyImageOverlay(tmpParamBmap, grayBuiltImage, Nothing, 0, 0, , , , , EffectLevel)
 
             If l_Msk Is Nothing Then
                 l_Msk = New Drawing.Bitmap(tmpParamBmap.Width, tmpParamBmap.Height, Drawing.Imaging.PixelFormat.Format24bppRgb)
