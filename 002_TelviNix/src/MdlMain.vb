@@ -1466,7 +1466,7 @@ L0:
     Public Function SetMemberFromDataString(ByVal l_Obj As Object, ByVal MemberPath As String, ByVal ValueStr As String) As Boolean
         If l_Obj Is Nothing Then Return False
         Dim l_Dot As Integer = InStr(MemberPath, ".")
-        Dim l_Member As System.Reflection.MemberInfo = FindDataMember(l_Obj, IIf(l_Dot > 0, Left(MemberPath, Math.Max(l_Dot - 1, 0)), MemberPath))
+        Dim l_Member As System.Reflection.MemberInfo = FindDataMember(l_Obj, If(l_Dot > 0, Left(MemberPath, l_Dot - 1), MemberPath))
         If l_Member Is Nothing Then Return False
         Try
             If l_Dot > 0 Then
@@ -1475,7 +1475,7 @@ L0:
                 End If
                 Return SetMemberFromDataString(CType(l_Member, System.Reflection.PropertyInfo).GetValue(l_Obj, Nothing), Mid(MemberPath, l_Dot + 1), ValueStr)
             End If
-            Dim l_MemberType As Type = IIf(TypeOf l_Member Is System.Reflection.FieldInfo, CType(l_Member, System.Reflection.FieldInfo).FieldType, CType(l_Member, System.Reflection.PropertyInfo).PropertyType)
+            Dim l_MemberType As Type = If(TypeOf l_Member Is System.Reflection.FieldInfo, CType(l_Member, System.Reflection.FieldInfo).FieldType, CType(l_Member, System.Reflection.PropertyInfo).PropertyType)
             Dim l_Value As Object
             If l_MemberType Is GetType(Color) Then
                 l_Value = Color.FromArgb(CInt(ValueStr))
