@@ -50,4 +50,24 @@ Public Class DataStringTests
         Assert.Equal(l_Str, l_Read.GetVObjEffectsDataToString(False, False))
     End Sub
 
+    <Fact>
+    Public Sub ShapeLayerReadsBackFromItsDataString()
+        Dim l_VObj As New Cls2010VectorialObject(False)
+        Dim l_Fill As New Cls2010Styles(True)
+        l_Fill.PosStyleType_SelectedStyle = MdlPosStyler.PosStyleType.PosStyleType_SolidColor
+        l_Fill.PosStyleType_m_SolidColor = Color.FromArgb(255, 90, 80, 70)
+        l_VObj.CreateVShape(120, 60, 1, 100, 0, 100, 100, 1, ShapeDrawStyle.ShapeDrawStyle_Filled, MdlPaths.pathType.Geometric, "0", l_Fill, Nothing, 30)
+        l_VObj.ObjectName = "Label layer"
+        l_VObj.VObjEffects.Shadow_Enabled = True
+        Dim l_Str As String = l_VObj.GetVObjDataToString(False, False)
+
+        Dim l_Read As New Cls2010VectorialObject(False)
+        Assert.True(l_Read.SetVObjDataFromString(l_Str, True, True))
+        Assert.Equal(SelectionObjectType.type_Shape, l_Read.ObjectType)
+        Assert.Equal("Label layer", l_Read.ObjectName)
+        Assert.Equal(Color.FromArgb(255, 90, 80, 70).ToArgb, l_Read.FillStyle.PosStyleType_m_SolidColor.ToArgb)
+        Assert.True(l_Read.VObjEffects.Shadow_Enabled)
+        Assert.Equal(l_Str, l_Read.GetVObjDataToString(False, False))
+    End Sub
+
 End Class
