@@ -518,7 +518,11 @@ Public Class ClsPPPImageHolder
             RenderImageIntoBitmap(l_Pic, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, False, False, False, "", 0)
             RenderImageIntoBitmap(l_Msk, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, True, False, False, "", 0)
         End If
-        Dim l_Out As Bitmap = l_Pic.Clone(New Rectangle(0, 0, l_Pic.Width, l_Pic.Height), PixelFormat.Format32bppArgb)
+        ' Drawn rather than cloned: under Mono, Clone to another pixel format keeps the old one.
+        Dim l_Out As New Bitmap(l_Pic.Width, l_Pic.Height, PixelFormat.Format32bppArgb)
+        Using g As Graphics = Graphics.FromImage(l_Out)
+            g.DrawImage(l_Pic, 0, 0, l_Pic.Width, l_Pic.Height)
+        End Using
         SetSrcBitmap_As_DesBitmap_AlphaChannel(l_Out, l_Msk, 0, 0, CShort(l_Out.Width), CShort(l_Out.Height), 0, 0, 0)
         l_Pic.Dispose()
         l_Msk.Dispose()
@@ -574,9 +578,9 @@ Public Class ClsPPPImageHolder
 
             Dim l_Header(FPOSHeaderSize - 1) As Byte
             Dim l_Info As String = "PPPFPOS~1.30~" & IIf(SaveAsTemplate, TemplatesPackID & "~" & EnableTemplatesForPremiumUsers, "~") & "~" & FPOSPasswordHash(l_FPOSImageFilePW)
-            l_Info = SetMx(l_Info & "END-OF-STRING1" & Len(l_Info) & "END-OF-STRING2", 0)
+            l_Info = Left(SetMx(l_Info & "END-OF-STRING1" & Len(l_Info) & "END-OF-STRING2", 0) & Space(FPOSInfoTextSize), FPOSInfoTextSize)
             For i As Integer = 0 To FPOSInfoTextSize - 1
-                l_Header(i) = IIf(i < Len(l_Info), Asc(Mid(l_Info, i + 1, 1)), 32)
+                l_Header(i) = Asc(Mid(l_Info, i + 1, 1))
             Next
             l_Header(512) = ClcObjects.Count And 255
             PutBigEndian(l_Header, 513, l_ImageRealWidth, 2)

@@ -299,7 +299,10 @@ Public Module MdlMain
         Dim myEncoderParameter As System.Drawing.Imaging.EncoderParameter = New System.Drawing.Imaging.EncoderParameter(myEncoder, CType(JpegQuality, Long))
         myEncoderParameters.Param(0) = myEncoderParameter
 
-        TmpBmp.Save(FilePath, jgpEncoder, myEncoderParameters)
+        ' Saved through a stream: GDI+ does not map the backslash path under Mono, System.IO does.
+        Using l_TmpStream As New IO.FileStream(FilePath, IO.FileMode.Create)
+            TmpBmp.Save(l_TmpStream, jgpEncoder, myEncoderParameters)
+        End Using
 
         ' File number 1 and the temp path are shared with the other string and setting helpers
         ' here, so none of them may run while another has the file open.
@@ -358,7 +361,9 @@ L0:
 
             FilePath = AppDataRoot & "\~VObjTempBitmapsInfo"
 
-            TmpBmp.Save(FilePath, Imaging.ImageFormat.Png)
+            Using l_TmpStream As New IO.FileStream(FilePath, IO.FileMode.Create)
+                TmpBmp.Save(l_TmpStream, Imaging.ImageFormat.Png)
+            End Using
 
             FileOpen(1, FilePath, OpenMode.Binary)
             RetStr = Space(FileLen(FilePath))
@@ -404,7 +409,7 @@ L0:
         FileClose(1)
 
         Dim TmpBmp As Bitmap
-        TmpBmp = New Bitmap(SrcFilePath)
+        TmpBmp = SafeImageFromFile(SrcFilePath)
 
         Dim OutW As Long = TmpBmp.Width
         Dim OutH As Long = TmpBmp.Height
