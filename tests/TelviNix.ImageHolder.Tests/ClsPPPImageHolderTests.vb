@@ -121,6 +121,22 @@ Public Class ClsPPPImageHolderTests
     End Sub
 
     <Fact>
+    Public Sub Project_IsPreviewedByTheFileDialogsThumbnailView()
+        Dim l_Holder As ClsPPPImageHolder = RedImageWithBlueSquare()
+        l_Holder.DPIx = 150
+        Dim l_Path As String = IO.Path.Combine(TestDir, "preview.fpos")
+        l_Holder.SaveProject(l_Path)
+        Using l_View As New SolmeBexThubmView
+            l_View.PreviewFile(l_Path)
+            Assert.True(l_View.ValidImage)
+            Assert.Equal("40", l_View.PrivewedImageInfo.ImageWidthPX)
+            Assert.Equal("30", l_View.PrivewedImageInfo.ImageHeightPX)
+            Assert.Equal("150", l_View.PrivewedImageInfo.ImageDpiX)
+            Assert.Equal("preview.fpos", l_View.PrivewedImageInfo.ImageName)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Project_KeepsGroups()
         Dim l_Holder As ClsPPPImageHolder = RedImageWithBlueSquare()
         Dim l_Members As New Collection
