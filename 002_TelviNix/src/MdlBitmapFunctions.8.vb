@@ -182,14 +182,14 @@ Partial Public Module MdlBitmapFunctions
         ApplyEffectThroughMask(l_Pic, Sub(b)
                                           Dim lHeight As New Bitmap(b)
                                           If Quality > 0 Then BlurGaussianFast(Quality * 2 + 1, lHeight)
-                                          Dim h(,) As Byte = GetBitmapLuminance(lHeight)
+                                          Dim lRelief(,) As Byte = GetBitmapLuminance(lHeight)
                                           lHeight.Dispose()
                                           Dim W As Integer = b.Width, H As Integer = b.Height
                                           EditBitmapBytes(b, Sub(p, stride, pxStep)
                                                                  For y = 0 To H - 1
                                                                      For x = 0 To W - 1
-                                                                         Dim dx As Integer = CInt(h(Math.Min(x + 1, W - 1), y)) - h(Math.Max(x - 1, 0), y)
-                                                                         Dim dy As Integer = CInt(h(x, Math.Min(y + 1, H - 1))) - h(x, Math.Max(y - 1, 0))
+                                                                         Dim dx As Integer = CInt(lRelief(Math.Min(x + 1, W - 1), y)) - lRelief(Math.Max(x - 1, 0), y)
+                                                                         Dim dy As Integer = CInt(lRelief(x, Math.Min(y + 1, H - 1))) - lRelief(x, Math.Max(y - 1, 0))
                                                                          Dim shade As Integer = CInt((dx * lx + dy * ly) / 4)
                                                                          Dim i As Integer = y * stride + x * pxStep
                                                                          For c = 0 To 2
