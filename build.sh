@@ -11,7 +11,17 @@ if [ "${1:-}" = "start" ]; then
     export DISPLAY=:99
     sleep 1
   fi
-  exec mono 004_PhotoPosPro3/src/bin/Debug/net48/PhotoPosPro3.exe "${@:2}"
+  # The stand-in for the vendor's web services on loopback; the program reaches it through its
+  # Server\RootURL setting (kept by Mono under ~/.mono/registry).
+  port=${STANDIN_PORT:-8765}
+  mono stubs/WebServicesStandIn/bin/Debug/net48/WebServicesStandIn.exe "$port" >/dev/null 2>&1 &
+  standin=$!
+  trap 'kill $standin 2>/dev/null' EXIT
+  key="$HOME/.mono/registry/CurrentUser/software/vb and vba program settings/photopospro3 3/server"
+  mkdir -p "$key"
+  printf '<values>\n<value name="RootURL"\ntype="string">http://127.0.0.1:%s</value>\n</values>\n' "$port" > "$key/values.xml"
+  mono 004_PhotoPosPro3/src/bin/Debug/net48/PhotoPosPro3.exe "${@:2}"
+  exit $?
 fi
 if [ -z "${DISPLAY:-}" ]; then
   Xvfb :98 -screen 0 1280x1024x24 >/dev/null 2>&1 &

@@ -47,12 +47,15 @@ Public Class FrmMain
 
     Private l_ProgramEnding As Boolean = False
 
+    ' The ads library's rotator; its site is shared by every instance.
+    Private PPPRotator As New PosMessageLib.NET.ClsRotator
+
     ''' <summary>
     ''' Called once by FrmStartup while the welcome screen shows. Sets the globals, then shows the
     ''' Pro window or the novice one as NovicProInterfaceType says, and opens the files named on
-    ''' the command line (or l_FilesToOpen when given). The vendor's web services (WatchDog,
-    ''' GetPPP3_ServerVars, LogPPPToServer, ads and tips) are not called here, so the start works
-    ''' offline.
+    ''' the command line (or l_FilesToOpen when given). The server's variables and login are read
+    ''' first (ConnectToServer); when the server answered, the free edition's ad and the tip of the
+    ''' day follow once the window is up.
     ''' </summary>
     Public Sub StartUpPPPEditor(ByRef l_FrmWelcome As FrmWelcomeScreen, Optional ByVal l_FilesToOpen As IEnumerable(Of String) = Nothing)
         FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Temp")
@@ -62,11 +65,7 @@ Public Class FrmMain
         Icon = My.Resources.MainFormIcon
         If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 30
 
-        ' The server root. The vendor's web services join here: WatchDogInitPPPRootURL sets
-        ' ProductRootURL, then GetPPP3_ServerVars and LogPPPToServer; the free edition's ads and
-        ' the tip of the day go after the window is shown.
-        If ProductRootURL.LinkURL = "" Then ProductRootURL.LinkURL = Glbl_ProductRootURL
-        Glbl_ProductRootURL = ProductRootURL.LinkURL
+        ConnectToServer()
         SetProductLinks(ProductRootURL.LinkURL & "/PhotoPosPro_FreePhotoEditor_v3")
 
         relatedEXE_SoftwareVersionType = SoftwareVersionType
@@ -90,7 +89,45 @@ Public Class FrmMain
                 OpenImageFromFile(l_File, True)
             Next
         End If
+        If Glbl_ServerConnectionEstablidhed Then
+            Dim l_Owner As Form = If(NovicProInterfaceType = AppTypeNoviceProInterface.Novice, CType(PPPNoviceEditorFrm, Form), Me)
+            l_Owner.BeginInvoke(New MethodInvoker(Sub() ShowStartUpAdAndTip(l_Owner)))
+        End If
         If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 100
+    End Sub
+
+    ''' <summary>
+    ''' Points the program at the vendor's server, then reads its variables and logs in. The root
+    ''' is the setting Server\RootURL under the program's key when it is set, and the ads
+    ''' library's site too; otherwise the watchdog picks a mirror and the ads library keeps its own.
+    ''' </summary>
+    Public Sub ConnectToServer()
+        Dim l_RootURL As String = GetSetting(AppGlobalRegEntryKey, "Server", "RootURL", "")
+        If l_RootURL <> "" Then
+            ProductRootURL.LinkText = Application.ProductName
+            ProductRootURL.LinkURL = l_RootURL
+            PPPRotator.ClassBaseSiteURL = l_RootURL
+        Else
+            WatchDogInitPPPRootURL()
+        End If
+        Glbl_ProductRootURL = ProductRootURL.LinkURL
+        GetPPP3_ServerVars()
+        Try
+            LogPPPToServer()
+        Catch ex As System.ComponentModel.Win32Exception
+            ' No web browser to open the offline message with.
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The free edition gets the server's message or ad; the tip of the day follows unless the
+    ''' user turned it off.
+    ''' </summary>
+    Private Sub ShowStartUpAdAndTip(ByVal l_Owner As Form)
+        If SoftwareVersionType = PhotoPosProVersionType.Free_Version Then
+            PPPRotator.ShowAutoAdOrMessage(AppBrandName, FirstCall_On_AppLoad:=True, SoftwareVersion:=CallerAppVersion())
+        End If
+        If GetSetting(AppGlobalRegEntryKey, "Vars", "ShowTipsOnStartup", "1") = "1" Then FrmTipOfTheDay.ShowTips(l_Owner)
     End Sub
 
     ''' <summary>
