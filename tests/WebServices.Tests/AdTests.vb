@@ -10,16 +10,16 @@ Public Class AdTests
                 l_Rotator.ClassBaseSiteURL = l_Server.RootURL
                 l_Rotator.ClassTempMsgSavePath = IO.Path.GetTempPath()
                 Dim l_Ad As ClsAdUnit = Nothing
-                Assert.True(l_Rotator.ShowAutoAdOrMessage("Test", FirstCall_On_AppLoad:=True, pRetAdInfo:=l_Ad))
-                Assert.Equal("1", l_Ad.AdID)
-
-                ' FrmShowAd opens itself modally once its start-up delay has passed.
                 Dim l_Title As String = Nothing
                 Dim l_Size As Size
-                StandIn.WhileShown(Of FrmShowAd)(Sub(f)
-                                                     l_Title = f.Text
-                                                     l_Size = f.Size
-                                                 End Sub, 10)
+                ' FrmShowAd opens itself modally once its start-up delay has passed.
+                StandIn.CloseWhenShown(Function(f) TypeOf f Is FrmShowAd,
+                                       Sub(f)
+                                           l_Title = f.Text
+                                           l_Size = f.Size
+                                       End Sub,
+                                       Sub() Assert.True(l_Rotator.ShowAutoAdOrMessage("Test", FirstCall_On_AppLoad:=True, pRetAdInfo:=l_Ad)))
+                Assert.Equal("1", l_Ad.AdID)
                 Assert.StartsWith("Sponsor Ad", l_Title)
                 Assert.Equal(New Size(480, 360), l_Size)
             Finally

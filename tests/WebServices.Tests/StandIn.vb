@@ -20,26 +20,31 @@ Public Class StandIn
     End Sub
 
     ''' <summary>
-    ''' Pumps messages until l_Find returns a form or l_Seconds pass. A form that opens modally
-    ''' inside the pump is handed to l_Found from a timer, which then closes it.
+    ''' Runs l_Start, then pumps messages until a visible form matching l_Match shows, or 10 seconds
+    ''' pass. A timer hands that form to l_Found and closes it, so a form shown modally inside
+    ''' l_Start or the pump is caught as well.
     ''' </summary>
-    Public Shared Sub WhileShown(Of T As Form)(ByVal l_Found As Action(Of T), ByVal l_Seconds As Integer)
+    Public Shared Sub CloseWhenShown(ByVal l_Match As Func(Of Form, Boolean), ByVal l_Found As Action(Of Form), ByVal l_Start As Action)
         Dim l_Done As Boolean = False
         Dim l_Timer As New Timer With {.Interval = 100}
         AddHandler l_Timer.Tick, Sub()
-                                     Dim l_Form As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                     Dim l_Form As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso l_Match(f))
                                      If l_Form Is Nothing Or l_Done Then Return
                                      l_Done = True
                                      l_Found(l_Form)
                                      l_Form.Close()
                                  End Sub
         l_Timer.Start()
-        Dim l_Until As Date = Now.AddSeconds(l_Seconds)
-        While Not l_Done And Now < l_Until
-            Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
-        l_Timer.Dispose()
+        Try
+            l_Start()
+            Dim l_Until As Date = Now.AddSeconds(10)
+            While Not l_Done And Now < l_Until
+                Application.DoEvents()
+                Threading.Thread.Sleep(20)
+            End While
+        Finally
+            l_Timer.Dispose()
+        End Try
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
