@@ -14,9 +14,10 @@ namespace BelviVex
 
     /// <summary>
     /// The routines the editor calls. Conventions: a pixel is B,G,R[,A] as LockBits gives it (24
-    /// or 32 bpp; other formats are locked as 32 bpp ARGB). A channel number is the byte in the
-    /// pixel: 0 blue, 1 green, 2 red; -1 means all three. A mask keeps its value in the blue
-    /// channel: 0 hides, 255 shows. Rectangles are clipped to every bitmap they touch.
+    /// or 32 bpp; other formats are locked as 32 bpp ARGB). A channel number follows the
+    /// editor's ChannelMask: 0 all three colour channels, 1 blue, 2 green, 3 red. A mask keeps
+    /// its value in the blue channel: 0 hides, 255 shows. Rectangles are clipped to every bitmap
+    /// they touch.
     /// </summary>
     public partial class ClassBitmapFunctions1
     {
@@ -80,6 +81,14 @@ namespace BelviVex
             }
         }
 
+        /// <summary>First and last byte of a channel number (see the class summary).</summary>
+        private static void Channels(int channel, out int c0, out int c1)
+        {
+            bool one = channel >= 1 && channel <= 3;
+            c0 = one ? channel - 1 : 0;
+            c1 = one ? channel - 1 : 2;
+        }
+
         private static int Clamp(int v) { return v < 0 ? 0 : (v > 255 ? 255 : v); }
 
         private static int Clamp(double v) { return v < 0 ? 0 : (v > 255 ? 255 : (int)(v + 0.5)); }
@@ -97,7 +106,8 @@ namespace BelviVex
         {
             byte[] lut = new byte[256];
             for (int v = 0; v < 256; v++) lut[v] = (byte)Clamp(f(v));
-            int c0 = channel < 0 ? 0 : channel, c1 = channel < 0 ? 2 : channel;
+            int c0, c1;
+            Channels(channel, out c0, out c1);
             Pixels p = new Pixels(bmp);
             for (int y = 0; y < p.H; y++)
                 for (int x = 0; x < p.W; x++)
@@ -124,7 +134,8 @@ namespace BelviVex
         private static int Combine(Bitmap des, Bitmap src, int x, int y, int w, int h, int sx, int sy, int channel, Func<int, int, int> op)
         {
             if (des == null || src == null) return 0;
-            int c0 = channel < 0 ? 0 : channel, c1 = channel < 0 ? 2 : channel;
+            int c0, c1;
+            Channels(channel, out c0, out c1);
             using (LockSet ls = new LockSet())
             {
                 Pixels d = ls.Get(des), s = ls.Get(src);
@@ -152,23 +163,24 @@ namespace BelviVex
         /// Blends the sprite (from sx,sy) into the destination (at x,y) through the mask (from
         /// mx,my), scaled by opacity/255. bmode is the editor's blend mode value (its
         /// GET_BlendModePOS24_API_VALUE); 200 is the normal blend onto a layer whose own alpha
-        /// is in bmpSrc, as the brush uses when it may paint into transparent areas. A zoom
-        /// below -1 reads every n-th sprite and mask pixel, one above 1 repeats each n times.
-        /// viewmsk shows the mask in grey instead; highlight lightens the blended pixels.
+        /// is in bmpSrc, as the brush uses when it may paint into transparent areas. A zoom of
+        /// -n (below -1) reads every n-th sprite and mask pixel, for a view zoomed out; other
+        /// zooms read 1:1, since the editor enlarges the map buffer itself. viewmsk shows the
+        /// mask in grey instead; highlight lightens the blended pixels.
         /// </summary>
         public int PosAlphaMaskBlt24_WithZoom(Bitmap bmpDes, Bitmap bmpSrc, Bitmap bmpSpr, Bitmap bmpMsk, int x = 0, int y = 0, int wid = 0, int hgt = 0, int sx = 0, int sy = 0, int mx = 0, int my = 0, int bmode = 0, int abszoom = 0, int viewmsk = 0, int opacity = 255, int highlight = 0)
         {
             if (bmpDes == null || bmpSpr == null || bmpMsk == null) return 0;
-            int step = abszoom < -1 ? -abszoom : 1, grow = abszoom > 1 ? abszoom : 1;
+            int step = abszoom < -1 ? -abszoom : 1;
             using (LockSet ls = new LockSet())
             {
                 Pixels d = ls.Get(bmpDes), s = ls.Get(bmpSrc), p = ls.Get(bmpSpr), m = ls.Get(bmpMsk);
                 for (int j = 0; j < hgt; j++)
                 {
-                    int dy = y + j, oy = j * step / grow;
+                    int dy = y + j, oy = j * step;
                     for (int i = 0; i < wid; i++)
                     {
-                        int dx = x + i, ox = i * step / grow;
+                        int dx = x + i, ox = i * step;
                         if (!d.Inside(dx, dy) || !p.Inside(sx + ox, sy + oy) || !m.Inside(mx + ox, my + oy)) continue;
                         int di = d.At(dx, dy), pi = p.At(sx + ox, sy + oy), mv = m.Data[m.At(mx + ox, my + oy)];
                         if (viewmsk != 0)
@@ -332,9 +344,12 @@ namespace BelviVex
             return 1;
         }
 
+        // The HSL routines take the editor's HSL dialog values: hue -360..360 degrees,
+        // saturation and lightness -255..255. No change leaves the pixels as they are.
+
         /// <summary>
-        /// Shifts hue by phue degrees, scales saturation by (100 + psat)%, and moves lightness
-        /// plum percent of the way to white (or, negative, to black). No change leaves the pixels.
+        /// Turns the hue by phue degrees, scales saturation by (255 + psat)/255, and moves
+        /// lightness plum/255 of the way to white (or, negative, to black).
         /// </summary>
         public int ApplayHSL(Bitmap bmp, int phue, int psat, int plum, FuncProgress pProgress)
         {
@@ -342,25 +357,27 @@ namespace BelviVex
             return MapHSL(bmp, pProgress, (ref float h, ref float s, ref float l) =>
             {
                 h = ((h + phue) % 360 + 360) % 360;
-                s = Math.Min(100, Math.Max(0, s * (100 + psat) / 100));
-                l = ShiftLightness(l, plum);
+                s = Math.Min(100, Math.Max(0, s * (255 + psat) / 255));
+                l = ShiftLightness(l, plum * 100f / 255);
             });
         }
 
-        /// <summary>Colourises: every pixel gets hue phue and saturation psat; lightness moves as in ApplayHSL.</summary>
+        /// <summary>Turns the hue by phue degrees and adds psat and plum (on 0..255) to saturation and lightness.</summary>
         public int ApplayHSLabs(Bitmap bmp, int phue, int psat, int plum, FuncProgress pProgress)
         {
+            if (phue == 0 && psat == 0 && plum == 0) return 1;
             return MapHSL(bmp, pProgress, (ref float h, ref float s, ref float l) =>
             {
-                h = ((phue % 360) + 360) % 360;
-                s = Math.Min(100, Math.Max(0, psat));
-                l = ShiftLightness(l, plum);
+                h = ((h + phue) % 360 + 360) % 360;
+                s = Math.Min(100, Math.Max(0, s + psat * 100f / 255));
+                l = Math.Min(100, Math.Max(0, l + plum * 100f / 255));
             });
         }
 
-        private static float ShiftLightness(float l, int plum)
+        /// <summary>Moves lightness (percent) percent of the way to white, or for a negative percent to black.</summary>
+        private static float ShiftLightness(float l, float percent)
         {
-            float n = plum >= 0 ? l + (100 - l) * plum / 100 : l * (100 + plum) / 100;
+            float n = percent >= 0 ? l + (100 - l) * percent / 100 : l * (100 + percent) / 100;
             return Math.Min(100, Math.Max(0, n));
         }
 
@@ -404,30 +421,31 @@ namespace BelviVex
         }
 
         /// <summary>
-        /// Replaces a colour: pixels whose hue lies within tol degrees of srcHue (and, when a
-        /// source colour r,g,b is given instead of -999, whose saturation and lightness lie within
-        /// tol percent of it) change fully; up to edge degrees further they change partly. The
-        /// change is as ApplayHSL with phue, psat, plum, or with mode 1 as ApplayHSLabs.
+        /// Replaces a colour: pixels whose hue lies within tol degrees of srcHue change fully, up
+        /// to edge degrees further partly; greys have no hue and stay. With a source colour r,g,b
+        /// (not -999, the "Hue + RGB" match) the largest channel difference to it counts as well,
+        /// 255 levels weighing as 180 degrees. The hue turns by phue degrees; with mode 0
+        /// (percentage) saturation scales by (100 + psat)% and lightness moves plum percent of
+        /// the way to white or black, with mode 1 (absolute) psat (on 0..255) and plum (percent)
+        /// are added.
         /// </summary>
         public unsafe int ColorAnuReplace(Bitmap bmp, int phue, int psat, int plum, int srcHue, int tol, int edge, int r, int b, int g, double mode)
         {
             bool useColor = r != -999;
-            float h0 = srcHue, s0 = 0, l0 = 0;
-            if (useColor) PixelHSL(r, g, b, out h0, out s0, out l0);
             int count = 0;
             ForEachPixel(bmp, (p, x, y, i) =>
             {
                 float h, s, l;
                 PixelHSL(p.Data[i + 2], p.Data[i + 1], p.Data[i], out h, out s, out l);
-                if (s == 0 && !useColor) return;
-                float d = HueDistance(h, h0);
-                if (useColor) d = Math.Max(d, Math.Max(Math.Abs(s - s0), Math.Abs(l - l0)));
+                if (s == 0) return;
+                float d = HueDistance(h, srcHue);
+                if (useColor)
+                    d = Math.Max(d, Math.Max(Math.Abs(p.Data[i + 2] - r), Math.Max(Math.Abs(p.Data[i + 1] - g), Math.Abs(p.Data[i] - b))) * 180f / 255);
                 float w = d <= tol ? 1 : (edge > 0 && d < tol + edge ? (tol + edge - d) / edge : 0);
                 if (w <= 0) return;
-                if (mode == 1) h = ((phue % 360) + 360) % 360; else h = ((h + phue) % 360 + 360) % 360;
-                s = mode == 1 ? psat : s * (100 + psat) / 100;
-                s = Math.Min(100, Math.Max(0, s));
-                l = ShiftLightness(l, plum);
+                h = ((h + phue) % 360 + 360) % 360;
+                s = Math.Min(100, Math.Max(0, mode == 1 ? s + psat * 100f / 255 : s * (100 + psat) / 100));
+                l = mode == 1 ? Math.Min(100, Math.Max(0, l + plum)) : ShiftLightness(l, plum);
                 int nr, ng, nb;
                 GetRGBfromHSL(h, s, l, &nr, &ng, &nb);
                 p.Data[i] = (byte)(p.Data[i] + (nb - p.Data[i]) * w);
@@ -439,9 +457,9 @@ namespace BelviVex
         }
 
         /// <summary>
-        /// Marks red-eye pixels in the mask: hue within hueTH degrees of red, saturation and
-        /// lightness at least satTH and lumTH percent. The mark's strength is the reduction
-        /// (0..99) on 0..255; the mask keeps the higher value.
+        /// Marks red-eye pixels in the mask: hue within hueTH degrees of red, saturation at least
+        /// satTH percent and lightness at most lumTH percent (so skin highlights stay out). The
+        /// mark's strength is the reduction (0..99) on 0..255; the mask keeps the higher value.
         /// </summary>
         public int ApplayRedEyeFilterPPP2_Mak(Bitmap bmp, Bitmap bmpMsk, int hueTH, int satTH, int lumTH, int reduction)
         {
@@ -456,7 +474,7 @@ namespace BelviVex
                         int i = p.At(x, y);
                         float h, s, l;
                         PixelHSL(p.Data[i + 2], p.Data[i + 1], p.Data[i], out h, out s, out l);
-                        if (s == 0 || HueDistance(h, 0) > hueTH || s < satTH || l < lumTH) continue;
+                        if (s == 0 || HueDistance(h, 0) > hueTH || s < satTH || l > lumTH) continue;
                         int mi = m.At(x, y);
                         for (int c = 0; c < 3; c++) m.Data[mi + c] = (byte)Math.Max(m.Data[mi + c], mark);
                         count++;
@@ -520,7 +538,29 @@ namespace BelviVex
             return 1;
         }
 
-        public int NegativeBitmap(Bitmap bmp, int channel = -1)
+        /// <summary>
+        /// White point for the auto white balance: the mean colour of the brightest pixels (the
+        /// top 1%, at least one). It is stored in pointRef and returned as packed ARGB; no
+        /// channel is below 1.
+        /// </summary>
+        public int GetAutoWhiteBalancePointRef(Bitmap bmp, ref Color pointRef)
+        {
+            int[] count = new int[256];
+            ForEachPixel(bmp, (p, x, y, i) => count[Brightness(p.Data[i], p.Data[i + 1], p.Data[i + 2])]++);
+            int level = 255, seen = 0, wanted = Math.Max(1, bmp.Width * bmp.Height / 100);
+            while (level > 0 && seen + count[level] < wanted) seen += count[level--];
+            long r = 0, g = 0, b = 0, n = 0;
+            ForEachPixel(bmp, (p, x, y, i) =>
+            {
+                if (Brightness(p.Data[i], p.Data[i + 1], p.Data[i + 2]) < level) return;
+                b += p.Data[i]; g += p.Data[i + 1]; r += p.Data[i + 2]; n++;
+            });
+            n = Math.Max(1, n);
+            pointRef = Color.FromArgb(255, (int)Math.Max(1, r / n), (int)Math.Max(1, g / n), (int)Math.Max(1, b / n));
+            return pointRef.ToArgb();
+        }
+
+        public int NegativeBitmap(Bitmap bmp, int channel = 0)
         {
             MapChannels(bmp, channel, v => 255 - v);
             return 1;
@@ -639,17 +679,18 @@ namespace BelviVex
             return 1;
         }
 
-        /// <summary>Thresholds a channel at the middle of its lowest and highest value.</summary>
+        /// <summary>Thresholds a channel at the middle of its lowest and highest value (for all channels, of blue).</summary>
         public int ApplayMaskChannelAutoTH(Bitmap bmp, int channel)
         {
-            int c = channel < 0 ? 0 : channel, lo = 255, hi = 0;
+            int c, c1, lo = 255, hi = 0;
+            Channels(channel, out c, out c1);
             ForEachPixel(bmp, (p, x, y, i) => { lo = Math.Min(lo, p.Data[i + c]); hi = Math.Max(hi, p.Data[i + c]); });
             if (lo >= hi) return 0;
             return ApplayMaskChannelCustomTH(bmp, channel, (lo + hi + 1) / 2);
         }
 
         /// <summary>Cuts the low end of a channel: values below th become 0.</summary>
-        public int ApplayChannelCutDownTH(Bitmap bmp, int channel = -1, int th = 0)
+        public int ApplayChannelCutDownTH(Bitmap bmp, int channel = 0, int th = 0)
         {
             MapChannels(bmp, channel, v => v < th ? 0 : v);
             return 1;
@@ -897,24 +938,28 @@ namespace BelviVex
             int x0 = Math.Max(0, x), y0 = Math.Max(0, y), x1 = Math.Min(s.W, x + w), y1 = Math.Min(s.H, y + h);
             for (int pass = 0; pass < 2; pass++)
             {
+                // Pass 0 walks the rows, pass 1 the columns; the mean keeps a running sum.
                 byte[] from = pass == 0 ? s.Data : tmp, to = pass == 0 ? tmp : res;
-                int r = pass == 0 ? fw / 2 : fh / 2;
-                for (int j = y0; j < y1; j++)
-                    for (int i = x0; i < x1; i++)
-                        for (int c = c0; c <= c1; c++)
+                int r = pass == 0 ? fw / 2 : fh / 2, lo = pass == 0 ? x0 : y0, hi = pass == 0 ? x1 : y1;
+                for (int line = pass == 0 ? y0 : x0; line < (pass == 0 ? y1 : x1); line++)
+                    for (int c = c0; c <= c1; c++)
+                    {
+                        int ln = line, ch = c, pa = pass;
+                        Func<int, int> at = pos => (pa == 0 ? s.At(pos, ln) : s.At(ln, pos)) + ch;
+                        int sum = 0, n = 0;
+                        for (int k = lo; k < Math.Min(hi, lo + r); k++) { sum += from[at(k)]; n++; }
+                        for (int pos = lo; pos < hi; pos++)
                         {
-                            int v = kind == WindowKind.Max ? 0 : 255, sum = 0, n = 0;
-                            for (int k = -r; k <= r; k++)
-                            {
-                                int xi = pass == 0 ? i + k : i, yj = pass == 0 ? j : j + k;
-                                if (xi < x0 || yj < y0 || xi >= x1 || yj >= y1) continue;
-                                int b = from[s.At(xi, yj) + c];
-                                v = kind == WindowKind.Max ? Math.Max(v, b) : Math.Min(v, b);
-                                sum += b;
-                                n++;
-                            }
-                            to[s.At(i, j) + c] = (byte)(kind == WindowKind.Mean ? (sum + n / 2) / n : v);
+                            if (pos + r < hi) { sum += from[at(pos + r)]; n++; }
+                            if (pos - r - 1 >= lo) { sum -= from[at(pos - r - 1)]; n--; }
+                            int v = kind == WindowKind.Max ? 0 : 255;
+                            if (kind == WindowKind.Mean) v = (sum + n / 2) / n;
+                            else
+                                for (int k = Math.Max(lo, pos - r); k <= Math.Min(hi - 1, pos + r); k++)
+                                    v = kind == WindowKind.Max ? Math.Max(v, from[at(k)]) : Math.Min(v, from[at(k)]);
+                            to[at(pos)] = (byte)v;
                         }
+                    }
             }
             return res;
         }
@@ -1020,10 +1065,12 @@ namespace BelviVex
             return 1;
         }
 
-        public int FastRegularBlurImage(Bitmap bmp, int x, int y, int wid, int hgt, int size, int channel = -1)
+        public int FastRegularBlurImage(Bitmap bmp, int x, int y, int wid, int hgt, int size, int channel = 0)
         {
             Pixels p = new Pixels(bmp);
-            byte[] res = Window(p, size, size, WindowKind.Mean, x, y, wid, hgt, channel < 0 ? 0 : channel, channel < 0 ? 2 : channel);
+            int c0, c1;
+            Channels(channel, out c0, out c1);
+            byte[] res = Window(p, size, size, WindowKind.Mean, x, y, wid, hgt, c0, c1);
             Array.Copy(res, p.Data, res.Length);
             p.Release();
             return 1;
@@ -1049,7 +1096,7 @@ namespace BelviVex
         /// Contour of width size: with inline 1 the inner one (value minus the window minimum),
         /// with 0 the outer one (window maximum minus value).
         /// </summary>
-        public int FastEdgeDetectImage(Bitmap bmp, int x, int y, int wid, int hgt, int size, int inline, int channel = -1)
+        public int FastEdgeDetectImage(Bitmap bmp, int x, int y, int wid, int hgt, int size, int inline, int channel = 0)
         {
             return Edges(bmp, x, y, wid, hgt, size, size, inline, channel);
         }
@@ -1057,12 +1104,13 @@ namespace BelviVex
         /// <summary>As FastEdgeDetectImage, with a window along the rows only.</summary>
         public int FastEdgeDetectImage_Horizontal(Bitmap bmp, int x, int y, int wid, int hgt, int size, int inline)
         {
-            return Edges(bmp, x, y, wid, hgt, size, 1, inline, -1);
+            return Edges(bmp, x, y, wid, hgt, size, 1, inline, 0);
         }
 
         private static int Edges(Bitmap bmp, int x, int y, int wid, int hgt, int fw, int fh, int inline, int channel)
         {
-            int c0 = channel < 0 ? 0 : channel, c1 = channel < 0 ? 2 : channel;
+            int c0, c1;
+            Channels(channel, out c0, out c1);
             Pixels p = new Pixels(bmp);
             byte[] ext = Window(p, fw, fh, inline == 0 ? WindowKind.Max : WindowKind.Min, x, y, wid, hgt, c0, c1);
             for (int j = Math.Max(0, y); j < Math.Min(p.H, y + hgt); j++)
@@ -1103,13 +1151,17 @@ namespace BelviVex
             return 1;
         }
 
-        /// <summary>Grey noise for effect masks: each pixel loses the same random amount, 0 to amount, on every channel.</summary>
+        /// <summary>
+        /// Grey noise for effect masks: each pixel loses the same random amount on every channel,
+        /// up to amount/5000 of the full range (the editor passes its 0..100 level times 50).
+        /// </summary>
         public int GenerateEffectsMaskNoise(Bitmap bmp, int amount)
         {
             Random rnd = new Random();
+            int most = Clamp(amount * 255 / 5000);
             ForEachPixel(bmp, (p, x, y, i) =>
             {
-                int n = rnd.Next(Math.Max(0, amount) + 1);
+                int n = rnd.Next(most + 1);
                 for (int c = 0; c < 3; c++) p.Data[i + c] = (byte)Clamp(p.Data[i + c] - n);
             });
             return 1;

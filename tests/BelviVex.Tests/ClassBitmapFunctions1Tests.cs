@@ -30,17 +30,27 @@ namespace BelviVex.Tests
             Bitmap b = Bmp(2, 1, Color.FromArgb(255, 0, 0));
             b.SetPixel(1, 0, Color.FromArgb(37, 140, 201));
             f.ApplayHSL(b, 0, 0, 0);
+            f.ApplayHSLabs(b, 0, 0, 0);
             Assert.Equal(Color.FromArgb(37, 140, 201).ToArgb(), b.GetPixel(1, 0).ToArgb());
             f.ApplayHSL(b, 120, 0, 0);
             Near(Color.FromArgb(0, 255, 0), b.GetPixel(0, 0));
-            f.ApplayHSL(b, 0, -100, 0);
+            f.ApplayHSLabs(b, 120, 0, -64);
+            Near(Color.FromArgb(0, 0, 128), b.GetPixel(0, 0));
+            f.ApplayHSL(b, 0, -255, 0);
             Color grey = b.GetPixel(1, 0);
             Assert.True(grey.R == grey.G && grey.G == grey.B);
-            f.ApplayHSL(b, 0, 0, 100);
+            f.ApplayHSL(b, 0, 0, 255);
             Near(Color.White, b.GetPixel(0, 0));
-            Bitmap c = Bmp(1, 1, Color.FromArgb(200, 60, 60));
-            f.ApplayHSLabs(c, 240, 100, 0);
-            Near(Color.FromArgb(8, 8, 255), c.GetPixel(0, 0), 3);
+        }
+
+        [Fact]
+        public void AutoWhiteBalanceTakesTheBrightestPixels()
+        {
+            Bitmap b = Bmp(10, 10, Color.FromArgb(40, 40, 40));
+            b.SetPixel(3, 3, Color.FromArgb(250, 240, 200));
+            Color c = Color.Empty;
+            Assert.Equal(Color.FromArgb(250, 240, 200).ToArgb(), f.GetAutoWhiteBalancePointRef(b, ref c));
+            Assert.Equal(Color.FromArgb(250, 240, 200).ToArgb(), c.ToArgb());
         }
 
         [Fact]
@@ -49,7 +59,7 @@ namespace BelviVex.Tests
             Bitmap b = Bmp(1, 1, Color.FromArgb(10, 100, 200));
             f.NegativeBitmap(b);
             Assert.Equal(Color.FromArgb(245, 155, 55).ToArgb(), b.GetPixel(0, 0).ToArgb());
-            f.NegativeBitmap(b, 0);
+            f.NegativeBitmap(b, 1);
             Assert.Equal(Color.FromArgb(245, 155, 200).ToArgb(), b.GetPixel(0, 0).ToArgb());
             f.GrayScale(b);
             Color g = b.GetPixel(0, 0);
@@ -131,7 +141,7 @@ namespace BelviVex.Tests
         }
 
         [Fact]
-        public void MinimumMaximumAndMedianFilters()
+        public void MinimumMaximumMedianAndBoxFilters()
         {
             Bitmap src = Bmp(5, 5, Color.FromArgb(100, 100, 100));
             src.SetPixel(2, 2, Color.White);
@@ -148,6 +158,11 @@ namespace BelviVex.Tests
             f.AppalyMedianFilterWithTH(src, des, 3, 3, 40, 40);
             Assert.Equal(100, des.GetPixel(2, 2).R);
             Assert.Equal(120, des.GetPixel(0, 0).R);
+            Bitmap blur = Bmp(5, 5, Color.Black);
+            blur.SetPixel(2, 2, Color.White);
+            f.FastRegularBlurImage(blur, 0, 0, 5, 5, 3, 1);
+            Assert.Equal(Color.FromArgb(0, 0, 28).ToArgb(), blur.GetPixel(1, 1).ToArgb());
+            Assert.Equal(Color.FromArgb(255, 255, 28).ToArgb(), blur.GetPixel(2, 2).ToArgb());
         }
 
         [Fact]
