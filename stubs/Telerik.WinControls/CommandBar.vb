@@ -82,19 +82,28 @@ Namespace Telerik.WinControls.UI
         Public Sub ShowDropDown(host As Control, at As Point)
             Dim l_Menu As New ContextMenuStrip
             For Each l_Item In l_Items
-                If l_Item.Visibility <> ElementVisibility.Visible Then Continue For
-                If TypeOf l_Item Is RadMenuSeparatorItem Then
-                    l_Menu.Items.Add(New ToolStripSeparator)
-                Else
-                    Dim l_Source As RadItem = l_Item
-                    Dim l_Entry As New ToolStripMenuItem(l_Item.Text, TryCast(l_Item, LightVisualElement)?.Image)
-                    l_Entry.Enabled = l_Item.Enabled
-                    AddHandler l_Entry.Click, Sub() l_Source.PerformClick()
-                    l_Menu.Items.Add(l_Entry)
-                End If
+                If l_Item.Visibility = ElementVisibility.Visible Then l_Menu.Items.Add(MenuEntry(l_Item))
             Next
             l_Menu.Show(host, at)
         End Sub
+
+        ''' <summary>A menu line for an item: a separator, a sub-menu for a drop-down button, or
+        ''' an entry whose click is raised on the item.</summary>
+        Friend Shared Function MenuEntry(item As RadItem) As ToolStripItem
+            If TypeOf item Is RadMenuSeparatorItem OrElse TypeOf item Is CommandBarSeparator Then Return New ToolStripSeparator
+            Dim l_Entry As New ToolStripMenuItem(item.Text.Trim(), TryCast(item, LightVisualElement)?.Image) With {.Enabled = item.IsEnabled}
+            Dim l_Toggle = TryCast(item, CommandBarToggleButton)
+            If l_Toggle IsNot Nothing Then l_Entry.Checked = (l_Toggle.ToggleState = ToggleState.On)
+            Dim l_Drop = TryCast(item, CommandBarDropDownButton)
+            If l_Drop IsNot Nothing Then
+                For Each l_Sub In l_Drop.Items
+                    If l_Sub.Visibility = ElementVisibility.Visible Then l_Entry.DropDownItems.Add(MenuEntry(l_Sub))
+                Next
+            Else
+                AddHandler l_Entry.Click, Sub() item.PerformClick()
+            End If
+            Return l_Entry
+        End Function
     End Class
 
     Public Class CommandBarDropDownList
@@ -189,6 +198,9 @@ Namespace Telerik.WinControls.UI
         Private l_Orientation As Orientation = Orientation.Horizontal
         Private l_HotItem As RadCommandBarBaseItem
         Private l_PressedItem As RadCommandBarBaseItem
+        Private ReadOnly l_Overflow As New List(Of RadCommandBarBaseItem)
+        Private l_OverflowBounds As Rectangle
+        Private Const OverflowThickness As Integer = 16
         Private ReadOnly l_ToolTip As New ToolTip
 
         Public Sub New()
@@ -224,11 +236,14 @@ Namespace Telerik.WinControls.UI
         End Function
 
         ''' <summary>Places rows one after another across the bar and items one after another
-        ''' along it; collapsed items take no room. The bar grows to hold its rows.</summary>
+        ''' along it; collapsed items take no room. The bar grows to hold its rows. Items that
+        ''' run past the end of the bar go into the overflow menu.</summary>
         Protected Overrides Sub OnLayout(e As LayoutEventArgs)
             MyBase.OnLayout(e)
             Dim l_Horiz As Boolean = (l_Orientation = Orientation.Horizontal)
+            Dim l_Length As Integer = If(l_Horiz, ClientSize.Width, ClientSize.Height)
             Dim l_Across As Integer = 0
+            l_Overflow.Clear()
             For Each l_Row In l_Rows
                 Dim l_Along As Integer = 2
                 Dim l_RowThick As Integer = If(l_Horiz, l_Row.MinSize.Height, l_Row.MinSize.Width)
@@ -251,6 +266,17 @@ Namespace Telerik.WinControls.UI
                     Next
                     l_Along += 6
                 Next
+                If l_Along > l_Length Then
+                    For Each l_Strip In l_Row.Strips
+                        For Each l_Item In l_Strip.Items
+                            Dim l_End As Integer = If(l_Horiz, l_Item.Bounds.Right, l_Item.Bounds.Bottom)
+                            If Not l_Item.Bounds.IsEmpty AndAlso l_End > l_Length - OverflowThickness Then
+                                If l_Item.VisibleInOverflowMenu AndAlso l_Item.Visibility = ElementVisibility.Visible Then l_Overflow.Add(l_Item)
+                                l_Item.Bounds = Rectangle.Empty
+                            End If
+                        Next
+                    Next
+                End If
                 ' Items of one row share its thickness, so separators span it.
                 For Each l_Strip In l_Row.Strips
                     For Each l_Item In l_Strip.Items
@@ -262,6 +288,9 @@ Namespace Telerik.WinControls.UI
                 Next
                 l_Across += l_RowThick + 4
             Next
+            l_OverflowBounds = If(l_Overflow.Count = 0, Rectangle.Empty,
+                                  If(l_Horiz, New Rectangle(l_Length - OverflowThickness, 0, OverflowThickness, l_Across),
+                                              New Rectangle(0, l_Length - OverflowThickness, l_Across, OverflowThickness)))
             If l_Rows.Count > 0 Then
                 If l_Horiz AndAlso Height <> l_Across AndAlso Dock <> DockStyle.Fill Then Height = l_Across
                 If Not l_Horiz AndAlso Width <> l_Across AndAlso Dock <> DockStyle.Fill Then Width = l_Across
@@ -283,6 +312,10 @@ Namespace Telerik.WinControls.UI
                 End If
                 l_Item.PaintContent(e.Graphics, l_Rect)
             Next
+            If Not l_OverflowBounds.IsEmpty Then
+                TextRenderer.DrawText(e.Graphics, ChrW(187), Font, l_OverflowBounds, SystemColors.ControlText,
+                                      TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
+            End If
         End Sub
 
         Public Function ItemAt(pt As Point) As RadCommandBarBaseItem
@@ -321,6 +354,14 @@ Namespace Telerik.WinControls.UI
             Dim l_Item = l_PressedItem
             l_PressedItem = Nothing
             Invalidate()
+            If l_Item Is Nothing AndAlso l_OverflowBounds.Contains(e.Location) Then
+                Dim l_Menu As New ContextMenuStrip
+                For Each l_Hidden In l_Overflow
+                    l_Menu.Items.Add(CommandBarDropDownButton.MenuEntry(l_Hidden))
+                Next
+                l_Menu.Show(Me, New Point(l_OverflowBounds.Left, l_OverflowBounds.Bottom))
+                Exit Sub
+            End If
             If l_Item Is Nothing OrElse l_Item IsNot ItemAt(e.Location) OrElse Not l_Item.IsEnabled Then Exit Sub
             If TypeOf l_Item Is CommandBarDropDownButton Then
                 DirectCast(l_Item, CommandBarDropDownButton).ShowDropDown(Me, New Point(l_Item.Bounds.Left, l_Item.Bounds.Bottom))
