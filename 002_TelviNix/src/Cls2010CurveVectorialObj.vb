@@ -401,7 +401,7 @@ Public Class Cls2010CurveVectorialObj
                 r1.Height = lMsk.Height
 
                 ' The clone replaces the mask handed back to the caller.
-                lMsk = lMsk.Clone(r1, PixelFormat.Format24bppRgb)
+                lMsk = CloneBitmapArea(lMsk, r1, PixelFormat.Format24bppRgb)
             End If
 
         Else
@@ -547,7 +547,7 @@ Public Class Cls2010CurveVectorialObj
                 r1.Height = lPic.Height
                 ' s1 is a 24bpp copy of the fill style image in lPic, and s3 is a copy of the
                 ' outline style image.
-                s1 = lPic.Clone(r1, Imaging.PixelFormat.Format24bppRgb)
+                s1 = CloneBitmapArea(lPic, r1, Imaging.PixelFormat.Format24bppRgb)
 
                 s3 = CType(TmpBmp24b.Clone, Bitmap)
 
@@ -564,7 +564,7 @@ Public Class Cls2010CurveVectorialObj
                 BmpCtor1.PosAlphaMaskBlt24(s1, s1, s3, lMsk, 0, 0, lMsk.Width, lMsk.Height, 0, 0, 0, 0, 0, 0, 0)
                 ' The blended result goes back into lPic in lPic's own pixel format, so a 32bpp
                 ' picture stays 32bpp.
-                lPic = s1.Clone(r1, lPic.PixelFormat)
+                lPic = CloneBitmapArea(s1, r1, lPic.PixelFormat)
 
                 ' 2: Copy mask1 to TmpMaskBmp24:
                 BCls(lMsk)
@@ -633,7 +633,7 @@ Public Class Cls2010CurveVectorialObj
             r1.Width = lMsk.Width
             r1.Height = lMsk.Height
 
-            lMsk = lMsk.Clone(r1, PixelFormat.Format24bppRgb)
+            lMsk = CloneBitmapArea(lMsk, r1, PixelFormat.Format24bppRgb)
         Else
             'IN NON VB6 INTERNAL FORMAT MODE MSK CHANNELS MUST BE USED AS MASK CONTROL INFO:            
             'Case of transp alpha no need of attrs: we need to desactivela if is not the other:

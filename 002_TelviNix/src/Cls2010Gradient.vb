@@ -807,7 +807,7 @@ Public Class Cls2010Gradient
             End If
         End If
         '-------------------------------------------------------
-        GetGradPrevBMP = l_InPrevGrad.Clone(New Rectangle(0, 0, l_InPrevGrad.Width, l_InPrevGrad.Height), Drawing.Imaging.PixelFormat.Format32bppArgb)
+        GetGradPrevBMP = CloneBitmapArea(l_InPrevGrad, New Rectangle(0, 0, l_InPrevGrad.Width, l_InPrevGrad.Height), Drawing.Imaging.PixelFormat.Format32bppArgb)
         SetSrcBitmap_As_DesBitmap_AlphaChannel(GetGradPrevBMP, l_GradPrevBMP_ALPHA, 0, 0, l_GradPrevBMP_ALPHA.Width, l_GradPrevBMP_ALPHA.Height, 0, 0, 0)
         '-------------------------------------------------
         If GetGradPrevBMP.Width <> GradPrevImageWi Or GetGradPrevBMP.Height <> GradPrevImageHe Then

@@ -256,7 +256,7 @@ Public Class Cls2010ShapeVectorialObj
                     lRectTmpL.Y = 0
                     lRectTmpL.Width = lPic.Width
                     lRectTmpL.Height = lPic.Height
-                    Dim lDrawBmpL As System.Drawing.Bitmap = lPic.Clone(lRectTmpL, Drawing.Imaging.PixelFormat.Format24bppRgb)
+                    Dim lDrawBmpL As System.Drawing.Bitmap = CloneBitmapArea(lPic, lRectTmpL, Drawing.Imaging.PixelFormat.Format24bppRgb)
                     Dim lTmpFastStyleBmpL As System.Drawing.Bitmap = lTempBmp.Clone
 
                     ' Black fill with a white outset outline on white. The blend below then mixes
@@ -266,7 +266,7 @@ Public Class Cls2010ShapeVectorialObj
                     lBlender1.PosAlphaMaskBlt24(lDrawBmpL, lDrawBmpL, lTmpFastStyleBmpL, lMsk, 0, 0, lMsk.Width, lMsk.Height, 0, 0, 0, 0, 0, 0, 0)
                     ' lPic is replaced by a copy in its own pixel format, so a 32bpp result stays
                     ' 32bpp.
-                    lPic = lDrawBmpL.Clone(lRectTmpL, lPic.PixelFormat)
+                    lPic = CloneBitmapArea(lDrawBmpL, lRectTmpL, lPic.PixelFormat)
 
 
                     ' This builds the combined style mask. The fill-style mask goes inside the
@@ -322,7 +322,7 @@ Public Class Cls2010ShapeVectorialObj
             LRectMask.Width = lMsk.Width
             LRectMask.Height = lMsk.Height
             ' This cloning makes the returned mask 24bpp.
-            lMsk = lMsk.Clone(LRectMask, Drawing.Imaging.PixelFormat.Format24bppRgb)
+            lMsk = CloneBitmapArea(lMsk, LRectMask, Drawing.Imaging.PixelFormat.Format24bppRgb)
         Else
             ' Without 6-channel mode the mask goes into lPic's alpha channel. Outline-only shapes
             ' merge through BitBltLowValue and the others through the blue-channel routine.

@@ -387,7 +387,7 @@ Partial Public Class Cls2010Styles
 
         ' The returned bitmap is a new 32bpp ARGB copy that can carry the mask as alpha. The
         ' cached preview and mask stay owned by this class.
-        l_TempPrevImage = l_StylePrevImage.Clone(New Rectangle(0, 0, l_StylePrevImage.Width, l_StylePrevImage.Height), PixelFormat.Format32bppArgb)
+        l_TempPrevImage = CloneBitmapArea(l_StylePrevImage, New Rectangle(0, 0, l_StylePrevImage.Width, l_StylePrevImage.Height), PixelFormat.Format32bppArgb)
         SetSrcBitmap_As_DesBitmap_AlphaChannel(l_TempPrevImage, l_StylePrevImageMask, 0, 0, l_StylePrevImage.Width, l_StylePrevImage.Height, 0, 0, 0)
 
         Return l_TempPrevImage

@@ -101,7 +101,7 @@ Partial Public Class Cls2010VectorialObject
             ' added to the position further down.
             If l_Rect.Width > 0 And l_Rect.Height > 0 And l_CropAfterRaterize Then
                 l_Msk = l_Msk.Clone(l_Rect, l_Msk.PixelFormat)
-                l_Bmp = l_Bmp.Clone(l_Rect, l_Msk.PixelFormat)
+                l_Bmp = CloneBitmapArea(l_Bmp, l_Rect, l_Msk.PixelFormat)
             End If
 
             ' The position is saved before TotalSurfaceSecurityBorder so the new origin is

@@ -207,7 +207,7 @@ Public Class CtlCustomFunctionsBrowser
                     l_PreviewBmp = l_PrevImage.Clone
                     Call l_CurvesSet.RenderSet(l_PreviewBmp, Nothing, CurveRenderMode.RenderAlways)
                     ' Converted to 32bpp ARGB so the mask has an alpha channel to write into.
-                    l_Bmp = l_PreviewBmp.Clone(New Rectangle(0, 0, l_PreviewBmp.Width, l_PreviewBmp.Height), Imaging.PixelFormat.Format32bppArgb)
+                    l_Bmp = CloneBitmapArea(l_PreviewBmp, New Rectangle(0, 0, l_PreviewBmp.Width, l_PreviewBmp.Height), Imaging.PixelFormat.Format32bppArgb)
                     If l_PrevMask IsNot Nothing Then
                         ' CShort throws OverflowException for a mask wider or taller than 32767
                         ' pixels.

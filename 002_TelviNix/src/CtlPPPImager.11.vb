@@ -121,7 +121,7 @@ Partial Public Class CtlPPPImager
 
         'apply alpha mask
         If Not Tmp1Bmp Is Nothing And Not MskBmp Is Nothing Then
-            Tmp2Bmp = Tmp1Bmp.Clone(New Rectangle(0, 0, Tmp1Bmp.Width, Tmp1Bmp.Height), PixelFormat.Format32bppArgb)
+            Tmp2Bmp = CloneBitmapArea(Tmp1Bmp, New Rectangle(0, 0, Tmp1Bmp.Width, Tmp1Bmp.Height), PixelFormat.Format32bppArgb)
             Tmp1Bmp.Dispose()
             Tmp1Bmp = Nothing
             Call SetSrcBitmap_As_DesBitmap_AlphaChannel_AnyBitmapSlow(Tmp2Bmp, MskBmp, 0, 0, Tmp2Bmp.Width, Tmp2Bmp.Height, 0, 0, 0)

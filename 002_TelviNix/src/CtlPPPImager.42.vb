@@ -190,7 +190,7 @@ Partial Public Class CtlPPPImager
                             WrkPic = BakPic.Clone(VisArea, BakPic.PixelFormat)
                             If l_PreviewCommandMode = RasterActionMode.RunActionOnObjectBitmapANDMask Then
                                 WrkMsk = Nothing
-                                WrkMsk = BakMsk.Clone(VisArea, BakPic.PixelFormat)
+                                WrkMsk = CloneBitmapArea(BakMsk, VisArea, BakPic.PixelFormat)
                             End If
 
                             ' The filter runs on the reduced crop and is later stretched back over
@@ -354,7 +354,7 @@ Partial Public Class CtlPPPImager
                     WrkPic = BakPic.Clone(ActVisArea, BakPic.PixelFormat)
                     If l_PreviewCommandMode = RasterActionMode.RunActionOnObjectBitmapANDMask Then
                         WrkMsk = Nothing
-                        WrkMsk = BakMsk.Clone(ActVisArea, BakPic.PixelFormat)
+                        WrkMsk = CloneBitmapArea(BakMsk, ActVisArea, BakPic.PixelFormat)
                     End If
 
                     If ZoomDiv > 1 Then

@@ -800,7 +800,7 @@ Partial Public Class CtlPPPImager
         PPPImgActiveFrame.RenderImageIntoBitmap(l_RenderedMaskBitmap, 0, 0, ActiveFrameWidthPx, ActiveFrameHeightPx, 1, False, True, False, False, "", 0)
         ' A 24bpp bitmap has no alpha channel, so the image is converted to 32bpp ARGB before the
         ' mask is applied.
-        l_RenderedImage = l_RenderedImage.Clone(New Rectangle(0, 0, l_RenderedImage.Width, l_RenderedImage.Height), Imaging.PixelFormat.Format32bppArgb)
+        l_RenderedImage = CloneBitmapArea(l_RenderedImage, New Rectangle(0, 0, l_RenderedImage.Width, l_RenderedImage.Height), Imaging.PixelFormat.Format32bppArgb)
         SetSrcBitmap_As_DesBitmap_AlphaChannel(l_RenderedImage, l_RenderedMaskBitmap, 0, 0, CShort(l_RenderedImage.Width), CShort(l_RenderedImage.Height), 0, 0, 0)
         l_IeImage.CopyFromImage(l_RenderedImage)
         l_IeImage.IOParams.DpiX = DPI

@@ -22,7 +22,7 @@ Partial Public Class CtlPPPImager
         PPPImgActiveFrame.RenderImageIntoBitmap(l_MaskBmp, 0, 0, ActiveFrameWidthPx, ActiveFrameHeightPx, 1, False, True)
         '---- 20-02-2020 Alpha Channel EXTRACT PROCESS
         '---- Step 2 Add alpha channel to Rendered Bitmap
-        l_Bmp = l_Bmp.Clone(New Rectangle(0, 0, l_Bmp.Width, l_Bmp.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+        l_Bmp = CloneBitmapArea(l_Bmp, New Rectangle(0, 0, l_Bmp.Width, l_Bmp.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         ' The render was converted to 32bppArgb just above, so it has an alpha channel to take
         ' l_MaskBmp.
         SetSrcBitmap_As_DesBitmap_AlphaChannel(l_Bmp, l_MaskBmp, 0, 0, l_Bmp.Width, l_Bmp.Height, 0, 0, 0)
@@ -52,7 +52,7 @@ Partial Public Class CtlPPPImager
         PPPImgActiveFrame.RenderImageIntoBitmap(l_MaskBmp, 0, 0, ActiveFrameWidthPx, ActiveFrameHeightPx, 1, False, True)
         '---- 20-02-2020 Alpha Channel EXTRACT PROCESS
         '---- Step 2 Add alpha channel to Rendered Bitmap
-        l_Bmp = l_Bmp.Clone(New Rectangle(0, 0, l_Bmp.Width, l_Bmp.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+        l_Bmp = CloneBitmapArea(l_Bmp, New Rectangle(0, 0, l_Bmp.Width, l_Bmp.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         SetSrcBitmap_As_DesBitmap_AlphaChannel(l_Bmp, l_MaskBmp, 0, 0, l_Bmp.Width, l_Bmp.Height, 0, 0, 0)
         l_IEimage.CopyFromImage(l_Bmp)
         l_IEimage.IOParams.DpiX = DPI

@@ -104,7 +104,7 @@ Partial Public Class CtlPPPImager
     Private ControlInFocus As Boolean
 
     Private ImageLoaded As Boolean
-    Private ViewAdapter As ClsViewAdapter
+    Private ViewAdapter As New ClsViewAdapter
 
     Private InterfaceSqrSize As Integer
     Private InterfaceRotateLineSize As Integer
@@ -226,7 +226,7 @@ Partial Public Class CtlPPPImager
 
     Private l_Ctrl_Pressed As Boolean
     Private l_Shift_Pressed As Boolean
-    Private l_cUnits As ClsGeometricUnits
+    Private l_cUnits As New ClsGeometricUnits
 
 
     Private l_ImageTitleText As String

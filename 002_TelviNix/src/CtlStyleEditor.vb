@@ -791,11 +791,11 @@ Public Class CtlStyleEditor
                 ' The stored custom image is always 24bpp after loading, in both branches, so any
                 ' alpha channel in the source is dropped.
                 If CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage.PixelFormat <> Imaging.PixelFormat.Format24bppRgb Then
-                    CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage = CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage.Clone(New Rectangle(0, 0, CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage.Width, CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage.Height), Imaging.PixelFormat.Format24bppRgb)
+                    CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage = CloneBitmapArea(CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage, New Rectangle(0, 0, CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage.Width, CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage.Height), Imaging.PixelFormat.Format24bppRgb)
                 End If
             Else
                 ' check for pixed depth
-                CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage = l_NewImage.Clone(New Rectangle(0, 0, l_NewImage.Width, l_NewImage.Height), Imaging.PixelFormat.Format24bppRgb)
+                CtlPPPImager1.ActiveVObjRef.FillStyle.StyleCustomImage = CloneBitmapArea(l_NewImage, New Rectangle(0, 0, l_NewImage.Width, l_NewImage.Height), Imaging.PixelFormat.Format24bppRgb)
 
             End If
             ' Loading an image switches the style to custom image. The path is cleared because the

@@ -506,7 +506,7 @@ LABSelectMode:
         DesBmp = New Bitmap(wi, he, SrcBitmap.PixelFormat)
         ' The thumbnail is always 24bpp RGB, whatever the source format, so Graphics.FromImage
         ' also works when the source is indexed.
-        If DesBmp.PixelFormat <> Imaging.PixelFormat.Format24bppRgb Then DesBmp = DesBmp.Clone(New Rectangle(0, 0, DesBmp.Width, DesBmp.Height), Imaging.PixelFormat.Format24bppRgb)
+        If DesBmp.PixelFormat <> Imaging.PixelFormat.Format24bppRgb Then DesBmp = CloneBitmapArea(DesBmp, New Rectangle(0, 0, DesBmp.Width, DesBmp.Height), Imaging.PixelFormat.Format24bppRgb)
         Dim g As Graphics = Graphics.FromImage(DesBmp)
         g.InterpolationMode = ResizeInterpolationMode
         g.DrawImage(SrcBitmap, 0, 0, DesBmp.Width, DesBmp.Height)

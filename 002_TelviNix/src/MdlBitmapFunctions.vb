@@ -57,6 +57,22 @@ Public Partial Module MdlBitmapFunctions
     End Enum
 
     ''' <summary>
+    ''' Bitmap.Clone(rect, format) that always gives the asked format. Mono's Clone keeps the
+    ''' source format, so there the area is drawn into a new bitmap of that format.
+    ''' </summary>
+    Public Function CloneBitmapArea(ByVal l_Src As Bitmap, ByVal l_Rect As Rectangle, ByVal l_Format As PixelFormat) As Bitmap
+        Dim l_Clone As Bitmap = l_Src.Clone(l_Rect, l_Format)
+        If l_Clone.PixelFormat = l_Format Then Return l_Clone
+        l_Clone.Dispose()
+        Dim l_Out As New Bitmap(l_Rect.Width, l_Rect.Height, l_Format)
+        Using g As Graphics = Graphics.FromImage(l_Out)
+            g.CompositingMode = Drawing2D.CompositingMode.SourceCopy
+            g.DrawImage(l_Src, New Rectangle(0, 0, l_Rect.Width, l_Rect.Height), l_Rect, GraphicsUnit.Pixel)
+        End Using
+        Return l_Out
+    End Function
+
+    ''' <summary>
     ''' Works in place on the bytes of l_Bmp, which GDI+ lays out per pixel as B, G, R and, for
     ''' 32bpp, A. PixelStep is 4 only for Format32bppArgb; every other format is walked in 3-byte
     ''' steps. ByteVal1 is read only by the two opacity actions and the constant-alpha action.

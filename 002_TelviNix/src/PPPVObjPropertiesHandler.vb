@@ -57,7 +57,7 @@ Module PPPVObjPropertiesHandler
          Call SetObjectsProperties_From_ObjectPropertiesDataString(tmpVectObja, mData)
          ' The clone is made as 32bpp ARGB so it has an alpha channel for the mask to be written
          ' into before PNG encoding.
-         tmpimage = tmpVectObja.hDC_PicBfr.Clone(New Rectangle(0, 0, tmpVectObja.hDC_PicBfr.Width, tmpVectObja.hDC_PicBfr.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+         tmpimage = CloneBitmapArea(tmpVectObja.hDC_PicBfr, New Rectangle(0, 0, tmpVectObja.hDC_PicBfr.Width, tmpVectObja.hDC_PicBfr.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
          SetSrcBitmap_As_DesBitmap_AlphaChannel(tmpimage, tmpVectObja.hDC_PicMsk, 0, 0, tmpimage.Width, tmpimage.Height, 0, 0, 0)
          mData = mData & "PreviewImage<PPPMiscDataValueSperator>" & Get_Bitmap_ImagePNGString(tmpimage, -1, -1, True) & PPPMiscInfoItemSplitter
          tmpVectObja = Nothing

@@ -29,7 +29,7 @@ Public Class SolmeBexShape
         l_VObj.RenderObjectTobitmap(bVObj, mascVObj, 0, True, Nothing, False, False, False)
 
         ' A 32bpp ARGB copy is needed so the mask can be written into its alpha channel.
-        BufferBmp = bVObj.Clone(New Rectangle(0, 0, bVObj.Width, bVObj.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+        BufferBmp = CloneBitmapArea(bVObj, New Rectangle(0, 0, bVObj.Width, bVObj.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
 
         Call SetSrcBitmap_As_DesBitmap_AlphaChannel_AnyBitmapSlow(BufferBmp, mascVObj, 0, 0, mascVObj.Width, mascVObj.Height, 0, 0, 0)
 
