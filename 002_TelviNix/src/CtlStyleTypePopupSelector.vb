@@ -14,9 +14,10 @@ Public Class CtlStyleTypePopupSelector
     Public Sub New()
         SplitContainer1.Dock = DockStyle.Fill
         SplitContainer1.IsSplitterFixed = True
-        LblCaption.Dock = DockStyle.Fill
-        LblCaption.TextAlign = ContentAlignment.MiddleLeft
         CmbStyleType.Dock = DockStyle.Top
+        LblCaption.Dock = DockStyle.Top
+        LblCaption.Height = CmbStyleType.Height
+        LblCaption.TextAlign = ContentAlignment.MiddleLeft
         CmbStyleType.DropDownStyle = ComboBoxStyle.DropDownList
         For Each l_Type As MdlPosStyler.PosStyleType In [Enum].GetValues(GetType(MdlPosStyler.PosStyleType))
             CmbStyleType.Items.Add(New ClsPPPComboItem(Replace(Mid(l_Type.ToString, Len("PosStyleType_") + 1), "_", " "), l_Type))
