@@ -64,12 +64,12 @@ Partial Public Class CtlPPPImager
     ''' Microsoft.VisualBasic.Collection indexes from 1, not 0. Its string keys ignore case, and
     ''' adding a key that already exists raises an error.
     ''' </summary>
-    Private PPPSelectedObjectsClc As Collection
+    Private PPPSelectedObjectsClc As New Collection
     ''' <summary>
     ''' This list is a 1-based Collection, like the selected objects list.
     ''' </summary>
-    Private PPPSelectedAreasClc As Collection
-    Private PPPSelectedAreas_Group As ClsGroupVObj
+    Private PPPSelectedAreasClc As New Collection
+    Private PPPSelectedAreas_Group As New ClsGroupVObj
     Private PPPSelectedAreas_Group_SuccessfulyCreated As Boolean
     Private PPPSelectedAreas_Group_InterfaceWasDrawOnLastCycle As Boolean
 
@@ -239,9 +239,9 @@ Partial Public Class CtlPPPImager
 
     Private ActiveIntractedObject As InteractObjectType
     Private MouseMoveTempInteractedObjectInfo As InteractedObjectProperties
-    Private MinZoomValue As Double ' minimum image zoom
-    Private MaxZoomValue As Double ' maximum image zoom
-    Private ZoomSteps As Double 'determine zoom step
+    Private MinZoomValue As Double = 100 / 16 ' minimum image zoom
+    Private MaxZoomValue As Double = 1600 ' maximum image zoom
+    Private ZoomSteps As Double = 25 'determine zoom step
 
     Private l_ImageChangedSinceLastSave As Boolean 'this value used to determine if changes has been made to an image
 
@@ -359,12 +359,12 @@ Partial Public Class CtlPPPImager
 
 
     Private LastHistoryRestoreAction As HistoryInterfaceAction
-    Private MoneHistory As Long, MaxHistorySteps As Long
+    Private MoneHistory As Long, MaxHistorySteps As Long = 20
     ''' <summary>
     ''' This is a 1-based Collection like the selection lists. MoneHistory and MaxHistorySteps are
     ''' Long, but Collection.Count is Integer.
     ''' </summary>
-    Private HistoryClc As Collection
+    Private HistoryClc As New Collection
     ''' <summary>
     ''' Wherever text is split on these markers, neither may occur inside the values it separates,
     ''' and the two must stay different from each other. Otherwise a split returns wrong pieces.
