@@ -537,7 +537,7 @@ errext:
 
         ' The thumb is converted to 32bpp ARGB so the scaled mask can be written into its alpha
         ' channel.
-        PreviewImageThumb = PreviewImageThumb.Clone(New Rectangle(0, 0, PreviewImageThumb.Width, PreviewImageThumb.Height), Imaging.PixelFormat.Format32bppArgb)
+        PreviewImageThumb = New Bitmap(PreviewImageThumb)
 
         Call SetSrcBitmap_As_DesBitmap_AlphaChannel_AnyBitmapSlow(PreviewImageThumb, lpMsk, 0, 0, lpMsk.Width, lpMsk.Height, 0, 0, 0)
 

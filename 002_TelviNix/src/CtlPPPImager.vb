@@ -64,12 +64,12 @@ Partial Public Class CtlPPPImager
     ''' Microsoft.VisualBasic.Collection indexes from 1, not 0. Its string keys ignore case, and
     ''' adding a key that already exists raises an error.
     ''' </summary>
-    Private PPPSelectedObjectsClc As Collection
+    Private PPPSelectedObjectsClc As New Collection
     ''' <summary>
     ''' This list is a 1-based Collection, like the selected objects list.
     ''' </summary>
-    Private PPPSelectedAreasClc As Collection
-    Private PPPSelectedAreas_Group As ClsGroupVObj
+    Private PPPSelectedAreasClc As New Collection
+    Private PPPSelectedAreas_Group As New ClsGroupVObj
     Private PPPSelectedAreas_Group_SuccessfulyCreated As Boolean
     Private PPPSelectedAreas_Group_InterfaceWasDrawOnLastCycle As Boolean
 
@@ -104,7 +104,7 @@ Partial Public Class CtlPPPImager
     Private ControlInFocus As Boolean
 
     Private ImageLoaded As Boolean
-    Private ViewAdapter As ClsViewAdapter
+    Private ViewAdapter As New ClsViewAdapter
 
     Private InterfaceSqrSize As Integer
     Private InterfaceRotateLineSize As Integer
@@ -226,7 +226,7 @@ Partial Public Class CtlPPPImager
 
     Private l_Ctrl_Pressed As Boolean
     Private l_Shift_Pressed As Boolean
-    Private l_cUnits As ClsGeometricUnits
+    Private l_cUnits As New ClsGeometricUnits
 
 
     Private l_ImageTitleText As String
@@ -359,12 +359,12 @@ Partial Public Class CtlPPPImager
 
 
     Private LastHistoryRestoreAction As HistoryInterfaceAction
-    Private MoneHistory As Long, MaxHistorySteps As Long
+    Private MoneHistory As Long, MaxHistorySteps As Long = 20
     ''' <summary>
     ''' This is a 1-based Collection like the selection lists. MoneHistory and MaxHistorySteps are
     ''' Long, but Collection.Count is Integer.
     ''' </summary>
-    Private HistoryClc As Collection
+    Private HistoryClc As New Collection
     ''' <summary>
     ''' Wherever text is split on these markers, neither may occur inside the values it separates,
     ''' and the two must stay different from each other. Otherwise a split returns wrong pieces.

@@ -39,8 +39,12 @@ Partial Public Module MdlBitmapFunctions
         ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformWaveFlag(W, H, W, H, x, y, WaveModeX, WaveModeY, WaveXFreq, WaveXAmplitude, WaveYFreq, WaveYAmplitude, ResizeFactor), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
     End Sub
 
-    Public Sub ApplyPinchTransform(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal OffsetX As Integer, ByVal OffsetY As Integer, ByVal RadiusPre As Double, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
-        ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformPinch(W, H, W, H, x, y, Level, OffsetX, OffsetY, RadiusPre), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    ''' <summary>
+    ''' Level, radius in percent and the centre offset in percent of half the picture (-100..100),
+    ''' as the Pinch dialog shows them.
+    ''' </summary>
+    Public Sub ApplyPinchTransform(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal RadiusPre As Double, ByVal CenterX As Double, ByVal CenterY As Double, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformPinch(W, H, W, H, x, y, Level, CenterX / 100 * W / 2, CenterY / 100 * H / 2, RadiusPre), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
     End Sub
 
     Public Sub ApplyRandomTransform(ByRef l_Pic As Bitmap, ByVal LevelXPre As Double, ByVal LevelYPre As Integer, ByVal ResizeFactor As Single, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
@@ -52,19 +56,19 @@ Partial Public Module MdlBitmapFunctions
     End Sub
 
     ''' <summary>
-    ''' Level, radius in percent, centre offset in percent (-100..100) and the area mode (0 entire
-    ''' image, 1 focal radius), as the Lens dialog shows them.
+    ''' Level, radius in percent, centre offset in percent of half the picture (-100..100) and the
+    ''' area mode (0 entire image, 1 focal radius), as the Lens dialog shows them.
     ''' </summary>
-    Public Sub ApplyLensTransform(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal RadiusPre As Double, ByVal OffsetX As Integer, ByVal OffsetY As Integer, ByVal BgMode As Integer, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
-        ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformLens(W, H, W, H, x, y, Level, OffsetX, OffsetY, RadiusPre, BgMode), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    Public Sub ApplyLensTransform(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal RadiusPre As Double, ByVal CenterX As Double, ByVal CenterY As Double, ByVal BgMode As Integer, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformLens(W, H, W, H, x, y, Level, CenterX / 100 * W / 2, CenterY / 100 * H / 2, RadiusPre, BgMode), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
     End Sub
 
-    Public Sub ApplyCelenderXTransform(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal RadiusPre As Double, ByVal OffsetX As Integer, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
-        ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformCelenderX(W, H, W, H, x, y, Level, OffsetX, RadiusPre), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    Public Sub ApplyCelenderXTransform(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal RadiusPre As Double, ByVal CenterX As Double, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformCelenderX(W, H, W, H, x, y, Level, CenterX / 100 * W / 2, RadiusPre), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
     End Sub
 
-    Public Sub ApplyCelenderYTransform(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal RadiusPre As Double, ByVal OffsetY As Integer, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
-        ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformCelenderY(W, H, W, H, x, y, Level, OffsetY, RadiusPre), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
+    Public Sub ApplyCelenderYTransform(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal RadiusPre As Double, ByVal CenterY As Double, ByVal HighQuality As Double, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
+        ApplyGeoTransform(l_Pic, Sub(G, W, H, ByRef x, ByRef y) G.SetMatrixTransformCelenderY(W, H, W, H, x, y, Level, CenterY / 100 * H / 2, RadiusPre), HighQuality, l_Msk, Msk_X, Msk_Y, BlendMode, Opacity, AsbZoom)
     End Sub
 
     Public Sub ApplyPolarTransform(ByRef l_Pic As Bitmap, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)

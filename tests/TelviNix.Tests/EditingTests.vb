@@ -1,0 +1,138 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports TelviNix
+
+''' <summary>
+''' Editing as the user does it: CtlPPPImager's own PicImgV mouse handlers driven on a picture
+''' made here, and the novice one-click effects.
+''' </summary>
+Public Class EditingTests
+
+    ''' <summary>200 x 100: left half red, right half blue.</summary>
+    Private Shared Function TwoColourBitmap() As Bitmap
+        Dim l_Bmp As New Bitmap(200, 100, Imaging.PixelFormat.Format24bppRgb)
+        Using g As Graphics = Graphics.FromImage(l_Bmp)
+            g.FillRectangle(Brushes.Red, 0, 0, 100, 100)
+            g.FillRectangle(Brushes.Blue, 100, 0, 100, 100)
+        End Using
+        Return l_Bmp
+    End Function
+
+    ''' <summary>The editor on a shown form, as the program hosts it, holding l_Bmp.</summary>
+    Private Shared Function NewEditor(ByVal l_Bmp As Bitmap, ByRef l_Ctl As CtlPPPImager) As Form
+        Dim l_Form As New Form
+        l_Form.Size = New Size(500, 400)
+        l_Ctl = New CtlPPPImager
+        l_Ctl.Dock = DockStyle.Fill
+        l_Form.Controls.Add(l_Ctl)
+        l_Form.Show()
+        l_Ctl.CreateNewImage(l_Bmp, "")
+        Return l_Form
+    End Function
+
+    ''' <summary>Raises one of the PicImgV mouse handlers at the view point of image point (RealX, RealY).</summary>
+    Private Shared Sub Mouse(ByVal l_Ctl As CtlPPPImager, ByVal Handler As String, ByVal Button As MouseButtons, ByVal RealX As Integer, ByVal RealY As Integer)
+        Dim l_Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+        Dim l_View As Object = GetType(CtlPPPImager).GetField("ViewAdapter", l_Flags).GetValue(l_Ctl)
+        Dim l_Point As Object = Nothing
+        l_View.ClonViewAdapterTo(l_Point)
+        l_Point.RealX = RealX
+        l_Point.RealY = RealY
+        Dim l_Args As New MouseEventArgs(Button, 1, CInt(l_Point.ViewX - l_View.ViewX), CInt(l_Point.ViewY - l_View.ViewY), 0)
+        GetType(CtlPPPImager).GetMethod("PicImgV_" & Handler, l_Flags).Invoke(l_Ctl, New Object() {l_Ctl, l_Args})
+    End Sub
+
+    Private Shared Sub Drag(ByVal l_Ctl As CtlPPPImager, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal X2 As Integer, ByVal Y2 As Integer)
+        Mouse(l_Ctl, "MouseDown", MouseButtons.Left, X1, Y1)
+        Mouse(l_Ctl, "MouseMove", MouseButtons.Left, (X1 + X2) \ 2, (Y1 + Y2) \ 2)
+        Mouse(l_Ctl, "MouseMove", MouseButtons.Left, X2, Y2)
+        Mouse(l_Ctl, "MouseUp", MouseButtons.Left, X2, Y2)
+    End Sub
+
+    <Fact>
+    Public Sub RectangleSelectionDragThenCropKeepsTheDraggedArea()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolStandardAreaSelection
+            Drag(l_Ctl, 80, 20, 160, 70)
+            Assert.True(l_Ctl.SelectedArea)
+
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolCrop
+            Drag(l_Ctl, 80, 20, 160, 70)
+            l_Ctl.ApplyCrop()
+            Assert.Equal(80, l_Ctl.ActiveFrameWidthPx)
+            Assert.Equal(50, l_Ctl.ActiveFrameHeightPx)
+            Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(5, 25).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(75, 25).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FloodFillClickRepaintsOnlyTheTouchedArea()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            AddHandler l_Ctl.FloodOrMagicFillObjectdNeeded, Sub(ByRef l_FillObj As Cls2010VectorialObject)
+                                                                l_FillObj = New Cls2010VectorialObject(False)
+                                                                l_FillObj.FillStyle.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_SolidColor
+                                                                l_FillObj.FillStyle.PosStyleType_m_SolidColor = Color.Lime
+                                                            End Sub
+            l_Ctl.Tool_FloodFill_Propetries.WandTolerance = 10
+            l_Ctl.Tool_FloodFill_Propetries.WandSelectAreaBy = CtlPPPImager.MagicWandSelectAreaMode.SelectArea_ByActiveOrSelectedLayers
+            l_Ctl.Tool_FloodFill_Propetries.FillOpacity = 100
+            l_Ctl.Tool_FloodFill_Propetries.FillDensity = 100
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolFloodFill
+            Mouse(l_Ctl, "MouseDown", MouseButtons.Left, 30, 50)
+            Mouse(l_Ctl, "MouseUp", MouseButtons.Left, 30, 50)
+            Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(Color.Lime.ToArgb, l_Flat.GetPixel(50, 50).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(150, 50).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BrushStrokePaintsAlongTheDragAsOneUndoStep()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            Dim l_White As New Cls2010Styles(True)
+            l_White.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_SolidColor
+            l_White.PosStyleType_m_SolidColor = Color.White
+            Dim l_Brush As New ClsPaintBrush
+            l_Brush.CreateVShape(10, 10, 1, 100, 0, 100, 100, 1, 2, 0, "0", l_White, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
+            l_Brush.RenderObjectToInnerBuffers(0, True, Nothing, False, False)
+            AddHandler l_Ctl.ForePaintBrushNeeded, Sub(ByRef pBrush As ClsPaintBrush) pBrush = l_Brush
+            Dim l_CanUndo As Boolean = False
+            AddHandler l_Ctl.RefreshUndoRedoButtons, Sub(CanUndo As Boolean, CanRedo As Boolean, UndoText As String, RedoText As String) l_CanUndo = CanUndo
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolGeoPaintBrush
+            Drag(l_Ctl, 20, 50, 180, 50)
+            Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(Color.White.ToArgb, l_Flat.GetPixel(60, 50).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(60, 90).ToArgb)
+            Assert.True(l_CanUndo)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub NoviceBrightnessThumbBrightensTheImage()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            Using l_Thumb As New CtlStarterFunctionThumb
+                l_Thumb.InitControl(TwoColourBitmap(), CtlPPPImager.RasterActionType.icAdjustBrightness, Nothing, "Brightness +", Nothing, VObj_BlendMode.icNormal, False, 255, 30)
+                l_Thumb.ExcuteFunction(l_Ctl, False)
+            End Using
+            Dim l_Pixel As Color = l_Ctl.GetEntireImageFlatView.GetPixel(50, 50)
+            Assert.True(l_Pixel.G > 0 And l_Pixel.B > 0)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OffsetTransformShiftsThePictureRoundByHalfItsWidth()
+        Dim l_Bmp As Bitmap = TwoColourBitmap()
+        Using l_Ctl As New CtlPPPImager
+            l_Ctl.ApplyRasterAction(l_Bmp, Nothing, 0, 0, CtlPPPImager.RasterActionType.Offset_Transform, VObj_BlendMode.VObj_Blend_Normal, 255, False, 50, 0)
+        End Using
+        Assert.Equal(Color.Blue.ToArgb, l_Bmp.GetPixel(10, 50).ToArgb)
+        Assert.Equal(Color.Red.ToArgb, l_Bmp.GetPixel(190, 50).ToArgb)
+    End Sub
+
+End Class
