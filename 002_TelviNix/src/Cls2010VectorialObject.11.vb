@@ -82,6 +82,21 @@ Partial Public Class Cls2010VectorialObject
                     If l_Value <> "" Then SetMemberFromDataString(Me, l_Item.Key, l_Value)
             End Select
         Next
+        ' The content holder draws with its own style objects, which the Create* methods share with
+        ' FillStyle and ShapeOutlineStyle; the styles read above are shared with it the same way.
+        Select Case ObjectType
+            Case SelectionObjectType.type_Line
+                vLine.LineFillStyle = FillStyle
+            Case SelectionObjectType.type_RegularText
+                vRftText.RtfTextFillStyle = FillStyle
+            Case SelectionObjectType.type_TextOverPath
+                vTextOverPath.TextFillStyle = FillStyle
+            Case SelectionObjectType.type_VectorialCurve
+                If ClosedCurve Then vCurve.CurveClosedPathFillStyle = FillStyle : vCurve.CurveFillStyle = ShapeOutlineStyle Else vCurve.CurveFillStyle = FillStyle
+            Case SelectionObjectType.type_LayerBitmap, SelectionObjectType.type_VectorialBitmap
+            Case Else
+                vShape.ShapeFillStyle = FillStyle : vShape.ShapeOutlineStyle = ShapeOutlineStyle
+        End Select
         If ObjectType = SelectionObjectType.type_TextOverPath And l_Font.Name IsNot Nothing Then FontTextOverPath = l_Font
         If l_PicBfr IsNot Nothing Or l_MskBfr IsNot Nothing Then SetPicAndMskBuffersFromHDib(l_PicBfr, l_MskBfr)
         If Not SetObjectKEYFromStringTOO Then ObjectKEY = l_ObjectKEY : VobjInnerCollection_KeyID = l_InnerKeyID
