@@ -126,6 +126,21 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub ShippedFramePresetPaintsTheBorderAndKeepsTheMiddle()
+        Dim l_Preset As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../002_TelviNix/src/PhotoPosPhotographer/FramesObj/Realistic/FrameWood1.PObj")
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            Using l_Thumb As New CtlStarterFunctionThumb
+                l_Thumb.InitControl(TwoColourBitmap(), l_Preset, "Frame", Nothing, CtlStarterFunctionThumb.StarterFunctionThumb_FunctioMode.FrameFromObjectFile)
+                l_Thumb.ExcuteFunction(l_Ctl, False)
+            End Using
+            Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(Color.FromArgb(120, 80, 40).ToArgb, l_Flat.GetPixel(2, 50).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(50, 50).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub OffsetTransformShiftsThePictureRoundByHalfItsWidth()
         Dim l_Bmp As Bitmap = TwoColourBitmap()
         Using l_Ctl As New CtlPPPImager
