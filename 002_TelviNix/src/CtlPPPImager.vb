@@ -239,9 +239,9 @@ Partial Public Class CtlPPPImager
 
     Private ActiveIntractedObject As InteractObjectType
     Private MouseMoveTempInteractedObjectInfo As InteractedObjectProperties
-    Private MinZoomValue As Double ' minimum image zoom
-    Private MaxZoomValue As Double ' maximum image zoom
-    Private ZoomSteps As Double 'determine zoom step
+    Private MinZoomValue As Double = 100 / 16 ' minimum image zoom
+    Private MaxZoomValue As Double = 1600 ' maximum image zoom
+    Private ZoomSteps As Double = 25 'determine zoom step
 
     Private l_ImageChangedSinceLastSave As Boolean 'this value used to determine if changes has been made to an image
 

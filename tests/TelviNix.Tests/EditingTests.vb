@@ -49,6 +49,57 @@ Public Class EditingTests
         Mouse(l_Ctl, "MouseUp", MouseButtons.Left, X2, Y2)
     End Sub
 
+    Private Shared Sub Click(ByVal l_Ctl As CtlPPPImager, ByVal Button As MouseButtons, ByVal X As Integer, ByVal Y As Integer)
+        Mouse(l_Ctl, "MouseDown", Button, X, Y)
+        Mouse(l_Ctl, "MouseUp", Button, X, Y)
+    End Sub
+
+    <Fact>
+    Public Sub ZoomToolClickZoomsInAndRightClickZoomsOut()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolZoom
+            Dim l_Zoom As Double = l_Ctl.Zoom
+            Click(l_Ctl, MouseButtons.Left, 50, 50)
+            Assert.True(l_Ctl.Zoom > l_Zoom)
+            Click(l_Ctl, MouseButtons.Right, 50, 50)
+            Assert.Equal(l_Zoom, l_Ctl.Zoom)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LevelerLineGivesACropFrameInsideThePicture()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolLevelerCrop
+            Drag(l_Ctl, 20, 40, 180, 60)
+            l_Ctl.ApplyCrop()
+            Assert.InRange(l_Ctl.ActiveFrameWidthPx, 150, 199)
+            Assert.InRange(l_Ctl.ActiveFrameHeightPx, 50, 99)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MagicWandAndPolygonClicksSelectAnArea()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            l_Ctl.Tool_MagicWandSelection_Propetries.WandTolerance = 30
+            l_Ctl.Tool_MagicWandSelection_Propetries.WandSelectAreaBy = CtlPPPImager.MagicWandSelectAreaMode.SelectArea_ByActiveOrSelectedLayers
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMagicWandAreaSelection
+            Click(l_Ctl, MouseButtons.Left, 30, 30)
+            Assert.True(l_Ctl.SelectedArea)
+
+            l_Ctl.SelectNoneArea(True, True)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolPolygonAreaSelection
+            For Each l_Point As Point In {New Point(10, 10), New Point(90, 10), New Point(90, 90)}
+                Click(l_Ctl, MouseButtons.Left, l_Point.X, l_Point.Y)
+            Next
+            Assert.False(l_Ctl.SelectedArea)
+            Click(l_Ctl, MouseButtons.Right, 0, 0)
+            Assert.True(l_Ctl.SelectedArea)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub RectangleSelectionDragThenCropKeepsTheDraggedArea()
         Dim l_Ctl As CtlPPPImager = Nothing
