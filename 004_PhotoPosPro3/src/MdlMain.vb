@@ -534,7 +534,7 @@ Module MdlMain
             Dim RadiusVar As Integer = 3
             Dim DestBmp As Bitmap = Nothing
 
-            TelviNix.MdlBitmapFunctions.ApplyRasterSharp_Standard_15102014(l_SrcImg, StrengthVar, RadiusVar, DestBmp)
+            TelviNix.MdlBitmapFunctions.ApplyRasterSharp_Standard(l_SrcImg, StrengthVar, RadiusVar, DestBmp)
             ToolbarGetSizedIcon = l_newImg.Clone
         End If
 

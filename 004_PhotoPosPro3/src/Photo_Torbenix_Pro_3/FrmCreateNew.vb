@@ -1,4 +1,5 @@
 Imports Photo_Pos_Pro_3
+Imports Photo_Pos_Pro_3.MdlMain
 Imports TelviNix
 Imports Telerik.WinControls.UI
 
