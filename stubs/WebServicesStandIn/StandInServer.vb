@@ -7,6 +7,9 @@
 ' given) and answers from the files in the Data folder beside it, telling requests apart by the
 ' last part of their path, so one root serves them all. The registration always refuses and issues
 ' no key; the rotator sends ads to the free edition only.
+' The program reads a web item as a string and writes it back to a file, which under Mono keeps
+' ASCII only, so the items held are text: the template an XPM image, the style a .pstl the
+' program's own Cls2010Styles.SaveStyleToFile wrote.
 Imports System.Text
 Imports System.Threading
 
