@@ -48,7 +48,7 @@ Public Class FrmMain
     Private l_ProgramEnding As Boolean = False
 
     ' The ads library's rotator; its site is shared by every instance.
-    Private PPPRotator As New PosMessageLib.NET.ClsRotator
+    Private Shared PPPRotator As New PosMessageLib.NET.ClsRotator
 
     ''' <summary>
     ''' Called once by FrmStartup while the welcome screen shows. Sets the globals, then shows the
@@ -101,7 +101,7 @@ Public Class FrmMain
     ''' is the setting Server\RootURL under the program's key when it is set, and the ads
     ''' library's site too; otherwise the watchdog picks a mirror and the ads library keeps its own.
     ''' </summary>
-    Public Sub ConnectToServer()
+    Public Shared Sub ConnectToServer()
         Dim l_RootURL As String = GetSetting(AppGlobalRegEntryKey, "Server", "RootURL", "")
         If l_RootURL <> "" Then
             ProductRootURL.LinkText = Application.ProductName
