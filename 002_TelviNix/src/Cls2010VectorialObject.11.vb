@@ -94,6 +94,8 @@ Partial Public Class Cls2010VectorialObject
             Case SelectionObjectType.type_VectorialCurve
                 If ClosedCurve Then vCurve.CurveClosedPathFillStyle = FillStyle : vCurve.CurveFillStyle = ShapeOutlineStyle Else vCurve.CurveFillStyle = FillStyle
             Case SelectionObjectType.type_LayerBitmap, SelectionObjectType.type_VectorialBitmap
+                vVecBitmap.BitmapStyle = FillStyle
+                If VectBitmapMaskStyle IsNot Nothing Then vVecBitmap.BitmapMaskStyle = VectBitmapMaskStyle
             Case Else
                 vShape.ShapeFillStyle = FillStyle : vShape.ShapeOutlineStyle = ShapeOutlineStyle
         End Select

@@ -311,6 +311,8 @@ Partial Public Class DlgRasterActions1
                  CtlPPPImager.RasterActionType.IEAutoBlackWhiteBalance,
                  CtlPPPImager.RasterActionType.IEConvertToBWDithered
                 '===========================================================================================
+                ' These take no settings: they are applied at once, without the dialog.
+                l_ActivePPPImageControlPoiner.ApplyRasterAction(l_UserInterfaceRasterAction, True, l_UserInterfaceRasterAction.ToString)
                 Exit Function
                 '=========================================================
 

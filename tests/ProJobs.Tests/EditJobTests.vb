@@ -1,0 +1,78 @@
+''' <summary>
+''' The Pro editor's Image, Select, Effects and Layer Effects menus: each opens its dialog on the
+''' canvas, which is answered with OK; then the picture or its selection is checked.
+''' </summary>
+Public Class EditJobTests
+
+    <Fact>
+    Public Sub RasterEffectDialogOKAppliesTheEffectWithItsSettings()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of DlgRasterActions1)(Sub(f)
+                                                Field(f, "CtlCombSilderParam1").Value = 100
+                                                Press(f, "BtnOK_Click")
+                                            End Sub)
+            l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.BrightnessContrast)
+            Dim l_Px As Color = Flat(l_Ctl).GetPixel(10, 10)
+            Assert.Equal(255, CInt(l_Px.R))
+            Assert.InRange(CInt(l_Px.G), 50, 150)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub EffectWithoutSettingsIsAppliedAtOnce()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.NegativeBitmap)
+            Assert.Equal(Color.Cyan.ToArgb(), Flat(l_Ctl).GetPixel(10, 10).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LayerEffectDialogOKTurnsTheEffectOnAndUndoTurnsItOff()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of DlgVectorialActions)(Sub(f) Press(f, "BtnOK_Click"))
+            l_Ctl.ApplyVectorialActionViaUserInterface(VectorialEffectTypes.InnerGlowEffect)
+            Assert.True(l_Ctl.ActiveVObjRef.VObjEffects.InnerGlow_Enabled)
+            Assert.NotEqual(Color.Red.ToArgb(), Flat(l_Ctl).GetPixel(0, 0).ToArgb())
+            l_Ctl.HistoryUndo()
+            Assert.False(l_Ctl.ActiveVObjRef.VObjEffects.InnerGlow_Enabled)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectionResizeDialogShrinksTheSelection()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.SelectAllArea()
+            l_Ctl.RefreshSelectedAreaRealMask()
+            Assert.Equal(New Size(200, 150), l_Ctl.GetCopy_SelAreaMskRealRect().Size)
+            WhenShown(Of FrmSelectionCommands)(Sub(f) Press(f, "BtnOK_Click"))
+            l_Ctl.RunSelectionCommandViaUserInterface(SelecionCommandInterfaceType.SelectionResize)
+            l_Ctl.RefreshSelectedAreaRealMask()
+            ' 50 % of the selection's outline, which is drawn a few pixels wider than the picture.
+            Dim l_Rect As Rectangle = l_Ctl.GetCopy_SelAreaMskRealRect()
+            Assert.InRange(l_Rect.Width, 90, 130)
+            Assert.InRange(l_Rect.Height, 65, 100)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CanvasSizeDialogWidensTheBoardAroundThePicture()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of FrmBoardSize)(Sub(f)
+                                           Field(f, "ChkPreserveAspectRatio").Checked = False
+                                           Field(f, "CtlWiVal").Text = "300"
+                                           Press(f, "BtnOK_Click")
+                                       End Sub)
+            l_Ctl.AdjustBoardSizeAndResolution_ViaUserInterface()
+            Assert.Equal(300, l_Ctl.ActiveFrameWidthPx)
+            Assert.Equal(150, l_Ctl.ActiveFrameHeightPx)
+            Assert.Equal(Color.Red.ToArgb(), Flat(l_Ctl).GetPixel(60, 10).ToArgb())
+            Assert.Equal(Color.Lime.ToArgb(), Flat(l_Ctl).GetPixel(240, 10).ToArgb())
+        End Using
+    End Sub
+
+End Class

@@ -1,0 +1,71 @@
+''' <summary>
+''' Clipboard, saved objects, the colour sampler and recorded scripts, as the Pro editor runs them
+''' on its canvas.
+''' </summary>
+Public Class ObjectAndScriptJobTests
+
+    <Fact>
+    Public Sub CutClearsTheSelectedArea()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.SelectAllArea()
+            l_Ctl.Cut()
+            Assert.NotEqual(Color.Yellow.ToArgb(), Flat(l_Ctl).GetPixel(150, 100).ToArgb())
+            l_Ctl.HistoryUndo()
+            Assert.Equal(Color.Yellow.ToArgb(), Flat(l_Ctl).GetPixel(150, 100).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SavedObjectsLoadIntoAnotherImage()
+        Dim l_Path As String = TempPath(".POjs")
+        Dim l_Ctl As CtlPPPImager = Nothing, l_Other As CtlPPPImager = Nothing
+        Try
+            Using l_Form As Form = NewEditor(l_Ctl)
+                Assert.True(l_Ctl.SaveSelectedOrActiveObjectsToFile(l_Path))
+            End Using
+            Using l_Form As New Form With {.Size = New Size(500, 400)}
+                l_Other = New CtlPPPImager With {.Dock = DockStyle.Fill}
+                l_Form.Controls.Add(l_Other)
+                l_Form.Show()
+                l_Other.CreateNewImage(200, 150, Color.White, 255)
+                Assert.True(l_Other.LoadObjectsToFile(l_Path))
+                Assert.Equal(2L, l_Other.ImageObjectsCount)
+                Assert.Equal(Color.Blue.ToArgb(), Flat(l_Other).GetPixel(50, 100).ToArgb())
+            End Using
+        Finally
+            File.Delete(l_Path)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub SamplerReadsTheColourUnderThePoint()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            Assert.Equal(Color.Lime.ToArgb(), l_Ctl.SampleColorAt(150, 30).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecordedScriptReplaysOnAnotherImage()
+        Dim l_Dir As String = TempPath("")
+        Directory.CreateDirectory(l_Dir)
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Try
+            Using l_Form As Form = NewEditor(l_Ctl)
+                l_Ctl.StartRecordScript()
+                l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.NegativeBitmap)
+                SaveDialogAnswers(Path.Combine(l_Dir, "negative"))
+                l_Ctl.EndRecordScript(l_Dir)
+            End Using
+            Dim l_Script As String = Assert.Single(Directory.GetFiles(l_Dir))
+            Using l_Form As Form = NewEditor(l_Ctl)
+                l_Ctl.ExecuteActionsScript(l_Script)
+                Assert.Equal(Color.Cyan.ToArgb(), Flat(l_Ctl).GetPixel(10, 10).ToArgb())
+            End Using
+        Finally
+            Directory.Delete(l_Dir, True)
+        End Try
+    End Sub
+
+End Class
