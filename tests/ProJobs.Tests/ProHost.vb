@@ -69,13 +69,13 @@ Public Module ProHost
         WhenShown(Function(f) TypeOf f Is T, Sub(f) l_Answer(CType(f, T)))
     End Sub
 
-    ''' <summary>A message box closes as soon as it shows; its text goes into l_Texts.</summary>
-    Public Sub CloseMessageBoxes(ByVal l_Texts As List(Of String))
+    ''' <summary>The next l_Count message boxes close as soon as they show; their texts go into l_Texts.</summary>
+    Public Sub CloseMessageBoxes(ByVal l_Texts As List(Of String), ByVal l_Count As Integer)
         WhenShown(Function(f) f.GetType().Name = "MessageBoxForm",
                   Sub(f)
                       l_Texts.Add(CStr(f.GetType().GetField("msgbox_text", Flags).GetValue(f)))
                       f.Close()
-                      CloseMessageBoxes(l_Texts)
+                      If l_Count > 1 Then CloseMessageBoxes(l_Texts, l_Count - 1)
                   End Sub)
     End Sub
 
@@ -100,5 +100,15 @@ Public Module DialogAnswers
     ''' <summary>The program's save dialog answers l_Path, as when the user typed it and pressed Save.</summary>
     Public Sub SaveDialogAnswers(ByVal l_Path As String)
         WhenShown(Of FileSaveDialogWP)(Sub(f) f.GetType().GetMethod("CtlPreviewDialog1_SaveFile", Flags).Invoke(f, New Object() {l_Path}))
+    End Sub
+End Module
+
+Public Module Typing
+    ''' <summary>Types l_Text over the whole content of one of the program's number boxes.</summary>
+    Public Sub TypeInto(ByVal l_Box As ClsPosNumTBox, ByVal l_Text As String)
+        l_Box.SelectAll()
+        For Each l_Char As Char In l_Text
+            l_Box.SimulateKeyPress(l_Char)
+        Next
     End Sub
 End Module

@@ -1,0 +1,117 @@
+Imports Photo_Pos_Pro_3
+
+''' <summary>
+''' The File menu jobs of the Pro window (FrmMain): new image, file password, saving within the
+''' free version's size limit.
+''' </summary>
+Public Class FileJobTests
+
+    ''' <summary>FrmMain started as the program starts it, with the Pro interface and no file.</summary>
+    Private Shared Function StartMain() As FrmMain
+        Dim l_Field = GetType(FrmMain).Assembly.GetType("Photo_Pos_Pro_3.MdlMain").GetField("NovicProInterfaceType")
+        l_Field.SetValue(Nothing, [Enum].ToObject(l_Field.FieldType, 0))
+        Dim l_Main As New FrmMain
+        ' The free version's ad and the tip of the day follow the start when the server answered.
+        WhenShown(Function(f) f.GetType().Name = "FrmShowAd", Sub(f) f.Close())
+        WhenShown(Of FrmTipOfTheDay)(Sub(f) f.Close())
+        l_Main.StartUpPPPEditor(Nothing, New String() {})
+        Application.DoEvents()
+        Return l_Main
+    End Function
+
+    Private Shared Sub Menu(ByVal l_Main As FrmMain, ByVal l_Handler As String)
+        GetType(FrmMain).GetMethod(l_Handler, Flags).Invoke(l_Main, New Object() {l_Main, EventArgs.Empty})
+    End Sub
+
+    <Fact>
+    Public Sub NewImageDialogOKOpensABlankImageOfTheChosenSize()
+        Using l_Main As FrmMain = StartMain()
+            WhenShown(Of Photo_Torbenix_Pro_3.FrmCreateNew)(Sub(f)
+                                                                 Field(f, "CtlUnitsCombo1").SelectedIndex = 0
+                                                                 Field(f, "ChkPreserveAspectRatio").Checked = False
+                                                                 TypeInto(Field(f, "CtlWiVal"), "120")
+                                                                 TypeInto(Field(f, "CtlHeVal"), "80")
+                                                                 Press(f, "BtnOK_Click")
+                                                             End Sub)
+            Menu(l_Main, "MenuNew_Click")
+            Assert.Single(l_Main.MdiChildren)
+            Assert.Equal(120, l_Main.ActiveCtlPPPImage.ActiveFrameWidthPx)
+            Assert.Equal(80, l_Main.ActiveCtlPPPImage.ActiveFrameHeightPx)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ImageWiderThanTheFreeLimitIsShrunkToItWhenSaved()
+        Dim l_Path As String = TempPath(".png")
+        Using l_Bmp As New Bitmap(1500, 300)
+            Using g As Graphics = Graphics.FromImage(l_Bmp)
+                g.Clear(Color.Red)
+            End Using
+            l_Bmp.Save(l_Path, Imaging.ImageFormat.Png)
+        End Using
+        Try
+            Using l_Main As FrmMain = StartMain()
+                Assert.True(l_Main.OpenImageFromFile(l_Path))
+                WhenShown(Of FrmMsgFreewareFilesizeLimit)(Sub(f) Press(f, "BtnResizeAndSave_Click"))
+                l_Main.SaveImage()
+            End Using
+            Using l_Saved As New Bitmap(l_Path)
+                Assert.Equal(New Size(1000, 200), l_Saved.Size)
+            End Using
+        Finally
+            File.Delete(l_Path)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub PasswordSetInTheDialogGuardsTheSavedProject()
+        Dim l_Path As String = TempPath(".fpos")
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Try
+            Using l_Form As Form = NewEditor(l_Ctl)
+                WhenShown(Of FrmAddFilePassword)(Sub(f)
+                                                     Field(f, "TxtNewPW").Text = "abcd"
+                                                     Field(f, "TxtNewPWVer").Text = "abcd"
+                                                     Press(f, "BtnOK_Click")
+                                                 End Sub)
+                l_Ctl.PPPImageFilePW = New FrmAddFilePassword().SetOrRemovePassword(l_Ctl.PPPImageFilePW)
+                l_Ctl.SaveImageToFile(l_Path)
+                Dim l_Messages As New List(Of String)
+                CloseMessageBoxes(l_Messages, 1)
+                Assert.False(l_Ctl.LoadImageFromFile(l_Path, "abce", False))
+                Assert.Contains("Wrong Password", Assert.Single(l_Messages))
+                Assert.True(l_Ctl.LoadImageFromFile(l_Path, "abcd", False))
+                Assert.Equal(Color.Red.ToArgb(), Flat(l_Ctl).GetPixel(10, 10).ToArgb())
+            End Using
+        Finally
+            File.Delete(l_Path)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The dialog refuses a new password under four characters, and a change without the right
+    ''' old password; each refusal keeps it open with a message.
+    ''' </summary>
+    <Fact>
+    Public Sub PasswordDialogRefusesAShortOneAndAWrongOldOne()
+        Dim l_Messages As New List(Of String)
+        Dim l_Dlg As New FrmAddFilePassword
+        WhenShown(Of FrmAddFilePassword)(Sub(f)
+                                             CloseMessageBoxes(l_Messages, 2)
+                                             Field(f, "TxtOldPW").Text = "old1"
+                                             Field(f, "TxtNewPW").Text = "abc"
+                                             Field(f, "TxtNewPWVer").Text = "abc"
+                                             Press(f, "BtnOK_Click")
+                                             Assert.True(f.Visible)
+                                             Field(f, "TxtOldPW").Text = "wrong"
+                                             Field(f, "TxtNewPW").Text = "abcd"
+                                             Field(f, "TxtNewPWVer").Text = "abcd"
+                                             Press(f, "BtnOK_Click")
+                                             Assert.True(f.Visible)
+                                             Press(f, "BtnCancel_Click")
+                                         End Sub)
+        Assert.Equal("old1", l_Dlg.SetOrRemovePassword("old1"))
+        Assert.Equal(2, l_Messages.Count)
+    End Sub
+
+End Class
