@@ -10,6 +10,7 @@
  * detect by content when loading, by extension when saving).
  */
 #include <FreeImage.h>
+#include <math.h>
 #include <stdint.h>
 #include <stdio.h>
 #include <stdlib.h>
@@ -35,6 +36,7 @@ typedef struct {
 	IERGB background;
 	int legacy, simplified;
 	int wand_maxfilter, wand_tolerance, wand_mode;
+	int preview_params;
 } View;
 
 #define V(h) ((View *)(uintptr_t)(h))
@@ -377,3 +379,496 @@ EXPORT void TImageEnViewCopySelectionToBitmap(uint64_t h, uint64_t desth)
 	FreeImage_SetDotsPerMeterY(out, FreeImage_GetDotsPerMeterY(v->dib));
 	set_image(d, out);
 }
+
+/* ---- image processing: each works on the RGB of the image, and within the selection only
+   where there is one; alpha stays ---- */
+
+#define LUM(p) (((p)[0] * 299 + (p)[1] * 587 + (p)[2] * 114) / 1000)
+#define CLAMP(x) ((x) < 0 ? 0 : (x) > 255 ? 255 : (x))
+
+/* the image as r,g,b bytes, rows top-down; NULL without image */
+static uint8_t *rgb_of(View *v, int *w, int *ht)
+{
+	if (!v->dib) return NULL;
+	*w = FreeImage_GetWidth(v->dib);
+	*ht = FreeImage_GetHeight(v->dib);
+	uint8_t *buf = malloc((size_t)*w * *ht * 3), *q = buf;
+	for (int j = 0; j < *ht; j++)
+		for (int i = 0; i < *w; i++, q += 3) {
+			uint8_t *p = pixel(v->dib, i, j);
+			q[0] = p[FI_RGBA_RED]; q[1] = p[FI_RGBA_GREEN]; q[2] = p[FI_RGBA_BLUE];
+		}
+	return buf;
+}
+
+/* writes buf back into the selected pixels and frees it */
+static void rgb_back(View *v, uint8_t *buf)
+{
+	int w = FreeImage_GetWidth(v->dib), ht = FreeImage_GetHeight(v->dib);
+	uint8_t *q = buf;
+	for (int j = 0; j < ht; j++)
+		for (int i = 0; i < w; i++, q += 3) {
+			if (v->mask && !v->mask[(size_t)j * w + i]) continue;
+			uint8_t *p = pixel(v->dib, i, j);
+			p[FI_RGBA_RED] = q[0]; p[FI_RGBA_GREEN] = q[1]; p[FI_RGBA_BLUE] = q[2];
+		}
+	free(buf);
+}
+
+/* per channel look-up tables applied to every pixel */
+static void apply_luts(View *v, uint8_t lut[3][256])
+{
+	int w, ht;
+	uint8_t *buf = rgb_of(v, &w, &ht);
+	if (!buf) return;
+	for (size_t k = 0; k < (size_t)w * ht * 3; k++) buf[k] = lut[k % 3][buf[k]];
+	rgb_back(v, buf);
+}
+
+/* each channel scaled by its factor */
+static void scale_channels(View *v, const double f[3])
+{
+	uint8_t lut[3][256];
+	for (int c = 0; c < 3; c++)
+		for (int x = 0; x < 256; x++) lut[c][x] = CLAMP((int)(x * f[c] + 0.5));
+	apply_luts(v, lut);
+}
+
+/* h in degrees 0..360, s and l/v in 0..1 */
+static void rgb_to_hsv(const uint8_t *p, double *h, double *s, double *val)
+{
+	double r = p[0] / 255.0, g = p[1] / 255.0, b = p[2] / 255.0;
+	double mx = fmax(r, fmax(g, b)), mn = fmin(r, fmin(g, b)), d = mx - mn;
+	*val = mx;
+	*s = mx > 0 ? d / mx : 0;
+	if (d == 0) *h = 0;
+	else if (mx == r) *h = fmod(60 * (g - b) / d + 360, 360);
+	else if (mx == g) *h = 60 * (b - r) / d + 120;
+	else *h = 60 * (r - g) / d + 240;
+}
+
+static void hsv_to_rgb(double h, double s, double val, uint8_t *p)
+{
+	double c = val * s, x = c * (1 - fabs(fmod(h / 60, 2) - 1)), m = val - c, rgb[3];
+	int k = (int)(h / 60) % 6;
+	double t[6][3] = { { c, x, 0 }, { x, c, 0 }, { 0, c, x }, { 0, x, c }, { x, 0, c }, { c, 0, x } };
+	for (int i = 0; i < 3; i++) rgb[i] = t[k][i] + m;
+	for (int i = 0; i < 3; i++) p[i] = CLAMP((int)(rgb[i] * 255 + 0.5));
+}
+
+static void rgb_to_hsl(const uint8_t *p, double *h, double *s, double *l)
+{
+	double val, sv;
+	rgb_to_hsv(p, h, &sv, &val);
+	double mn = val * (1 - sv);
+	*l = (val + mn) / 2;
+	*s = *l > 0 && *l < 1 ? (val - mn) / (1 - fabs(2 * *l - 1)) : 0;
+}
+
+static void hsl_to_rgb(double h, double s, double l, uint8_t *p)
+{
+	double val = l + s * fmin(l, 1 - l);
+	hsv_to_rgb(h, val > 0 ? 2 * (1 - l / val) : 0, val, p);
+}
+
+/* hue turned by oHue degrees; saturation and value moved by oSat and oVal percent */
+EXPORT void TImageEnViewProcHSVvar(uint64_t h, int32_t oHue, int32_t oSat, int32_t oVal)
+{
+	View *v = V(h);
+	int w, ht;
+	uint8_t *buf = rgb_of(v, &w, &ht);
+	if (!buf) return;
+	for (size_t k = 0; k < (size_t)w * ht; k++) {
+		double hu, s, val;
+		rgb_to_hsv(buf + k * 3, &hu, &s, &val);
+		hsv_to_rgb(fmod(hu + oHue + 720, 360), fmin(1, fmax(0, s + oSat / 100.0)), fmin(1, fmax(0, val + oVal / 100.0)), buf + k * 3);
+	}
+	rgb_back(v, buf);
+}
+
+/* each channel spread over 0..255 by its cumulative histogram */
+EXPORT void TImageEnViewProcHistAutoEqualize(uint64_t h)
+{
+	View *v = V(h);
+	int w, ht;
+	uint8_t *buf = rgb_of(v, &w, &ht), lut[3][256];
+	if (!buf) return;
+	size_t n = (size_t)w * ht, hist[3][256] = { { 0 } };
+	for (size_t k = 0; k < n * 3; k++) hist[k % 3][buf[k]]++;
+	free(buf);
+	for (int c = 0; c < 3; c++) {
+		size_t sum = 0, first = 0;
+		for (int x = 0; x < 256 && !first; x++) first = hist[c][x];
+		for (int x = 0; x < 256; x++) {
+			sum += hist[c][x];
+			lut[c][x] = n > first ? CLAMP((int)((double)(sum - first) * 255 / (n - first) + 0.5)) : x;
+		}
+	}
+	apply_luts(v, lut);
+}
+
+/* saturation and luminance (HSL) moved toward their equalized values, by Saturation and
+   Luminance percent */
+EXPORT void TImageEnViewProcAdjustLumSatHistogram(uint64_t h, double Saturation, double Luminance)
+{
+	View *v = V(h);
+	int w, ht;
+	uint8_t *buf = rgb_of(v, &w, &ht);
+	if (!buf) return;
+	size_t n = (size_t)w * ht, hist[2][256] = { { 0 } };
+	double *hsl = malloc(sizeof(double) * n * 3), cdf[2][256];
+	for (size_t k = 0; k < n; k++) {
+		rgb_to_hsl(buf + k * 3, hsl + k * 3, hsl + k * 3 + 1, hsl + k * 3 + 2);
+		hist[0][(int)(hsl[k * 3 + 1] * 255 + 0.5)]++;
+		hist[1][(int)(hsl[k * 3 + 2] * 255 + 0.5)]++;
+	}
+	for (int c = 0; c < 2; c++) {
+		size_t sum = 0;
+		for (int x = 0; x < 256; x++) { sum += hist[c][x]; cdf[c][x] = (double)sum / n; }
+	}
+	for (size_t k = 0; k < n; k++) {
+		double s = hsl[k * 3 + 1], l = hsl[k * 3 + 2];
+		s += (cdf[0][(int)(s * 255 + 0.5)] - s) * Saturation / 100;
+		l += (cdf[1][(int)(l * 255 + 0.5)] - l) * Luminance / 100;
+		hsl_to_rgb(hsl[k * 3], fmin(1, fmax(0, s)), fmin(1, fmax(0, l)), buf + k * 3);
+	}
+	free(hsl);
+	rgb_back(v, buf);
+}
+
+/* colour of a black body at kelvin, r,g,b in 0..255 */
+static void black_body(double kelvin, double out[3])
+{
+	double t = kelvin / 100;
+	out[0] = t <= 66 ? 255 : 329.698727446 * pow(t - 60, -0.1332047592);
+	out[1] = t <= 66 ? 99.4708025861 * log(t) - 161.1195681661 : 288.1221695283 * pow(t - 60, -0.0755148492);
+	out[2] = t >= 66 ? 255 : t <= 19 ? 0 : 138.5177312231 * log(t - 10) - 305.0447927307;
+	for (int c = 0; c < 3; c++) out[c] = fmin(255, fmax(0, out[c]));
+}
+
+/* the image lit at temperature kelvin instead of daylight (6500 K): lower is warmer, higher
+   cooler */
+EXPORT void TImageEnProcAdjustTemperature(uint64_t h, int32_t temperature)
+{
+	double to[3], day[3], f[3];
+	black_body(temperature, to);
+	black_body(6500, day);
+	for (int c = 0; c < 3; c++) f[c] = to[c] / day[c];
+	scale_channels(V(h), f);
+}
+
+/* gain and offset per channel, so that each channel's darkest value becomes 0 and its
+   brightest 255 */
+EXPORT void TImageEnViewProcAdjustGainOffset(uint64_t h)
+{
+	View *v = V(h);
+	int w, ht, lo[3] = { 255, 255, 255 }, hi[3] = { 0, 0, 0 };
+	uint8_t *buf = rgb_of(v, &w, &ht), lut[3][256];
+	if (!buf) return;
+	for (size_t k = 0; k < (size_t)w * ht * 3; k++) {
+		if (buf[k] < lo[k % 3]) lo[k % 3] = buf[k];
+		if (buf[k] > hi[k % 3]) hi[k % 3] = buf[k];
+	}
+	free(buf);
+	for (int c = 0; c < 3; c++)
+		for (int x = 0; x < 256; x++) lut[c][x] = hi[c] > lo[c] ? CLAMP((x - lo[c]) * 255 / (hi[c] - lo[c])) : x;
+	apply_luts(v, lut);
+}
+
+/* sums of each channel, and the largest value of each */
+static void channel_stats(View *v, double sum[3], int max[3])
+{
+	int w, ht;
+	uint8_t *buf = rgb_of(v, &w, &ht);
+	for (int c = 0; c < 3; c++) { sum[c] = 0; max[c] = 0; }
+	if (!buf) return;
+	for (size_t k = 0; k < (size_t)w * ht * 3; k++) {
+		sum[k % 3] += buf[k];
+		if (buf[k] > max[k % 3]) max[k % 3] = buf[k];
+	}
+	free(buf);
+}
+
+/* white patch: each channel scaled so that its brightest value becomes white */
+EXPORT void TImageEnViewProcWhiteBalance_AutoWhite(uint64_t h)
+{
+	double sum[3], f[3];
+	int max[3];
+	channel_stats(V(h), sum, max);
+	for (int c = 0; c < 3; c++) f[c] = max[c] > 0 ? 255.0 / max[c] : 1;
+	scale_channels(V(h), f);
+}
+
+/* gray world: each channel scaled so that its mean becomes the mean of all three */
+EXPORT void TImageEnViewProcWhiteBalance_GrayWorld(uint64_t h)
+{
+	double sum[3], f[3];
+	int max[3];
+	channel_stats(V(h), sum, max);
+	for (int c = 0; c < 3; c++) f[c] = sum[c] > 0 ? (sum[0] + sum[1] + sum[2]) / 3 / sum[c] : 1;
+	scale_channels(V(h), f);
+}
+
+EXPORT void TImageEnViewProcNegative(uint64_t h)
+{
+	uint8_t lut[3][256];
+	for (int x = 0; x < 256; x++) lut[0][x] = lut[1][x] = lut[2][x] = 255 - x;
+	apply_luts(V(h), lut);
+}
+
+/* gray levels (one byte a pixel) back into the image as gray RGB */
+static void gray_back(View *v, uint8_t *gray, int w, int ht)
+{
+	uint8_t *buf = malloc((size_t)w * ht * 3);
+	for (size_t k = 0; k < (size_t)w * ht; k++) buf[k * 3] = buf[k * 3 + 1] = buf[k * 3 + 2] = gray[k];
+	rgb_back(v, buf);
+}
+
+/* the luminance of each pixel, rows top-down; NULL without image */
+static uint8_t *lum_of(View *v, int *w, int *ht)
+{
+	uint8_t *buf = rgb_of(v, w, ht);
+	if (!buf) return NULL;
+	for (size_t k = 0; k < (size_t)*w * *ht; k++) buf[k] = LUM(buf + k * 3);
+	return buf;
+}
+
+/* black and white: black where the luminance is at or below Threshold */
+EXPORT void TImageEnViewProcConvertToBWThreshold(uint64_t h, int32_t Threshold)
+{
+	int w, ht;
+	uint8_t *g = lum_of(V(h), &w, &ht);
+	if (!g) return;
+	for (size_t k = 0; k < (size_t)w * ht; k++) g[k] = g[k] > Threshold ? 255 : 0;
+	gray_back(V(h), g, w, ht);
+	free(g);
+}
+
+/* black and white dithered by a 4x4 Bayer matrix */
+EXPORT void TImageEnViewProcConvertToBWOrdered(uint64_t h)
+{
+	static const int bayer[4][4] = { { 0, 8, 2, 10 }, { 12, 4, 14, 6 }, { 3, 11, 1, 9 }, { 15, 7, 13, 5 } };
+	int w, ht;
+	uint8_t *g = lum_of(V(h), &w, &ht);
+	if (!g) return;
+	for (int j = 0; j < ht; j++)
+		for (int i = 0; i < w; i++) g[j * w + i] = g[j * w + i] * 16 > bayer[j % 4][i % 4] * 255 + 127 ? 255 : 0;
+	gray_back(V(h), g, w, ht);
+	free(g);
+}
+
+/* black and white, the error of each pixel spread to the next ones (Floyd-Steinberg) */
+EXPORT void TImageEnViewProcConvertToBW_FloydSteinberg(uint64_t h)
+{
+	int w, ht;
+	uint8_t *g = lum_of(V(h), &w, &ht);
+	if (!g) return;
+	int *e = calloc((size_t)w * ht, sizeof(int));
+	for (int j = 0; j < ht; j++)
+		for (int i = 0; i < w; i++) {
+			size_t k = (size_t)j * w + i;
+			int val = g[k] + e[k] / 16, out = val > 127 ? 255 : 0, err = val - out;
+			g[k] = out;
+			if (i + 1 < w) e[k + 1] += err * 7;
+			if (j + 1 < ht) {
+				if (i > 0) e[k + w - 1] += err * 3;
+				e[k + w] += err * 5;
+				if (i + 1 < w) e[k + w + 1] += err;
+			}
+		}
+	free(e);
+	gray_back(V(h), g, w, ht);
+	free(g);
+}
+
+/* black and white by a threshold taken around each pixel, over WinSize x WinSize: the mean
+   (Mode 0), the median (1) or the middle of the darkest and brightest (2), plus Offset */
+EXPORT void TImageEnViewProcConvertToBWLocalThreshold(uint64_t h, int32_t WinSize, int32_t Mode, int32_t Offset)
+{
+	int w, ht, r = WinSize / 2 > 0 ? WinSize / 2 : 1;
+	uint8_t *g = lum_of(V(h), &w, &ht);
+	if (!g) return;
+	uint8_t *out = malloc((size_t)w * ht);
+	for (int j = 0; j < ht; j++)
+		for (int i = 0; i < w; i++) {
+			int hist[256] = { 0 }, n = 0, sum = 0, lo = 255, hi = 0, t;
+			for (int b = j - r; b <= j + r; b++)
+				for (int a = i - r; a <= i + r; a++) {
+					if (a < 0 || b < 0 || a >= w || b >= ht) continue;
+					int x = g[(size_t)b * w + a];
+					hist[x]++; n++; sum += x;
+					if (x < lo) lo = x;
+					if (x > hi) hi = x;
+				}
+			if (Mode == 1) for (t = 0, sum = hist[0]; sum * 2 < n; ) sum += hist[++t];
+			else t = Mode == 2 ? (lo + hi) / 2 : sum / n;
+			out[(size_t)j * w + i] = g[(size_t)j * w + i] >= t + Offset ? 255 : 0;
+		}
+	gray_back(V(h), out, w, ht);
+	free(out);
+	free(g);
+}
+
+/* the view keeps true colour (24 bits, or 32 with alpha); anything else becomes 24 bits */
+EXPORT void TImageEnViewProcConvertTo24Bit(uint64_t h)
+{
+	View *v = V(h);
+	if (!v->dib || FreeImage_GetBPP(v->dib) == 24 || FreeImage_GetBPP(v->dib) == 32) return;
+	FIBITMAP *dib = FreeImage_ConvertTo24Bits(v->dib);
+	uint8_t *mask = v->mask;
+	v->mask = NULL;
+	set_image(v, dib);
+	v->mask = mask;
+}
+
+/* colours reduced to at most NumColors (the quantizer makes 256 at most), in true colour */
+EXPORT void TImageEnViewProcConvertTo(uint64_t h, int32_t NumColors)
+{
+	View *v = V(h);
+	if (!v->dib || NumColors < 2) return;
+	FIBITMAP *rgb = FreeImage_ConvertTo24Bits(v->dib);
+	FIBITMAP *pal = FreeImage_ColorQuantizeEx(rgb, FIQ_WUQUANT, NumColors < 256 ? NumColors : 256, 0, NULL);
+	FIBITMAP *back = pal ? FreeImage_ConvertTo24Bits(pal) : NULL;
+	if (back) {
+		int w = FreeImage_GetWidth(back), ht = FreeImage_GetHeight(back);
+		uint8_t *buf = malloc((size_t)w * ht * 3), *q = buf;
+		for (int j = 0; j < ht; j++)
+			for (int i = 0; i < w; i++, q += 3) {
+				uint8_t *p = pixel(back, i, j);
+				q[0] = p[FI_RGBA_RED]; q[1] = p[FI_RGBA_GREEN]; q[2] = p[FI_RGBA_BLUE];
+			}
+		rgb_back(v, buf);
+		FreeImage_Unload(back);
+	}
+	if (pal) FreeImage_Unload(pal);
+	FreeImage_Unload(rgb);
+}
+
+static int cmp_byte(const void *a, const void *b) { return *(const uint8_t *)a - *(const uint8_t *)b; }
+static int cmp_double(const void *a, const void *b) { return (*(const double *)a > *(const double *)b) - (*(const double *)a < *(const double *)b); }
+
+/* each channel the median of the WindowX x WindowY pixels around; the program passes only
+   the neutral Brightness 0, Contrast 0, Multiplier 1, Threshold 0 and MedianOp 0, which
+   leave the median as it is */
+EXPORT void TImageEnViewProcMedianFilter(uint64_t h, int32_t WindowX, int32_t WindowY, int32_t Brightness, int32_t Contrast, int32_t Multiplier, int32_t Threshold, int32_t MedianOp)
+{
+	int w, ht, rx = WindowX / 2, ry = WindowY / 2;
+	uint8_t *buf = rgb_of(V(h), &w, &ht);
+	if (!buf) return;
+	uint8_t *out = malloc((size_t)w * ht * 3), *win = malloc((size_t)(2 * rx + 1) * (2 * ry + 1));
+	for (int j = 0; j < ht; j++)
+		for (int i = 0; i < w; i++)
+			for (int c = 0; c < 3; c++) {
+				int n = 0;
+				for (int b = j - ry; b <= j + ry; b++)
+					for (int a = i - rx; a <= i + rx; a++)
+						if (a >= 0 && b >= 0 && a < w && b < ht) win[n++] = buf[((size_t)b * w + a) * 3 + c];
+				qsort(win, n, 1, cmp_byte);
+				out[((size_t)j * w + i) * 3 + c] = win[n / 2];
+			}
+	free(win);
+	free(buf);
+	rgb_back(V(h), out);
+}
+
+/* gray edge map: the Sobel gradient magnitude of the luminance, edges white */
+EXPORT void TImageEnViewProcEdgeDetect_Sobel(uint64_t h)
+{
+	int w, ht;
+	uint8_t *g = lum_of(V(h), &w, &ht);
+	if (!g) return;
+	uint8_t *out = malloc((size_t)w * ht);
+#define G(a, b) g[(size_t)((b) < 0 ? 0 : (b) >= ht ? ht - 1 : (b)) * w + ((a) < 0 ? 0 : (a) >= w ? w - 1 : (a))]
+	for (int j = 0; j < ht; j++)
+		for (int i = 0; i < w; i++) {
+			int gx = G(i + 1, j - 1) + 2 * G(i + 1, j) + G(i + 1, j + 1) - G(i - 1, j - 1) - 2 * G(i - 1, j) - G(i - 1, j + 1);
+			int gy = G(i - 1, j + 1) + 2 * G(i, j + 1) + G(i + 1, j + 1) - G(i - 1, j - 1) - 2 * G(i, j - 1) - G(i + 1, j - 1);
+			out[(size_t)j * w + i] = CLAMP((int)sqrt((double)gx * gx + gy * gy));
+		}
+#undef G
+	gray_back(V(h), out, w, ht);
+	free(out);
+	free(g);
+}
+
+/* Shen-Castan edges, white on black: the luminance smoothed by the recursive exponential
+   filter of factor Smooth; candidates are where the band-limited Laplacian (smoothed minus
+   original) changes sign; the gradient of a candidate is the difference of the mean
+   luminance on its two sides of the Laplacian within WindowSize; edges are candidates whose
+   gradient is above the one that Ratio of them lie below, with hysteresis down to half of it
+   along joined candidates; ThinFactor passes keep only the local gradient maxima */
+EXPORT void TImageEnViewProcEdgeDetect_ShenCastan(uint64_t h, double Ratio, double Smooth, int32_t WindowSize, int32_t ThinFactor, int32_t DoHysteresis)
+{
+	int w, ht, r = WindowSize / 2 > 0 ? WindowSize / 2 : 1;
+	uint8_t *g = lum_of(V(h), &w, &ht);
+	if (!g) return;
+	size_t n = (size_t)w * ht;
+	double *s = malloc(sizeof(double) * n), *grad = calloc(n, sizeof(double)), b = Smooth;
+	uint8_t *pos = malloc(n), *edge = calloc(n, 1);
+	for (size_t k = 0; k < n; k++) s[k] = g[k];
+	/* causal and anticausal passes along rows, then along columns */
+	for (int j = 0; j < ht; j++) {
+		double *row = s + (size_t)j * w;
+		for (int i = 1; i < w; i++) row[i] = (1 - b) * row[i] + b * row[i - 1];
+		for (int i = w - 2; i >= 0; i--) row[i] = (1 - b) * row[i] + b * row[i + 1];
+	}
+	for (int i = 0; i < w; i++) {
+		for (int j = 1; j < ht; j++) s[(size_t)j * w + i] = (1 - b) * s[(size_t)j * w + i] + b * s[(size_t)(j - 1) * w + i];
+		for (int j = ht - 2; j >= 0; j--) s[(size_t)j * w + i] = (1 - b) * s[(size_t)j * w + i] + b * s[(size_t)(j + 1) * w + i];
+	}
+	for (size_t k = 0; k < n; k++) pos[k] = s[k] - g[k] > 0;
+	size_t ncand = 0;
+	for (int j = 0; j < ht; j++)
+		for (int i = 0; i < w; i++) {
+			size_t k = (size_t)j * w + i;
+			if (!((i + 1 < w && pos[k + 1] != pos[k]) || (j + 1 < ht && pos[k + w] != pos[k]))) continue;
+			double on = 0, off = 0;
+			int non = 0, noff = 0;
+			for (int y = j - r; y <= j + r; y++)
+				for (int x = i - r; x <= i + r; x++) {
+					if (x < 0 || y < 0 || x >= w || y >= ht) continue;
+					if (pos[(size_t)y * w + x]) { on += g[(size_t)y * w + x]; non++; } else { off += g[(size_t)y * w + x]; noff++; }
+				}
+			if (non && noff) grad[k] = fabs(on / non - off / noff);
+			if (grad[k] > 0) ncand++;
+		}
+	/* high threshold: the gradient that Ratio of the candidates lie below */
+	double *sorted = malloc(sizeof(double) * (ncand + 1)), high = 0;
+	size_t m = 0;
+	for (size_t k = 0; k < n; k++) if (grad[k] > 0) sorted[m++] = grad[k];
+	qsort(sorted, m, sizeof(double), cmp_double);
+	if (m) high = sorted[(size_t)(Ratio * (m - 1))];
+	free(sorted);
+	for (size_t k = 0; k < n; k++) edge[k] = grad[k] > 0 && grad[k] >= high;
+	for (int changed = DoHysteresis; changed; ) {
+		changed = 0;
+		for (int j = 0; j < ht; j++)
+			for (int i = 0; i < w; i++) {
+				size_t k = (size_t)j * w + i;
+				if (edge[k] || grad[k] <= 0 || grad[k] < high / 2) continue;
+				for (int y = j - 1; y <= j + 1 && !edge[k]; y++)
+					for (int x = i - 1; x <= i + 1; x++)
+						if (x >= 0 && y >= 0 && x < w && y < ht && edge[(size_t)y * w + x]) { edge[k] = 1; changed = 1; break; }
+			}
+	}
+	for (int pass = 0; pass < ThinFactor; pass++)
+		for (int j = 0; j < ht; j++)
+			for (int i = 0; i < w; i++)
+				for (int y = j - 1; y <= j + 1 && edge[(size_t)j * w + i]; y++)
+					for (int x = i - 1; x <= i + 1; x++)
+						if (x >= 0 && y >= 0 && x < w && y < ht && edge[(size_t)y * w + x] && grad[(size_t)y * w + x] > grad[(size_t)j * w + i]) {
+							edge[(size_t)j * w + i] = 0;
+							break;
+						}
+	for (size_t k = 0; k < n; k++) g[k] = edge[k] ? 255 : 0;
+	gray_back(V(h), g, w, ht);
+	free(g);
+	free(s);
+	free(grad);
+	free(pos);
+	free(edge);
+}
+
+/* options of the preview dialogs, kept for GetPreviewParams */
+EXPORT void TImageEnViewSetPreviewParams(uint64_t h, int32_t xparams) { V(h)->preview_params = xparams; }
+EXPORT int32_t TImageEnViewGetPreviewParams(uint64_t h) { return V(h)->preview_params; }
