@@ -48,4 +48,18 @@ Public Class RasterActionTests
         Assert.Equal(Color.FromArgb(245, 235, 225).ToArgb, l_Bmp.GetPixel(1, 1).ToArgb)
     End Sub
 
+    <Fact>
+    Public Sub IEGrayWorldWhiteBalanceRemovesAColourCast()
+        Dim l_Bmp As New Bitmap(10, 4, Imaging.PixelFormat.Format24bppRgb)
+        For x As Integer = 0 To 9
+            For y As Integer = 0 To 3
+                l_Bmp.SetPixel(x, y, Color.FromArgb(40 + x * 20, 20 + x * 10, 20 + x * 10))
+            Next
+        Next
+        Apply(l_Bmp, CtlPPPImager.RasterActionType.IEWhiteBalanceGrayWorld)
+        Dim c As Color = l_Bmp.GetPixel(5, 1)
+        Assert.InRange(CInt(c.R) - c.G, -2, 2)
+        Assert.Equal(c.G, c.B)
+    End Sub
+
 End Class
