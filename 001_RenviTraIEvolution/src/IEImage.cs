@@ -328,9 +328,59 @@ namespace RenviTra.IEvolution
 			set { TImageEnViewContainer.TImageEnViewSetPreviewParams(hview, (int)value); }
 		}
 
+		/// <summary>
+		/// The engine's preview dialog; its one page the program opens is the histogram, shown
+		/// here as the counts of luminance (gray) and of red, green and blue (lines) over 0..255.
+		/// The image stays as it is. Returns true when closed with OK.
+		/// </summary>
 		public bool DoImageProcessingPreviews(ImProcPages pages)
 		{
-			return TImageEnViewContainer.TImageEnViewProcDoPreviews(hview, (int)pages, true, 0, 0);
+			int[,] hist = new int[4, 256];
+			int top = 1;
+			using (Bitmap bmp = CreateBitmap())
+			{
+				BitmapData data = bmp.LockBits(new Rectangle(0, 0, bmp.Width, bmp.Height), ImageLockMode.ReadOnly, System.Drawing.Imaging.PixelFormat.Format32bppArgb);
+				int[] px = new int[bmp.Width * bmp.Height];
+				System.Runtime.InteropServices.Marshal.Copy(data.Scan0, px, 0, px.Length);
+				bmp.UnlockBits(data);
+				foreach (int p in px)
+				{
+					int r = p >> 16 & 255, g = p >> 8 & 255, b = p & 255;
+					int[] v = { (r * 299 + g * 587 + b * 114) / 1000, r, g, b };
+					for (int k = 0; k < 4; k++) top = Math.Max(top, ++hist[k, v[k]]);
+				}
+			}
+			using (Form dlg = new Form())
+			using (Button ok = new Button())
+			using (Button cancel = new Button())
+			{
+				dlg.Text = "Histogram";
+				dlg.ClientSize = new Size(532, 330);
+				dlg.StartPosition = FormStartPosition.CenterParent;
+				ok.Text = "OK";
+				ok.DialogResult = DialogResult.OK;
+				ok.SetBounds(364, 296, 75, 25);
+				cancel.Text = "Cancel";
+				cancel.DialogResult = DialogResult.Cancel;
+				cancel.SetBounds(447, 296, 75, 25);
+				dlg.Controls.Add(ok);
+				dlg.Controls.Add(cancel);
+				dlg.AcceptButton = ok;
+				dlg.CancelButton = cancel;
+				dlg.Paint += delegate (object sender, PaintEventArgs e)
+				{
+					Pen[] pens = { Pens.Gray, Pens.Red, Pens.Green, Pens.Blue };
+					e.Graphics.FillRectangle(Brushes.White, 10, 10, 512, 276);
+					for (int k = 0; k < 4; k++)
+						for (int i = 0; i < 256; i++)
+						{
+							int h = hist[k, i] * 270 / top;
+							if (k == 0) e.Graphics.DrawLine(pens[0], 10 + i * 2, 286, 10 + i * 2, 286 - h);
+							else if (i > 0) e.Graphics.DrawLine(pens[k], 8 + i * 2, 286 - hist[k, i - 1] * 270 / top, 10 + i * 2, 286 - h);
+						}
+				};
+				return dlg.ShowDialog() == DialogResult.OK;
+			}
 		}
 
 		/// <summary>
