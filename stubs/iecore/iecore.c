@@ -37,6 +37,7 @@ typedef struct {
 	int legacy, simplified;
 	int wand_maxfilter, wand_tolerance, wand_mode;
 	int preview_params;
+	int rotation_filter, layer;
 } View;
 
 #define V(h) ((View *)(uintptr_t)(h))
@@ -872,3 +873,29 @@ EXPORT void TImageEnViewProcEdgeDetect_ShenCastan(uint64_t h, double Ratio, doub
 /* options of the preview dialogs, kept for GetPreviewParams */
 EXPORT void TImageEnViewSetPreviewParams(uint64_t h, int32_t xparams) { V(h)->preview_params = xparams; }
 EXPORT int32_t TImageEnViewGetPreviewParams(uint64_t h) { return V(h)->preview_params; }
+
+/* ---- layers: FreeImage reads every file flattened, so a loaded view holds one layer, the
+   background (index 0), unrotated, opaque, visible, at 0,0 and as large as the image ---- */
+
+#define IS_LAYER(v, l) ((v)->dib && (l) == 0)
+
+EXPORT int32_t TImageEnViewLayersGetCount(uint64_t h) { return V(h)->dib ? 1 : 0; }
+EXPORT void TImageEnViewLayersSetCurrent(uint64_t h, int32_t val) { if (IS_LAYER(V(h), val)) V(h)->layer = val; }
+EXPORT int32_t TImageEnViewLayersGetCurrent(uint64_t h) { return V(h)->layer; }
+
+EXPORT int32_t TImageEnViewGetSet_LayersRotationFilter(uint64_t h, int32_t doset, int32_t value)
+{
+	if (doset) V(h)->rotation_filter = value;
+	return V(h)->rotation_filter;
+}
+
+/* the background layer has no rotation to apply and no border beyond the image to cut
+   (l: one layer, or -1 for all) */
+EXPORT void TImageEnViewLayersFixRotations(uint64_t h, int32_t l) { }
+EXPORT void TImageEnViewLayersFixBorders(uint64_t h, int32_t l) { }
+
+/* opacity 0..1; the background stays opaque */
+EXPORT double TImageEnViewLayersGetSetOpacity(uint64_t h, int32_t idx, int32_t doset, double val) { return IS_LAYER(V(h), idx) ? 1 : 0; }
+/* posidx 0: x, 1: y */
+EXPORT int32_t TImageEnViewLayerGetPosXY(uint64_t h, int32_t idx, int32_t posidx) { return 0; }
+EXPORT int32_t TImageEnViewLayerGetVisible(uint64_t h, int32_t idx) { return IS_LAYER(V(h), idx); }

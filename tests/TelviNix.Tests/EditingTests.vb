@@ -201,4 +201,23 @@ Public Class EditingTests
         Assert.Equal(Color.Red.ToArgb, l_Bmp.GetPixel(190, 50).ToArgb)
     End Sub
 
+    <Fact>
+    Public Sub ImageFileOpensIntoTheEditorWithItsPixels()
+        Dim l_Path As String = IO.Path.Combine(IO.Path.GetTempPath(), "editing-open.png")
+        Using l_Bmp As Bitmap = TwoColourBitmap()
+            l_Bmp.Save(l_Path, Imaging.ImageFormat.Png)
+        End Using
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As New Form
+            l_Ctl = New CtlPPPImager
+            l_Form.Controls.Add(l_Ctl)
+            l_Form.Show()
+            Assert.True(l_Ctl.LoadImageFromFile(l_Path, "", False))
+            Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(New Size(200, 100), l_Flat.Size)
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(50, 50).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(150, 50).ToArgb)
+        End Using
+    End Sub
+
 End Class
