@@ -24,16 +24,19 @@ if [ "${1:-}" = "start" ]; then
   exit $?
 fi
 if [ -z "${DISPLAY:-}" ]; then
-  Xvfb :98 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+  n=98; while [ -e /tmp/.X11-unix/X$n ] || [ -e /tmp/.X$n-lock ]; do n=$((n + 1)); done
+  Xvfb :$n -screen 0 1280x1024x24 >/dev/null 2>&1 &
   xvfb=$!
   trap 'kill $xvfb 2>/dev/null' EXIT
-  export DISPLAY=:98
+  export DISPLAY=:$n
   sleep 1
 fi
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 passed=0; failed=0; rc=0
-for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
-  out=$(mono "$runner" "$dll" -noshadow -parallel none 2>&1) || rc=1
+for proj in $(grep -o 'tests/[^"]*proj' PhotoPosPro3.slnx); do
+  dir=$(dirname "$proj"); name=$(basename "${proj%.*}")
+  dll="$dir/bin/Debug/net48/$name.dll"
+  out=$(timeout 900 mono "$runner" "$dll" -noshadow -parallel none 2>&1) || rc=1
   echo "$out" | grep -vE "^\s*$"
   sum=$(echo "$out" | grep -E "Total: [0-9]+" | tail -1)
   t=$(echo "$sum" | sed -E 's/.*Total: ([0-9]+).*/\1/'); f=$(echo "$sum" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
