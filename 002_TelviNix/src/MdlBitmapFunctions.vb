@@ -2,13 +2,17 @@ Imports System.Drawing.Imaging
 Imports BelviVex
 Public Partial Module MdlBitmapFunctions
 
+    ''' <summary>
+    ''' The values are those of the InterpolationMode the edge filters resize with (EdgeDetectFast
+    ''' casts one to the other), as the raster dialog's quality list gives them.
+    ''' </summary>
     Public Enum FilterQuality
-        LowestQuality
-        DrafQuality
-        LowQuality
-        MediumQuality
-        HighQuality
-        HighestQuality
+        LowestQuality = -1
+        DrafQuality = 5
+        LowQuality = 3
+        MediumQuality = 4
+        HighQuality = 6
+        HighestQuality = 7
     End Enum
 
     Public Enum EdgeDetectFilterAlgorithm

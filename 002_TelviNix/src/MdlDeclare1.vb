@@ -37,11 +37,14 @@ Public Module MdlDeclare1
         MiddleCentered = MiddleCenter
     End Enum
 
+    ''' <summary>
+    ''' In the order of the change-mode lists of the resize and canvas-size dialogs.
+    ''' </summary>
     Public Enum ImageSizingMode
         ModeAbsolute
-        ModeRelativPepercentage
-        Contract
         Expand
+        Contract
+        ModeRelativPepercentage
     End Enum
 
     Public Enum PPP_InnerFileCompresstionFormat

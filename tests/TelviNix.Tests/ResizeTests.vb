@@ -1,7 +1,7 @@
 Imports TelviNix
 
 ''' <summary>
-''' Resize image: the sizes the resize dialog hands back reach CtlPPPImager.ResizeActiveFrame.
+''' Resize image and canvas size, as their dialogs hand the sizes to CtlPPPImager.
 ''' </summary>
 Public Class ResizeTests
 
@@ -22,6 +22,17 @@ Public Class ResizeTests
             l_Ctl.ResizeActiveFrame(l_Props, False, False)
             Assert.Equal(40, l_Ctl.ActiveFrameWidthPx)
             Assert.Equal(20, l_Ctl.ActiveFrameHeightPx)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CanvasExpandAddsToTheBoardSize()
+        Using l_Ctl As New CtlPPPImager
+            Dim l_Bmp As New Bitmap(80, 40, Imaging.PixelFormat.Format24bppRgb)
+            Assert.True(l_Ctl.CreateNewImage(l_Bmp))
+            l_Ctl.AdjustBoardSizeAndResolution(ImageSizingMode.Expand, EnumUnitsName.Pixels, 20, 10, PPPContentAlignment.TopLeft, 0, 0, 72, False, Nothing, False, False)
+            Assert.Equal(100, l_Ctl.ActiveFrameWidthPx)
+            Assert.Equal(50, l_Ctl.ActiveFrameHeightPx)
         End Using
     End Sub
 
