@@ -55,6 +55,21 @@ Public Class ClsPPPImageHolderTests
     End Sub
 
     <Fact>
+    Public Sub Editor_NewImageSavedAsProjectOpensAgain()
+        Dim l_Path As String = IO.Path.Combine(TestDir, "new image.fpos")
+        Using l_Editor As New CtlPPPImager
+            Assert.True(l_Editor.CreateNewImage(60, 40, Color.Red, 255))
+            l_Editor.SaveProject(l_Path)
+        End Using
+        Using l_Editor As New CtlPPPImager
+            Assert.True(l_Editor.LoadImageFromFile(l_Path, "", False))
+            Assert.Equal(60, l_Editor.ActiveFrameWidthPx)
+            Assert.Equal(40, l_Editor.ActiveFrameHeightPx)
+            AssertColor(Color.Red, l_Editor.GetEntireImageFlatView.GetPixel(30, 20))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Render_ComposesLayersBottomToTop()
         Dim l_Out As Bitmap = Render(RedImageWithBlueSquare())
         Assert.Equal(40, l_Out.Width)
