@@ -125,7 +125,9 @@ Partial Public Module MdlBitmapFunctions
     ''' Runs Effect on a copy of the area the mask covers and blends the copy back through the mask
     ''' with the blend mode and opacity; without a mask, at Normal and 255, it runs on l_Bmp itself.
     ''' </summary>
-    Private Sub ApplyEffectThroughMask(ByRef l_Bmp As Bitmap, ByVal Effect As Action(Of Bitmap), ByRef l_Msk As Bitmap, ByVal Msk_X As Long, ByVal Msk_Y As Long, ByVal BlendMode As VObj_BlendMode, ByVal Opacity As Long)
+    Private Delegate Sub BitmapEffect(ByRef l_Bmp As Bitmap)
+
+    Private Sub ApplyEffectThroughMask(ByRef l_Bmp As Bitmap, ByVal Effect As BitmapEffect, ByRef l_Msk As Bitmap, ByVal Msk_X As Long, ByVal Msk_Y As Long, ByVal BlendMode As VObj_BlendMode, ByVal Opacity As Long)
         If l_Msk Is Nothing And BlendMode = VObj_BlendMode.VObj_Blend_Normal And Opacity = 255 Then
             Effect(l_Bmp)
             Exit Sub
@@ -146,7 +148,7 @@ Partial Public Module MdlBitmapFunctions
 
     Public Function Apply_ClsConvolutionFilter_ToImage(ByRef l_Bmp As Bitmap, ByRef l_ConvolutionFilter As ClsConvolutionFilter, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0&, Optional ByVal Msk_Y As Long = 0&, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255&, Optional ByVal AsbZoom As Integer = 1) As RGBLut
         Dim lFilter As ClsConvolutionFilter = l_ConvolutionFilter
-        ApplyEffectThroughMask(l_Bmp, Sub(b) lFilter.ApplyConvolutionFilterToBitmap(b), l_Msk, Msk_X, Msk_Y, BlendMode, Opacity)
+        ApplyEffectThroughMask(l_Bmp, Sub(ByRef b) lFilter.ApplyConvolutionFilterToBitmap(b), l_Msk, Msk_X, Msk_Y, BlendMode, Opacity)
         Return Nothing
     End Function
 
@@ -168,7 +170,7 @@ Partial Public Module MdlBitmapFunctions
         Dim lOpacity As Integer = CInt(LimitValue(Opacity, 0, 255))
         ' With a selection the object is drawn on a copy, and the copy goes back through the
         ' selection at full strength.
-        ApplyEffectThroughMask(l_Pic, Sub(b)
+        ApplyEffectThroughMask(l_Pic, Sub(ByRef b)
                                           Dim lBitBltFX As New ClassBitmapFunctions1
                                           lBitBltFX.PosAlphaMaskBlt24_WithZoom(b, b, lOverlayBmp, lOverlayMsk, CShort(OverlayX + lOffX), CShort(OverlayY + lOffY), CShort(lOverlayBmp.Width), CShort(lOverlayBmp.Height), 0, 0, 0, 0, lBlendMode, 0, 0, lOpacity, 0)
                                       End Sub, l_Msk, Msk_X, Msk_Y, VObj_BlendMode.VObj_Blend_Normal, 255)
@@ -183,7 +185,7 @@ Partial Public Module MdlBitmapFunctions
     Public Sub ApplyBumpMapEffect(ByRef l_Pic As Bitmap, ByVal Level As Double, ByVal Angle As Double, ByVal Light As Double, ByVal Quality As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
         Dim lx As Double = Math.Cos(Angle * Math.PI / 180) * Level * Light / 128
         Dim ly As Double = Math.Sin(Angle * Math.PI / 180) * Level * Light / 128
-        ApplyEffectThroughMask(l_Pic, Sub(b)
+        ApplyEffectThroughMask(l_Pic, Sub(ByRef b)
                                           Dim lHeight As New Bitmap(b)
                                           If Quality > 0 Then BlurGaussianFast(Quality * 2 + 1, lHeight)
                                           Dim lRelief(,) As Byte = GetBitmapLuminance(lHeight)
@@ -212,7 +214,7 @@ Partial Public Module MdlBitmapFunctions
     ''' Edges (-100..100) softens (or hardens) their rims. The pattern is the same on every run.
     ''' </summary>
     Public Sub ApplyMagicalEffect(ByRef l_Pic As Bitmap, ByVal l_Style As Cls2010Styles, ByVal Level As Double, ByVal Light As Double, ByVal Intensity As Double, ByVal LowTH As Double, ByVal HighTH As Double, ByVal Edges As Double, ByVal EffectIndex As Integer, Optional ByRef l_Msk As Bitmap = Nothing, Optional ByVal Msk_X As Long = 0, Optional ByVal Msk_Y As Long = 0, Optional ByVal BlendMode As VObj_BlendMode = VObj_BlendMode.VObj_Blend_Normal, Optional ByVal Opacity As Long = 255, Optional ByVal AsbZoom As Integer = 1)
-        ApplyEffectThroughMask(l_Pic, Sub(b)
+        ApplyEffectThroughMask(l_Pic, Sub(ByRef b)
                                           Dim W As Integer = b.Width, H As Integer = b.Height
                                           Dim lum(,) As Byte = GetBitmapLuminance(b)
                                           Dim lFill As New Bitmap(W, H, PixelFormat.Format24bppRgb)

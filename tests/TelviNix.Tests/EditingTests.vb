@@ -192,6 +192,37 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub CustomConvolutionFilterBlursTheColourEdge()
+        Dim l_Bmp As Bitmap = TwoColourBitmap()
+        Using l_Ctl As New CtlPPPImager
+            l_Ctl.ApplyRasterAction(l_Bmp, Nothing, 0, 0, CtlPPPImager.RasterActionType.PPPCustomConvlutionFilter, VObj_BlendMode.VObj_Blend_Normal, 255, False, 0, 0, 0, 0, 0, 0, New ClsConvolutionFilter("", 3, 3, 1, 9, 0, 1))
+        End Using
+        Dim l_Edge As Color = l_Bmp.GetPixel(100, 50)
+        Assert.True(l_Edge.R > 0 And l_Edge.B > 0)
+        Assert.Equal(Color.Red.ToArgb, l_Bmp.GetPixel(50, 50).ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub MagicalSparklesStayInsideTheSelectionMask()
+        Dim l_Bmp As Bitmap = TwoColourBitmap()
+        Dim l_Msk As New Bitmap(200, 100, Imaging.PixelFormat.Format24bppRgb)
+        Using g As Graphics = Graphics.FromImage(l_Msk)
+            g.FillRectangle(Brushes.White, 0, 0, 100, 100)
+        End Using
+        Using l_Ctl As New CtlPPPImager
+            l_Ctl.ApplyRasterAction(l_Bmp, l_Msk, 0, 0, CtlPPPImager.RasterActionType.Magical_Sparkels, VObj_BlendMode.VObj_Blend_Normal, 255, False, 200, 0, 10, 0, 255, 0)
+        End Using
+        Dim l_Changed(1) As Integer
+        For y As Integer = 0 To 99
+            For x As Integer = 0 To 199
+                If l_Bmp.GetPixel(x, y).ToArgb <> IIf(x < 100, Color.Red, Color.Blue).ToArgb Then l_Changed(x \ 100) += 1
+            Next
+        Next
+        Assert.True(l_Changed(0) > 0)
+        Assert.Equal(0, l_Changed(1))
+    End Sub
+
+    <Fact>
     Public Sub OffsetTransformShiftsThePictureRoundByHalfItsWidth()
         Dim l_Bmp As Bitmap = TwoColourBitmap()
         Using l_Ctl As New CtlPPPImager
