@@ -178,15 +178,16 @@ Partial Public Class CtlPPPImager
 
     Public Sub ExplictClearMemory()
         ' The shared clone and recovery brush sources are released only when they point at this
-        ' control; sources held by other instances are left alone.
+        ' control; sources held by other instances are left alone. The reference is cleared before
+        ' the dispose, which raises Disposed and so comes back here.
         If MdlMain.Glbl_CloneBrushSrc.SrcImg Is Me Then
-            MdlMain.Glbl_CloneBrushSrc.SrcImg.Dispose()
             MdlMain.Glbl_CloneBrushSrc.SrcImg = Nothing
+            Me.Dispose()
         End If
 
         If MdlMain.Glbl_RecoveryBrushSrc.SrcImg Is Me Then
-            MdlMain.Glbl_RecoveryBrushSrc.SrcImg.Dispose()
             MdlMain.Glbl_RecoveryBrushSrc.SrcImg = Nothing
+            Me.Dispose()
         End If
 
         ' Each buffer is set to Nothing after Dispose, so a second call skips it.

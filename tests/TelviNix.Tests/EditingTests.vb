@@ -164,6 +164,21 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub CloneBrushCopiesFromTheRightClickedSourceAndTheEditorClosesAfterwards()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            Dim l_Brush As New ClsPaintBrush
+            l_Brush.CreateVShape(30, 30, 1, 100, 0, 100, 100, 1, 2, 0, "0", Nothing, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
+            l_Brush.RenderObjectToInnerBuffers(0, True, Nothing, False, False)
+            AddHandler l_Ctl.CloneBrushNeeded, Sub(ByRef pBrush As ClsPaintBrush) pBrush = l_Brush
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolCloneBrush
+            Click(l_Ctl, MouseButtons.Right, 150, 50)
+            Drag(l_Ctl, 30, 50, 50, 50)
+            Assert.Equal(Color.Blue.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(40, 50).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NoviceBrightnessThumbBrightensTheImage()
         Dim l_Ctl As CtlPPPImager = Nothing
         Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
