@@ -164,6 +164,21 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub CloneBrushCopiesFromTheRightClickedSourceAndTheEditorClosesAfterwards()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            Dim l_Brush As New ClsPaintBrush
+            l_Brush.CreateVShape(30, 30, 1, 100, 0, 100, 100, 1, 2, 0, "0", Nothing, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
+            l_Brush.RenderObjectToInnerBuffers(0, True, Nothing, False, False)
+            AddHandler l_Ctl.CloneBrushNeeded, Sub(ByRef pBrush As ClsPaintBrush) pBrush = l_Brush
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolCloneBrush
+            Click(l_Ctl, MouseButtons.Right, 150, 50)
+            Drag(l_Ctl, 30, 50, 50, 50)
+            Assert.Equal(Color.Blue.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(40, 50).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub NoviceBrightnessThumbBrightensTheImage()
         Dim l_Ctl As CtlPPPImager = Nothing
         Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
@@ -189,6 +204,37 @@ Public Class EditingTests
             Assert.Equal(Color.FromArgb(120, 80, 40).ToArgb, l_Flat.GetPixel(2, 50).ToArgb)
             Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(50, 50).ToArgb)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub CustomConvolutionFilterBlursTheColourEdge()
+        Dim l_Bmp As Bitmap = TwoColourBitmap()
+        Using l_Ctl As New CtlPPPImager
+            l_Ctl.ApplyRasterAction(l_Bmp, Nothing, 0, 0, CtlPPPImager.RasterActionType.PPPCustomConvlutionFilter, VObj_BlendMode.VObj_Blend_Normal, 255, False, 0, 0, 0, 0, 0, 0, New ClsConvolutionFilter("", 3, 3, 1, 9, 0, 1))
+        End Using
+        Dim l_Edge As Color = l_Bmp.GetPixel(100, 50)
+        Assert.True(l_Edge.R > 0 And l_Edge.B > 0)
+        Assert.Equal(Color.Red.ToArgb, l_Bmp.GetPixel(50, 50).ToArgb)
+    End Sub
+
+    <Fact>
+    Public Sub MagicalSparklesStayInsideTheSelectionMask()
+        Dim l_Bmp As Bitmap = TwoColourBitmap()
+        Dim l_Msk As New Bitmap(200, 100, Imaging.PixelFormat.Format24bppRgb)
+        Using g As Graphics = Graphics.FromImage(l_Msk)
+            g.FillRectangle(Brushes.White, 0, 0, 100, 100)
+        End Using
+        Using l_Ctl As New CtlPPPImager
+            l_Ctl.ApplyRasterAction(l_Bmp, l_Msk, 0, 0, CtlPPPImager.RasterActionType.Magical_Sparkels, VObj_BlendMode.VObj_Blend_Normal, 255, False, 200, 0, 10, 0, 255, 0)
+        End Using
+        Dim l_Changed(1) As Integer
+        For y As Integer = 0 To 99
+            For x As Integer = 0 To 199
+                If l_Bmp.GetPixel(x, y).ToArgb <> IIf(x < 100, Color.Red, Color.Blue).ToArgb Then l_Changed(x \ 100) += 1
+            Next
+        Next
+        Assert.True(l_Changed(0) > 0)
+        Assert.Equal(0, l_Changed(1))
     End Sub
 
     <Fact>
