@@ -7,8 +7,8 @@ Imports TelviNix
 Public Class FrmMain
 
     ' The tool settings each new FrmImage copies into its canvas on Load. They start as a fresh
-    ' CtlPPPImager has them, and the Tools menu changes the current tool.
-    Private ToolDefaults As New CtlPPPImager
+    ' CtlPPPImager has them once loaded, and the Tools menu changes the current tool.
+    Private ToolDefaults As CtlPPPImager = LoadedCtlPPPImager()
     Public ViewUnits As EnumUnitsName = ToolDefaults.Units
     Public CurrentMainWorkingTool As CtlPPPImager.EditingToolType = ToolDefaults.ActiveEditingTool
     Public CurrentMainWorkingToolExtraInterface As CtlPPPImager.ExtraVObjectInterfaceType = ToolDefaults.ToolMoveRotateResizeTool_ExtraInterface
@@ -49,6 +49,16 @@ Public Class FrmMain
 
     ' The ads library's rotator; its site is shared by every instance.
     Private PPPRotator As New PosMessageLib.NET.ClsRotator
+
+    ''' <summary>
+    ''' A CtlPPPImager sets some tool defaults (the sampler size among them) in its Load, which
+    ''' creating the control runs without showing it.
+    ''' </summary>
+    Private Shared Function LoadedCtlPPPImager() As CtlPPPImager
+        Dim l_Ctl As New CtlPPPImager
+        l_Ctl.CreateControl()
+        Return l_Ctl
+    End Function
 
     ''' <summary>
     ''' Called once by FrmStartup while the welcome screen shows. Sets the globals, then shows the
