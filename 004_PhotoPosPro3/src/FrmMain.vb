@@ -70,6 +70,7 @@ Public Class FrmMain
     Public Sub StartUpPPPEditor(ByRef l_FrmWelcome As FrmWelcomeScreen, Optional ByVal l_FilesToOpen As IEnumerable(Of String) = Nothing)
         FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Temp")
         AppInterfaceType = AppInterfacesType.MDIForms
+        AddHandler Application.Idle, AddressOf Application_Idle
         AppBrandName = Application.ProductName
         Text = AppBrandName
         Icon = My.Resources.MainFormIcon
@@ -138,6 +139,18 @@ Public Class FrmMain
             PPPRotator.ShowAutoAdOrMessage(AppBrandName, FirstCall_On_AppLoad:=True, SoftwareVersion:=CallerAppVersion())
         End If
         If GetSetting(AppGlobalRegEntryKey, "Vars", "ShowTipsOnStartup", "1") = "1" Then FrmTipOfTheDay.ShowTips(l_Owner)
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a dialog that ends its ShowDialog with Hide, as most dialogs here do, leaves the
+    ''' other windows disabled; they are enabled again once no modal dialog shows.
+    ''' </summary>
+    Private Sub Application_Idle(sender As Object, e As EventArgs)
+        Dim l_Forms() As Form = Application.OpenForms.Cast(Of Form).ToArray
+        If l_Forms.Any(Function(f) f.Modal AndAlso f.Visible) Then Exit Sub
+        For Each l_Frm As Form In l_Forms
+            If Not l_Frm.Enabled Then l_Frm.Enabled = True
+        Next
     End Sub
 
     ''' <summary>
