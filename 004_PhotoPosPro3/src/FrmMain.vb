@@ -220,23 +220,22 @@ Public Class FrmMain
         MenuLayer.DropDownItems.Add("&New Layer...", Nothing, OnImage(Sub(c) c.CreateNewLayer(ForeStyle:=Nothing)))
         MenuLayer.DropDownItems.Add("New Alpha &Mask...", Nothing, OnImage(Sub(c) c.CreateNewMask()))
         MenuLayer.DropDownItems.Add("Layer &Info...", Nothing, OnImage(Sub(c) c.EditActiveLayerInfo()))
-        AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(c, v) c.ApplyVectorialActionViaUserInterface(v))
+        AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(v) WithImage(Sub(c) c.ApplyVectorialActionViaUserInterface(v)))
 
         MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))
         MenuSelect.DropDownItems.Add("&None", Nothing, OnImage(Sub(c) c.SelectNoneArea()))
         MenuSelect.DropDownItems.Add("&Invert", Nothing, OnImage(Sub(c) c.SelectionInvert()))
-        AddEnumItems(MenuSelect.DropDownItems.Add("&Modify"), GetType(SelecionCommandInterfaceType), Sub(c, v) c.RunSelectionCommandViaUserInterface(v))
+        AddEnumItems(MenuSelect.DropDownItems.Add("&Modify"), GetType(SelecionCommandInterfaceType), Sub(v) WithImage(Sub(c) c.RunSelectionCommandViaUserInterface(v)))
 
-        AddEnumItems(MenuEffects, GetType(CtlPPPImager.RasterActionType), Sub(c, v) c.ApplyRasterActionViaUserInterface(v))
+        AddEnumItems(MenuEffects, GetType(CtlPPPImager.RasterActionType), Sub(v) WithImage(Sub(c) c.ApplyRasterActionViaUserInterface(v)))
 
-        For Each l_Tool As CtlPPPImager.EditingToolType In [Enum].GetValues(GetType(CtlPPPImager.EditingToolType))
-            Dim l_ThisTool As CtlPPPImager.EditingToolType = l_Tool
-            MenuTools.DropDownItems.Add(l_Tool.ToString, Nothing, Sub() SetWorkingTool(l_ThisTool))
-        Next
+        AddEnumItems(MenuTools, GetType(CtlPPPImager.EditingToolType), Sub(v) SetWorkingTool(v))
         MenuTools.DropDownItems.Add("Brush &Dynamics...", Nothing, OnImage(Sub(c) Call New FrmBrushDynamics().EditDynaicPropertiesSet(c.BrushVObj)))
 
         MenuView.DropDownItems.Add("&Panels", Nothing, Sub() TabControlPanels.Visible = Not TabControlPanels.Visible)
         MenuView.DropDownItems.Add("&Home Screen", Nothing, AddressOf MenuHomeScreen_Click)
+        MenuView.DropDownItems.Add("Software T&heme...", Nothing, Sub() FrmSelectSoftwareTheme.SelectStyle(Me))
+        MenuView.DropDownItems.Add("&Novice Interface", Nothing, AddressOf MenuNoviceInterface_Click)
         MenuView.DropDownItems.Add("&Tip of the Day", Nothing, Sub() FrmTipOfTheDay.ShowTips(Me))
         MenuView.DropDownItems.Add("&Log", Nothing, AddressOf MenuLog_Click)
 
@@ -256,22 +255,25 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' Wraps an action on the active canvas as a click handler.
+    ''' Runs l_Action on the active canvas; nothing happens while no image is open.
     ''' </summary>
+    Private Sub WithImage(ByVal l_Action As Action(Of CtlPPPImager))
+        If ActiveCtlPPPImage IsNot Nothing Then l_Action(ActiveCtlPPPImage)
+    End Sub
+
     Private Function OnImage(ByVal l_Action As Action(Of CtlPPPImager)) As EventHandler
-        Return Sub(sender, e)
-                   If ActiveCtlPPPImage IsNot Nothing Then l_Action(ActiveCtlPPPImage)
-               End Sub
+        Return Sub(sender, e) WithImage(l_Action)
     End Function
 
     ''' <summary>
-    ''' One item per value of the enum l_EnumType under l_Menu; a click runs l_Action on the active
-    ''' canvas with that value.
+    ''' One item per value of the enum l_EnumType under l_Menu, named as declared; a value with a
+    ''' later alias is listed once. A click passes the value to l_Click.
     ''' </summary>
-    Private Sub AddEnumItems(ByVal l_Menu As ToolStripMenuItem, ByVal l_EnumType As Type, ByVal l_Action As Action(Of CtlPPPImager, Object))
-        For Each l_Value As Object In [Enum].GetValues(l_EnumType)
-            Dim l_ThisValue As Object = l_Value
-            l_Menu.DropDownItems.Add(l_Value.ToString, Nothing, OnImage(Sub(c) l_Action(c, l_ThisValue)))
+    Private Sub AddEnumItems(ByVal l_Menu As ToolStripMenuItem, ByVal l_EnumType As Type, ByVal l_Click As Action(Of Object))
+        Dim l_Listed As New HashSet(Of Object)
+        For Each l_Field As Reflection.FieldInfo In l_EnumType.GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static)
+            Dim l_Value As Object = l_Field.GetValue(Nothing)
+            If l_Listed.Add(l_Value) Then l_Menu.DropDownItems.Add(l_Field.Name, Nothing, Sub() l_Click(l_Value))
         Next
     End Sub
 
@@ -409,15 +411,34 @@ Public Class FrmMain
     ''' </summary>
     Public Function EndProgram() As Boolean
         If l_ProgramEnding Then Return True
-        For Each l_Frm As Form In MdiChildren
-            l_Frm.Close()
-            If Not l_Frm.IsDisposed Then Return False
-        Next
+        If Not CloseAllImages() Then Return False
         l_ProgramEnding = True
         SaveFormSizeAndLocation(Me)
         Application.Exit()
         Return True
     End Function
+
+    ''' <summary>
+    ''' Closes every image; each asks to save its changes. False when the user cancelled one.
+    ''' </summary>
+    Private Function CloseAllImages() As Boolean
+        For Each l_Frm As Form In MdiChildren
+            l_Frm.Close()
+            If Not l_Frm.IsDisposed Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Switches to the novice window, which opens the active image's file when it has one.
+    ''' </summary>
+    Private Sub MenuNoviceInterface_Click(sender As Object, e As EventArgs)
+        Dim l_FilePath As String = If(ActiveCtlPPPImage Is Nothing, "", ActiveCtlPPPImage.InEditFilePath)
+        If Not CloseAllImages() Then Exit Sub
+        Hide()
+        PPPNoviceEditorFrm.Show()
+        If l_FilePath <> "" Then PPPNoviceEditorFrm.OpenImageFile(l_FilePath)
+    End Sub
 
     Private Sub FrmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         e.Cancel = Not EndProgram()
