@@ -230,7 +230,7 @@ Public Class FrmMain
         AddEnumItems(MenuEffects, GetType(CtlPPPImager.RasterActionType), Sub(v) WithImage(Sub(c) c.ApplyRasterActionViaUserInterface(v)))
 
         AddEnumItems(MenuTools, GetType(CtlPPPImager.EditingToolType), Sub(v) SetWorkingTool(v))
-        MenuTools.DropDownItems.Add("Brush &Dynamics...", Nothing, OnImage(Sub(c) Call New FrmBrushDynamics().EditDynaicPropertiesSet(c.BrushVObj)))
+        MenuTools.DropDownItems.Add("Brush &Dynamics...", Nothing, Sub() Call New FrmBrushDynamics().EditDynaicPropertiesSet(PaintBrush))
 
         MenuView.DropDownItems.Add("&Panels", Nothing, Sub() TabControlPanels.Visible = Not TabControlPanels.Visible)
         MenuView.DropDownItems.Add("&Home Screen", Nothing, AddressOf MenuHomeScreen_Click)
@@ -294,6 +294,16 @@ Public Class FrmMain
         l_Frm.NewImageNeverSaved = l_NeverSaved
         l_Frm.AutoFitImageAfterLoad = True
         AddHandler l_Frm.CtlPPPImager1.PremiumFeatureRequested, AddressOf CtlPPPImager_PremiumFeatureRequested
+        With l_Frm.CtlPPPImager1
+            AddHandler .ForePaintBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .BackPaintBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .EraserBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .CloneBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .RecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .MagicRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .FacialRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .RefineRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+        End With
         l_Frm.Show()
         If l_Fill(l_Frm.CtlPPPImager1) Then
             ChiledFormActivated()
@@ -386,6 +396,27 @@ Public Class FrmMain
             ActiveCtlPPPImage = Nothing
             ChiledFormActivated()
         End If
+    End Sub
+
+    ''' <summary>
+    ''' The one brush the canvases paint, erase, clone and recover with (made as the novice window
+    ''' makes its brushes); Brush Dynamics edits it.
+    ''' </summary>
+    Private ReadOnly Property PaintBrush As ClsPaintBrush
+        Get
+            If l_PaintBrush Is Nothing Then
+                l_PaintBrush = New ClsPaintBrush
+                l_PaintBrush.CreateVShape(30, 30, 1, 100, 10, 100, 100, 1, 2, 0, 3, Nothing, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
+                l_PaintBrush.Tag1 = "VectorialShapeBrush"
+                l_PaintBrush.RenderObjectToInnerBuffers(0, True, Nothing, False, False)
+            End If
+            Return l_PaintBrush
+        End Get
+    End Property
+    Private l_PaintBrush As ClsPaintBrush
+
+    Private Sub CtlPPPImager_BrushNeeded(ByRef pBrush As ClsPaintBrush)
+        pBrush = PaintBrush
     End Sub
 
     ''' <summary>
