@@ -285,7 +285,7 @@ Public Class FrmMain
     ''' <summary>
     ''' A new FrmImage child of this window, whose canvas l_Fill loads or creates the image. Setting
     ''' MdiParent hooks it (FrmImage.HookToParent), so its Load copies this window's tool settings.
-    ''' Returns Nothing, and closes the form again, when l_Fill fails.
+    ''' Returns Nothing, and disposes of the form again, when l_Fill fails.
     ''' </summary>
     Private Function NewImageForm(ByVal l_Title As String, ByVal l_NeverSaved As Boolean, ByVal l_Fill As Func(Of CtlPPPImager, Boolean)) As FrmImage
         Dim l_Frm As New FrmImage
@@ -309,7 +309,7 @@ Public Class FrmMain
             ChiledFormActivated()
             Return l_Frm
         End If
-        l_Frm.Close()
+        l_Frm.Dispose()
         Return Nothing
     End Function
 
@@ -539,10 +539,20 @@ Public Class FrmMain
         Call New FrmFullScreenPreview().FullScreenPreview(l_Images, ActiveMdiChild)
     End Sub
 
+    ''' <summary>
+    ''' The batch resize panel in a window of its own; its host gives it the add, remove and execute
+    ''' buttons and tells the user when the free version's file limit is reached.
+    ''' </summary>
     Private Sub MenuBatchResize_Click(sender As Object, e As EventArgs)
-        Dim l_Frm As New Form With {.Text = "Batch Resize", .Size = New Size(920, 640), .Icon = Icon}
+        Dim l_Frm As New Form With {.Text = "Batch Resize", .Size = New Size(940, 700), .Icon = Icon}
         Dim l_Batch As New SolmeBexBasicBatch With {.Dock = DockStyle.Fill}
+        Dim l_Bar As New ToolStrip
+        l_Bar.Items.Add("Add Files to List", Nothing, Sub() l_Batch.AddFilesToBatch())
+        l_Bar.Items.Add("Remove Selected Files", Nothing, Sub() l_Batch.RemoveImageFilesFromList())
+        l_Bar.Items.Add("Execute", Nothing, Sub() l_Batch.ExecuteBatchScript())
+        AddHandler l_Batch.FreeVersionLimitationReached, Sub(l_Max) MsgBox(Replace("The free version you are using supports batch resizing of up to ~ files at a time.", "~", l_Max))
         l_Frm.Controls.Add(l_Batch)
+        l_Frm.Controls.Add(l_Bar)
         l_Frm.Show(Me)
         l_Batch.InitControl(SolmeBexBasicBatch.SimpleBatchAction.BatchResize)
     End Sub
