@@ -143,11 +143,16 @@ Public Class FrmMain
 
     ''' <summary>
     ''' Under Mono a dialog that ends its ShowDialog with Hide, as most dialogs here do, leaves the
-    ''' other windows disabled; they are enabled again once no modal dialog shows.
+    ''' windows it disabled so: with no dialog left they are all enabled again, and otherwise the
+    ''' dialog opened last.
     ''' </summary>
     Private Sub Application_Idle(sender As Object, e As EventArgs)
         Dim l_Forms() As Form = Application.OpenForms.Cast(Of Form).ToArray
-        If l_Forms.Any(Function(f) f.Modal AndAlso f.Visible) Then Exit Sub
+        Dim l_Dialogs() As Form = l_Forms.Where(Function(f) f.Modal AndAlso f.Visible).ToArray
+        If l_Dialogs.Length > 0 Then
+            If Not l_Dialogs.Any(Function(f) f.Enabled) Then l_Dialogs.Last.Enabled = True
+            Exit Sub
+        End If
         For Each l_Frm As Form In l_Forms
             If Not l_Frm.Enabled Then l_Frm.Enabled = True
         Next
