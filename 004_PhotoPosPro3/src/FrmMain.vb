@@ -54,8 +54,8 @@ Public Class FrmMain
     ''' Called once by FrmStartup while the welcome screen shows. Sets the globals, then shows the
     ''' Pro window or the novice one as NovicProInterfaceType says, and opens the files named on
     ''' the command line (or l_FilesToOpen when given). The server's variables and login are read
-    ''' first (ConnectToServer); when the server answered, the free edition's ad and the tip of the
-    ''' day follow once the window is up.
+    ''' first (ConnectToServer); when the server answered, the tip of the day and the free
+    ''' edition's ad follow once the window is up.
     ''' </summary>
     Public Sub StartUpPPPEditor(ByRef l_FrmWelcome As FrmWelcomeScreen, Optional ByVal l_FilesToOpen As IEnumerable(Of String) = Nothing)
         FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Temp")
@@ -91,7 +91,7 @@ Public Class FrmMain
         End If
         If Glbl_ServerConnectionEstablidhed Then
             Dim l_Owner As Form = If(NovicProInterfaceType = AppTypeNoviceProInterface.Novice, CType(PPPNoviceEditorFrm, Form), Me)
-            l_Owner.BeginInvoke(New MethodInvoker(Sub() ShowStartUpAdAndTip(l_Owner)))
+            l_Owner.BeginInvoke(New MethodInvoker(Sub() ShowStartUpTipAndAd(l_Owner)))
         End If
         If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 100
     End Sub
@@ -120,14 +120,15 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' The free edition gets the server's message or ad; the tip of the day follows unless the
-    ''' user turned it off.
+    ''' The tip of the day unless the user turned it off, then, in the free edition, the server's
+    ''' message or ad. The tip goes first and the ad's own dialog opens once the tip is closed:
+    ''' under Mono a dialog opened over another dialog leaves that one disabled.
     ''' </summary>
-    Private Sub ShowStartUpAdAndTip(ByVal l_Owner As Form)
+    Private Sub ShowStartUpTipAndAd(ByVal l_Owner As Form)
+        If GetSetting(AppGlobalRegEntryKey, "Vars", "ShowTipsOnStartup", "1") = "1" Then FrmTipOfTheDay.ShowTips(l_Owner)
         If SoftwareVersionType = PhotoPosProVersionType.Free_Version Then
             PPPRotator.ShowAutoAdOrMessage(AppBrandName, FirstCall_On_AppLoad:=True, SoftwareVersion:=CallerAppVersion())
         End If
-        If GetSetting(AppGlobalRegEntryKey, "Vars", "ShowTipsOnStartup", "1") = "1" Then FrmTipOfTheDay.ShowTips(l_Owner)
     End Sub
 
     ''' <summary>

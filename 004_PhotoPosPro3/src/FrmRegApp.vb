@@ -35,7 +35,7 @@ Public Class FrmRegApp
         If Mid(RegMsg, 1, 6) = "REG_OK" Then
             SaveSetting(AppGlobalRegEntryKey, "Vars", "rkval", Mid(RegMsg, 7))
             MsgBox("Your premium subscription is set - Thank you!")
-            Me.Hide()
+            Me.Close()
         Else
             MsgBox(RegMsg)
         End If
@@ -44,14 +44,14 @@ Public Class FrmRegApp
 
     Private Sub BtnCancel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
 
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
     Private Sub BtnBuyNow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuyNow.Click
 
         Call Process.Start(ProductBuyNowDirectURL.LinkURL & "&Param1=FrmRegApp_BtnBuyNow")
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
@@ -61,14 +61,14 @@ Public Class FrmRegApp
 
             SaveSetting(AppGlobalRegEntryKey, "Vars", "InitFreePremiumTrial", "1")
             MsgBox("Your premium subscription " & FreeTrialDays & " free days trial is set - Thank you!")
-            Me.Hide()
+            Me.Close()
 
         Else
 
             MsgBox("We thank you for trying out the premium subscription." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "The free premium subscription trial can be set only once for each computer (a premium subscription was already activated on this computer). If you need another trial period for testing out please contact us - Attach the related Registration ID and we will be happy to give you additional free premium subscription trial period" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Registration ID: " & TxtMacAddr.Text)
 
             Call Process.Start(ProductBuyNowURL.LinkURL)
-            Me.Hide()
+            Me.Close()
 
         End If
 
