@@ -35,6 +35,7 @@ typedef struct {
 	IERGB background;
 	int legacy, simplified;
 	int wand_maxfilter, wand_tolerance, wand_mode;
+	int rotation_filter;
 } View;
 
 #define V(h) ((View *)(uintptr_t)(h))
@@ -130,6 +131,21 @@ EXPORT void TImageEnViewContainerDestroy(uint64_t h)
 	if (v->info) FreeImage_Unload(v->info);
 	free(v);
 }
+
+/* layers: a loaded file is one layer at 0,0, fully opaque and visible, with nothing to fix */
+EXPORT int32_t TImageEnViewGetSet_LayersRotationFilter(uint64_t h, int32_t doset, int32_t value)
+{
+	if (doset) V(h)->rotation_filter = value;
+	return V(h)->rotation_filter;
+}
+EXPORT int32_t TImageEnViewLayersGetCount(uint64_t h) { return V(h)->dib ? 1 : 0; }
+EXPORT int32_t TImageEnViewLayersGetCurrent(uint64_t h) { return 0; }
+EXPORT void TImageEnViewLayersSetCurrent(uint64_t h, int32_t val) { }
+EXPORT void TImageEnViewLayersFixRotations(uint64_t h, int32_t l) { }
+EXPORT void TImageEnViewLayersFixBorders(uint64_t h, int32_t l) { }
+EXPORT double TImageEnViewLayersGetSetOpacity(uint64_t h, int32_t idx, int32_t doset, double val) { return 1.0; }
+EXPORT int32_t TImageEnViewLayerGetPosXY(uint64_t h, int32_t idx, int32_t posidx) { return 0; }
+EXPORT int32_t TImageEnViewLayerGetVisible(uint64_t h, int32_t idx) { return 1; }
 
 EXPORT void TImageEnViewSetLegacyBitmap(uint64_t h, int32_t val) { V(h)->legacy = val; }
 EXPORT void TImageEnViewIOSetSimplifiedParamsDialogs(uint64_t h, int32_t val) { V(h)->simplified = val; }
