@@ -377,7 +377,8 @@ Partial Public Class CtlPPPImager
             L_PicImgV_Top = ((Me.Height - 0 - RulersHeight) / 2) - (L_PicImgV_He / 2) - 1
         End If
 
-        Dim PicImgVImg As New Bitmap(L_PicImgV_Wi, L_PicImgV_He, Imaging.PixelFormat.Format24bppRgb)
+        ' 32-bit: Mono's PictureBox draws a 24-bit image as its blank back colour.
+        Dim PicImgVImg As New Bitmap(L_PicImgV_Wi, L_PicImgV_He, Imaging.PixelFormat.Format32bppArgb)
         ' The old bitmap is disposed before it is replaced.
         If Not PicImgV.Image Is Nothing Then PicImgV.Image.Dispose()
         PicImgV.Image = Nothing
