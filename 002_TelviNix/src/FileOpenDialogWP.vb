@@ -22,10 +22,11 @@ Public Class FileOpenDialogWP
 #Region "Dialog Settings"
 
     ''' <summary>
-    ''' Cancelling the close keeps the form alive for reuse; hiding it still ends the pending
-    ''' ShowDialog, so the X button acts as a cancel.
+    ''' Cancelling the close keeps the form alive for reuse. Shown modally it closes, which ends
+    ''' ShowDialog and keeps it too (hiding a modal form leaves Mono's owner windows disabled).
     ''' </summary>
     Private Sub FileOpenDialogWP_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        If Me.Modal Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub
@@ -74,10 +75,10 @@ Public Class FileOpenDialogWP
     End Function
 
     ''' <summary>
-    ''' Hiding with SelectedFilesList still Nothing makes OpenImageFileDialog return Nothing.
+    ''' Closing with SelectedFilesList still Nothing makes OpenImageFileDialog return Nothing.
     ''' </summary>
     Private Sub CtlPreviewDialog1_CancelOpen() Handles CtlPreviewDialog1.CancelOpen
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -219,12 +220,12 @@ Public Class FileOpenDialogWP
     End Function
 
     ''' <summary>
-    ''' The paths are stored before hiding, since hiding is what returns control to
+    ''' The paths are stored before closing, since closing is what returns control to
     ''' OpenImageFileDialog.
     ''' </summary>
     Private Sub CtlPreviewDialog1_OpenFiles(ByVal FilesList() As String) Handles CtlPreviewDialog1.OpenFiles
         SelectedFilesList = FilesList
-        Me.Hide()
+        Me.Close()
     End Sub
 
 

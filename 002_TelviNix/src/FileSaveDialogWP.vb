@@ -14,9 +14,10 @@ Public Class FileSaveDialogWP
     End Sub
     ''' <summary>
     ''' Closing is cancelled and the form is only hidden, so the same instance and its preview
-    ''' control can be shown again. Hiding ends ShowDialog.
+    ''' control can be shown again. Shown modally it closes, which ends ShowDialog and keeps it too.
     ''' </summary>
     Private Sub FileOpenDialogWP_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        If Me.Modal Then Exit Sub
         e.Cancel = True
         Me.Hide()
     End Sub
@@ -71,7 +72,7 @@ Public Class FileSaveDialogWP
     End Function
 
     Private Sub CtlPreviewDialog1_CancelOpen() Handles CtlPreviewDialog1.CancelOpen
-        Me.Hide()
+        Me.Close()
     End Sub
 
     ''' <summary>
@@ -248,7 +249,7 @@ Public Class FileSaveDialogWP
     ''' handler finishes.
     ''' </summary>
     Private Sub CtlPreviewDialog1_SaveFile(ByVal FilePath As String) Handles CtlPreviewDialog1.SaveFile
-        Me.Hide()
+        Me.Close()
         SelectedFile = FilePath
     End Sub
 
