@@ -1,0 +1,150 @@
+Imports System.Reflection
+Imports TelviNix
+
+''' <summary>
+''' The novice interface's jobs as its toolbar runs them: open a picture made here, act on it,
+''' save, and read the written file back.
+''' </summary>
+Public Class FileJobsTests
+
+    ''' <summary>A file of four colour blocks: red, blue over lime, yellow.</summary>
+    Friend Shared Function BlocksFile(Optional ByVal l_Wi As Integer = 200, Optional ByVal l_He As Integer = 150, Optional ByVal l_Ext As String = ".png") As String
+        Dim l_Path As String = Path.Combine(Path.GetTempPath(), "novjob_" & Guid.NewGuid().ToString("N") & l_Ext)
+        Using l_Bmp As New Bitmap(l_Wi, l_He, Imaging.PixelFormat.Format24bppRgb)
+            Using g As Graphics = Graphics.FromImage(l_Bmp)
+                g.FillRectangle(Brushes.Red, 0, 0, l_Wi \ 2, l_He \ 2)
+                g.FillRectangle(Brushes.Blue, l_Wi \ 2, 0, l_Wi - l_Wi \ 2, l_He \ 2)
+                g.FillRectangle(Brushes.Lime, 0, l_He \ 2, l_Wi \ 2, l_He - l_He \ 2)
+                g.FillRectangle(Brushes.Yellow, l_Wi \ 2, l_He \ 2, l_Wi - l_Wi \ 2, l_He - l_He \ 2)
+            End Using
+            l_Bmp.Save(l_Path, Imaging.ImageFormat.Png)
+        End Using
+        Return l_Path
+    End Function
+
+    ''' <summary>The novice panel on a shown form, as FrmPPPStarterInterface hosts it.</summary>
+    Friend Shared Function NewNovice(ByRef l_Nov As CtlPPPPStarterInterface) As Form
+        Dim l_Form As New Form With {.ClientSize = New Size(1000, 700)}
+        l_Nov = New CtlPPPPStarterInterface With {.Dock = DockStyle.Fill}
+        l_Form.Controls.Add(l_Nov)
+        l_Form.Show()
+        Return l_Form
+    End Function
+
+    Friend Shared Function Member(ByVal l_Nov As CtlPPPPStarterInterface, ByVal l_Name As String) As Object
+        Return GetType(CtlPPPPStarterInterface).GetField("_" & l_Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Nov)
+    End Function
+
+    Friend Shared Function CurImage(ByVal l_Nov As CtlPPPPStarterInterface) As CtlPPPImager
+        Return Member(l_Nov, "CurImage")
+    End Function
+
+    ''' <summary>Presses a button of the novice toolbars.</summary>
+    Friend Shared Sub Press(ByVal l_Nov As CtlPPPPStarterInterface, ByVal l_Btn As String)
+        Member(l_Nov, l_Btn).PerformClick()
+    End Sub
+
+    Private Shared Function Pixel(ByVal l_Img As CtlPPPImager, ByVal X As Integer, ByVal Y As Integer) As Integer
+        Return l_Img.GetEntireImageFlatView.GetPixel(X, Y).ToArgb
+    End Function
+
+    <Fact>
+    Public Sub OpenShowsTheFilesPixels()
+        Dim l_Path As String = BlocksFile()
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            l_Nov.OpenSingleImage(l_Path)
+            Dim l_Img As CtlPPPImager = CurImage(l_Nov)
+            Assert.Equal(New Size(200, 150), New Size(l_Img.ActiveFrameWidthPx, l_Img.ActiveFrameHeightPx))
+            Assert.Equal(Color.Red.ToArgb, Pixel(l_Img, 20, 20))
+            Assert.Equal(Color.Yellow.ToArgb, Pixel(l_Img, 180, 130))
+            ' The view shows the picture, not the box's blank back colour.
+            Dim l_View As PictureBox = GetType(CtlPPPImager).GetField("_PicImgV", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Img)
+            l_View.Refresh()
+            Using l_Shown As New Bitmap(l_View.Width, l_View.Height)
+                Using g As Graphics = Graphics.FromImage(l_Shown)
+                    g.CopyFromScreen(l_View.PointToScreen(Point.Empty), Point.Empty, l_View.Size)
+                End Using
+                Assert.NotEqual(Color.White.ToArgb, l_Shown.GetPixel(150, 40).ToArgb)
+            End Using
+        End Using
+        File.Delete(l_Path)
+    End Sub
+
+    <Fact>
+    Public Sub DroppedFileOpens()
+        Dim l_Path As String = BlocksFile(60, 40)
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            Dim l_Data As New DataObject(DataFormats.FileDrop, New String() {l_Path})
+            GetType(CtlPPPPStarterInterface).GetMethod("CtlPPPPStarterInterface_DragDrop", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Nov, New Object() {l_Nov, New DragEventArgs(l_Data, 0, 0, 0, DragDropEffects.All, DragDropEffects.All)})
+            Assert.Equal(60, CurImage(l_Nov).ActiveFrameWidthPx)
+        End Using
+        File.Delete(l_Path)
+    End Sub
+
+    <Fact>
+    Public Sub RotateClockwiseThenSaveWritesTheTurnedPicture()
+        Dim l_Path As String = BlocksFile()
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            l_Nov.OpenSingleImage(l_Path)
+            Press(l_Nov, "TSBtnRotateClockwise")
+            l_Nov.SaveImage()
+        End Using
+        Using l_Saved As New Bitmap(l_Path)
+            Assert.Equal(New Size(150, 200), l_Saved.Size)
+            Assert.Equal(Color.Red.ToArgb, l_Saved.GetPixel(130, 20).ToArgb)
+            Assert.Equal(Color.Lime.ToArgb, l_Saved.GetPixel(20, 20).ToArgb)
+        End Using
+        File.Delete(l_Path)
+    End Sub
+
+    <Fact>
+    Public Sub FlipHorizontalMirrorsAndUndoRedoStepThroughIt()
+        Dim l_Path As String = BlocksFile()
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            l_Nov.OpenSingleImage(l_Path)
+            Dim l_Img As CtlPPPImager = CurImage(l_Nov)
+            Press(l_Nov, "TSBtnFlipH")
+            Assert.Equal(Color.Blue.ToArgb, Pixel(l_Img, 20, 20))
+            Press(l_Nov, "TSBtnUndo")
+            Assert.Equal(Color.Red.ToArgb, Pixel(l_Img, 20, 20))
+            Press(l_Nov, "TSBtnRedo")
+            Assert.Equal(Color.Blue.ToArgb, Pixel(l_Img, 20, 20))
+        End Using
+        File.Delete(l_Path)
+    End Sub
+
+    ''' <summary>The freeware limit: a side over the limit blocks saving, a side equal to it does not.</summary>
+    <Fact>
+    Public Sub FreewareLimitBlocksOnlyASideOverIt()
+        Dim l_Path As String = BlocksFile(1001, 40)
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            l_Nov.LimitSavedFileSize = True
+            l_Nov.OpenSingleImage(l_Path)
+            Assert.True(l_Nov.FreewareFileSizeLimitExceed(False))
+            l_Nov.SavedFileSizeWiHeLimitation = 1001
+            Assert.False(l_Nov.FreewareFileSizeLimitExceed(False))
+        End Using
+        File.Delete(l_Path)
+    End Sub
+
+    <Fact>
+    Public Sub ProjectFileTellsItsLayerCount()
+        Dim l_Path As String = BlocksFile(40, 30, ".fpos.png")
+        Dim l_Fpos As String = Path.ChangeExtension(l_Path, Nothing)
+        Using l_Img As New CtlPPPImager
+            l_Img.LoadImageFromFile(l_Path, "", True, "")
+            l_Img.CreateNewLayer(New Bitmap(10, 10))
+            l_Img.SaveImageToFile(l_Fpos)
+        End Using
+        Assert.Equal(2, MdlMain.GetPPPFposFileLayersCount(l_Fpos))
+        Assert.Equal(1, MdlMain.GetPPPFposFileLayersCount(l_Path))
+        File.Delete(l_Path)
+        File.Delete(l_Fpos)
+    End Sub
+
+End Class
