@@ -68,11 +68,11 @@ Public Class CtlVistaPreviewDialog
         ' With FromFileNameTextBox True, the text box path is previewed even when items are
         ' selected. Only the first selected file is previewed.
         If shellView.SelectedFiles.Count > 0 And FromFileNameTextBox = False Then
-            SolmeBexThubmView1.PreviewFile(shellView.Path + "\" + shellView.SelectedFiles.Item(0), Nothing, True)
+            SolmeBexThubmView1.PreviewFile(shellView.Path + IO.Path.DirectorySeparatorChar + shellView.SelectedFiles.Item(0), Nothing, True)
             SolmeBexThubmInfo1.SetInfo(SolmeBexThubmView1.PrivewedImageInfo)
             openButton.Enabled = SolmeBexThubmView1.ValidImage
-        ElseIf FileIO.FileSystem.FileExists(shellView.Path + "\" + TextBoxFileName.Text) Then
-            SolmeBexThubmView1.PreviewFile(shellView.Path + "\" + TextBoxFileName.Text, Nothing, True)
+        ElseIf FileIO.FileSystem.FileExists(shellView.Path + IO.Path.DirectorySeparatorChar + TextBoxFileName.Text) Then
+            SolmeBexThubmView1.PreviewFile(shellView.Path + IO.Path.DirectorySeparatorChar + TextBoxFileName.Text, Nothing, True)
             SolmeBexThubmInfo1.SetInfo(SolmeBexThubmView1.PrivewedImageInfo)
             openButton.Enabled = SolmeBexThubmView1.ValidImage
         End If
@@ -100,7 +100,7 @@ Public Class CtlVistaPreviewDialog
             Catch ex As Exception
 
             End Try
-            OnFileSelected(shellView.Path + "\" + TextBoxFileName.Text)
+            OnFileSelected(shellView.Path + IO.Path.DirectorySeparatorChar + TextBoxFileName.Text)
         End If
     End Sub
     Private Sub shellView_BeforeInvokeCommandOnSelected(ByVal sender As Object, ByVal e As Jam.Shell.InvokeCommandEventArgs) Handles shellView.BeforeInvokeCommandOnSelected
@@ -112,8 +112,8 @@ Public Class CtlVistaPreviewDialog
     End Sub
     Private Sub shellView_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles shellView.DoubleClick
         If shellView.SelectedFiles.Count > 0 Then
-            If IsFileExist(shellView.Path + "\" + shellView.SelectedFiles.Item(0)) Then
-                OnFileSelected(shellView.Path + "\" + shellView.SelectedFiles(0))
+            If IsFileExist(shellView.Path + IO.Path.DirectorySeparatorChar + shellView.SelectedFiles.Item(0)) Then
+                OnFileSelected(shellView.Path + IO.Path.DirectorySeparatorChar + shellView.SelectedFiles(0))
             End If
         End If
     End Sub
@@ -125,7 +125,7 @@ Public Class CtlVistaPreviewDialog
         RemoveHandler TextBoxFileName.TextChanged, AddressOf TextBoxFileName_TextChanged
         If shellView.SelectedFiles.Count > 0 Then
             If shellView.SelectedFiles.Count = 1 Then
-                If IsFileExist(shellView.Path + "\" + shellView.SelectedFiles.Item(0)) Then
+                If IsFileExist(shellView.Path + IO.Path.DirectorySeparatorChar + shellView.SelectedFiles.Item(0)) Then
                     TextBoxFileName.Text = shellView.SelectedFiles(0)
                 Else
                     TextBoxFileName.Text = ""
@@ -134,7 +134,7 @@ Public Class CtlVistaPreviewDialog
             Else
                 TextBoxFileName.Text = ""
                 For fileIndex As Integer = 0 To shellView.SelectedFiles.Count - 1
-                    If IsFileExist(shellView.Path + "\" + shellView.SelectedFiles.Item(fileIndex)) Then
+                    If IsFileExist(shellView.Path + IO.Path.DirectorySeparatorChar + shellView.SelectedFiles.Item(fileIndex)) Then
                         ' Builds a list like "a.jpg" "b.png " with a trailing space. Selected
                         ' entries that fail IsFileExist are left out.
                         TextBoxFileName.Text += """" + shellView.SelectedFiles(fileIndex) + """ "
@@ -171,7 +171,7 @@ Public Class CtlVistaPreviewDialog
 
                     Dim arr As String() = New String(shellView.SelectedFiles.Count - 1) {}
                     For i As Integer = 0 To shellView.SelectedFiles.Count - 1
-                        arr(i) = shellView.Path & "\" & shellView.SelectedFiles.Item(i)
+                        arr(i) = shellView.Path & IO.Path.DirectorySeparatorChar & shellView.SelectedFiles.Item(i)
                     Next
                     RaiseEvent OpenFiles(arr)
                 ElseIf FileIO.FileSystem.FileExists(TextBoxFileName.Text) Then
@@ -181,7 +181,7 @@ Public Class CtlVistaPreviewDialog
 
                 ' The folder comes from CurrentFolder, the combo box path, rather than from
                 ' shellView.Path.
-                Dim l_filename As String = CurrentFolder + "\" + TextBoxFileName.Text
+                Dim l_filename As String = CurrentFolder + IO.Path.DirectorySeparatorChar + TextBoxFileName.Text
                 Dim l_ext As String = GetFileExt(l_filename)
                 Dim l_FileSaveExt As String = GetDefSaveFileExt()
                 ' The case-insensitive check appends the extension rather than replacing one. With
