@@ -152,8 +152,8 @@ Public Class FrmResizeImage
 
         AddHandler CmbResizeAlgorithm.SelectedIndexChanged, AddressOf CmbResizeAlgorithm_SelectedIndexChanged
 
-        ' OK and Cancel only hide the form. Closing it any other way leaves l_OKPressed False, so
-        ' the call returns False.
+        ' OK and Cancel close the form, which ShowDialog keeps. Closing it any other way leaves
+        ' l_OKPressed False, so the call returns False.
         ShowDialog()
         If l_OKPressed = True Then
             Dim l_HourGlass As New ClsHourGlass
@@ -355,7 +355,7 @@ Public Class FrmResizeImage
 
     Private Sub BtnCancel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnCancel.Click
         l_OKPressed = False
-        Me.Hide()
+        Me.Close()
     End Sub
 
     Private Sub BtnOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles BtnOK.Click
@@ -366,7 +366,7 @@ Public Class FrmResizeImage
         SaveSetting(RegKeyBrandUser, Me.Name, "CtlHeVal", CtlHeVal.Text)
         SaveSetting(RegKeyBrandUser, Me.Name, "CtlUnitsCombo1", CtlUnitsCombo1.SelectedIndex)
         SaveSetting(RegKeyBrandUser, Me.Name, "CtlDPIVal", CtlDPIVal.Text)
-        Me.Hide()
+        Me.Close()
 
     End Sub
 
