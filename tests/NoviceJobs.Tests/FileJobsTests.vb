@@ -24,6 +24,8 @@ Public Class FileJobsTests
 
     ''' <summary>The novice panel on a shown form, as FrmPPPStarterInterface hosts it.</summary>
     Friend Shared Function NewNovice(ByRef l_Nov As CtlPPPPStarterInterface) As Form
+        ' The dialogs keep their settings under this key; the test host has no product name.
+        MdlMain.RegKeyBrandUser = "NoviceJobsTests"
         Dim l_Form As New Form With {.ClientSize = New Size(1000, 700)}
         l_Nov = New CtlPPPPStarterInterface With {.Dock = DockStyle.Fill}
         l_Form.Controls.Add(l_Nov)
@@ -32,8 +34,24 @@ Public Class FileJobsTests
     End Function
 
     Friend Shared Function Member(ByVal l_Nov As CtlPPPPStarterInterface, ByVal l_Name As String) As Object
-        Return GetType(CtlPPPPStarterInterface).GetField("_" & l_Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Nov)
+        Return Field(l_Nov, l_Name)
     End Function
+
+    Private Shared Function Field(ByVal l_Obj As Object, ByVal l_Name As String) As Object
+        Return l_Obj.GetType().GetField("_" & l_Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Obj)
+    End Function
+
+    ''' <summary>Answers the next modal T the program shows: l_Answer runs once it is up.</summary>
+    Friend Shared Sub Answer(Of T As Form)(ByVal l_Answer As Action(Of T))
+        Dim l_Timer As New Timer With {.Interval = 100}
+        AddHandler l_Timer.Tick, Sub()
+                                     Dim l_Dlg As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                                     If l_Dlg Is Nothing Then Exit Sub
+                                     l_Timer.Stop()
+                                     l_Answer(l_Dlg)
+                                 End Sub
+        l_Timer.Start()
+    End Sub
 
     Friend Shared Function CurImage(ByVal l_Nov As CtlPPPPStarterInterface) As CtlPPPImager
         Return Member(l_Nov, "CurImage")
@@ -48,18 +66,21 @@ Public Class FileJobsTests
         Return l_Img.GetEntireImageFlatView.GetPixel(X, Y).ToArgb
     End Function
 
+    ''' <summary>The Open button's dialog hands over the picked file; the window takes input again.</summary>
     <Fact>
-    Public Sub OpenShowsTheFilesPixels()
+    Public Sub OpenButtonShowsThePickedFile()
         Dim l_Path As String = BlocksFile()
         Dim l_Nov As CtlPPPPStarterInterface = Nothing
         Using l_Form As Form = NewNovice(l_Nov)
-            l_Nov.OpenSingleImage(l_Path)
+            Answer(Of FileOpenDialogWP)(Sub(l_Dlg) Field(l_Dlg, "CtlPreviewDialog1").OnFileSelected(l_Path))
+            Press(l_Nov, "TSBtnOpen")
+            Assert.True(l_Form.Enabled)
             Dim l_Img As CtlPPPImager = CurImage(l_Nov)
             Assert.Equal(New Size(200, 150), New Size(l_Img.ActiveFrameWidthPx, l_Img.ActiveFrameHeightPx))
             Assert.Equal(Color.Red.ToArgb, Pixel(l_Img, 20, 20))
             Assert.Equal(Color.Yellow.ToArgb, Pixel(l_Img, 180, 130))
-            ' The view shows the picture, not the box's blank back colour.
-            Dim l_View As PictureBox = GetType(CtlPPPImager).GetField("_PicImgV", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Img)
+            ' The screen shows the picture, not the view's blank back colour.
+            Dim l_View As PictureBox = Field(l_Img, "PicImgV")
             l_View.Refresh()
             Using l_Shown As New Bitmap(l_View.Width, l_View.Height)
                 Using g As Graphics = Graphics.FromImage(l_Shown)
@@ -67,6 +88,24 @@ Public Class FileJobsTests
                 End Using
                 Assert.NotEqual(Color.White.ToArgb, l_Shown.GetPixel(150, 40).ToArgb)
             End Using
+        End Using
+        File.Delete(l_Path)
+    End Sub
+
+    <Fact>
+    Public Sub ResizeButtonTakesTheDialogsWidth()
+        Dim l_Path As String = BlocksFile()
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            l_Nov.OpenSingleImage(l_Path)
+            Answer(Of FrmResizeImage)(Sub(l_Dlg)
+                                          Field(l_Dlg, "CtlWiVal").Text = "100"
+                                          Field(l_Dlg, "CtlHeVal").Text = "75"
+                                          Field(l_Dlg, "BtnOK").PerformClick()
+                                      End Sub)
+            Press(l_Nov, "TSBtnResize")
+            Assert.True(l_Form.Enabled)
+            Assert.Equal(New Size(100, 75), New Size(CurImage(l_Nov).ActiveFrameWidthPx, CurImage(l_Nov).ActiveFrameHeightPx))
         End Using
         File.Delete(l_Path)
     End Sub
