@@ -705,21 +705,30 @@ EXPORT void TImageEnViewProcConvertToBWLocalThreshold(uint64_t h, int32_t WinSiz
 	uint8_t *g = lum_of(V(h), &w, &ht);
 	if (!g) return;
 	uint8_t *out = malloc((size_t)w * ht);
-	for (int j = 0; j < ht; j++)
-		for (int i = 0; i < w; i++) {
-			int hist[256] = { 0 }, n = 0, sum = 0, lo = 255, hi = 0, t;
-			for (int b = j - r; b <= j + r; b++)
-				for (int a = i - r; a <= i + r; a++) {
-					if (a < 0 || b < 0 || a >= w || b >= ht) continue;
+	for (int j = 0; j < ht; j++) {
+		/* the window's histogram, slid along the row a column at a time */
+		int hist[256] = { 0 }, n = 0, sum = 0, t;
+		for (int i = -r - 1; i < w; i++) {
+			for (int d = -1; d <= 1; d += 2) {
+				int a = d < 0 ? i + r : i - r - 1;
+				if (a < 0 || a >= w) continue;
+				for (int b = j - r; b <= j + r; b++) {
+					if (b < 0 || b >= ht) continue;
 					int x = g[(size_t)b * w + a];
-					hist[x]++; n++; sum += x;
-					if (x < lo) lo = x;
-					if (x > hi) hi = x;
+					hist[x] -= d; n -= d; sum -= d * x;
 				}
-			if (Mode == 1) for (t = 0, sum = hist[0]; sum * 2 < n; ) sum += hist[++t];
-			else t = Mode == 2 ? (lo + hi) / 2 : sum / n;
+			}
+			if (i < 0) continue;
+			if (Mode == 1) for (int c = t = 0; (c += hist[t]) * 2 < n; t++) ;
+			else if (Mode == 2) {
+				int lo = 0, hi = 255;
+				while (!hist[lo]) lo++;
+				while (!hist[hi]) hi--;
+				t = (lo + hi) / 2;
+			} else t = sum / n;
 			out[(size_t)j * w + i] = g[(size_t)j * w + i] >= t + Offset ? 255 : 0;
 		}
+	}
 	gray_back(V(h), out, w, ht);
 	free(out);
 	free(g);

@@ -115,15 +115,18 @@ namespace RenviTra.IEvolution.Tests
 					}
 		}
 
-		[Fact]
-		public void LocalThresholdFollowsTheNeighbourhood()
+		[Theory]
+		[InlineData(IEThreshMode.Mean, 0)]
+		[InlineData(IEThreshMode.MeanMinMax, 0)]
+		public void LocalThresholdFollowsTheNeighbourhood(IEThreshMode mode, int offset)
 		{
 			// a step from 60 to 90: dark for a global cut at 128, but brighter than its side
 			using (Bitmap step = Columns(20, x => x < 10 ? Color.FromArgb(60, 60, 60) : Color.FromArgb(90, 90, 90)))
-			using (Bitmap bw = Run(step, img => img.ConvertToBlackWhite_localThreshold(4, IEThreshMode.Mean, 0)))
+			using (Bitmap bw = Run(step, img => img.ConvertToBlackWhite_localThreshold(4, mode, offset)))
 			{
 				Assert.Equal(Color.Black.ToArgb(), bw.GetPixel(9, 5).ToArgb());
 				Assert.Equal(Color.White.ToArgb(), bw.GetPixel(10, 5).ToArgb());
+				Assert.Equal(Color.White.ToArgb(), bw.GetPixel(19, 5).ToArgb());
 			}
 		}
 
