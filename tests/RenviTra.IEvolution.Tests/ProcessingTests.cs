@@ -62,6 +62,13 @@ namespace RenviTra.IEvolution.Tests
 				Assert.Equal(85, eq.GetPixel(1, 0).G);
 				Assert.Equal(255, eq.GetPixel(3, 0).G);
 			}
+			// luminance moved all the way to its cumulative share: a quarter of the pixels each
+			using (Bitmap bmp = Columns(4, x => Color.FromArgb(100 + x * 10, 100 + x * 10, 100 + x * 10)))
+			using (Bitmap lum = Run(bmp, img => img.AdjustLumSatHistogram(0, 100)))
+			{
+				Assert.Equal(Color.FromArgb(64, 64, 64).ToArgb(), lum.GetPixel(0, 0).ToArgb());
+				Assert.Equal(Color.FromArgb(255, 255, 255).ToArgb(), lum.GetPixel(3, 0).ToArgb());
+			}
 		}
 
 		[Fact]
