@@ -70,6 +70,27 @@ Public Class ClsPPPImageHolderTests
     End Sub
 
     <Fact>
+    Public Sub CreateNew_OpensAnImageFileAsALayerWithItsTransparency()
+        Dim l_Path As String = IO.Path.Combine(TestDir, "half clear.png")
+        Using l_Png As New Bitmap(30, 20, PixelFormat.Format32bppArgb)
+            Using g As Graphics = Graphics.FromImage(l_Png)
+                g.Clear(Color.Transparent)
+                g.FillRectangle(Brushes.Lime, 0, 0, 15, 20)
+            End Using
+            l_Png.Save(l_Path, ImageFormat.Png)
+        End Using
+        Dim l_Holder As New ClsPPPImageHolder
+        Assert.True(l_Holder.CreateNew(l_Path, "", False, False))
+        Assert.Equal(30L, l_Holder.ImageRealWidth)
+        Assert.Equal(20L, l_Holder.ImageRealHeight)
+        Assert.Equal(1, l_Holder.GetLayersCount())
+        AssertColor(Color.Lime, Render(l_Holder).GetPixel(5, 5))
+        Dim l_Mask As Bitmap = Render(l_Holder, True)
+        AssertColor(Color.White, l_Mask.GetPixel(5, 5))
+        AssertColor(Color.Black, l_Mask.GetPixel(25, 5))
+    End Sub
+
+    <Fact>
     Public Sub Render_ComposesLayersBottomToTop()
         Dim l_Out As Bitmap = Render(RedImageWithBlueSquare())
         Assert.Equal(40, l_Out.Width)
