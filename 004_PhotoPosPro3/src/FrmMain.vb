@@ -7,8 +7,8 @@ Imports TelviNix
 Public Class FrmMain
 
     ' The tool settings each new FrmImage copies into its canvas on Load. They start as a fresh
-    ' CtlPPPImager has them, and the Tools menu changes the current tool.
-    Private ToolDefaults As New CtlPPPImager
+    ' CtlPPPImager has them once loaded, and the Tools menu changes the current tool.
+    Private ToolDefaults As CtlPPPImager = LoadedCtlPPPImager()
     Public ViewUnits As EnumUnitsName = ToolDefaults.Units
     Public CurrentMainWorkingTool As CtlPPPImager.EditingToolType = ToolDefaults.ActiveEditingTool
     Public CurrentMainWorkingToolExtraInterface As CtlPPPImager.ExtraVObjectInterfaceType = ToolDefaults.ToolMoveRotateResizeTool_ExtraInterface
@@ -51,15 +51,26 @@ Public Class FrmMain
     Private Shared PPPRotator As New PosMessageLib.NET.ClsRotator
 
     ''' <summary>
+    ''' A CtlPPPImager sets some tool defaults (the sampler size among them) in its Load, which
+    ''' creating the control runs without showing it.
+    ''' </summary>
+    Private Shared Function LoadedCtlPPPImager() As CtlPPPImager
+        Dim l_Ctl As New CtlPPPImager
+        l_Ctl.CreateControl()
+        Return l_Ctl
+    End Function
+
+    ''' <summary>
     ''' Called once by FrmStartup while the welcome screen shows. Sets the globals, then shows the
     ''' Pro window or the novice one as NovicProInterfaceType says, and opens the files named on
     ''' the command line (or l_FilesToOpen when given). The server's variables and login are read
-    ''' first (ConnectToServer); when the server answered, the free edition's ad and the tip of the
-    ''' day follow once the window is up.
+    ''' first (ConnectToServer); when the server answered, the tip of the day and the free
+    ''' edition's ad follow once the window is up.
     ''' </summary>
     Public Sub StartUpPPPEditor(ByRef l_FrmWelcome As FrmWelcomeScreen, Optional ByVal l_FilesToOpen As IEnumerable(Of String) = Nothing)
         FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Temp")
         AppInterfaceType = AppInterfacesType.MDIForms
+        AddHandler Application.Idle, AddressOf Application_Idle
         AppBrandName = Application.ProductName
         Text = AppBrandName
         Icon = My.Resources.MainFormIcon
@@ -91,7 +102,7 @@ Public Class FrmMain
         End If
         If Glbl_ServerConnectionEstablidhed Then
             Dim l_Owner As Form = If(NovicProInterfaceType = AppTypeNoviceProInterface.Novice, CType(PPPNoviceEditorFrm, Form), Me)
-            l_Owner.BeginInvoke(New MethodInvoker(Sub() ShowStartUpAdAndTip(l_Owner)))
+            l_Owner.BeginInvoke(New MethodInvoker(Sub() ShowStartUpTipAndAd(l_Owner)))
         End If
         If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 100
     End Sub
@@ -120,14 +131,32 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' The free edition gets the server's message or ad; the tip of the day follows unless the
-    ''' user turned it off.
+    ''' The tip of the day unless the user turned it off, then, in the free edition, the server's
+    ''' message or ad. The tip goes first and the ad's own dialog opens once the tip is closed:
+    ''' under Mono a dialog opened over another dialog leaves that one disabled.
     ''' </summary>
-    Private Sub ShowStartUpAdAndTip(ByVal l_Owner As Form)
+    Private Sub ShowStartUpTipAndAd(ByVal l_Owner As Form)
+        If GetSetting(AppGlobalRegEntryKey, "Vars", "ShowTipsOnStartup", "1") = "1" Then FrmTipOfTheDay.ShowTips(l_Owner)
         If SoftwareVersionType = PhotoPosProVersionType.Free_Version Then
             PPPRotator.ShowAutoAdOrMessage(AppBrandName, FirstCall_On_AppLoad:=True, SoftwareVersion:=CallerAppVersion())
         End If
-        If GetSetting(AppGlobalRegEntryKey, "Vars", "ShowTipsOnStartup", "1") = "1" Then FrmTipOfTheDay.ShowTips(l_Owner)
+    End Sub
+
+    ''' <summary>
+    ''' Under Mono a dialog that ends its ShowDialog with Hide, as most dialogs here do, leaves the
+    ''' windows it disabled so: with no dialog left they are all enabled again, and otherwise the
+    ''' dialog opened last.
+    ''' </summary>
+    Private Sub Application_Idle(sender As Object, e As EventArgs)
+        Dim l_Forms() As Form = Application.OpenForms.Cast(Of Form).ToArray
+        Dim l_Dialogs() As Form = l_Forms.Where(Function(f) f.Modal AndAlso f.Visible).ToArray
+        If l_Dialogs.Length > 0 Then
+            If Not l_Dialogs.Any(Function(f) f.Enabled) Then l_Dialogs.Last.Enabled = True
+            Exit Sub
+        End If
+        For Each l_Frm As Form In l_Forms
+            If Not l_Frm.Enabled Then l_Frm.Enabled = True
+        Next
     End Sub
 
     ''' <summary>
@@ -197,23 +226,22 @@ Public Class FrmMain
         MenuLayer.DropDownItems.Add("&New Layer...", Nothing, OnImage(Sub(c) c.CreateNewLayer(ForeStyle:=Nothing)))
         MenuLayer.DropDownItems.Add("New Alpha &Mask...", Nothing, OnImage(Sub(c) c.CreateNewMask()))
         MenuLayer.DropDownItems.Add("Layer &Info...", Nothing, OnImage(Sub(c) c.EditActiveLayerInfo()))
-        AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(c, v) c.ApplyVectorialActionViaUserInterface(v))
+        AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(v) WithImage(Sub(c) c.ApplyVectorialActionViaUserInterface(v)))
 
         MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))
         MenuSelect.DropDownItems.Add("&None", Nothing, OnImage(Sub(c) c.SelectNoneArea()))
         MenuSelect.DropDownItems.Add("&Invert", Nothing, OnImage(Sub(c) c.SelectionInvert()))
-        AddEnumItems(MenuSelect.DropDownItems.Add("&Modify"), GetType(SelecionCommandInterfaceType), Sub(c, v) c.RunSelectionCommandViaUserInterface(v))
+        AddEnumItems(MenuSelect.DropDownItems.Add("&Modify"), GetType(SelecionCommandInterfaceType), Sub(v) WithImage(Sub(c) c.RunSelectionCommandViaUserInterface(v)))
 
-        AddEnumItems(MenuEffects, GetType(CtlPPPImager.RasterActionType), Sub(c, v) c.ApplyRasterActionViaUserInterface(v))
+        AddEnumItems(MenuEffects, GetType(CtlPPPImager.RasterActionType), Sub(v) WithImage(Sub(c) c.ApplyRasterActionViaUserInterface(v)))
 
-        For Each l_Tool As CtlPPPImager.EditingToolType In [Enum].GetValues(GetType(CtlPPPImager.EditingToolType))
-            Dim l_ThisTool As CtlPPPImager.EditingToolType = l_Tool
-            MenuTools.DropDownItems.Add(l_Tool.ToString, Nothing, Sub() SetWorkingTool(l_ThisTool))
-        Next
-        MenuTools.DropDownItems.Add("Brush &Dynamics...", Nothing, OnImage(Sub(c) Call New FrmBrushDynamics().EditDynaicPropertiesSet(c.BrushVObj)))
+        AddEnumItems(MenuTools, GetType(CtlPPPImager.EditingToolType), Sub(v) SetWorkingTool(v))
+        MenuTools.DropDownItems.Add("Brush &Dynamics...", Nothing, Sub() Call New FrmBrushDynamics().EditDynaicPropertiesSet(PaintBrush))
 
         MenuView.DropDownItems.Add("&Panels", Nothing, Sub() TabControlPanels.Visible = Not TabControlPanels.Visible)
         MenuView.DropDownItems.Add("&Home Screen", Nothing, AddressOf MenuHomeScreen_Click)
+        MenuView.DropDownItems.Add("Software T&heme...", Nothing, Sub() FrmSelectSoftwareTheme.SelectStyle(Me))
+        MenuView.DropDownItems.Add("&Novice Interface", Nothing, AddressOf MenuNoviceInterface_Click)
         MenuView.DropDownItems.Add("&Tip of the Day", Nothing, Sub() FrmTipOfTheDay.ShowTips(Me))
         MenuView.DropDownItems.Add("&Log", Nothing, AddressOf MenuLog_Click)
 
@@ -233,22 +261,25 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' Wraps an action on the active canvas as a click handler.
+    ''' Runs l_Action on the active canvas; nothing happens while no image is open.
     ''' </summary>
+    Private Sub WithImage(ByVal l_Action As Action(Of CtlPPPImager))
+        If ActiveCtlPPPImage IsNot Nothing Then l_Action(ActiveCtlPPPImage)
+    End Sub
+
     Private Function OnImage(ByVal l_Action As Action(Of CtlPPPImager)) As EventHandler
-        Return Sub(sender, e)
-                   If ActiveCtlPPPImage IsNot Nothing Then l_Action(ActiveCtlPPPImage)
-               End Sub
+        Return Sub(sender, e) WithImage(l_Action)
     End Function
 
     ''' <summary>
-    ''' One item per value of the enum l_EnumType under l_Menu; a click runs l_Action on the active
-    ''' canvas with that value.
+    ''' One item per value of the enum l_EnumType under l_Menu, named as declared; a value with a
+    ''' later alias is listed once. A click passes the value to l_Click.
     ''' </summary>
-    Private Sub AddEnumItems(ByVal l_Menu As ToolStripMenuItem, ByVal l_EnumType As Type, ByVal l_Action As Action(Of CtlPPPImager, Object))
-        For Each l_Value As Object In [Enum].GetValues(l_EnumType)
-            Dim l_ThisValue As Object = l_Value
-            l_Menu.DropDownItems.Add(l_Value.ToString, Nothing, OnImage(Sub(c) l_Action(c, l_ThisValue)))
+    Private Sub AddEnumItems(ByVal l_Menu As ToolStripMenuItem, ByVal l_EnumType As Type, ByVal l_Click As Action(Of Object))
+        Dim l_Listed As New HashSet(Of Object)
+        For Each l_Field As Reflection.FieldInfo In l_EnumType.GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static)
+            Dim l_Value As Object = l_Field.GetValue(Nothing)
+            If l_Listed.Add(l_Value) Then l_Menu.DropDownItems.Add(l_Field.Name, Nothing, Sub() l_Click(l_Value))
         Next
     End Sub
 
@@ -260,7 +291,7 @@ Public Class FrmMain
     ''' <summary>
     ''' A new FrmImage child of this window, whose canvas l_Fill loads or creates the image. Setting
     ''' MdiParent hooks it (FrmImage.HookToParent), so its Load copies this window's tool settings.
-    ''' Returns Nothing, and closes the form again, when l_Fill fails.
+    ''' Returns Nothing, and disposes of the form again, when l_Fill fails.
     ''' </summary>
     Private Function NewImageForm(ByVal l_Title As String, ByVal l_NeverSaved As Boolean, ByVal l_Fill As Func(Of CtlPPPImager, Boolean)) As FrmImage
         Dim l_Frm As New FrmImage
@@ -269,12 +300,22 @@ Public Class FrmMain
         l_Frm.NewImageNeverSaved = l_NeverSaved
         l_Frm.AutoFitImageAfterLoad = True
         AddHandler l_Frm.CtlPPPImager1.PremiumFeatureRequested, AddressOf CtlPPPImager_PremiumFeatureRequested
+        With l_Frm.CtlPPPImager1
+            AddHandler .ForePaintBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .BackPaintBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .EraserBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .CloneBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .RecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .MagicRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .FacialRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .RefineRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+        End With
         l_Frm.Show()
         If l_Fill(l_Frm.CtlPPPImager1) Then
             ChiledFormActivated()
             Return l_Frm
         End If
-        l_Frm.Close()
+        l_Frm.Dispose()
         Return Nothing
     End Function
 
@@ -364,6 +405,27 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
+    ''' The one brush the canvases paint, erase, clone and recover with (made as the novice window
+    ''' makes its brushes); Brush Dynamics edits it.
+    ''' </summary>
+    Private ReadOnly Property PaintBrush As ClsPaintBrush
+        Get
+            If l_PaintBrush Is Nothing Then
+                l_PaintBrush = New ClsPaintBrush
+                l_PaintBrush.CreateVShape(30, 30, 1, 100, 10, 100, 100, 1, 2, 0, 3, Nothing, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
+                l_PaintBrush.Tag1 = "VectorialShapeBrush"
+                l_PaintBrush.RenderObjectToInnerBuffers(0, True, Nothing, False, False)
+            End If
+            Return l_PaintBrush
+        End Get
+    End Property
+    Private l_PaintBrush As ClsPaintBrush
+
+    Private Sub CtlPPPImager_BrushNeeded(ByRef pBrush As ClsPaintBrush)
+        pBrush = PaintBrush
+    End Sub
+
+    ''' <summary>
     ''' The free version allows a premium feature only when the server enabled it for freeware
     ''' (FreewareEnable_ values, 0 until GetPPP3_ServerVars sets them).
     ''' </summary>
@@ -386,15 +448,34 @@ Public Class FrmMain
     ''' </summary>
     Public Function EndProgram() As Boolean
         If l_ProgramEnding Then Return True
-        For Each l_Frm As Form In MdiChildren
-            l_Frm.Close()
-            If Not l_Frm.IsDisposed Then Return False
-        Next
+        If Not CloseAllImages() Then Return False
         l_ProgramEnding = True
         SaveFormSizeAndLocation(Me)
         Application.Exit()
         Return True
     End Function
+
+    ''' <summary>
+    ''' Closes every image; each asks to save its changes. False when the user cancelled one.
+    ''' </summary>
+    Private Function CloseAllImages() As Boolean
+        For Each l_Frm As Form In MdiChildren
+            l_Frm.Close()
+            If Not l_Frm.IsDisposed Then Return False
+        Next
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Switches to the novice window, which opens the active image's file when it has one.
+    ''' </summary>
+    Private Sub MenuNoviceInterface_Click(sender As Object, e As EventArgs)
+        Dim l_FilePath As String = If(ActiveCtlPPPImage Is Nothing, "", ActiveCtlPPPImage.InEditFilePath)
+        If Not CloseAllImages() Then Exit Sub
+        Hide()
+        PPPNoviceEditorFrm.Show()
+        If l_FilePath <> "" Then PPPNoviceEditorFrm.OpenImageFile(l_FilePath)
+    End Sub
 
     Private Sub FrmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         e.Cancel = Not EndProgram()
@@ -464,10 +545,20 @@ Public Class FrmMain
         Call New FrmFullScreenPreview().FullScreenPreview(l_Images, ActiveMdiChild)
     End Sub
 
+    ''' <summary>
+    ''' The batch resize panel in a window of its own; its host gives it the add, remove and execute
+    ''' buttons and tells the user when the free version's file limit is reached.
+    ''' </summary>
     Private Sub MenuBatchResize_Click(sender As Object, e As EventArgs)
-        Dim l_Frm As New Form With {.Text = "Batch Resize", .Size = New Size(920, 640), .Icon = Icon}
+        Dim l_Frm As New Form With {.Text = "Batch Resize", .Size = New Size(940, 700), .Icon = Icon}
         Dim l_Batch As New SolmeBexBasicBatch With {.Dock = DockStyle.Fill}
+        Dim l_Bar As New ToolStrip
+        l_Bar.Items.Add("Add Files to List", Nothing, Sub() l_Batch.AddFilesToBatch())
+        l_Bar.Items.Add("Remove Selected Files", Nothing, Sub() l_Batch.RemoveImageFilesFromList())
+        l_Bar.Items.Add("Execute", Nothing, Sub() l_Batch.ExecuteBatchScript())
+        AddHandler l_Batch.FreeVersionLimitationReached, Sub(l_Max) MsgBox(Replace("The free version you are using supports batch resizing of up to ~ files at a time.", "~", l_Max))
         l_Frm.Controls.Add(l_Batch)
+        l_Frm.Controls.Add(l_Bar)
         l_Frm.Show(Me)
         l_Batch.InitControl(SolmeBexBasicBatch.SimpleBatchAction.BatchResize)
     End Sub
