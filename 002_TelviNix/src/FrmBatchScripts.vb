@@ -248,7 +248,7 @@ Public Class FrmBatchScripts
 				' turned to "_" and ":" to ".", so a time part "2:05:09 PM" becomes "2.05.09_PM".
 				' If that folder already exists, "_1", "_2" and so on are appended until a free
 				' name is found.
-				l_NewFolderStr = SolmeBexOutputPath.Path & "\PPPScript_" & Replace(Replace(Replace(Now, "/", ""), " ", "_"), ":", ".") & IIf(l_NewFolderCouter = 0, "", "_" & l_NewFolderCouter)
+				l_NewFolderStr = SolmeBexOutputPath.Path & IO.Path.DirectorySeparatorChar & "PPPScript_" & Replace(Replace(Replace(Now, "/", ""), " ", "_"), ":", ".") & IIf(l_NewFolderCouter = 0, "", "_" & l_NewFolderCouter)
 				If FileIO.FileSystem.DirectoryExists(l_NewFolderStr) = False Then
 					Try
 						FileIO.FileSystem.CreateDirectory(l_NewFolderStr)
@@ -282,7 +282,7 @@ Public Class FrmBatchScripts
 				Dim l_itemSel As ListViewItem = LVImageFilesList.Items.Item(l_CounterImageFiles)
 				' The path is rebuilt from the parent path sub item and the file name that
 				' AddImageFile stored.
-				Dim l_ImgFilePath As String = l_itemSel.SubItems(1).Text & "\" & l_itemSel.Text
+				Dim l_ImgFilePath As String = l_itemSel.SubItems(1).Text & IO.Path.DirectorySeparatorChar & l_itemSel.Text
 				If FileIO.FileSystem.FileExists(l_ImgFilePath) Then
 					'--Open the image file
 					Dim l_PPPImgCTLActiveScript As New CtlPPPImager
@@ -324,7 +324,7 @@ Public Class FrmBatchScripts
                     'Save the file in output
                     Dim l_IEFileNewPath As String
 					If l_iEFileFormat = "" Then
-						l_IEFileNewPath = l_NewFolderStr & "\" & FileIO.FileSystem.GetName(l_ImgFilePath)
+						l_IEFileNewPath = l_NewFolderStr & IO.Path.DirectorySeparatorChar & FileIO.FileSystem.GetName(l_ImgFilePath)
 					Else
 						Dim l_FileName As String = FileIO.FileSystem.GetName(l_ImgFilePath)
 						Dim l_iEFileNew As String = ""
@@ -332,7 +332,7 @@ Public Class FrmBatchScripts
 						' Only the text after the last dot is replaced, so "photo.v2.png" becomes
 						' "photo.v2.jpg".
 						If l_DotIndex > 0 Then l_iEFileNew = Mid(l_FileName, 1, CInt(l_DotIndex)) & l_iEFileFormat
-						l_IEFileNewPath = l_NewFolderStr & "\" & l_iEFileNew
+						l_IEFileNewPath = l_NewFolderStr & IO.Path.DirectorySeparatorChar & l_iEFileNew
 					End If
 					'-- Solve a file exist problem
 					Dim l_SaveSameFileIndex As Integer = 0
@@ -342,7 +342,7 @@ Public Class FrmBatchScripts
 						l_SaveSameFileIndex = l_SaveSameFileIndex + 1
 						' The counter is prefixed to the original name on each pass, not to the
 						' previous try, so "x.jpg" is tried as "1_x.jpg", then "2_x.jpg".
-						l_IEFileNewPath = FileIO.FileSystem.GetParentPath(l_CurFilePath) & "\" & l_SaveSameFileIndex & "_" & FileIO.FileSystem.GetName(l_CurFilePath)
+						l_IEFileNewPath = FileIO.FileSystem.GetParentPath(l_CurFilePath) & IO.Path.DirectorySeparatorChar & l_SaveSameFileIndex & "_" & FileIO.FileSystem.GetName(l_CurFilePath)
 					Loop
 					'-- Save
 					Try

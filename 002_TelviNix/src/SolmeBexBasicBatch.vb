@@ -210,7 +210,7 @@ Public Class SolmeBexBasicBatch
                 ' valid as a folder name. If the name is taken, "_1", "_2" and so on are added.
                 ' The loop ends at the first free name even if creating the folder fails, and that
                 ' failure is only logged.
-                l_SaveDirectory = SolmeBexOutputPath.Path & "\PPPScript_" & Replace(Replace((Replace(Now, "/", "")), " ", "_"), ":", ".") & IIf(l_cnt = 0, "", "_" & l_cnt)
+                l_SaveDirectory = SolmeBexOutputPath.Path & IO.Path.DirectorySeparatorChar & "PPPScript_" & Replace(Replace((Replace(Now, "/", "")), " ", "_"), ":", ".") & IIf(l_cnt = 0, "", "_" & l_cnt)
                 If Not FileIO.FileSystem.DirectoryExists(l_SaveDirectory) Then
                     Try
                         FileIO.FileSystem.CreateDirectory(l_SaveDirectory)
@@ -242,7 +242,7 @@ Public Class SolmeBexBasicBatch
                 Dim lv_file As ListViewItem = LVImageFilesList.Items(idx)
                 ' Rebuilds the full path from the folder in sub-item 1 and the file name in the
                 ' item text, as AddImageFile stored them.
-                Dim ImgPath As String = lv_file.SubItems(1).Text & "\" & lv_file.Text
+                Dim ImgPath As String = lv_file.SubItems(1).Text & IO.Path.DirectorySeparatorChar & lv_file.Text
                 If FileIO.FileSystem.FileExists(ImgPath) Then
                     Dim CtlPPPImager1 As New CtlPPPImager()
                     CtlPPPImager1.Width = PanelPreviewImage.Width + 20
@@ -267,7 +267,7 @@ Public Class SolmeBexBasicBatch
 
                     Dim l_Save As String
                     If l_OutputExt = "" Then
-                        l_Save = l_SaveDirectory & "\" & FileIO.FileSystem.GetName(ImgPath)
+                        l_Save = l_SaveDirectory & IO.Path.DirectorySeparatorChar & FileIO.FileSystem.GetName(ImgPath)
                     Else
                         Dim l_NameOnly As String = FileIO.FileSystem.GetName(ImgPath)
                         Dim l_Repalce As String = ""
@@ -276,7 +276,7 @@ Public Class SolmeBexBasicBatch
                         If l_Loc > 0 Then
                             l_Repalce = Mid(l_NameOnly, 1, l_Loc) & l_OutputExt
                         End If
-                        l_Save = l_SaveDirectory & "\" & l_Repalce
+                        l_Save = l_SaveDirectory & IO.Path.DirectorySeparatorChar & l_Repalce
                     End If
                     Dim u_cn As Integer = 0
                     Dim sPath As String = l_Save
@@ -285,7 +285,7 @@ ReSave:
                     ' name in sPath, so they don't stack: "x.jpg", then "1_x.jpg", then "2_x.jpg".
                     If FileIO.FileSystem.FileExists(l_Save) Then
                         u_cn += 1
-                        l_Save = FileIO.FileSystem.GetParentPath(sPath) & "\" & u_cn & "_" & FileIO.FileSystem.GetName(sPath)
+                        l_Save = FileIO.FileSystem.GetParentPath(sPath) & IO.Path.DirectorySeparatorChar & u_cn & "_" & FileIO.FileSystem.GetName(sPath)
                         GoTo ReSave
                     End If
 
