@@ -46,25 +46,62 @@ Public Class ObjectAndScriptJobTests
         End Using
     End Sub
 
+    ''' <summary>Records Negative on the blocks picture; returns the script file written into l_Dir.</summary>
+    Private Shared Function RecordNegativeScript(ByVal l_Dir As String) As String
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.StartRecordScript()
+            l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.NegativeBitmap)
+            SaveDialogAnswers(Path.Combine(l_Dir, "negative"))
+            l_Ctl.EndRecordScript(l_Dir)
+        End Using
+        Return Assert.Single(Directory.GetFiles(l_Dir))
+    End Function
+
     <Fact>
     Public Sub RecordedScriptReplaysOnAnotherImage()
         Dim l_Dir As String = TempPath("")
         Directory.CreateDirectory(l_Dir)
         Dim l_Ctl As CtlPPPImager = Nothing
         Try
-            Using l_Form As Form = NewEditor(l_Ctl)
-                l_Ctl.StartRecordScript()
-                l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.NegativeBitmap)
-                SaveDialogAnswers(Path.Combine(l_Dir, "negative"))
-                l_Ctl.EndRecordScript(l_Dir)
-            End Using
-            Dim l_Script As String = Assert.Single(Directory.GetFiles(l_Dir))
+            Dim l_Script As String = RecordNegativeScript(l_Dir)
             Using l_Form As Form = NewEditor(l_Ctl)
                 l_Ctl.ExecuteActionsScript(l_Script)
                 Assert.Equal(Color.Cyan.ToArgb(), Flat(l_Ctl).GetPixel(10, 10).ToArgb())
             End Using
         Finally
             Directory.Delete(l_Dir, True)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub BatchScriptRunsTheScriptOnEachImageIntoANewFolder()
+        Dim l_Dir As String = TempPath("")
+        Directory.CreateDirectory(Path.Combine(l_Dir, "out"))
+        Dim l_Image As String = BlocksFile()
+        Try
+            Dim l_Script As String = RecordNegativeScript(l_Dir)
+            WhenShown(Of FrmBatchScripts)(Sub(f)
+                                              f.GetType().GetMethod("AddImageFile", Flags).Invoke(f, New Object() {l_Image})
+                                              Field(f, "SolmeBexOutputPath").Path = Path.Combine(l_Dir, "out")
+                                              CloseMessageBoxes(New List(Of String), 1)
+                                              Try
+                                                  Press(f, "BtnOK_Click")
+                                              Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is System.ComponentModel.Win32Exception
+                                                  ' The output folder is shown last; here no file browser is installed.
+                                              End Try
+                                              Press(f, "BtnCancel_Click")
+                                          End Sub)
+            Using l_Batch As New FrmBatchScripts
+                l_Batch.LoadBatchAndScripts(l_Script)
+            End Using
+            Dim l_Out As String = Assert.Single(Directory.GetFiles(Assert.Single(Directory.GetDirectories(Path.Combine(l_Dir, "out"), "PPPScript_*"))))
+            Using l_Bmp As New Bitmap(l_Out)
+                Assert.Equal(Color.Cyan.ToArgb(), l_Bmp.GetPixel(10, 10).ToArgb())
+            End Using
+        Finally
+            Directory.Delete(l_Dir, True)
+            File.Delete(l_Image)
         End Try
     End Sub
 
