@@ -19,6 +19,10 @@ Public Class FileJobTests
         Return l_Main
     End Function
 
+    Private Shared Sub SetGlobal(ByVal l_Name As String, ByVal l_Value As Object)
+        GetType(FrmMain).Assembly.GetType("Photo_Pos_Pro_3.MdlMain").GetField(l_Name).SetValue(Nothing, l_Value)
+    End Sub
+
     Private Shared Sub Menu(ByVal l_Main As FrmMain, ByVal l_Handler As String)
         GetType(FrmMain).GetMethod(l_Handler, Flags).Invoke(l_Main, New Object() {l_Main, EventArgs.Empty})
     End Sub
@@ -38,6 +42,28 @@ Public Class FileJobTests
             Assert.Equal(120, l_Main.ActiveCtlPPPImage.ActiveFrameWidthPx)
             Assert.Equal(80, l_Main.ActiveCtlPPPImage.ActiveFrameHeightPx)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub SwitchToProHidesTheNoviceWindowAndOpensItsImageInThePro()
+        Dim l_Path As String = BlocksFile()
+        Try
+            Using l_Main As FrmMain = StartMain(), l_Novice As New FrmPPPStarterInterface
+                SetGlobal("PPPMainEditorFrm", l_Main)
+                SetGlobal("PPPNoviceEditorFrm", l_Novice)
+                l_Novice.Show()
+                l_Novice.OpenImageFile(l_Path)
+                Dim l_Bar As Object = Field(l_Novice, "CtlPPPPStarterInterface1")
+                l_Bar.GetType().GetMethod("TSBtnSwitchToPROInterface_Click", Flags).Invoke(l_Bar, New Object() {l_Bar, EventArgs.Empty})
+                Assert.False(l_Novice.Visible)
+                Assert.Single(l_Main.MdiChildren)
+                Assert.Equal(Color.Yellow.ToArgb(), Flat(l_Main.ActiveCtlPPPImage).GetPixel(150, 100).ToArgb())
+            End Using
+        Finally
+            SetGlobal("PPPMainEditorFrm", Nothing)
+            SetGlobal("PPPNoviceEditorFrm", Nothing)
+            File.Delete(l_Path)
+        End Try
     End Sub
 
     <Fact>
