@@ -244,7 +244,7 @@ Public Class CtlStylePicker
     Public Sub UpdateDesObjStyle(Optional RefreshRelatedActivePPPImgView As Boolean = True)
         ' With no loaded image, no selection or an active raster tool, nothing is applied. The
         ' preview is still refreshed and NewStyleSelected is still raised.
-        If l_ActivePPPImageControlPoiner IsNot Nothing AndAlso l_ActivePPPImageControlPoiner.ImageIsLoadedInTheOntrol And l_ActivePPPImageControlPoiner.SelectedObjectsCount > 0 Then
+        If l_ActivePPPImageControlPoiner IsNot Nothing AndAlso l_ActivePPPImageControlPoiner.ImageIsLoadedInTheOntrol AndAlso l_ActivePPPImageControlPoiner.SelectedObjectsCount > 0 Then
             If Not l_ActivePPPImageControlPoiner.RasterDrawingToolIsActive Then
                 l_ActivePPPImageControlPoiner.SetObjectStyle(l_ActiveStylePointer, l_HookStyleMode, True, True, RefreshRelatedActivePPPImgView)
             End If

@@ -260,11 +260,11 @@ EndPhsz:
                 retWebServiceAPI = RUN_URL_GET(l_ProductRootURL & "/PhotoPosPro_FreePhotoEditor_v3/cgi-bin/PPP3WebRelateds/PPPWebTypes/PPP3WebMain.asmx/GetPPPSubCategoriesItemsListInfoStr_FilterByExtraSubSubCategory?ReqItemsTypes=" & l_SubCategoryID & "&PPPWebItemExtraSubSubCategory=" & Uri.EscapeDataString(PPPWebItemExtraSubSubCategory))
             End If
         Catch ex As Exception
-            Exit Function
+            Return l_TempStrProcColl
         End Try
 
         If retWebServiceAPI = "" Or retWebServiceAPI = " " Then
-            Exit Function
+            Return l_TempStrProcColl
         End If
 
         retWebServiceAPI = System.Web.HttpUtility.HtmlDecode(retWebServiceAPI)
