@@ -39,7 +39,9 @@ Public Class FrmMainTests
             l_Main.SaveImage()
             Using l_Saved As CtlPPPImager = LoadedCanvas()
                 Assert.True(l_Saved.LoadImageFromFile(l_Path))
-                Assert.Equal(New Size(40, 30), l_Saved.GetEntireImageFlatView.Size)
+                Dim l_Flat As Bitmap = l_Saved.GetEntireImageFlatView
+                Assert.Equal(New Size(40, 30), l_Flat.Size)
+                Assert.Equal(Red.ToArgb(), l_Flat.GetPixel(20, 15).ToArgb())
             End Using
         Finally
             l_Main.Dispose()
