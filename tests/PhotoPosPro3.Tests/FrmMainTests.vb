@@ -1,30 +1,22 @@
 Imports Photo_Pos_Pro_3
-Imports TelviNix
 
 Public Class FrmMainTests
     Private Shared ReadOnly Red As Color = Color.FromArgb(255, 200, 30, 60)
 
-    Private Shared Function LoadedCanvas() As CtlPPPImager
-        Dim l_Canvas As New CtlPPPImager
-        l_Canvas.CreateControl()
-        Return l_Canvas
-    End Function
-
-    ''' <summary>
-    ''' A project file (.fpos) of a red l_Wi x l_He image, written by the editor's own save.
-    ''' </summary>
-    Private Shared Function MakeProjectFile(ByVal l_Wi As Integer, ByVal l_He As Integer) As String
-        Dim l_Path As String = Path.Combine(Path.GetTempPath(), "ppp3test_" & Guid.NewGuid().ToString("N") & ".fpos")
-        Using l_Canvas As CtlPPPImager = LoadedCanvas()
-            Assert.True(l_Canvas.CreateNewImage(l_Wi, l_He, Red, 255))
-            l_Canvas.SaveImageToFile(l_Path)
+    Private Shared Function MakeImageFile(ByVal l_Wi As Integer, ByVal l_He As Integer) As String
+        Dim l_Path As String = Path.Combine(Path.GetTempPath(), "ppp3test_" & Guid.NewGuid().ToString("N") & ".png")
+        Using l_Bmp As New Bitmap(l_Wi, l_He)
+            Using l_Gr As Graphics = Graphics.FromImage(l_Bmp)
+                l_Gr.Clear(Red)
+            End Using
+            l_Bmp.Save(l_Path, Imaging.ImageFormat.Png)
         End Using
         Return l_Path
     End Function
 
     <Fact>
     Public Sub StartUpOpensTheNamedFileInAnImageWindowAndSaveImageWritesIt()
-        Dim l_Path As String = MakeProjectFile(40, 30)
+        Dim l_Path As String = MakeImageFile(40, 30)
         NovicProInterfaceType = AppTypeNoviceProInterface.Pro
         Dim l_Main As New FrmMain
         Try
@@ -37,11 +29,9 @@ Public Class FrmMainTests
 
             File.Delete(l_Path)
             l_Main.SaveImage()
-            Using l_Saved As CtlPPPImager = LoadedCanvas()
-                Assert.True(l_Saved.LoadImageFromFile(l_Path))
-                Dim l_Flat As Bitmap = l_Saved.GetEntireImageFlatView
-                Assert.Equal(New Size(40, 30), l_Flat.Size)
-                Assert.Equal(Red.ToArgb(), l_Flat.GetPixel(20, 15).ToArgb())
+            Using l_Saved As New Bitmap(l_Path)
+                Assert.Equal(New Size(40, 30), l_Saved.Size)
+                Assert.Equal(Red.ToArgb(), l_Saved.GetPixel(20, 15).ToArgb())
             End Using
         Finally
             l_Main.Dispose()
