@@ -53,6 +53,23 @@ Public Class FileJobsTests
         l_Timer.Start()
     End Sub
 
+    ''' <summary>Presses, in turn, the named button of each message box the program shows next.</summary>
+    Friend Shared Sub AnswerMessages(ParamArray ByVal l_Buttons() As String)
+        Dim l_Next As Integer = 0
+        Dim l_Timer As New Timer With {.Interval = 100}
+        AddHandler l_Timer.Tick, Sub()
+                                     For Each l_Box As Form In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+                                         Dim l_Btn As Button = l_Box.Controls.OfType(Of Button)().FirstOrDefault(Function(b) b.Text.Replace("&", "") = l_Buttons(l_Next))
+                                         If l_Btn Is Nothing Then Continue For
+                                         l_Next += 1
+                                         If l_Next > UBound(l_Buttons) Then l_Timer.Stop()
+                                         l_Btn.PerformClick()
+                                         Exit For
+                                     Next
+                                 End Sub
+        l_Timer.Start()
+    End Sub
+
     Friend Shared Function CurImage(ByVal l_Nov As CtlPPPPStarterInterface) As CtlPPPImager
         Return Member(l_Nov, "CurImage")
     End Function
@@ -167,6 +184,24 @@ Public Class FileJobsTests
             Assert.True(l_Nov.FreewareFileSizeLimitExceed(False))
             l_Nov.SavedFileSizeWiHeLimitation = 1001
             Assert.False(l_Nov.FreewareFileSizeLimitExceed(False))
+        End Using
+        File.Delete(l_Path)
+    End Sub
+
+    ''' <summary>Closing with unsaved changes: Yes to saving, but the picture is over the freeware limit, so the close is called off.</summary>
+    <Fact>
+    Public Sub CloseIsCalledOffWhenTheSaveIsOverTheFreewareLimit()
+        Dim l_Path As String = BlocksFile(1200, 40)
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            l_Nov.LimitSavedFileSize = True
+            l_Nov.OpenSingleImage(l_Path)
+            Press(l_Nov, "TSBtnFlipH")
+            AnswerMessages("Yes", "OK")
+            Assert.True(l_Nov.CancelShutDown())
+            l_Nov.LimitSavedFileSize = False
+            AnswerMessages("No")
+            Assert.False(l_Nov.CancelShutDown())
         End Using
         File.Delete(l_Path)
     End Sub
