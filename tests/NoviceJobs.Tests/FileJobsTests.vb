@@ -37,7 +37,7 @@ Public Class FileJobsTests
         Return Field(l_Nov, l_Name)
     End Function
 
-    Private Shared Function Field(ByVal l_Obj As Object, ByVal l_Name As String) As Object
+    Friend Shared Function Field(ByVal l_Obj As Object, ByVal l_Name As String) As Object
         Return l_Obj.GetType().GetField("_" & l_Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Obj)
     End Function
 
