@@ -69,6 +69,9 @@ Public Class FrmMain
     ''' </summary>
     Public Sub StartUpPPPEditor(ByRef l_FrmWelcome As FrmWelcomeScreen, Optional ByVal l_FilesToOpen As IEnumerable(Of String) = Nothing)
         FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Temp")
+        If Not FileIO.FileSystem.DirectoryExists(AppDataRoot & "\PhotoPosPhotographer\Effects") Then
+            FileIO.FileSystem.CopyDirectory(My.Application.Info.DirectoryPath & "\PhotoPosPhotographer", AppDataRoot & "\PhotoPosPhotographer", True)
+        End If
         AppInterfaceType = AppInterfacesType.MDIForms
         AddHandler Application.Idle, AddressOf Application_Idle
         AppBrandName = Application.ProductName
