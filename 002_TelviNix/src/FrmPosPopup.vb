@@ -184,10 +184,11 @@ Public Class FrmPosPopup : Inherits Form
             Timer1.Enabled = False 'should stay before next line
 
             ' The hosted control is removed before Dispose so it is not disposed along with the
-            ' form.
+            ' form. Dispose waits for the message under way, as the title bar's close button is
+            ' still handling its click.
             Me.Controls.Remove(l_MainCtl)
             l_MainCtl = Nothing
-            Me.Dispose()
+            Me.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
 
         Else
             'showing the form

@@ -33,3 +33,38 @@ Public Class StyleJobTests
         End Using
     End Sub
 End Class
+
+Public Class ColourJobTests
+    ''' <summary>
+    ''' Effects, ColorReplace: the source colour's swatch opens the colour pop-up, a click on its
+    ''' red cell picks it, the pop-up is closed, Lum goes to -100, OK. Only the red quarter darkens.
+    ''' </summary>
+    <Fact>
+    Public Sub ColourPopupPicksTheColourAnEffectReplaces()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of DlgRasterActions1)(
+                Sub(l_Dlg)
+                    WhenShown(Of FrmPosPopup)(
+                        Sub(l_Popup)
+                            Dim l_Picker As Object = Field(Field(l_Dlg, "CommonColorPicker"), "l_CtlColorPicker")
+                            For Each l_Cell As Control In CType(Field(l_Picker, "TblColors"), Control).Controls
+                                If l_Cell.BackColor.ToArgb = Color.Red.ToArgb Then
+                                    l_Picker.GetType().GetMethod("PicTblClr_Click", Flags).Invoke(l_Picker, New Object() {l_Cell, EventArgs.Empty})
+                                    Exit For
+                                End If
+                            Next
+                            l_Popup.Close()
+                            Field(l_Dlg, "CtlCombSilderParam3").Value = -100
+                            Press(l_Dlg, "BtnOK_Click")
+                        End Sub)
+                    Dim l_Swatch As Object = Field(l_Dlg, "CommonColorPicker")
+                    l_Swatch.GetType().GetMethod("BtnSelect_Click", Flags).Invoke(l_Swatch, New Object() {l_Swatch, EventArgs.Empty})
+                End Sub)
+            l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.ColorReplace)
+            Dim l_Flat As Bitmap = Flat(l_Ctl)
+            Assert.True(l_Flat.GetPixel(30, 30).R < 100)
+            Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(30, 120).ToArgb)
+        End Using
+    End Sub
+End Class
