@@ -3,6 +3,16 @@
 ''' </summary>
 Public Class StyleJobTests
 
+    ''' <summary>Clicks the red cell of a picker's colour table, as the user does.</summary>
+    Friend Shared Sub ClickRedCell(ByVal l_Picker As Object, ByVal l_Table As String, ByVal l_Handler As String)
+        For Each l_Cell As Control In CType(Field(l_Picker, l_Table), Control).Controls
+            If l_Cell.BackColor.ToArgb = Color.Red.ToArgb Then
+                l_Picker.GetType().GetMethod(l_Handler, Flags).Invoke(l_Picker, New Object() {l_Cell, EventArgs.Empty})
+                Exit Sub
+            End If
+        Next
+    End Sub
+
     ''' <summary>
     ''' Layer, New Layer: Customize, the style picker's drop-down, a click on its red cell, OK.
     ''' The drop-down fills its colour cells (beside its two buttons) on a timer, offline too.
@@ -13,12 +23,7 @@ Public Class StyleJobTests
         Using l_Form As Form = NewEditor(l_Ctl)
             WhenShown(Function(f) TypeOf f Is FrmStylePickerDropDown AndAlso CType(Field(f, "TblSolidColors"), Control).Controls.Count > 2,
                       Sub(f)
-                          For Each l_Cell As Control In CType(Field(f, "TblSolidColors"), Control).Controls
-                              If l_Cell.BackColor.ToArgb = Color.Red.ToArgb Then
-                                  f.GetType().GetMethod("PicColorSpace_Click", Flags).Invoke(f, New Object() {l_Cell, EventArgs.Empty})
-                                  Exit For
-                              End If
-                          Next
+                          ClickRedCell(f, "TblSolidColors", "PicColorSpace_Click")
                           WhenShown(Of FrmAddNewLayer)(Sub(l_Dlg) Press(l_Dlg, "BtnOK_Click"))
                       End Sub)
             WhenShown(Of FrmAddNewLayer)(Sub(f)
@@ -48,12 +53,7 @@ Public Class ColourJobTests
                     WhenShown(Of FrmPosPopup)(
                         Sub(l_Popup)
                             Dim l_Picker As Object = Field(Field(l_Dlg, "CommonColorPicker"), "l_CtlColorPicker")
-                            For Each l_Cell As Control In CType(Field(l_Picker, "TblColors"), Control).Controls
-                                If l_Cell.BackColor.ToArgb = Color.Red.ToArgb Then
-                                    l_Picker.GetType().GetMethod("PicTblClr_Click", Flags).Invoke(l_Picker, New Object() {l_Cell, EventArgs.Empty})
-                                    Exit For
-                                End If
-                            Next
+                            StyleJobTests.ClickRedCell(l_Picker, "TblColors", "PicTblClr_Click")
                             l_Popup.Close()
                             Field(l_Dlg, "CtlCombSilderParam3").Value = -100
                             Press(l_Dlg, "BtnOK_Click")
