@@ -71,6 +71,8 @@ Public Class FrmMain
         relatedEXE_SoftwareVersionType = SoftwareVersionType
         relatedEXE_MacAdrr = getMacAddress()
         relatedEXE_FrmMsmUpgradeToPremium = FrmRegApp
+        ' Thumbnail views, local folders and the templates' web items, load nothing until allowed.
+        Glgl_ViewDirThubms_Enabled = True
         If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 60
 
         BuildMenus()
