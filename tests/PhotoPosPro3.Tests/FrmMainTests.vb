@@ -3,14 +3,6 @@ Imports Photo_Pos_Pro_3
 Public Class FrmMainTests
     Private Shared ReadOnly Red As Color = Color.FromArgb(255, 200, 30, 60)
 
-    ''' <summary>
-    ''' The program's globals sit in a Friend module; the start path reads the interface type from it.
-    ''' </summary>
-    Private Shared Sub SetGlobal(ByVal l_Name As String, ByVal l_Value As Integer)
-        Dim l_Field = GetType(FrmMain).Assembly.GetType("Photo_Pos_Pro_3.MdlMain").GetField(l_Name)
-        l_Field.SetValue(Nothing, [Enum].ToObject(l_Field.FieldType, l_Value))
-    End Sub
-
     Private Shared Function MakeImageFile(ByVal l_Wi As Integer, ByVal l_He As Integer) As String
         Dim l_Path As String = Path.Combine(Path.GetTempPath(), "ppp3test_" & Guid.NewGuid().ToString("N") & ".png")
         Using l_Bmp As New Bitmap(l_Wi, l_He)
@@ -25,7 +17,7 @@ Public Class FrmMainTests
     <Fact>
     Public Sub StartUpOpensTheNamedFileInAnImageWindowAndSaveImageWritesIt()
         Dim l_Path As String = MakeImageFile(40, 30)
-        SetGlobal("NovicProInterfaceType", 0) ' Pro
+        NovicProInterfaceType = AppTypeNoviceProInterface.Pro
         Dim l_Main As New FrmMain
         Try
             l_Main.StartUpPPPEditor(Nothing, {l_Path})
