@@ -13,11 +13,11 @@ if [ "${1:-}" = "start" ]; then
   fi
   # The stand-in for the vendor's web services on loopback; the program reaches it through its
   # Server\RootURL setting, kept by Mono under ~/.mono/registry in the key of the program's
-  # product name ("My" while the program's project names none) and removed again on exit.
+  # product name, and removed again on exit.
   port=${STANDIN_PORT:-8765}
   mono stubs/WebServicesStandIn/bin/Debug/net48/WebServicesStandIn.exe "$port" >/dev/null 2>&1 &
   standin=$!
-  key="$HOME/.mono/registry/CurrentUser/software/vb and vba program settings/my 3/server"
+  key="$HOME/.mono/registry/CurrentUser/software/vb and vba program settings/photopospro3 3/server"
   trap 'kill $standin 2>/dev/null; rm -f "$key/values.xml"' EXIT
   mkdir -p "$key"
   printf '<values>\n<value name="RootURL"\ntype="string">http://127.0.0.1:%s</value>\n</values>\n' "$port" > "$key/values.xml"
