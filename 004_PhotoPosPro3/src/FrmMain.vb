@@ -226,6 +226,8 @@ Public Class FrmMain
         MenuLayer.DropDownItems.Add("&New Layer...", Nothing, OnImage(Sub(c) c.CreateNewLayer(ForeStyle:=Nothing)))
         MenuLayer.DropDownItems.Add("New Alpha &Mask...", Nothing, OnImage(Sub(c) c.CreateNewMask()))
         MenuLayer.DropDownItems.Add("Layer &Info...", Nothing, OnImage(Sub(c) c.EditActiveLayerInfo()))
+        MenuLayer.DropDownItems.Add("&Save Objects...", Nothing, OnImage(Sub(c) c.SaveSelectedOrActiveObjectsToFile()))
+        MenuLayer.DropDownItems.Add("&Load Objects...", Nothing, OnImage(Sub(c) c.LoadObjectsToFile()))
         AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(v) WithImage(Sub(c) c.ApplyVectorialActionViaUserInterface(v)))
 
         MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))
