@@ -40,4 +40,27 @@ Public Class LayerJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub LayersPanelButtonsMoveDeleteAndCloneTheActiveLayer()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            Dim l_Panel As New CtlLayersManage With {.Dock = DockStyle.Right, .Width = 360}
+            l_Form.Controls.Add(l_Panel)
+            l_Panel.HookToPPPImgCtl(l_Ctl)
+            Dim l_White As New Bitmap(200, 150)
+            Using g As Graphics = Graphics.FromImage(l_White)
+                g.Clear(Color.White)
+            End Using
+            l_Ctl.CreateNewLayer(l_White)
+            Assert.Equal(Color.White.ToArgb(), Flat(l_Ctl).GetPixel(150, 100).ToArgb())
+            Press(l_Panel, "TSBtnMoveToBottom_Click")
+            Assert.Equal(Color.Yellow.ToArgb(), Flat(l_Ctl).GetPixel(150, 100).ToArgb())
+            Press(l_Panel, "TSBtnDeleteLayer_Click")
+            Assert.Equal(1L, l_Ctl.ImageObjectsCount)
+            Press(l_Panel, "TSBtnCloneLayer_Click")
+            Assert.Equal(2L, l_Ctl.ImageObjectsCount)
+            Assert.Equal(Color.Yellow.ToArgb(), Flat(l_Ctl).GetPixel(150, 100).ToArgb())
+        End Using
+    End Sub
+
 End Class

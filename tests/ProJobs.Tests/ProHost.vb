@@ -80,7 +80,7 @@ Public Module ProHost
     End Sub
 
     ''' <summary>Runs a button's Click handler of a dialog, as a click on it does.</summary>
-    Public Sub Press(ByVal l_Frm As Form, ByVal l_Handler As String)
+    Public Sub Press(ByVal l_Frm As Control, ByVal l_Handler As String)
         l_Frm.GetType().GetMethod(l_Handler, Flags).Invoke(l_Frm, New Object() {l_Frm, EventArgs.Empty})
     End Sub
 
