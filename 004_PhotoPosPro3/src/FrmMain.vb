@@ -85,6 +85,8 @@ Public Class FrmMain
         relatedEXE_SoftwareVersionType = SoftwareVersionType
         relatedEXE_MacAdrr = getMacAddress()
         relatedEXE_FrmMsmUpgradeToPremium = FrmRegApp
+        ' Thumbnail views, local folders and the templates' web items, load nothing until allowed.
+        Glgl_ViewDirThubms_Enabled = True
         If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 60
 
         BuildMenus()
@@ -229,6 +231,8 @@ Public Class FrmMain
         MenuLayer.DropDownItems.Add("&New Layer...", Nothing, OnImage(Sub(c) c.CreateNewLayer(ForeStyle:=Nothing)))
         MenuLayer.DropDownItems.Add("New Alpha &Mask...", Nothing, OnImage(Sub(c) c.CreateNewMask()))
         MenuLayer.DropDownItems.Add("Layer &Info...", Nothing, OnImage(Sub(c) c.EditActiveLayerInfo()))
+        MenuLayer.DropDownItems.Add("&Save Objects...", Nothing, OnImage(Sub(c) c.SaveSelectedOrActiveObjectsToFile()))
+        MenuLayer.DropDownItems.Add("&Load Objects...", Nothing, OnImage(Sub(c) c.LoadObjectsToFile()))
         AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(v) WithImage(Sub(c) c.ApplyVectorialActionViaUserInterface(v)))
 
         MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))
