@@ -1,0 +1,47 @@
+Imports System.Reflection
+
+''' <summary>
+''' The Tools menu's drawing tools on the Pro canvas, driven through CtlPPPImager's own PicImgV
+''' mouse handlers as a drag of the user's mouse.
+''' </summary>
+Public Class DrawJobTests
+
+    ''' <summary>Presses at (X1, Y1), moves to (X2, Y2) and lets go there, in image pixels.</summary>
+    Friend Shared Sub Drag(ByVal l_Ctl As CtlPPPImager, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal X2 As Integer, ByVal Y2 As Integer)
+        Dim l_View As Object = Field(l_Ctl, "ViewAdapter")
+        For Each l_Step As Object() In {New Object() {"MouseDown", X1, Y1}, New Object() {"MouseMove", X2, Y2}, New Object() {"MouseUp", X2, Y2}}
+            Dim l_Point As Object = Nothing
+            l_View.ClonViewAdapterTo(l_Point)
+            l_Point.RealX = l_Step(1)
+            l_Point.RealY = l_Step(2)
+            Dim l_Args As New MouseEventArgs(MouseButtons.Left, 1, CInt(l_Point.ViewX - l_View.ViewX), CInt(l_Point.ViewY - l_View.ViewY), 0)
+            GetType(CtlPPPImager).GetMethod("PicImgV_" & l_Step(0), Flags).Invoke(l_Ctl, New Object() {l_Ctl, l_Args})
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub LineToolDragDrawsALineAcrossThePicture()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolLine
+            Drag(l_Ctl, 10, 40, 190, 40)
+            Dim l_Flat As Bitmap = Flat(l_Ctl)
+            Assert.NotEqual(Color.Red.ToArgb, l_Flat.GetPixel(50, 40).ToArgb)
+            Assert.NotEqual(Color.Lime.ToArgb, l_Flat.GetPixel(150, 40).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(50, 10).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShapeToolDragFillsTheDraggedRectangle()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolShape
+            Drag(l_Ctl, 20, 20, 80, 60)
+            Dim l_Flat As Bitmap = Flat(l_Ctl)
+            Assert.NotEqual(Color.Red.ToArgb, l_Flat.GetPixel(50, 40).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(90, 70).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(50, 120).ToArgb)
+        End Using
+    End Sub
+End Class
