@@ -89,6 +89,13 @@ Public Class RichTextBoxPrintCtrl
         ' release the device context
         pGraph2D.ReleaseHdc(hdc)
 
+        ' Mono's RichTextBox does not print through EM_FORMATRANGE: nothing is drawn and 0 comes
+        ' back. The text is then drawn in the selection's font and colour into the same rectangle.
+        If lResult = IntPtr.Zero AndAlso Text <> "" Then
+            pGraph2D.DrawString(Text, If(SelectionFont, Font), New SolidBrush(SelectionColor), New RectangleF(x, y, Wi, He))
+            lResult = New IntPtr(Len(Text))
+        End If
+
         ' return the last printed character
         If Environment.Is64BitProcess Then
             Return lResult.ToInt64
