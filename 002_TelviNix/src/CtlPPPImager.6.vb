@@ -289,6 +289,15 @@ Partial Public Class CtlPPPImager
         Return MyBase.ProcessKeyPreview(m)
     End Function
 
+    ''' <summary>
+    ''' While a text object is edited its letters are typed text, not menu mnemonics (Mono opens
+    ''' a menu on its mnemonic letter without Alt).
+    ''' </summary>
+    Protected Overrides Function ProcessDialogChar(ByVal charCode As Char) As Boolean
+        If AllowTextEdit() Then Return False
+        Return MyBase.ProcessDialogChar(charCode)
+    End Function
+
     Private Sub LoadCtlCursors()
         ' Each image key must exist in its list; otherwise Images returns Nothing and the Bitmap
         ' constructor throws.

@@ -22,6 +22,11 @@ Public Class TextJobTests
             DrawJobTests.Drag(l_Ctl, 20, 20, 180, 70)
             Assert.Equal(2, l_Ctl.ImageObjectsCount)
             Type(l_Ctl, "Hi")
+            ' The Pro window's menus have mnemonics; a letter typed into the text is not one.
+            Dim l_Menu As New MenuStrip
+            l_Menu.Items.Add("&Help")
+            l_Form.Controls.Add(l_Menu)
+            Assert.False(CBool(GetType(Control).GetMethod("ProcessDialogChar", Flags).Invoke(l_Ctl, New Object() {"h"c})))
             Assert.Contains("Hi", l_Ctl.ActiveVObjRef.RtfText)
             Dim l_Flat As Bitmap = Flat(l_Ctl)
             Dim l_Inked As Integer = 0
