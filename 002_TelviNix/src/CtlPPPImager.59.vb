@@ -205,7 +205,7 @@ Partial Public Class CtlPPPImager
         SelectArea_ByAutoDetectLayer = 0
         SelectArea_ByActiveOrSelectedLayers = 1
         SelectArea_WholePictureLayer = 2
-        SelectArea_ActiveLayer = SelectArea_ByActiveOrSelectedLayers
+        SelectArea_ActiveLayer = SelectArea_ByAutoDetectLayer
     End Enum
     Public Enum MagiWandMatchMode
         Mode_MatchBrightness = 0

@@ -90,6 +90,9 @@ Public Class FrmMain
         If l_FrmWelcome IsNot Nothing Then l_FrmWelcome.PB1.Value = 60
 
         BuildMenus()
+        ' The flood and magic fills paint at full opacity and density; no panel here changes them.
+        Properties_FloodFill.FillOpacity = 100 : Properties_FloodFill.FillDensity = 100
+        Properties_MagicFill.FillOpacity = 100 : Properties_MagicFill.FillDensity = 100
         SetFormDefSizeAndLocation(Me)
         LoadFormSizeAndLocation(Me)
 
@@ -316,6 +319,7 @@ Public Class FrmMain
             AddHandler .MagicRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
             AddHandler .FacialRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
             AddHandler .RefineRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
+            AddHandler .FloodOrMagicFillObjectdNeeded, AddressOf CtlPPPImager_FillObjectNeeded
         End With
         l_Frm.Show()
         If l_Fill(l_Frm.CtlPPPImager1) Then
@@ -430,6 +434,13 @@ Public Class FrmMain
 
     Private Sub CtlPPPImager_BrushNeeded(ByRef pBrush As ClsPaintBrush)
         pBrush = PaintBrush
+    End Sub
+
+    ''' <summary>
+    ''' The flood and magic fills paint with the brush's style.
+    ''' </summary>
+    Private Sub CtlPPPImager_FillObjectNeeded(ByRef l_FillObj As Cls2010VectorialObject)
+        l_FillObj = PaintBrush
     End Sub
 
     ''' <summary>
