@@ -6,14 +6,26 @@ Imports Photo_Pos_Pro_3
 ''' </summary>
 Public Class FileJobTests
 
+    Private Shared l_ClosingStartUpWindows As Boolean
+
+    Private Shared Sub CloseWhenShown(ByVal l_Match As Func(Of Form, Boolean))
+        WhenShown(l_Match, Sub(f)
+                               f.Close()
+                               CloseWhenShown(l_Match)
+                           End Sub)
+    End Sub
+
     ''' <summary>FrmMain started as the program starts it, with the Pro interface and no file.</summary>
     Private Shared Function StartMain() As FrmMain
         Dim l_Field = GetType(FrmMain).Assembly.GetType("Photo_Pos_Pro_3.MdlMain").GetField("NovicProInterfaceType")
         l_Field.SetValue(Nothing, [Enum].ToObject(l_Field.FieldType, 0))
         Dim l_Main As New FrmMain
-        ' The free version's ad and the tip of the day follow the start when the server answered.
-        WhenShown(Function(f) f.GetType().Name = "FrmShowAd", Sub(f) f.Close())
-        WhenShown(Of FrmTipOfTheDay)(Sub(f) f.Close())
+        ' The free version's ad (shown after a delay) and the tip of the day follow the start when
+        ' the server answered; they are closed whenever they show.
+        If Not l_ClosingStartUpWindows Then
+            l_ClosingStartUpWindows = True
+            CloseWhenShown(Function(f) f.GetType().Name = "FrmShowAd" OrElse TypeOf f Is FrmTipOfTheDay)
+        End If
         l_Main.StartUpPPPEditor(Nothing, New String() {})
         Application.DoEvents()
         Return l_Main
