@@ -33,11 +33,13 @@ if [ -z "${DISPLAY:-}" ]; then
   sleep 1
 fi
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
+# The tests keep their settings (Mono's registry) and program data under a home of their own.
+testhome=$(mktemp -d)
 passed=0; failed=0; rc=0
 for proj in $(grep -o 'tests/[^"]*proj' PhotoPosPro3.slnx); do
   dir=$(dirname "$proj"); name=$(basename "${proj%.*}")
   dll="$dir/bin/Debug/net48/$name.dll"
-  out=$(timeout 900 mono "$runner" "$dll" -noshadow -parallel none 2>&1) || rc=1
+  out=$(HOME="$testhome" timeout 900 mono "$runner" "$dll" -noshadow -parallel none 2>&1) || rc=1
   echo "$out" | grep -vE "^\s*$"
   sum=$(echo "$out" | grep -E "Total: [0-9]+" | tail -1)
   t=$(echo "$sum" | sed -E 's/.*Total: ([0-9]+).*/\1/'); f=$(echo "$sum" | sed -E 's/.*Failed: ([0-9]+).*/\1/')
@@ -45,5 +47,6 @@ for proj in $(grep -o 'tests/[^"]*proj' PhotoPosPro3.slnx); do
   [ -n "$sum" ] || { rc=1; f=1; t=1; e=0; }
   passed=$((passed + t - f - e)); failed=$((failed + f + e))
 done
+rm -rf "$testhome"
 echo "$passed passed, $failed failed"
 exit $rc
