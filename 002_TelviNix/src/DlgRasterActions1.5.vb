@@ -555,8 +555,9 @@ Partial Public Class DlgRasterActions1
 
     Private Sub BtnOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnOK.Click
         ' The flag is set before applying, and Hide (not Close) keeps the form and its state alive
-        ' for whoever reads it.
+        ' for whoever reads it. A preview still scheduled by the last change is dropped.
         l_BtnOK_Clicked = True
+        TimerPreformPreview.Enabled = False
         Dim l_HourG As New ClsHourGlass
         Dim l_SpecialParameter As Object
         If l_UserInterfaceRasterAction = CtlPPPImager.RasterActionType.ColorReplace Then
