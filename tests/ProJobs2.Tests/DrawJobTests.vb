@@ -44,4 +44,22 @@ Public Class DrawJobTests
             Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(50, 120).ToArgb)
         End Using
     End Sub
+
+    <Fact>
+    Public Sub TextOverPathToolDragAddsItsDefaultTextOnAPath()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.TextOverPath
+            Drag(l_Ctl, 20, 20, 180, 110)
+            Assert.Equal(2, l_Ctl.ImageObjectsCount)
+            Dim l_Flat As Bitmap = Flat(l_Ctl)
+            Dim l_Changed As Integer = 0
+            For x As Integer = 20 To 179 Step 4
+                For y As Integer = 20 To 109 Step 4
+                    If Not {Color.Red, Color.Lime, Color.Blue, Color.Yellow}.Any(Function(c) c.ToArgb = l_Flat.GetPixel(x, y).ToArgb) Then l_Changed += 1
+                Next
+            Next
+            Assert.True(l_Changed > 10)
+        End Using
+    End Sub
 End Class
