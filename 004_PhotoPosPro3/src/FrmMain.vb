@@ -163,7 +163,12 @@ Public Class FrmMain
             Exit Sub
         End If
         For Each l_Frm As Form In l_Forms
-            If Not l_Frm.Enabled Then l_Frm.Enabled = True
+            Try
+                If Not l_Frm.Enabled Then l_Frm.Enabled = True
+            Catch ex As NullReferenceException
+                ' The form is enabled; only a WebBrowser on it, which has no engine under Mono,
+                ' fails to refresh itself when told so.
+            End Try
         Next
     End Sub
 
