@@ -519,12 +519,22 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' The wizard loads the template into a new image, which then takes the size chosen in it.
+    ''' A new wizard each time (a hidden one keeps its stage, answers and tabs, and fails clearing
+    ''' the tabs) loads the template into a new image, which then takes the size chosen in it.
+    ''' Under Mono, ShowDialog disables every other form first, and the WebBrowser of an image
+    ''' window's banner, which has no engine, can fail to refresh itself then; disabled here, they
+    ''' are passed by, and Application_Idle enables them again.
     ''' </summary>
     Private Sub MenuNewFromTemplate_Click(sender As Object, e As EventArgs)
         Dim l_Props As NewTemplateBasedImageProperties
         NewImageForm("Untitled", True, Function(c)
-                                           If Not FrmCreateTemplateBasedImage.CreateTemplateBasedImage(AppDataRoot, "", l_Props, c) Then Return False
+                                           For Each l_Frm As Form In Application.OpenForms.Cast(Of Form).ToArray
+                                               Try
+                                                   l_Frm.Enabled = False
+                                               Catch ex As NullReferenceException
+                                               End Try
+                                           Next
+                                           If Not New FrmCreateTemplateBasedImage().CreateTemplateBasedImage(AppDataRoot, "", l_Props, c) Then Return False
                                            c.ResizeActiveFrame(CLng(l_Props.Dimenstions.X_InPixels), CLng(l_Props.Dimenstions.Y_InPixels))
                                            Return True
                                        End Function)

@@ -15,8 +15,8 @@ Public Class FileJobTests
                            End Sub)
     End Sub
 
-    ''' <summary>FrmMain started as the program starts it, with the Pro interface and no file.</summary>
-    Private Shared Function StartMain() As FrmMain
+    ''' <summary>FrmMain started as the program starts it, with the Pro interface and the given files.</summary>
+    Private Shared Function StartMain(ParamArray l_Files() As String) As FrmMain
         Dim l_Field = GetType(FrmMain).Assembly.GetType("Photo_Pos_Pro_3.MdlMain").GetField("NovicProInterfaceType")
         l_Field.SetValue(Nothing, [Enum].ToObject(l_Field.FieldType, 0))
         Dim l_Main As New FrmMain
@@ -26,7 +26,7 @@ Public Class FileJobTests
             l_ClosingStartUpWindows = True
             CloseWhenShown(Function(f) f.GetType().Name = "FrmShowAd" OrElse TypeOf f Is FrmTipOfTheDay)
         End If
-        l_Main.StartUpPPPEditor(Nothing, New String() {})
+        l_Main.StartUpPPPEditor(Nothing, l_Files)
         Application.DoEvents()
         Return l_Main
     End Function
@@ -75,6 +75,88 @@ Public Class FileJobTests
             SetGlobal("PPPMainEditorFrm", Nothing)
             SetGlobal("PPPNoviceEditorFrm", Nothing)
             File.Delete(l_Path)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The wizard lists the server's templates (the web services stand-in on a free loopback port),
+    ''' downloads the chosen one and opens it in a new image beside the one already open; Back on
+    ''' the first page cancels, and the wizard opens again after that.
+    ''' </summary>
+    <Fact>
+    Public Sub NewFromTemplateOpensTheServersTemplateBesideAnOpenImage()
+        Dim l_Path As String = BlocksFile()
+        Dim l_Probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        l_Probe.Start()
+        Dim l_Port As Integer = CType(l_Probe.LocalEndpoint, Net.IPEndPoint).Port
+        l_Probe.Stop()
+        Dim l_Key As String = GetType(FrmMain).Assembly.GetType("Photo_Pos_Pro_3.MdlMain").GetField("AppGlobalRegEntryKey").GetValue(Nothing)
+        Dim l_Server As Net.HttpListener = WebServicesStandIn.StandInServer.Start(l_Port)
+        ' Listed, and the thumbnails loaded, so none is still asked of the server once it stops.
+        Dim l_Listed As Func(Of Form, Boolean) = Function(f) TypeOf f Is FrmCreateTemplateBasedImage AndAlso Not Field(f, "TimerStartBrowse").Enabled AndAlso
+                                                     Not Field(Field(Field(f, "SolmeBexBrowser1"), "SolmeBexThumbMultiView1"), "Timer1").Enabled
+        Try
+            Using l_Main As FrmMain = StartMain(l_Path)
+                ' The stand-in is joined after the start, through the call the start makes, so no tip or ad
+                ' opens over the wizard.
+                Interaction.SaveSetting(l_Key, "Server", "RootURL", "http://127.0.0.1:" & l_Port)
+                FrmMain.ConnectToServer()
+                ' The image window's banner WebBrowser as Mono leaves it when its engine is first asked for
+                ' after another WebBrowser (the tip's, the ad's) was disposed: it fails to refresh itself.
+                Dim l_Host As Object = GetType(WebBrowserBase).GetProperty("WebHost", Flags).GetValue(Field(l_Main.MdiChildren(0), "SolmeBexBanner1").Controls.Find("WebBrowser1", True)(0))
+                l_Host.GetType().GetField("created", Flags).SetValue(l_Host, False)
+                l_Host.GetType().GetField("creating", Flags).SetValue(l_Host, True)
+                WhenShown(l_Listed, Sub(f) Press(f, "BtnPrev_Click"))
+                Menu(l_Main, "MenuNewFromTemplate_Click")
+                Assert.Single(l_Main.MdiChildren)
+                ' Next once the templates are listed, then Next on the size page loads the template.
+                WhenShown(l_Listed, Sub(f)
+                                        Press(f, "BtnNext_Click")
+                                        Press(f, "BtnNext_Click")
+                                    End Sub)
+                Menu(l_Main, "MenuNewFromTemplate_Click")
+                Assert.Equal(2, l_Main.MdiChildren.Length)
+                Dim l_Image As Bitmap = Flat(l_Main.ActiveCtlPPPImage)
+                Assert.Equal(New Size(120, 80), l_Image.Size)
+                Assert.Equal(Color.FromArgb(47, 95, 143).ToArgb(), l_Image.GetPixel(2, 2).ToArgb())
+                Assert.Equal(Color.White.ToArgb(), l_Image.GetPixel(30, 40).ToArgb())
+            End Using
+        Finally
+            Interaction.DeleteSetting(l_Key, "Server", "RootURL")
+            l_Server.Close()
+            File.Delete(l_Path)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' The preview opens on the active image; the Right arrow steps to the other, Escape closes it.
+    ''' </summary>
+    <Fact>
+    Public Sub FullScreenPreviewShowsTheActiveImageAndTheRightArrowStepsToTheOther()
+        Dim l_Blocks As String = BlocksFile()
+        Dim l_Small As String = TempPath(".png")
+        Using l_Bmp As New Bitmap(60, 40)
+            l_Bmp.Save(l_Small, Imaging.ImageFormat.Png)
+        End Using
+        Dim l_Widths As New List(Of Long)
+        Dim l_Loaded As Func(Of Form, Boolean) = Function(f) TypeOf f Is FrmFullScreenPreview AndAlso Not Field(f, "TimerLoadImage").Enabled
+        Dim l_KeyUp = Sub(f As Form, l_Key As Keys)
+                          l_Widths.Add(Field(f, "CtlPPPImager1").ActiveFrameWidthPx)
+                          f.GetType().GetMethod("FrmFullScreenPreview_KeyUp", Flags).Invoke(f, New Object() {f, New KeyEventArgs(l_Key)})
+                      End Sub
+        Try
+            Using l_Main As FrmMain = StartMain(l_Blocks, l_Small)
+                Assert.Equal(60, l_Main.ActiveCtlPPPImage.ActiveFrameWidthPx)
+                WhenShown(l_Loaded, Sub(f)
+                                        l_KeyUp(f, Keys.Right)
+                                        WhenShown(l_Loaded, Sub(g) l_KeyUp(g, Keys.Escape))
+                                    End Sub)
+                Menu(l_Main, "MenuFullScreenPreview_Click")
+                Assert.Equal(New Long() {60, 200}, l_Widths)
+            End Using
+        Finally
+            File.Delete(l_Blocks)
+            File.Delete(l_Small)
         End Try
     End Sub
 
