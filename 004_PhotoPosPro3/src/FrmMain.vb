@@ -519,9 +519,10 @@ Public Class FrmMain
     End Sub
 
     ''' <summary>
-    ''' A new wizard each time (a hidden one keeps its stage, answers and tabs, and fails clearing
-    ''' the tabs) loads the template into a new image, which then takes the size chosen in it.
-    ''' Under Mono, ShowDialog disables every other form first, and the WebBrowser of an image
+    ''' A new wizard each time, disposed at once: a hidden one keeps its stage, answers and tabs (and
+    ''' fails clearing them), and a WebBrowser left to the collector leaves Mono's engine unready for
+    ''' the next one asked. It loads the template into a new image, which then takes the size chosen
+    ''' in it. Under Mono, ShowDialog disables every other form first, and the WebBrowser of an image
     ''' window's banner, which has no engine, can fail to refresh itself then; disabled here, they
     ''' are passed by, and Application_Idle enables them again.
     ''' </summary>
@@ -534,7 +535,9 @@ Public Class FrmMain
                                                Catch ex As NullReferenceException
                                                End Try
                                            Next
-                                           If Not New FrmCreateTemplateBasedImage().CreateTemplateBasedImage(AppDataRoot, "", l_Props, c) Then Return False
+                                           Using l_Wizard As New FrmCreateTemplateBasedImage
+                                               If Not l_Wizard.CreateTemplateBasedImage(AppDataRoot, "", l_Props, c) Then Return False
+                                           End Using
                                            c.ResizeActiveFrame(CLng(l_Props.Dimenstions.X_InPixels), CLng(l_Props.Dimenstions.Y_InPixels))
                                            Return True
                                        End Function)
