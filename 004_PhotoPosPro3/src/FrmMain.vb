@@ -467,14 +467,15 @@ Public Class FrmMain
 
     ''' <summary>
     ''' Closes every image (each asks to save its changes) and ends the program. Returns False,
-    ''' and leaves the program running, when the user cancelled a save prompt.
+    ''' and leaves the program running, when the user cancelled a save prompt. The windows have
+    ''' asked already, so the message loop ends without raising their closing events again.
     ''' </summary>
     Public Function EndProgram() As Boolean
         If l_ProgramEnding Then Return True
         If Not CloseAllImages() Then Return False
         l_ProgramEnding = True
         SaveFormSizeAndLocation(Me)
-        Application.Exit()
+        Application.ExitThread()
         Return True
     End Function
 

@@ -206,6 +206,34 @@ Public Class FileJobsTests
         File.Delete(l_Path)
     End Sub
 
+    ''' <summary>Closing the novice window with unsaved changes: No to saving ends the program's message loop.</summary>
+    <Fact>
+    Public Sub ClosingWithoutSavingEndsTheProgram()
+        Dim l_Path As String = BlocksFile()
+        Dim l_Ended As Boolean = False
+        Dim l_Program As New Threading.Thread(
+            Sub()
+                GetType(Photo_Pos_Pro_3.FrmMain).Assembly.GetType("Photo_Pos_Pro_3.MdlMain").GetField("PPPMainEditorFrm").SetValue(Nothing, New Photo_Pos_Pro_3.FrmMain)
+                Dim l_Frm As New Photo_Pos_Pro_3.FrmPPPStarterInterface
+                Dim l_Nov As CtlPPPPStarterInterface = Field(l_Frm, "CtlPPPPStarterInterface1")
+                ' The start form is the application's main form, as FrmStartup is the program's; the novice window is one it shows.
+                Dim l_Start As New Form
+                AddHandler l_Start.Shown, Sub()
+                                              l_Frm.Show()
+                                              l_Nov.OpenSingleImage(l_Path)
+                                              Press(l_Nov, "TSBtnFlipH")
+                                              AnswerMessages("No")
+                                              l_Frm.BeginInvoke(New MethodInvoker(AddressOf l_Frm.Close))
+                                          End Sub
+                Application.Run(New ApplicationContext(l_Start))
+                l_Ended = True
+            End Sub) With {.IsBackground = True}
+        l_Program.Start()
+        l_Program.Join(30000)
+        Assert.True(l_Ended)
+        File.Delete(l_Path)
+    End Sub
+
     <Fact>
     Public Sub ProjectFileTellsItsLayerCount()
         Dim l_Path As String = BlocksFile(40, 30, ".fpos.png")
