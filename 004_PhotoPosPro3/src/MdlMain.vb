@@ -594,7 +594,7 @@ Module MdlMain
     End Function
 
     Public Sub AddErrorToLog(ByVal l_ErrorInfo As String, Optional ByVal OpenErrorLogViewer As Boolean = True)
-        If Glbl_FrmLogViewer Is Nothing Then
+        If Glbl_FrmLogViewer Is Nothing OrElse Glbl_FrmLogViewer.IsDisposed Then
             Glbl_FrmLogViewer = New FrmLogViewer
         End If
 
