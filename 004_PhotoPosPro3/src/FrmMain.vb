@@ -501,8 +501,16 @@ Public Class FrmMain
         If l_FilePath <> "" Then PPPNoviceEditorFrm.OpenImageFile(l_FilePath)
     End Sub
 
+    ''' <summary>
+    ''' The image windows were asked before their MDI parent, and a Cancel there arrives here; the
+    ''' others close without asking again.
+    ''' </summary>
     Private Sub FrmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = Not EndProgram()
+        If e.Cancel Then Exit Sub
+        For Each l_Frm As Form In MdiChildren
+            l_Frm.Dispose()
+        Next
+        EndProgram()
     End Sub
 
     Public Sub MenuAbout_Click(sender As Object, e As EventArgs)

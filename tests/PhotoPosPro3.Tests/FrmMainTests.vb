@@ -1,3 +1,4 @@
+Imports System.Windows.Forms
 Imports Photo_Pos_Pro_3
 
 Public Class FrmMainTests
@@ -37,6 +38,42 @@ Public Class FrmMainTests
             l_Main.Dispose()
             File.Delete(l_Path)
         End Try
+    End Sub
+
+    ''' <summary>Closing the Pro window asks once about a changed image; No ends the program.</summary>
+    <Fact>
+    Public Sub ClosingAsksOnceForAChangedImageAndEndsTheProgram()
+        Dim l_Path As String = MakeImageFile(40, 30)
+        Dim l_Asked As Integer = 0
+        Dim l_Ended As Boolean = False
+        Dim l_Program As New Threading.Thread(
+            Sub()
+                AppInterfaceType = AppInterfacesType.MDIForms
+                Dim l_Main As New FrmMain
+                l_Main.Show()
+                l_Main.OpenImageFromFile(l_Path)
+                l_Main.ActiveCtlPPPImage.FlipObject(TelviNix.FlipMode.FilpH, TelviNix.ExecuteActionMode.DefAutoExecute, True)
+                Dim l_Answer As New Timer With {.Interval = 100}
+                AddHandler l_Answer.Tick, Sub()
+                                              For Each l_Box As Form In Application.OpenForms
+                                                  Dim l_No As Control = l_Box.Controls.Cast(Of Control).FirstOrDefault(Function(b) b.Text.Replace("&", "") = "No")
+                                                  If Not l_Box.Visible OrElse l_No Is Nothing Then Continue For
+                                                  l_Asked += 1
+                                                  CType(l_No, Button).PerformClick()
+                                                  Exit For
+                                              Next
+                                          End Sub
+                l_Answer.Start()
+                l_Main.BeginInvoke(New MethodInvoker(AddressOf l_Main.Close))
+                Application.Run(New ApplicationContext(l_Main))
+                l_Answer.Dispose()
+                l_Ended = True
+            End Sub) With {.IsBackground = True}
+        l_Program.Start()
+        l_Program.Join(30000)
+        Assert.True(l_Ended)
+        Assert.Equal(1, l_Asked)
+        File.Delete(l_Path)
     End Sub
 
     <Fact>
