@@ -29,7 +29,9 @@ Partial Public Class CtlStyleHolder
     Public Sub RefreshStylePreview(Optional ReRenderStyle As Boolean = False)
         Dim SampleBmp As Bitmap
         Dim l_GDIDraw As New Cls2010GdiPlusDraw
-        SampleBmp = New Bitmap(PicStylePreview.Width, PicStylePreview.Height, Imaging.PixelFormat.Format24bppRgb)
+        ' 32bpp: under Mono a double-buffered PictureBox paints nothing at all, not even its Image,
+        ' over a 24bpp background image.
+        SampleBmp = New Bitmap(PicStylePreview.Width, PicStylePreview.Height, Imaging.PixelFormat.Format32bppArgb)
         l_GDIDraw.SetImageBitmap(SampleBmp)
         l_GDIDraw.DrawTransparentBG_Bmp(0, 0, SampleBmp.Width, SampleBmp.Height, 1, 10, 10, Nothing, Nothing, 0, 0)
         PicStylePreview.BackgroundImage = SampleBmp

@@ -60,8 +60,8 @@ Public Class CtlStylePicker
     Public Sub RefreshStylePreview()
         Dim l_GdiPlusDraw As New Cls2010GdiPlusDraw
         ' A Bitmap cannot have a zero width or height, so each side is clamped to at least 1 while
-        ' the control is collapsed.
-        Dim l_Img As New Bitmap(CInt(IIf(PicStylePrev.Width > 0, PicStylePrev.Width, 1)), CInt(IIf(PicStylePrev.Height > 0, PicStylePrev.Height, 1)), Imaging.PixelFormat.Format24bppRgb)
+        ' the control is collapsed. 32bpp, as in CtlStyleHolder.RefreshStylePreview.
+        Dim l_Img As New Bitmap(CInt(IIf(PicStylePrev.Width > 0, PicStylePrev.Width, 1)), CInt(IIf(PicStylePrev.Height > 0, PicStylePrev.Height, 1)), Imaging.PixelFormat.Format32bppArgb)
         l_GdiPlusDraw.SetImageBitmap(l_Img)
         ' The background image holds the transparency backdrop, and Image holds the style preview
         ' drawn over it.
