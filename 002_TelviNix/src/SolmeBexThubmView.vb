@@ -152,7 +152,8 @@ Public Class SolmeBexThubmView
         Dim l_Bmp As Bitmap
         Dim l_IpDraw As New Cls2010GdiPlusDraw
 
-        l_Bmp = New Bitmap(PicPreview.Width, PicPreview.Height, Imaging.PixelFormat.Format24bppRgb)
+        ' 32bpp, as in CtlStyleHolder.RefreshStylePreview (Mono draws nothing over a 24bpp backdrop).
+        l_Bmp = New Bitmap(PicPreview.Width, PicPreview.Height, Imaging.PixelFormat.Format32bppArgb)
         l_IpDraw.SetImageBitmap(l_Bmp)
         If DrawTransBG Then
             l_IpDraw.DrawTransparentBG_Bmp(0, 0, l_Bmp.Width, l_Bmp.Height, 1, 15, 15, Nothing, Nothing, 0, 0)

@@ -8,8 +8,8 @@
 ' last part of their path, so one root serves them all. The registration always refuses and issues
 ' no key; the rotator sends ads to the free edition only.
 ' The program reads a web item as a string and writes it back to a file, which under Mono keeps
-' ASCII only, so the items held are text: the template an XPM image, the style a .pstl the
-' program's own Cls2010Styles.SaveStyleToFile wrote.
+' ASCII only, so the items held are text: the template an XPM image, the style, gradient and
+' pattern .pstl files the program's own Cls2010Styles.SaveStyleToFile wrote (the pattern a hatch).
 Imports System.Text
 Imports System.Threading
 
