@@ -58,6 +58,27 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Image, Rotate: the dialog on the whole canvas, 90 picked, OK. The board turns with the
+    ''' picture, a quarter turn anticlockwise.
+    ''' </summary>
+    <Fact>
+    Public Sub RotateDialogTurnsTheWholeImageByThePickedAngle()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of DlgMiniPreviewOnlyAction1)(Sub(f)
+                                                        Field(f, "CmbFuncMode").SelectedIndex = 1
+                                                        Field(f, "RDRotatr90cw").Checked = True
+                                                        Press(f, "BtnOK_Click")
+                                                    End Sub)
+            l_Ctl.ApplyActionWithMiniPreviewViaUserInterface(MiniPreviewOnlyActionType.Rotate)
+            Assert.Equal(150, l_Ctl.ActiveFrameWidthPx)
+            Assert.Equal(200, l_Ctl.ActiveFrameHeightPx)
+            Assert.Equal(Color.Lime.ToArgb(), Flat(l_Ctl).GetPixel(30, 30).ToArgb())
+            Assert.Equal(Color.Red.ToArgb(), Flat(l_Ctl).GetPixel(30, 170).ToArgb())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub CanvasSizeDialogWidensTheBoardAroundThePicture()
         Dim l_Ctl As CtlPPPImager = Nothing

@@ -78,6 +78,36 @@ Public Class FileJobTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' File, Image from Stock: the search lists the pictures of the stock folder, the first is
+    ''' picked and downloaded; it opens as a new image.
+    ''' </summary>
+    <Fact>
+    Public Sub StockPictureDownloadedOpensAsANewImage()
+        Dim l_Dir As String = TempPath("")
+        Directory.CreateDirectory(l_Dir)
+        File.Move(BlocksFile(), Path.Combine(l_Dir, "blocks.png"))
+        Interaction.SaveSetting("PXBIPctl", "Search", "ImagesFolder", l_Dir)
+        Try
+            Using l_Main As FrmMain = StartMain()
+                WhenShown(Of FrmDownloadPXBimage)(Sub(f)
+                                                      Dim l_Api As Object = Field(f, "CtlPXBapi1")
+                                                      Field(l_Api, "LstResults").Items(0).Selected = True
+                                                      Field(l_Api, "BtnDownload").PerformClick()
+                                                  End Sub)
+                For Each l_Item As ToolStripItem In Field(l_Main, "MenuFile").DropDownItems
+                    If l_Item.Text = "Image from Stock..." Then l_Item.PerformClick()
+                Next
+                Assert.Single(l_Main.MdiChildren)
+                Assert.Equal(200, l_Main.ActiveCtlPPPImage.ActiveFrameWidthPx)
+                Assert.Equal(Color.Yellow.ToArgb(), Flat(l_Main.ActiveCtlPPPImage).GetPixel(150, 100).ToArgb())
+            End Using
+        Finally
+            Interaction.DeleteSetting("PXBIPctl")
+            Directory.Delete(l_Dir, True)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub ImageWiderThanTheFreeLimitIsShrunkToItWhenSaved()
         Dim l_Path As String = TempPath(".png")
