@@ -54,6 +54,25 @@ Public Class EditingTests
         Mouse(l_Ctl, "MouseUp", Button, X, Y)
     End Sub
 
+    ''' <summary>A round white paint brush 10 px wide.</summary>
+    Private Shared Function WhiteBrush() As ClsPaintBrush
+        Dim l_White As New Cls2010Styles(True)
+        l_White.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_SolidColor
+        l_White.PosStyleType_m_SolidColor = Color.White
+        Dim l_Brush As New ClsPaintBrush
+        l_Brush.CreateVShape(10, 10, 1, 100, 0, 100, 100, 1, 2, 0, "0", l_White, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
+        l_Brush.RenderObjectToInnerBuffers(0, True, Nothing, False, False)
+        Return l_Brush
+    End Function
+
+    ''' <summary>Drags the paint brush tool with WhiteBrush along row Y.</summary>
+    Private Shared Sub PaintWhiteStroke(ByVal l_Ctl As CtlPPPImager, ByVal X1 As Integer, ByVal X2 As Integer, ByVal Y As Integer)
+        Dim l_Brush As ClsPaintBrush = WhiteBrush()
+        AddHandler l_Ctl.ForePaintBrushNeeded, Sub(ByRef pBrush As ClsPaintBrush) pBrush = l_Brush
+        l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolGeoPaintBrush
+        Drag(l_Ctl, X1, Y, X2, Y)
+    End Sub
+
     <Fact>
     Public Sub ZoomToolClickZoomsInAndRightClickZoomsOut()
         Dim l_Ctl As CtlPPPImager = Nothing
@@ -145,22 +164,34 @@ Public Class EditingTests
     Public Sub BrushStrokePaintsAlongTheDragAsOneUndoStep()
         Dim l_Ctl As CtlPPPImager = Nothing
         Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
-            Dim l_White As New Cls2010Styles(True)
-            l_White.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_SolidColor
-            l_White.PosStyleType_m_SolidColor = Color.White
-            Dim l_Brush As New ClsPaintBrush
-            l_Brush.CreateVShape(10, 10, 1, 100, 0, 100, 100, 1, 2, 0, "0", l_White, Nothing, 0, Drawing2D.DashStyle.Solid, Drawing2D.DashCap.Flat)
-            l_Brush.RenderObjectToInnerBuffers(0, True, Nothing, False, False)
-            AddHandler l_Ctl.ForePaintBrushNeeded, Sub(ByRef pBrush As ClsPaintBrush) pBrush = l_Brush
             Dim l_CanUndo As Boolean = False
             AddHandler l_Ctl.RefreshUndoRedoButtons, Sub(CanUndo As Boolean, CanRedo As Boolean, UndoText As String, RedoText As String) l_CanUndo = CanUndo
-            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolGeoPaintBrush
-            Drag(l_Ctl, 20, 50, 180, 50)
+            PaintWhiteStroke(l_Ctl, 20, 180, 50)
             Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
             Assert.Equal(Color.White.ToArgb, l_Flat.GetPixel(60, 50).ToArgb)
             Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(60, 90).ToArgb)
             Assert.True(l_CanUndo)
         End Using
+    End Sub
+
+    <Fact>
+    Public Sub BrushStrokeOnAnOpenedPictureIsUndone()
+        ' The history keeps the layer's pictures through a file in AppDataRoot, which the
+        ' program's start creates.
+        IO.Directory.CreateDirectory(MdlMain.AppDataRoot)
+        Dim l_Path As String = IO.Path.Combine(IO.Path.GetTempPath(), "undo-brush.png")
+        TwoColourBitmap().Save(l_Path, Imaging.ImageFormat.Png)
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            Assert.True(l_Ctl.LoadImageFromFile(l_Path, "", False, ""))
+            PaintWhiteStroke(l_Ctl, 20, 180, 50)
+            Assert.Equal(Color.White.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(60, 50).ToArgb)
+            l_Ctl.HistoryUndo()
+            Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(60, 50).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(150, 50).ToArgb)
+        End Using
+        IO.File.Delete(l_Path)
     End Sub
 
     <Fact>
@@ -175,6 +206,21 @@ Public Class EditingTests
             Click(l_Ctl, MouseButtons.Right, 150, 50)
             Drag(l_Ctl, 30, 50, 50, 50)
             Assert.Equal(Color.Blue.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(40, 50).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub RecoveryBrushPaintsTheRightClickedSourceOverAStroke()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            Dim l_Brush As ClsPaintBrush = WhiteBrush()
+            AddHandler l_Ctl.RecoveryBrushNeeded, Sub(ByRef pBrush As ClsPaintBrush) pBrush = l_Brush
+            PaintWhiteStroke(l_Ctl, 20, 80, 50)
+            Assert.Equal(Color.White.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(50, 50).ToArgb)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolRecoveryBrush
+            Click(l_Ctl, MouseButtons.Right, 50, 20)
+            Drag(l_Ctl, 20, 50, 80, 50)
+            Assert.Equal(Color.Red.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(50, 50).ToArgb)
         End Using
     End Sub
 
