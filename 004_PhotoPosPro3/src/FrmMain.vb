@@ -241,6 +241,7 @@ Public Class FrmMain
         MenuLayer.DropDownItems.Add("Layer &Info...", Nothing, OnImage(Sub(c) c.EditActiveLayerInfo()))
         MenuLayer.DropDownItems.Add("&Save Objects...", Nothing, OnImage(Sub(c) c.SaveSelectedOrActiveObjectsToFile()))
         MenuLayer.DropDownItems.Add("&Load Objects...", Nothing, OnImage(Sub(c) c.LoadObjectsToFile()))
+        MenuLayer.DropDownItems.Add("&Browse Objects...", Nothing, OnImage(Sub(c) c.BrowseObjectsDir(AppDataRoot & "\Creative Contents\Objects")))
         AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(v) WithImage(Sub(c) c.ApplyVectorialActionViaUserInterface(v)))
 
         MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))

@@ -135,6 +135,12 @@ Namespace Jam.Shell
                         If l_Next Is Nothing OrElse l_NodePath.Length > CStr(l_Next.Tag).Length Then l_Next = l_Node
                     End If
                 Next
+                ' A hidden folder on the way (such as the one holding the program's data) is not
+                ' listed, so it is added when the path leads through it.
+                If l_Next Is Nothing AndAlso l_Found IsNot Nothing Then
+                    Dim l_Name As String = l_Target.Substring(CStr(l_Found.Tag).TrimEnd(IO.Path.DirectorySeparatorChar).Length + 1).Split(IO.Path.DirectorySeparatorChar)(0)
+                    l_Next = AddFolderNode(l_Nodes, IO.Path.Combine(CStr(l_Found.Tag), l_Name), l_Name)
+                End If
                 If l_Next Is Nothing Then Exit Do
                 l_Found = l_Next
                 If CStr(l_Next.Tag) = l_Target Then Exit Do
