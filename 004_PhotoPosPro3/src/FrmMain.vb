@@ -241,6 +241,7 @@ Public Class FrmMain
         MenuLayer.DropDownItems.Add("Layer &Info...", Nothing, OnImage(Sub(c) c.EditActiveLayerInfo()))
         MenuLayer.DropDownItems.Add("&Save Objects...", Nothing, OnImage(Sub(c) c.SaveSelectedOrActiveObjectsToFile()))
         MenuLayer.DropDownItems.Add("&Load Objects...", Nothing, OnImage(Sub(c) c.LoadObjectsToFile()))
+        MenuLayer.DropDownItems.Add("&Browse Objects...", Nothing, OnImage(Sub(c) c.BrowseObjectsDir(AppDataRoot & "\Creative Contents\Objects")))
         AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(v) WithImage(Sub(c) c.ApplyVectorialActionViaUserInterface(v)))
 
         MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))
@@ -467,14 +468,15 @@ Public Class FrmMain
 
     ''' <summary>
     ''' Closes every image (each asks to save its changes) and ends the program. Returns False,
-    ''' and leaves the program running, when the user cancelled a save prompt.
+    ''' and leaves the program running, when the user cancelled a save prompt. The windows have
+    ''' asked already, so the message loop ends without raising their closing events again.
     ''' </summary>
     Public Function EndProgram() As Boolean
         If l_ProgramEnding Then Return True
         If Not CloseAllImages() Then Return False
         l_ProgramEnding = True
         SaveFormSizeAndLocation(Me)
-        Application.Exit()
+        Application.ExitThread()
         Return True
     End Function
 
@@ -500,8 +502,16 @@ Public Class FrmMain
         If l_FilePath <> "" Then PPPNoviceEditorFrm.OpenImageFile(l_FilePath)
     End Sub
 
+    ''' <summary>
+    ''' The image windows were asked before their MDI parent, and a Cancel there arrives here; the
+    ''' others close without asking again.
+    ''' </summary>
     Private Sub FrmMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = Not EndProgram()
+        If e.Cancel Then Exit Sub
+        For Each l_Frm As Form In MdiChildren
+            l_Frm.Dispose()
+        Next
+        EndProgram()
     End Sub
 
     Public Sub MenuAbout_Click(sender As Object, e As EventArgs)
