@@ -400,7 +400,7 @@ Public Class CtlStarterFunctionThumb
                         l_PPPCtlImg.ApplyRasterActionPreview(CurRatsreAction, , Ratser_TextureOrMaskStyle, Ratser_OutputBlendMode, Ratser_PreviewMode, Ratser_OutputOpacity, Nothing, Ratser_Param1, Ratser_Param2, Ratser_Param3, Ratser_Param4, Ratser_Param5, Ratser_Param6, Ratser_RunCommandMode, Ratser_AdditionalAdvancedParams, _
                                                                 Ratser_ExtraModeParam1, Ratser_ExtraModeParam2, Ratser_ExtraModeParam3, Ratser_ExtraHQParam)
                     Else
-                        l_PPPCtlImg.ApplyRasterAction(CurRatsreAction, , "", True, Ratser_TextureOrMaskStyle, Ratser_OutputBlendMode, Ratser_PreviewMode, Ratser_OutputOpacity, Ratser_Param1, Ratser_Param2, Ratser_Param3, Ratser_Param4, Ratser_Param5, Ratser_Param6, Ratser_RunCommandMode, Ratser_AdditionalAdvancedParams, , , _
+                        l_PPPCtlImg.ApplyRasterAction(CurRatsreAction, True, "", True, Ratser_TextureOrMaskStyle, Ratser_OutputBlendMode, Ratser_PreviewMode, Ratser_OutputOpacity, Ratser_Param1, Ratser_Param2, Ratser_Param3, Ratser_Param4, Ratser_Param5, Ratser_Param6, Ratser_RunCommandMode, Ratser_AdditionalAdvancedParams, , , _
                                                                 Ratser_ExtraModeParam1, Ratser_ExtraModeParam2, Ratser_ExtraModeParam3, Ratser_ExtraHQParam)
 
                     End If
@@ -434,7 +434,7 @@ Public Class CtlStarterFunctionThumb
                                 l_PPPCtlImg.ApplyRasterActionPreview(1100, , , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, Nothing, , , , , , , RasterActionMode.RunActionOnObjectBitmap, l_VObj)
                             Else
 
-                                l_PPPCtlImg.ApplyRasterAction(1100, , "", True, , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, , , , , , , RasterActionMode.RunActionOnObjectBitmap, l_VObj)
+                                l_PPPCtlImg.ApplyRasterAction(1100, True, "", True, , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, , , , , , , RasterActionMode.RunActionOnObjectBitmap, l_VObj)
 
                             End If
 
@@ -484,7 +484,7 @@ Public Class CtlStarterFunctionThumb
                                 l_PPPCtlImg.ApplyRasterActionPreview(1102, , , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, Nothing, l_VObj.bmScreenLeft, l_VObj.bmScreenTop, , , , , RasterActionMode.RunActionOnObjectBitmapANDMask, l_VObj)
                             Else
 
-                                l_PPPCtlImg.ApplyRasterAction(1102, , "", True, , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, l_VObj.bmScreenLeft, l_VObj.bmScreenTop, , , , , RasterActionMode.RunActionOnObjectBitmapANDMask, l_VObj)
+                                l_PPPCtlImg.ApplyRasterAction(1102, True, "", True, , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, l_VObj.bmScreenLeft, l_VObj.bmScreenTop, , , , , RasterActionMode.RunActionOnObjectBitmapANDMask, l_VObj)
 
                             End If
 
@@ -521,7 +521,7 @@ Public Class CtlStarterFunctionThumb
                             l_PPPCtlImg.ApplyRasterActionPreview(1102, , , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, Nothing, l_VObj.bmScreenLeft, l_VObj.bmScreenTop, , , , , RasterActionMode.RunActionOnObjectBitmapANDMask, l_VObj)
                         Else
 
-                            l_PPPCtlImg.ApplyRasterAction(1102, , "", True, , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, l_VObj.bmScreenLeft, l_VObj.bmScreenTop, , , , , RasterActionMode.RunActionOnObjectBitmapANDMask, l_VObj)
+                            l_PPPCtlImg.ApplyRasterAction(1102, True, "", True, , l_VObj.BlendMode, True, l_VObj.FillOpacity / 100.0# * 255.0#, l_VObj.bmScreenLeft, l_VObj.bmScreenTop, , , , , RasterActionMode.RunActionOnObjectBitmapANDMask, l_VObj)
 
                         End If
 

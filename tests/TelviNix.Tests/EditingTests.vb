@@ -234,6 +234,10 @@ Public Class EditingTests
             End Using
             Dim l_Pixel As Color = l_Ctl.GetEntireImageFlatView.GetPixel(50, 50)
             Assert.True(l_Pixel.G > 0 And l_Pixel.B > 0)
+            ' Accepted, the effect is an undo step, and closing asks to save it.
+            Assert.True(l_Ctl.ImageChangedSinceLastSave)
+            l_Ctl.HistoryUndo()
+            Assert.Equal(Color.Red.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(50, 50).ToArgb)
         End Using
     End Sub
 
