@@ -274,8 +274,9 @@ Partial Public Class CtlPPPImager
         l_ActionCommand.GetAddedObject.CloneTo(l_VectorialObject, True, False, False, True)
         AddObjectToActiveFrameCollection(l_VectorialObject, True, True, l_ActionCommand.AddObjectAfterIndex)
         ' The index is looked up after the insert because AddObjectAfterIndex decides where the
-        ' object lands.
-        SelectObjectsByIndex(PPPImgActiveFrame.GetObjectIndex(l_VectorialObject),,,,, True)
+        ' object lands. The select writes no history of its own, so the two entries above and
+        ' below stay one undo step.
+        SelectObjectsByIndex(PPPImgActiveFrame.GetObjectIndex(l_VectorialObject), , , , False, True)
         If AddToHistory Then
             AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, AddToHistoryDescription, l_ActionCommand, False)
         End If

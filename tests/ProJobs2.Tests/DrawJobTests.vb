@@ -20,7 +20,7 @@ Public Class DrawJobTests
     End Sub
 
     <Fact>
-    Public Sub LineToolDragDrawsALineAcrossThePicture()
+    Public Sub LineToolDragDrawsALineAcrossThePictureThatOneUndoTakesAway()
         Dim l_Ctl As CtlPPPImager = Nothing
         Using l_Form As Form = NewEditor(l_Ctl)
             l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolLine
@@ -29,6 +29,9 @@ Public Class DrawJobTests
             Assert.NotEqual(Color.Red.ToArgb, l_Flat.GetPixel(50, 40).ToArgb)
             Assert.NotEqual(Color.Lime.ToArgb, l_Flat.GetPixel(150, 40).ToArgb)
             Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(50, 10).ToArgb)
+            l_Ctl.HistoryUndo()
+            Assert.Equal(1, l_Ctl.ImageObjectsCount)
+            Assert.Equal(Color.Red.ToArgb, Flat(l_Ctl).GetPixel(50, 40).ToArgb)
         End Using
     End Sub
 
