@@ -289,13 +289,16 @@ Public Class FrmMain
 
     ''' <summary>
     ''' One item per value of the enum l_EnumType under l_Menu, named as declared; a value with a
-    ''' later alias is listed once. A click passes the value to l_Click.
+    ''' later alias is listed once. A click passes the value to l_Click. Past 40 items the rest go
+    ''' into a "More" submenu, as a list taller than the screen does not scroll under Mono.
     ''' </summary>
     Private Sub AddEnumItems(ByVal l_Menu As ToolStripMenuItem, ByVal l_EnumType As Type, ByVal l_Click As Action(Of Object))
         Dim l_Listed As New HashSet(Of Object)
         For Each l_Field As Reflection.FieldInfo In l_EnumType.GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static)
             Dim l_Value As Object = l_Field.GetValue(Nothing)
-            If l_Listed.Add(l_Value) Then l_Menu.DropDownItems.Add(l_Field.Name, Nothing, Sub() l_Click(l_Value))
+            If Not l_Listed.Add(l_Value) Then Continue For
+            If l_Menu.DropDownItems.Count = 40 Then l_Menu = l_Menu.DropDownItems.Add("More")
+            l_Menu.DropDownItems.Add(l_Field.Name, Nothing, Sub() l_Click(l_Value))
         Next
     End Sub
 

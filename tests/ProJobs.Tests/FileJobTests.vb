@@ -264,4 +264,19 @@ Public Class FileJobTests
         Assert.Equal(2, l_Messages.Count)
     End Sub
 
+    ''' <summary>Effects: each list of the menu, its own or a "More" one, fits the screen, down to the last effect.</summary>
+    <Fact>
+    Public Sub EveryEffectOfTheEffectsMenuIsOnTheScreen()
+        Using l_Main As FrmMain = StartMain()
+            Dim l_Menu As ToolStripMenuItem = Field(l_Main, "MenuEffects")
+            Dim l_Names As New List(Of String)
+            Do While l_Menu IsNot Nothing
+                Assert.InRange(l_Menu.DropDown.PreferredSize.Height, 1, Screen.PrimaryScreen.Bounds.Height)
+                l_Names.AddRange(l_Menu.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+                l_Menu = l_Menu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = "More")
+            Loop
+            Assert.Contains("PPPCustomRasterCurvesSet", l_Names)
+        End Using
+    End Sub
+
 End Class
