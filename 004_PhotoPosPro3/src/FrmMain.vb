@@ -69,6 +69,7 @@ Public Class FrmMain
     ''' </summary>
     Public Sub StartUpPPPEditor(ByRef l_FrmWelcome As FrmWelcomeScreen, Optional ByVal l_FilesToOpen As IEnumerable(Of String) = Nothing)
         FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Temp")
+        FileIO.FileSystem.CreateDirectory(AppFiltersPath) : FileIO.FileSystem.CreateDirectory(AppCurvesPath)
         If Not FileIO.FileSystem.DirectoryExists(AppDataRoot & "\PhotoPosPhotographer\Effects") Then
             FileIO.FileSystem.CopyDirectory(My.Application.Info.DirectoryPath & "\PhotoPosPhotographer", AppDataRoot & "\PhotoPosPhotographer", True)
         End If

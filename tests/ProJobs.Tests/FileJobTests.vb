@@ -279,4 +279,23 @@ Public Class FileJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Effects, custom filter: the dialog browses the program's filters folder, where a new
+    ''' filter is saved (not the root of the disk).
+    ''' </summary>
+    <Fact>
+    Public Sub CustomFilterDialogBrowsesTheFiltersFolder()
+        If TelviNix.MdlMain.RegKeyBrandUser = "" Then TelviNix.MdlMain.RegKeyBrandUser = "ProJobs.Tests"
+        Dim l_Path As String = BlocksFile()
+        Using l_Main As FrmMain = StartMain(l_Path)
+            Dim l_Browsed As String = Nothing
+            WhenShown(Of DlgRasterActions1)(Sub(f)
+                                                l_Browsed = Field(f, "CtlFunctionsBrowser").CurrentPath
+                                                Press(f, "BtnCancel_Click")
+                                            End Sub)
+            l_Main.ActiveCtlPPPImage.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.PPPCustomConvlutionFilter)
+            Assert.Equal(Path.GetFullPath(AppFiltersPath.Replace("\", "/")), Path.GetFullPath(l_Browsed.Replace("\", "/")))
+        End Using
+    End Sub
+
 End Class
