@@ -289,11 +289,15 @@ Public Class FileJobTests
         Dim l_Path As String = BlocksFile()
         Using l_Main As FrmMain = StartMain(l_Path)
             Dim l_Browsed As String = Nothing
+            Dim l_Dlg As Form = Nothing
             WhenShown(Of DlgRasterActions1)(Sub(f)
+                                                l_Dlg = f
                                                 l_Browsed = Field(f, "CtlFunctionsBrowser").CurrentPath
                                                 Press(f, "BtnCancel_Click")
                                             End Sub)
             l_Main.ActiveCtlPPPImage.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.PPPCustomConvlutionFilter)
+            ' Its preview timers stop with it, before the window they draw on goes.
+            l_Dlg.Dispose()
             Assert.Equal(Path.GetFullPath(AppFiltersPath.Replace("\", "/")), Path.GetFullPath(l_Browsed.Replace("\", "/")))
         End Using
     End Sub
