@@ -63,7 +63,7 @@ Partial Public Class CtlPPPImager
                 Glbl_CopyHelpBuffer.SetData(MergedBmpMsk, MergedBmp)
                 ' Clipboard.SetImage needs an STA thread and throws ThreadStateException
                 ' otherwise.
-                Clipboard.SetImage(MergedBmp)
+                SetClipboardImage(MergedBmp)
 
             Else
                 ' Refreshes the selection mask first; the size, location and buffer read below
@@ -102,7 +102,7 @@ Partial Public Class CtlPPPImager
 
                 Glbl_CopyHelpBuffer = Nothing : Glbl_CopyHelpBuffer = New ClsClipboardCopyHelper
                 Glbl_CopyHelpBuffer.SetData(Rect_RealMaskBitmap, Rect_RealMaskColor)
-                Clipboard.SetImage(Rect_RealMaskColor)
+                SetClipboardImage(Rect_RealMaskColor)
 
             End If
             '*****************************************************
@@ -142,7 +142,7 @@ Partial Public Class CtlPPPImager
             Dim TmpBuffBmp As Bitmap = IIf((ActiveVObjRef.hDib_PicBfr Is Nothing) = False, ActiveVObjRef.hDib_PicBfr.Clone, New Bitmap(1, 1, System.Drawing.Imaging.PixelFormat.Format24bppRgb))
             ' The clipboard and the helper hold the same bitmap instance, which paste hands back
             ' to the helper.
-            Clipboard.SetImage(TmpBuffBmp)
+            SetClipboardImage(TmpBuffBmp)
 
             Dim ObjCopyData As String = GetActiveObjectPropertiesDataString(CType(l_ActionCommand.ActionType, CopyObjectPropertiesMode))
             Glbl_CopyHelpBuffer = Nothing
@@ -231,7 +231,7 @@ Partial Public Class CtlPPPImager
         '******************************************
         '******************************************
         Dim iData As IDataObject
-        iData = Clipboard.GetDataObject()
+        iData = GetClipboardData()
 
         If iData.GetDataPresent(DataFormats.Bitmap) Then
 
@@ -424,7 +424,7 @@ Partial Public Class CtlPPPImager
         Dim iData As IDataObject
         Dim StartNewSelection As SelectAreaMode = SelectAreaMode.StartNewSelection
 
-        iData = Clipboard.GetDataObject()
+        iData = GetClipboardData()
 
         If iData.GetDataPresent(DataFormats.Bitmap) Then
 
@@ -483,7 +483,7 @@ Partial Public Class CtlPPPImager
         '******************************************
         Dim iData As IDataObject
 
-        iData = Clipboard.GetDataObject()
+        iData = GetClipboardData()
 
         ' Requires both a clipboard bitmap and an active area selection; otherwise the call does
         ' nothing.
@@ -543,7 +543,7 @@ Partial Public Class CtlPPPImager
         '******************************************
         Dim iData As IDataObject
 
-        iData = Clipboard.GetDataObject()
+        iData = GetClipboardData()
 
         ' Text and Rtf pass this test, but only a bitmap with an ObjectPropertiesString helper
         ' changes anything.

@@ -336,7 +336,7 @@ Partial Public Class CtlPPPImager
                 PPPImgActiveFrame.RenderImageIntoBitmap(PosMskBuffer, bmRect.X, bmRect.Y, CmpImgBuffer.Width, CmpImgBuffer.Height, 1, False, True, True, False, "", 0)
                 ' The clipboard gets only the flattened image. The object data and the mask go
                 ' only to Glbl_CopyHelpBuffer.
-                Clipboard.SetImage(CmpImgBuffer)
+                SetClipboardImage(CmpImgBuffer)
 
                 Dim ObjDataStr As String = GetActiveOrSelectedObjectsDataString(False, False, "Transparent", False)
                 Glbl_CopyHelpBuffer = Nothing
@@ -370,7 +370,7 @@ Partial Public Class CtlPPPImager
                 Glbl_CopyHelpBuffer = Nothing
                 Glbl_CopyHelpBuffer = New ClsClipboardCopyHelper
                 Glbl_CopyHelpBuffer.SetData(PosMskBuffer, CmpImgBuffer)
-                Clipboard.SetImage(CmpImgBuffer)
+                SetClipboardImage(CmpImgBuffer)
 
             End If
 
@@ -406,7 +406,7 @@ Partial Public Class CtlPPPImager
             Glbl_CopyHelpBuffer = New ClsClipboardCopyHelper
             Glbl_CopyHelpBuffer.SetData(PosMskBuffer, CmpImgBuffer)
 
-            Clipboard.SetImage(CmpImgBuffer)
+            SetClipboardImage(CmpImgBuffer)
             '------------------------------------------------------------------
 
         End If

@@ -3046,4 +3046,21 @@ L0:
         Return ProductRootURL & "/PhotoPosPro_FreePhotoEditor_v3/cgi-bin/PPP3WebRelateds/PPPWebTypes/PPPWebTypesData/"
     End Function
 
+    ''' <summary>
+    ''' Puts a copied bitmap on the clipboard. Mono's X11 clipboard gives no image back, not even to
+    ''' the program that put it there, so it goes there under a format of the program's own too.
+    ''' </summary>
+    Public Sub SetClipboardImage(ByVal l_Bmp As Bitmap)
+        Dim l_Data As New DataObject(DataFormats.Bitmap, l_Bmp)
+        l_Data.SetData("PPPBitmap", l_Bmp)
+        Clipboard.SetDataObject(l_Data, True)
+    End Sub
+
+    ''' <summary>The clipboard's content, with the bitmap SetClipboardImage put there.</summary>
+    Public Function GetClipboardData() As IDataObject
+        Dim l_Data As IDataObject = Clipboard.GetDataObject()
+        If Not l_Data.GetDataPresent(DataFormats.Bitmap) AndAlso l_Data.GetDataPresent("PPPBitmap") Then l_Data.SetData(DataFormats.Bitmap, l_Data.GetData("PPPBitmap"))
+        Return l_Data
+    End Function
+
 End Module

@@ -96,4 +96,16 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>Edit, Copy then Paste: the copied picture comes back as a new layer.</summary>
+    <Fact>
+    Public Sub CopyThenPasteAddsTheCopiedPictureAsALayer()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.Copy()
+            l_Ctl.PasteIntoCurrentImage()
+            Assert.Equal(2L, l_Ctl.ImageObjectsCount)
+            Assert.Equal(New Size(200, 150), New Size(l_Ctl.ActiveVObjRef.Width, l_Ctl.ActiveVObjRef.Height))
+        End Using
+    End Sub
+
 End Class
