@@ -264,4 +264,42 @@ Public Class FileJobTests
         Assert.Equal(2, l_Messages.Count)
     End Sub
 
+    ''' <summary>Effects: each list of the menu, its own or a "More" one, fits the screen, down to the last effect.</summary>
+    <Fact>
+    Public Sub EveryEffectOfTheEffectsMenuIsOnTheScreen()
+        Using l_Main As FrmMain = StartMain()
+            Dim l_Menu As ToolStripMenuItem = Field(l_Main, "MenuEffects")
+            Dim l_Names As New List(Of String)
+            Do While l_Menu IsNot Nothing
+                Assert.InRange(l_Menu.DropDown.PreferredSize.Height, 1, Screen.PrimaryScreen.Bounds.Height)
+                l_Names.AddRange(l_Menu.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text))
+                l_Menu = l_Menu.DropDownItems.OfType(Of ToolStripMenuItem).FirstOrDefault(Function(i) i.Text = "More")
+            Loop
+            Assert.Contains("PPPCustomRasterCurvesSet", l_Names)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' Effects, custom filter: the dialog browses the program's filters folder, where a new
+    ''' filter is saved (not the root of the disk).
+    ''' </summary>
+    <Fact>
+    Public Sub CustomFilterDialogBrowsesTheFiltersFolder()
+        If TelviNix.MdlMain.RegKeyBrandUser = "" Then TelviNix.MdlMain.RegKeyBrandUser = "ProJobs.Tests"
+        Dim l_Path As String = BlocksFile()
+        Using l_Main As FrmMain = StartMain(l_Path)
+            Dim l_Browsed As String = Nothing
+            Dim l_Dlg As Form = Nothing
+            WhenShown(Of DlgRasterActions1)(Sub(f)
+                                                l_Dlg = f
+                                                l_Browsed = Field(f, "CtlFunctionsBrowser").CurrentPath
+                                                Press(f, "BtnCancel_Click")
+                                            End Sub)
+            l_Main.ActiveCtlPPPImage.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.PPPCustomConvlutionFilter)
+            ' Its preview timers stop with it, before the window they draw on goes.
+            l_Dlg.Dispose()
+            Assert.Equal(Path.GetFullPath(AppFiltersPath.Replace("\", "/")), Path.GetFullPath(l_Browsed.Replace("\", "/")))
+        End Using
+    End Sub
+
 End Class
