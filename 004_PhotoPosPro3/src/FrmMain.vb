@@ -164,13 +164,17 @@ Public Class FrmMain
             Exit Sub
         End If
         For Each l_Frm As Form In l_Forms
-            Try
-                If Not l_Frm.Enabled Then l_Frm.Enabled = True
-            Catch ex As NullReferenceException
-                ' The form is enabled; only a WebBrowser on it, which has no engine under Mono,
-                ' fails to refresh itself when told so.
-            End Try
+            SetFormEnabled(l_Frm, True)
         Next
+    End Sub
+
+    Private Shared Sub SetFormEnabled(ByVal l_Frm As Form, ByVal l_Enabled As Boolean)
+        Try
+            If l_Frm.Enabled <> l_Enabled Then l_Frm.Enabled = l_Enabled
+        Catch ex As NullReferenceException
+            ' The form is set; only a WebBrowser on it, which has no engine under Mono, fails to
+            ' refresh itself when told so.
+        End Try
     End Sub
 
     ''' <summary>
@@ -544,10 +548,7 @@ Public Class FrmMain
         Dim l_Props As NewTemplateBasedImageProperties
         NewImageForm("Untitled", True, Function(c)
                                            For Each l_Frm As Form In Application.OpenForms.Cast(Of Form).ToArray
-                                               Try
-                                                   l_Frm.Enabled = False
-                                               Catch ex As NullReferenceException
-                                               End Try
+                                               SetFormEnabled(l_Frm, False)
                                            Next
                                            Using l_Wizard As New FrmCreateTemplateBasedImage
                                                If Not l_Wizard.CreateTemplateBasedImage(AppDataRoot, "", l_Props, c) Then Return False
