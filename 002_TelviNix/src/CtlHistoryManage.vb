@@ -133,6 +133,12 @@ Public Class CtlHistoryManage
         ' PrevSelectedIndex is set to the new row before it is selected, so the click handler
         ' treats that row as current.
         PrevSelectedIndex = newIVI.Index
+        ' Mono's ListView unselects the other rows of a single-select list only once its handle
+        ' exists, which it does not while the History tab is hidden; rows left selected there
+        ' make the first of them the row a first click reads.
+        For Each l_Itm As ListViewItem In LVHistory.Items
+            l_Itm.Selected = False
+        Next
         newIVI.Selected = True
         newIVI.EnsureVisible()
         LVHistory.Refresh()

@@ -90,4 +90,33 @@ Public Class FrmMainTests
             End Using
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Two steps done with the Layers tab showing; then the History tab is opened and its first
+    ''' step's row clicked: the image returns to that step.
+    ''' </summary>
+    <Fact>
+    Public Sub HistoryClickReturnsTheImageToTheClickedStep()
+        Dim l_Path As String = MakeImageFile(40, 30)
+        Dim l_Main As New FrmMain
+        Try
+            l_Main.Show()
+            l_Main.OpenImageFromFile(l_Path)
+            Dim l_Ctl As TelviNix.CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.FlipObject(TelviNix.FlipMode.FilpH, TelviNix.ExecuteActionMode.DefAutoExecute, True)
+            l_Ctl.FlipObject(TelviNix.FlipMode.FlipV, TelviNix.ExecuteActionMode.DefAutoExecute, True)
+            Dim l_Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            CType(GetType(FrmMain).GetProperty("TabControlPanels", l_Flags).GetValue(l_Main), TabControl).SelectedIndex = 1
+            Application.DoEvents()
+            Dim l_History As Object = GetType(FrmMain).GetProperty("CtlHistoryManage1", l_Flags).GetValue(l_Main)
+            Dim l_Rows As ListView = l_History.GetType().GetProperty("LVHistory", l_Flags).GetValue(l_History)
+            ' A click on a row selects it, then the list's Click handler runs.
+            l_Rows.Items(1).Selected = True
+            l_History.GetType().GetMethod("LVHistory_Click", l_Flags).Invoke(l_History, {l_Rows, EventArgs.Empty})
+            Assert.Equal(1, l_Ctl.GetMoneHistoryCount() \ 2)
+        Finally
+            l_Main.Dispose()
+            File.Delete(l_Path)
+        End Try
+    End Sub
 End Class
