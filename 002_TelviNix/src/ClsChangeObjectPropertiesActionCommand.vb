@@ -97,8 +97,10 @@ Public Class ClsChangeObjectPropertiesActionCommand
     Public Enum ObjectChangeMode
         RelativeChange = 0
         AbsoluteChange = 1
-        ChangeByDeltaValue = RelativeChange
-        ChangeByAbsoluteValue = AbsoluteChange
+        ' PharseActionCommand applies the recorded delta of a move, size, angle or selected-area
+        ' change in its ChangeByAbsoluteValue branches, and its ChangeByDeltaValue ones are empty.
+        ChangeByAbsoluteValue = RelativeChange
+        ChangeByDeltaValue = AbsoluteChange
     End Enum
     ''' <summary>
     ''' These values equal the matching ObjectPropertyType values, so the group overload can store

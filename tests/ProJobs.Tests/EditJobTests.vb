@@ -108,4 +108,17 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>A layer moved, undone and redone stands where the move put it.</summary>
+    <Fact>
+    Public Sub RedoOfAMoveMovesTheLayerAgain()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            Dim l_X As Double = l_Ctl.ActiveVObjRef.xCenter
+            l_Ctl.MoveObjectCenterByXY(30, 20, True)
+            l_Ctl.HistoryUndo()
+            l_Ctl.HistoryRedo()
+            Assert.Equal(l_X + 30, l_Ctl.ActiveVObjRef.xCenter)
+        End Using
+    End Sub
+
 End Class
