@@ -516,7 +516,9 @@ Partial Public Class CtlPPPImager
                     TmpVobj.bmScreenLeft = SelAreaMsk_RealMaskSizeLocation.X
                     TmpVobj.bmScreenTop = SelAreaMsk_RealMaskSizeLocation.Y
 
-                    AddObjectToImage(TmpVobj, , , RefreshView)
+                    ' No history of its own: the paste's own pair above and below makes the undo step, which
+                    ' deletes the pasted object again.
+                    AddObjectToImage(TmpVobj, False, , RefreshView)
 
                     If SavePasteActionToHistory = True Then
                         AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, "Paste Into Current Selected Area", l_ActionCommand)

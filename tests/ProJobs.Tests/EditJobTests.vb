@@ -121,4 +121,18 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>Edit, Paste into Selection then Undo: the pasted layer is gone.</summary>
+    <Fact>
+    Public Sub UndoOfPasteIntoSelectionRemovesThePastedLayer()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.SelectAllArea()
+            l_Ctl.Copy()
+            l_Ctl.PasteIntoCurrentSelectedArea()
+            Assert.Equal(2L, l_Ctl.ImageObjectsCount)
+            l_Ctl.HistoryUndo()
+            Assert.Equal(1L, l_Ctl.ImageObjectsCount)
+        End Using
+    End Sub
+
 End Class
