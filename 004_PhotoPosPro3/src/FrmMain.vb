@@ -94,6 +94,13 @@ Public Class FrmMain
         ' The flood and magic fills paint at full opacity and density; no panel here changes them.
         Properties_FloodFill.FillOpacity = 100 : Properties_FloodFill.FillDensity = 100
         Properties_MagicFill.FillOpacity = 100 : Properties_MagicFill.FillDensity = 100
+        ' The selection brush and the magic eraser start as the novice bar sets its selection brush:
+        ' a fresh canvas has them 0 in size and tolerance.
+        With Propetries_BrushAreaSelection
+            .BrushWi = 200 : .BrushHe = 200 : .BrushShapeID = 2 : .MaxFilterWiHe = 3
+            .BrushMagicMode = True : .BrushMagicTolerance = 50 : .BrushMagicType = CtlPPPImager.MagicBrushType.DirectAreaSelect
+        End With
+        Properties_MagicEarser = Propetries_BrushAreaSelection
         SetFormDefSizeAndLocation(Me)
         LoadFormSizeAndLocation(Me)
 
@@ -252,12 +259,21 @@ Public Class FrmMain
         MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))
         MenuSelect.DropDownItems.Add("&None", Nothing, OnImage(Sub(c) c.SelectNoneArea()))
         MenuSelect.DropDownItems.Add("&Invert", Nothing, OnImage(Sub(c) c.SelectionInvert()))
+        MenuSelect.DropDownItems.Add("&Rectangle", Nothing, Sub() SetSelectionShape(0, 0))
+        MenuSelect.DropDownItems.Add("&Ellipse", Nothing, Sub() SetSelectionShape(2, 1))
         AddEnumItems(MenuSelect.DropDownItems.Add("&Modify"), GetType(SelecionCommandInterfaceType), Sub(v) WithImage(Sub(c) c.RunSelectionCommandViaUserInterface(v)))
 
         AddEnumItems(MenuEffects, GetType(CtlPPPImager.RasterActionType), Sub(v) WithImage(Sub(c) c.ApplyRasterActionViaUserInterface(v)))
 
-        AddEnumItems(MenuTools, GetType(CtlPPPImager.EditingToolType), Sub(v) SetWorkingTool(v))
+        ' The canvas has no code for the gradient, pattern and texture samplers and the magic paint brush.
+        AddEnumItems(MenuTools, GetType(CtlPPPImager.EditingToolType), Sub(v) SetWorkingTool(v), CtlPPPImager.EditingToolType.ToolGradientSampler,
+                     CtlPPPImager.EditingToolType.ToolPatternSampler, CtlPPPImager.EditingToolType.ToolTextureSampler, CtlPPPImager.EditingToolType.ToolMagicPaintBrush)
         MenuTools.DropDownItems.Add("Brush &Dynamics...", Nothing, Sub() Call New FrmBrushDynamics().EditDynaicPropertiesSet(PaintBrush))
+        ' The refiner brush takes its effect from the brush it is given; the canvas has no code for
+        ' the flame, burn, flare, wind blur, push, blow, hair and pinch effects.
+        AddEnumItems(MenuTools.DropDownItems.Add("&Refiner Effect"), GetType(PaintBrushRefineEffect), Sub(v) PaintBrush.BrushRefinerEffect = v, PaintBrushRefineEffect.RefineEffect_Flame, PaintBrushRefineEffect.RefineEffect_Burn,
+                     PaintBrushRefineEffect.RefineEffect_Flare, PaintBrushRefineEffect.RefineEffect_WindBlur, PaintBrushRefineEffect.RefineEffect_Push, PaintBrushRefineEffect.RefineEffect_Blow,
+                     PaintBrushRefineEffect.RefineEffect_Hair, PaintBrushRefineEffect.RefineEffect_Pinch)
 
         MenuView.DropDownItems.Add("&Panels", Nothing, Sub() TabControlPanels.Visible = Not TabControlPanels.Visible)
         MenuView.DropDownItems.Add("&Home Screen", Nothing, AddressOf MenuHomeScreen_Click)
@@ -296,9 +312,10 @@ Public Class FrmMain
     ''' One item per value of the enum l_EnumType under l_Menu, named as declared; a value with a
     ''' later alias is listed once. A click passes the value to l_Click. Past 40 items the rest go
     ''' into a "More" submenu, as a list taller than the screen does not scroll under Mono.
+    ''' The values l_Skip are left out.
     ''' </summary>
-    Private Sub AddEnumItems(ByVal l_Menu As ToolStripMenuItem, ByVal l_EnumType As Type, ByVal l_Click As Action(Of Object))
-        Dim l_Listed As New HashSet(Of Object)
+    Private Sub AddEnumItems(ByVal l_Menu As ToolStripMenuItem, ByVal l_EnumType As Type, ByVal l_Click As Action(Of Object), ParamArray l_Skip() As Object)
+        Dim l_Listed As New HashSet(Of Object)(l_Skip)
         For Each l_Field As Reflection.FieldInfo In l_EnumType.GetFields(Reflection.BindingFlags.Public Or Reflection.BindingFlags.Static)
             Dim l_Value As Object = l_Field.GetValue(Nothing)
             If Not l_Listed.Add(l_Value) Then Continue For
@@ -310,6 +327,17 @@ Public Class FrmMain
     Private Sub SetWorkingTool(ByVal l_Tool As CtlPPPImager.EditingToolType)
         CurrentMainWorkingTool = l_Tool
         If ActiveCtlPPPImage IsNot Nothing Then ActiveCtlPPPImage.ActiveEditingTool = l_Tool
+    End Sub
+
+    ''' <summary>
+    ''' The standard selection with the geometric shape l_ShapeID (0 a rectangle, 2 an ellipse), as
+    ''' the novice bar's rectangle and circle selections set it.
+    ''' </summary>
+    Private Sub SetSelectionShape(ByVal l_ShapeID As Integer, ByVal l_AntiAlias As Integer)
+        Properties_StandardSelection.SelectionShapeID = l_ShapeID
+        Properties_StandardSelection.SelectionAntiAlias = l_AntiAlias
+        If ActiveCtlPPPImage IsNot Nothing Then ActiveCtlPPPImage.Tool_StandardSelection_Propetries = Properties_StandardSelection
+        SetWorkingTool(CtlPPPImager.EditingToolType.ToolStandardAreaSelection)
     End Sub
 
     ''' <summary>

@@ -41,4 +41,60 @@ Public Class ToolJobTests
             Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(50, 120).ToArgb)
         End Using
     End Sub
+
+    ''' <summary>Clicks the item l_Path of FrmMain's menu l_Menu, through its submenus.</summary>
+    Private Shared Sub Click(ByVal l_Main As FrmMain, ByVal l_Menu As String, ParamArray l_Path() As String)
+        Dim l_Item As ToolStripMenuItem = Field(l_Main, l_Menu)
+        For Each l_Text As String In l_Path
+            l_Item = l_Item.DropDownItems.Cast(Of ToolStripItem).First(Function(i) i.Text = l_Text)
+        Next
+        l_Item.PerformClick()
+    End Sub
+
+    ''' <summary>Each 200-pixel stroke, at a corner, leaves the far corner as it was.</summary>
+    <Fact>
+    Public Sub SelectionBrushStrokeSelectsWhatDeleteClearsAndMagicEraserStrokeErasesABand()
+        Using l_Main As FrmMain = StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolBrushAreaSelection
+            DrawJobTests.Drag(l_Ctl, 0, 0, 20, 0)
+            l_Ctl.PreformDefualtDeleteAction()
+            l_Ctl.SelectNoneArea()
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMagicEraser
+            DrawJobTests.Drag(l_Ctl, 0, 150, 20, 150)
+            Dim l_Flat As Bitmap = Flat(l_Ctl)
+            Assert.NotEqual(Color.Red.ToArgb, l_Flat.GetPixel(10, 10).ToArgb)
+            Assert.NotEqual(Color.Blue.ToArgb, l_Flat.GetPixel(10, 140).ToArgb)
+            Assert.Equal(Color.Lime.ToArgb, l_Flat.GetPixel(190, 10).ToArgb)
+            Assert.Equal(Color.Yellow.ToArgb, l_Flat.GetPixel(190, 140).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectMenuEllipseAndToolsMenuRefinerEffectActOnThePicture()
+        Using l_Main As FrmMain = StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            Click(l_Main, "MenuSelect", "&Ellipse")
+            DrawJobTests.Drag(l_Ctl, 100, 75, 200, 150)
+            l_Ctl.PreformDefualtDeleteAction()
+            l_Ctl.SelectNoneArea()
+            Click(l_Main, "MenuTools", "&Refiner Effect", "RefineEffect_Hue")
+            Click(l_Main, "MenuTools", "ToolRefinerBrush")
+            DrawJobTests.Drag(l_Ctl, 10, 30, 90, 30)
+            Dim l_Flat As Bitmap = Flat(l_Ctl)
+            Assert.NotEqual(Color.Yellow.ToArgb, l_Flat.GetPixel(150, 112).ToArgb)
+            Assert.Equal(Color.Yellow.ToArgb, l_Flat.GetPixel(102, 77).ToArgb)
+            Assert.NotEqual(Color.Red.ToArgb, l_Flat.GetPixel(10, 30).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(50, 60).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ToolsMenuOffersNoToolTheCanvasLeavesUnhandled()
+        Using l_Main As FrmMain = StartMainOnBlocks()
+            Dim l_Names = CType(Field(l_Main, "MenuTools"), ToolStripMenuItem).DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text)
+            Assert.Contains("ToolColorSampler", l_Names)
+            Assert.Empty(l_Names.Intersect({"ToolGradientSampler", "ToolPatternSampler", "ToolTextureSampler", "ToolMagicPaintBrush"}))
+        End Using
+    End Sub
 End Class
