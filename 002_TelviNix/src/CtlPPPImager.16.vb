@@ -1674,9 +1674,9 @@ Partial Public Class CtlPPPImager
                     Case PaintBrushRefineEffect.RefineEffect_Saturation
                         ApplyHSL(CtlBrushPicBfr, 0, CLng(BrushVObj.BrushRefinerParam1_Value), 0)
                     Case PaintBrushRefineEffect.RefineEffect_Hue
-                        ApplyHSL(CtlBrushPicBfr, 0, 0, CLng(BrushVObj.BrushRefinerParam1_Value))
-                    Case PaintBrushRefineEffect.RefineEffect_Luminasity
                         ApplyHSL(CtlBrushPicBfr, CLng(BrushVObj.BrushRefinerParam1_Value), 0, 0)
+                    Case PaintBrushRefineEffect.RefineEffect_Luminasity
+                        ApplyHSL(CtlBrushPicBfr, 0, 0, CLng(BrushVObj.BrushRefinerParam1_Value))
 
                     Case PaintBrushRefineEffect.RefineEffect_SharpStrong
                         ApplyRasterSharp_Special(CtlBrushPicBfr, 0, CInt(BrushVObj.BrushRefinerParam1_Value), CInt(BrushVObj.BrushRefinerParam1_Value), 10)

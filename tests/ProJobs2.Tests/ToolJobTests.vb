@@ -84,7 +84,7 @@ Public Class ToolJobTests
             Dim l_Flat As Bitmap = Flat(l_Ctl)
             Assert.NotEqual(Color.Yellow.ToArgb, l_Flat.GetPixel(150, 112).ToArgb)
             Assert.Equal(Color.Yellow.ToArgb, l_Flat.GetPixel(102, 77).ToArgb)
-            Assert.NotEqual(Color.Red.ToArgb, l_Flat.GetPixel(10, 30).ToArgb)
+            Assert.NotEqual(0F, l_Flat.GetPixel(10, 30).GetHue())
             Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(50, 60).ToArgb)
         End Using
     End Sub
