@@ -489,21 +489,30 @@ Partial Public Class CtlPPPImager
 
 
         End Select
+        RtfEditorFormatChanged()
     End Function
 
     Public Function RTFSetSelectedFontName(FontFamilyName As String)
         If l_CtlRtfEditor.SelectionFont Is Nothing = False Then
             l_CtlRtfEditor.SelectionFont = New Font(FontFamilyName, l_CtlRtfEditor.SelectionFont.Size, l_CtlRtfEditor.SelectionFont.Style)
         End If
-
+        RtfEditorFormatChanged()
     End Function
 
     Public Function RTFSetSelectedFontSize(FontSize As Single)
         If l_CtlRtfEditor.SelectionFont Is Nothing = False Then
             l_CtlRtfEditor.SelectionFont = New Font(l_CtlRtfEditor.SelectionFont.Name, FontSize, l_CtlRtfEditor.SelectionFont.Style)
         End If
-
+        RtfEditorFormatChanged()
     End Function
+
+    ''' <summary>
+    ''' Mono's RichTextBox raises no TextChanged when the format of its text changes, as Windows'
+    ''' does; the edited text object takes the new format as it takes typed text.
+    ''' </summary>
+    Private Sub RtfEditorFormatChanged()
+        If AllowTextEdit() Then l_CtlRtfEditor_TextChanged(l_CtlRtfEditor, EventArgs.Empty)
+    End Sub
 
     Public Function RTFSetSelectedFontCharset(FontCharset As Byte)
         If l_CtlRtfEditor.SelectionFont Is Nothing = False Then

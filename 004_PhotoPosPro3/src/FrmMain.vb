@@ -279,6 +279,53 @@ Public Class FrmMain
         For Each l_Item As ToolStripItem In {MenuFile.DropDownItems(0), MenuFile.DropDownItems(2), MenuFile.DropDownItems(3), MenuEdit.DropDownItems(0), MenuEdit.DropDownItems(1), MenuEdit.DropDownItems(2), MenuEdit.DropDownItems(3), MenuEdit.DropDownItems(5), MenuFile.DropDownItems(10)}
             ToolStripMain.Items.Add(Replace(l_Item.Text, "&", ""), Nothing, Sub() l_Item.PerformClick())
         Next
+        AddTextFormatItems()
+    End Sub
+
+    ' The format of the text the text tool edits: its font, size, styles and alignment.
+    Private TextFontName As New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
+    Private TextFontSize As New ToolStripComboBox With {.Width = 50}
+    Private TextStyleButtons As New Dictionary(Of RTFObjectPropertyName, ToolStripButton)
+    Private l_ShowingTextFormat As Boolean
+
+    ''' <summary>
+    ''' The font, size, bold, italic, underline and alignment items of the tool strip; they set the
+    ''' selected text of the block the text tool edits, and ShowTextFormat shows its values.
+    ''' </summary>
+    Private Sub AddTextFormatItems()
+        TextFontName.Items.AddRange(FontFamily.Families.Select(Function(f) f.Name).ToArray)
+        TextFontSize.Items.AddRange(New Object() {8, 10, 12, 16, 20, 24, 32, 48, 72, 96})
+        AddHandler TextFontName.SelectedIndexChanged, Sub() SetTextFormat(Sub(c) c.RTFSetSelectedFontName(TextFontName.Text))
+        AddHandler TextFontSize.TextChanged, Sub() If IsNumeric(TextFontSize.Text) Then SetTextFormat(Sub(c) c.RTFSetSelectedFontSize(CSng(TextFontSize.Text)))
+        ToolStripMain.Items.AddRange({TextFontName, TextFontSize})
+        For Each l_Style As RTFObjectPropertyName In {RTFObjectPropertyName.RTFTextBold, RTFObjectPropertyName.RTFTextItalic, RTFObjectPropertyName.RTFTextUnderLine, RTFObjectPropertyName.RTFTextAlignLeft, RTFObjectPropertyName.RTFTextAlignCenter, RTFObjectPropertyName.RTFTextAlignRight}
+            Dim l_Button As New ToolStripButton(Replace(l_Style.ToString, "RTFText", ""))
+            AddHandler l_Button.Click, Sub() SetTextFormat(Sub(c) c.RTFSetSelectedTextStyle(l_Style, Not l_Button.Checked))
+            TextStyleButtons.Add(l_Style, l_Button)
+            ToolStripMain.Items.Add(l_Button)
+        Next
+    End Sub
+
+    Private Sub SetTextFormat(ByVal l_Action As Action(Of CtlPPPImager))
+        If Not l_ShowingTextFormat Then WithImage(l_Action)
+    End Sub
+
+    ''' <summary>
+    ''' Shows the format of l_Ctl's edited text; the canvas asks so (RefeshParentToolbars) when the
+    ''' text or its selection changes.
+    ''' </summary>
+    Private Sub ShowTextFormat(ByVal l_Ctl As CtlPPPImager)
+        l_ShowingTextFormat = True
+        TextFontName.SelectedItem = l_Ctl.RTFGetSelectedFontName
+        TextFontSize.Text = l_Ctl.RTFGetSelectedFontSize
+        Dim l_Style As FontStyle = l_Ctl.RTFGetSelectedTextStyle
+        TextStyleButtons(RTFObjectPropertyName.RTFTextBold).Checked = l_Style.HasFlag(FontStyle.Bold)
+        TextStyleButtons(RTFObjectPropertyName.RTFTextItalic).Checked = l_Style.HasFlag(FontStyle.Italic)
+        TextStyleButtons(RTFObjectPropertyName.RTFTextUnderLine).Checked = l_Style.HasFlag(FontStyle.Underline)
+        TextStyleButtons(RTFObjectPropertyName.RTFTextAlignLeft).Checked = l_Ctl.RTFGetSelectedTextAlignment = HorizontalAlignment.Left
+        TextStyleButtons(RTFObjectPropertyName.RTFTextAlignCenter).Checked = l_Ctl.RTFGetSelectedTextAlignment = HorizontalAlignment.Center
+        TextStyleButtons(RTFObjectPropertyName.RTFTextAlignRight).Checked = l_Ctl.RTFGetSelectedTextAlignment = HorizontalAlignment.Right
+        l_ShowingTextFormat = False
     End Sub
 
     ''' <summary>
@@ -334,6 +381,9 @@ Public Class FrmMain
             AddHandler .FacialRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
             AddHandler .RefineRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
             AddHandler .FloodOrMagicFillObjectdNeeded, AddressOf CtlPPPImager_FillObjectNeeded
+            AddHandler .RefeshParentToolbars, Sub() ShowTextFormat(l_Frm.CtlPPPImager1)
+            AddHandler .SelectedObjectsCountChanged, Sub(n) FollowTextOverPath(l_Frm.CtlPPPImager1, True)
+            AddHandler .ActiveEditingToolChanged, Sub() FollowTextOverPath(l_Frm.CtlPPPImager1, l_Frm.CtlPPPImager1.ActiveEditingTool = CtlPPPImager.EditingToolType.TextOverPath)
         End With
         l_Frm.Show()
         If l_Fill(l_Frm.CtlPPPImager1) Then
@@ -455,6 +505,20 @@ Public Class FrmMain
     ''' </summary>
     Private Sub CtlPPPImager_FillObjectNeeded(ByRef l_FillObj As Cls2010VectorialObject)
         l_FillObj = PaintBrush
+    End Sub
+
+    ''' <summary>
+    ''' The text-over-path editor (the shared DlgTextOverPath) edits the text of a selected
+    ''' text-over-path object, drawn or picked; another object, or another tool (l_ToolAllows
+    ''' False), releases it.
+    ''' </summary>
+    Private Sub FollowTextOverPath(ByVal l_Ctl As CtlPPPImager, ByVal l_ToolAllows As Boolean)
+        Dim l_Obj As Cls2010VectorialObject = l_Ctl.ActiveVObjRef
+        If l_ToolAllows AndAlso l_Obj IsNot Nothing AndAlso l_Obj.ObjectType = SelectionObjectType.type_TextOverPath AndAlso l_Obj.Selected Then
+            l_Ctl.EnableTextOverPathEdit()
+        Else
+            l_Ctl.DisableTextOverPathEdit()
+        End If
     End Sub
 
     ''' <summary>

@@ -38,4 +38,57 @@ Public Class TextJobTests
             Assert.InRange(l_Inked, 1, 2000)
         End Using
     End Sub
+
+    ''' <summary>Pixels of the top half that are neither of its blocks' colours.</summary>
+    Private Shared Function InkedTopHalf(ByVal l_Ctl As CtlPPPImager) As Integer
+        For i As Integer = 1 To 15
+            Application.DoEvents() : Threading.Thread.Sleep(50)
+        Next
+        Dim l_Flat As Bitmap = Flat(l_Ctl)
+        Return Enumerable.Range(0, 200 * 75).Count(Function(p) Not {Color.Red.ToArgb, Color.Lime.ToArgb}.Contains(l_Flat.GetPixel(p Mod 200, p \ 200).ToArgb))
+    End Function
+
+    ''' <summary>
+    ''' Typed text, selected, then 48 and Bold on the Pro window's tool strip: the text grows in the
+    ''' picture and the strip shows the selected text's size and style.
+    ''' </summary>
+    <Fact>
+    Public Sub ToolStripSizeAndBoldFormatTheSelectedTextAndShowIt()
+        Using l_Main As Photo_Pos_Pro_3.FrmMain = ToolJobTests.StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.RegularText
+            DrawJobTests.Drag(l_Ctl, 5, 5, 195, 145)
+            Type(l_Ctl, "Hi")
+            Dim l_Small As Integer = InkedTopHalf(l_Ctl)
+            CType(Field(l_Ctl, "l_CtlRtfEditor"), RichTextBox).SelectAll()
+            Dim l_Strip As ToolStrip = Field(l_Main, "ToolStripMain")
+            Dim l_Bold As ToolStripButton = l_Strip.Items.OfType(Of ToolStripButton).First(Function(b) b.Text = "Bold")
+            l_Strip.Items.OfType(Of ToolStripComboBox).Last.Text = "48"
+            l_Bold.PerformClick()
+            Assert.InRange(InkedTopHalf(l_Ctl), l_Small * 10, 200 * 75)
+            Assert.True(l_Bold.Checked)
+            Assert.Equal("48", l_Strip.Items.OfType(Of ToolStripComboBox).Last.Text)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' A path drawn with the text-over-path tool opens the text-over-path editor; the text typed
+    ''' there is laid on the path, and another tool closes the editor.
+    ''' </summary>
+    <Fact>
+    Public Sub TextTypedInThePathEditorIsLaidOnTheDrawnPath()
+        Using l_Main As Photo_Pos_Pro_3.FrmMain = ToolJobTests.StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.TextOverPath
+            DrawJobTests.Drag(l_Ctl, 10, 10, 190, 60)
+            Dim l_Editor As DlgTextOverPath = TelviNix.MdlMain.FrmTextOverPathEditor
+            Assert.True(l_Editor.Visible)
+            Dim l_Default As Integer = InkedTopHalf(l_Ctl)
+            CType(Field(l_Editor, "TxtPathText"), TextBox).Text = "MMMMMMMMMMMMMMMMMMMM"
+            Assert.Equal("MMMMMMMMMMMMMMMMMMMM", l_Ctl.ActiveVObjRef.TextPath)
+            Assert.NotEqual(l_Default, InkedTopHalf(l_Ctl))
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolGeoPaintBrush
+            Assert.False(l_Editor.Visible)
+        End Using
+    End Sub
 End Class

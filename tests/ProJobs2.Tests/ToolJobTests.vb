@@ -7,7 +7,7 @@ Imports Photo_Pos_Pro_3
 Public Class ToolJobTests
 
     ''' <summary>FrmMain started with the Pro interface on the blocks picture, as named at start.</summary>
-    Private Shared Function StartMainOnBlocks() As FrmMain
+    Friend Shared Function StartMainOnBlocks() As FrmMain
         Dim l_Field = GetType(FrmMain).Assembly.GetType("Photo_Pos_Pro_3.MdlMain").GetField("NovicProInterfaceType")
         l_Field.SetValue(Nothing, [Enum].ToObject(l_Field.FieldType, 0))
         WhenShown(Function(f) f.GetType().Name = "FrmShowAd", Sub(f) f.Close())
