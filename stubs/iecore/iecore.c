@@ -38,6 +38,7 @@ typedef struct {
 	int wand_maxfilter, wand_tolerance, wand_mode;
 	int rotation_filter;
 	int preview_params;
+	int twain[NPARAMS]; /* TWAIN integer parameters, kept as set */
 } View;
 
 #define V(h) ((View *)(uintptr_t)(h))
@@ -897,3 +898,30 @@ EXPORT void TImageEnViewProcEdgeDetect_ShenCastan(uint64_t h, double Ratio, doub
 /* options of the preview dialogs, kept for GetPreviewParams */
 EXPORT void TImageEnViewSetPreviewParams(uint64_t h, int32_t xparams) { V(h)->preview_params = xparams; }
 EXPORT int32_t TImageEnViewGetPreviewParams(uint64_t h) { return V(h)->preview_params; }
+
+/* ---- TWAIN: one stand-in scanner, the only source there is; it has no dialog of its own and
+   scans a plain white A4 page at 75 dpi ---- */
+#define SCAN_DPI 75
+
+EXPORT void TIETWainParamsSetValInteger(uint64_t h, int32_t idx, int32_t val)
+{
+	if (idx >= 0 && idx < NPARAMS) V(h)->twain[idx] = val;
+}
+
+/* with one source there is nothing to choose: it is selected */
+EXPORT int32_t TImageEnViewIOSelectTWainSource(uint64_t h) { return 1; }
+
+/* the scanned page becomes the image, 24 bits, with its size and DPI in the parameters */
+EXPORT int32_t TImageEnViewIOAcquireFromTWain(uint64_t h)
+{
+	View *v = V(h);
+	int w = (int)(210 / 25.4 * SCAN_DPI + 0.5), ht = (int)(297 / 25.4 * SCAN_DPI + 0.5);
+	FIBITMAP *dib = FreeImage_Allocate(w, ht, 24, FI_RGBA_RED_MASK, FI_RGBA_GREEN_MASK, FI_RGBA_BLUE_MASK);
+	if (!dib) return 0;
+	memset(FreeImage_GetBits(dib), 255, (size_t)FreeImage_GetPitch(dib) * ht);
+	FreeImage_SetDotsPerMeterX(dib, dpm_of(SCAN_DPI));
+	FreeImage_SetDotsPerMeterY(dib, dpm_of(SCAN_DPI));
+	take_params(v, dib);
+	set_image(v, dib);
+	return 1;
+}

@@ -190,6 +190,18 @@ Public Class FileJobTests
         End Try
     End Sub
 
+    ''' <summary>File, Scan: the scanner's page opens as a new image.</summary>
+    <Fact>
+    Public Sub ScannedPageOpensAsANewImage()
+        Using l_Main As FrmMain = StartMain()
+            For Each l_Item As ToolStripItem In Field(l_Main, "MenuFile").DropDownItems
+                If l_Item.Text = "Scan..." Then l_Item.PerformClick()
+            Next
+            Assert.Single(l_Main.MdiChildren)
+            Assert.Equal(Color.White.ToArgb(), Flat(l_Main.ActiveCtlPPPImage).GetPixel(100, 100).ToArgb())
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ImageWiderThanTheFreeLimitIsShrunkToItWhenSaved()
         Dim l_Path As String = TempPath(".png")
