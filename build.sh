@@ -21,6 +21,8 @@ if [ "${1:-}" = "start" ]; then
   trap 'kill $standin 2>/dev/null; rm -f "$key/values.xml"' EXIT
   mkdir -p "$key"
   printf '<values>\n<value name="RootURL"\ntype="string">http://127.0.0.1:%s</value>\n</values>\n' "$port" > "$key/values.xml"
+  # The stand-in URL opener (no web browser here): the program's web links start xdg-open from the PATH.
+  export PATH="$PWD/stubs/xdg-open:$PATH"
   mono 004_PhotoPosPro3/src/bin/Debug/net48/PhotoPosPro3.exe "${@:2}"
   exit $?
 fi

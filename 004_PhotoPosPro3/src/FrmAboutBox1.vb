@@ -26,8 +26,8 @@ Public Class FrmAboutBox1
 
 
     Private Sub LblHomePage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LblHomePage.Click
-
-        System.Diagnostics.Process.Start(ProductRootURL.LinkURL)
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        System.Diagnostics.Process.Start("xdg-open", ProductRootURL.LinkURL)
 
     End Sub
 End Class

@@ -269,7 +269,8 @@ Public Class FrmMain
         MenuWindow.DropDownItems.Add("&Cascade", Nothing, Sub() LayoutMdi(MdiLayout.Cascade))
         MenuWindow.DropDownItems.Add("&Tile", Nothing, Sub() LayoutMdi(MdiLayout.TileVertical))
 
-        MenuHelp.DropDownItems.Add("&Help", Nothing, Sub() Process.Start(HelpDefURL))
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        MenuHelp.DropDownItems.Add("&Help", Nothing, Sub() Process.Start("xdg-open", HelpDefURL))
         MenuHelp.DropDownItems.Add("&Premium Subscription...", Nothing, AddressOf MenuPremiumSubscription_Click)
         MenuHelp.DropDownItems.Add("&About...", Nothing, AddressOf MenuAbout_Click)
         MenuHelp.DropDownItems.Add("Tests", Nothing, Sub() FrmTests1.Show())

@@ -25,12 +25,13 @@ Public Class FrmMsgFreewareFilesizeLimit
     ''' clicked.
     ''' </summary>
     Private Sub BtnUpgradeNow_Click(sender As System.Object, e As System.EventArgs) Handles BtnUpgradeNow.Click, PictureBox1.Click
-        Call Process.Start(ProductBuyNowDirectURL.LinkURL & "&Param1=FrmMsgFreewareFilesizeLimit_" & sender.name)
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        Call Process.Start("xdg-open", ProductBuyNowDirectURL.LinkURL & "&Param1=FrmMsgFreewareFilesizeLimit_" & sender.name)
         Me.Close()
     End Sub
 
     Private Sub BtnGetFreeSaveKey_Click(sender As System.Object, e As System.EventArgs) Handles BtnGetFreeSaveKey.Click
-        Call Process.Start(FreewareSaveLimitGetFreeKey.LinkURL & "&Param1=FrmMsgFreewareFilesizeLimit_" & sender.name)
+        Call Process.Start("xdg-open", FreewareSaveLimitGetFreeKey.LinkURL & "&Param1=FrmMsgFreewareFilesizeLimit_" & sender.name)
         Res = "PromptForKey"
         Me.Close()
     End Sub

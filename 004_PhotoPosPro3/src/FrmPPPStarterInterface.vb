@@ -7,7 +7,8 @@ Public Class FrmPPPStarterInterface
 
     Private Sub FrmPPPStarterInterface_HelpRequested(ByVal sender As Object, ByVal hlpevent As System.Windows.Forms.HelpEventArgs) Handles Me.HelpRequested
         ' The query string tells the help page which interface called it.
-        Process.Start(TelviNix.MdlHelpRelateds.HelpDefURL & "?CallerInterface=PhotoPosPro_NoviceInterface")
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        Process.Start("xdg-open", TelviNix.MdlHelpRelateds.HelpDefURL & "?CallerInterface=PhotoPosPro_NoviceInterface")
     End Sub
 
     Private Sub FrmPPPStarterInterface_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -102,12 +103,12 @@ Public Class FrmPPPStarterInterface
                     MsgBox("Done, Please restart the software for the changes take effect")
                 End If
             Case "TSBtnDonate"
-                Process.Start(ProductDonateURL.LinkURL)
+                Process.Start("xdg-open", ProductDonateURL.LinkURL)
             Case "TSBtnPremiumSubscription"
                 ' Handlers called this way get Nothing for sender and e.
                 PPPMainEditorFrm.MenuPremiumSubscription_Click(Nothing, Nothing)
             Case "TSBtnHelp"
-                Process.Start(ProductUsersGuideURL.LinkURL & "?CallerInterface=PhotoPosPro_NoviceInterface")
+                Process.Start("xdg-open", ProductUsersGuideURL.LinkURL & "?CallerInterface=PhotoPosPro_NoviceInterface")
             Case "TSBtnAbout"
                 PPPMainEditorFrm.MenuAbout_Click(Nothing, Nothing)
         End Select

@@ -49,8 +49,8 @@ Public Class FrmRegApp
     End Sub
 
     Private Sub BtnBuyNow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtnBuyNow.Click
-
-        Call Process.Start(ProductBuyNowDirectURL.LinkURL & "&Param1=FrmRegApp_BtnBuyNow")
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        Call Process.Start("xdg-open", ProductBuyNowDirectURL.LinkURL & "&Param1=FrmRegApp_BtnBuyNow")
         Me.Close()
 
     End Sub
