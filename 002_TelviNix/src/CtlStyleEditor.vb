@@ -1038,7 +1038,8 @@ Public Class CtlStyleEditor
     End Sub
 
     Private Sub TSBtnDownloadMoreStyles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBtnDownloadMoreStyles.Click
-        Process.Start(MdlMain.Glbl_ProductMainRouterURL & "?NavigatationID=DownlodMoreStuff&Param1=Styles")
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        Process.Start("xdg-open", MdlMain.Glbl_ProductMainRouterURL & "?NavigatationID=DownlodMoreStuff&Param1=Styles")
     End Sub
 
 End Class

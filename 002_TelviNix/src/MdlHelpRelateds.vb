@@ -5,6 +5,7 @@ Public Module MdlHelpRelateds
     ''' first call.
     ''' </summary>
     Public Sub ShowOnlineHelp(Optional ObjectName As String = "")
-        Process.Start(HelpDefURL)
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        Process.Start("xdg-open", HelpDefURL)
     End Sub
 End Module

@@ -99,7 +99,8 @@ Public Class SolmeBexBanner
     End Sub
 
     Private Sub LblAdInfo1_Click(sender As Object, e As EventArgs) Handles LblAdInfo1.Click
-        Process.Start(WhyAmISeenThisURL)
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        Process.Start("xdg-open", WhyAmISeenThisURL)
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick

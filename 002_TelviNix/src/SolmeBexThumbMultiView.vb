@@ -400,8 +400,8 @@ Public Class SolmeBexThumbMultiView
     End Sub
 
     Private Sub DownloadMoreThumbClick(sender As Object, e As EventArgs)
-        ' Process.Start hands the link to the shell, which opens it with the registered handler.
-        Process.Start(l_DownloadMoreLink)
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        Process.Start("xdg-open", l_DownloadMoreLink)
     End Sub
 
     ''' <summary>

@@ -264,7 +264,8 @@ Public Class FrmCreateTemplateBasedImage
         LblStagesInfo.Links(LblStagesInfo.Links.IndexOf(e.Link)).Visited = True
         Dim targetURL As String = e.Link.LinkData
         Try
-            System.Diagnostics.Process.Start(targetURL)
+            ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+            System.Diagnostics.Process.Start("xdg-open", targetURL)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

@@ -161,7 +161,7 @@ Public Class FrmImage
     End Sub
 
     Private Sub FrmImage_HelpRequested(sender As Object, hlpevent As HelpEventArgs) Handles Me.HelpRequested
-        ' Opens the help address through the shell.
-        Process.Start(HelpDefURL)
+        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+        Process.Start("xdg-open", HelpDefURL)
     End Sub
 End Class

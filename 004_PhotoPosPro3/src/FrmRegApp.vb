@@ -67,7 +67,8 @@ Public Class FrmRegApp
 
             MsgBox("We thank you for trying out the premium subscription." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "The free premium subscription trial can be set only once for each computer (a premium subscription was already activated on this computer). If you need another trial period for testing out please contact us - Attach the related Registration ID and we will be happy to give you additional free premium subscription trial period" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & "Registration ID: " & TxtMacAddr.Text)
 
-            Call Process.Start(ProductBuyNowURL.LinkURL)
+            ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+            Call Process.Start("xdg-open", ProductBuyNowURL.LinkURL)
             Me.Close()
 
         End If

@@ -79,7 +79,8 @@ Public Class FrmTipOfTheDay
         If docComplete And Not LoadingTip Then
             If e.Url IsNot Nothing AndAlso e.Url.IsAbsoluteUri AndAlso
                (e.Url.Scheme = Uri.UriSchemeHttp OrElse e.Url.Scheme = Uri.UriSchemeHttps) Then
-                System.Diagnostics.Process.Start(e.Url.AbsoluteUri)
+                ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+                System.Diagnostics.Process.Start("xdg-open", e.Url.AbsoluteUri)
             End If
             e.Cancel = True
         End If

@@ -377,7 +377,8 @@ Module MdlMain
             Else
                 If SoftwareVersionType = PhotoPosProVersionType.Free_Version Then
                     If PPPLogMaxAllowedDaysPassed(l_DiasAllowedOffline) Then
-                        Process.Start(Replace(DailyLoginURL, "/PPPDailyLogin.aspx", "/DailyLoginFWMsg.aspx")) 'Runs Msg
+                        ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+                        Process.Start("xdg-open", Replace(DailyLoginURL, "/PPPDailyLogin.aspx", "/DailyLoginFWMsg.aspx")) 'Runs Msg
                     End If
                 Else
                     'do nothing
@@ -396,7 +397,8 @@ Module MdlMain
                 PPPLogedToServerOK()
             Else
                 If SoftwareVersionType = PhotoPosProVersionType.Free_Version Then
-                    Process.Start(Replace(InitLogURL, "/PPPFirstLogin.aspx", "/FirstLoginFWMsg.aspx"))
+                    ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
+                    Process.Start("xdg-open", Replace(InitLogURL, "/PPPFirstLogin.aspx", "/FirstLoginFWMsg.aspx"))
                 End If
 
             End If
