@@ -156,7 +156,7 @@ Public Class CtlHistoryManage
 
     Public Sub ActiveHistoryPPPImgCtl_RefreshUndoRedoButtons(ByVal HistoryCanUndo As Boolean,
                 ByVal HistoryCanRedo As Boolean, ByVal HistoryUndoActionDescription As String,
-                ByVal HistoryRedoActionDescription As String)
+                ByVal HistoryRedoActionDescription As String) Handles l_ActiveHistoryPPPImgCtl.RefreshUndoRedoButtons
         TSBtnUndo.Enabled = HistoryCanUndo
         TSBtnUndo.ToolTipText = HistoryUndoActionDescription
         TSBtnRedo.Enabled = HistoryCanRedo

@@ -114,6 +114,11 @@ Public Class FrmMainTests
             l_Rows.Items(1).Selected = True
             l_History.GetType().GetMethod("LVHistory_Click", l_Flags).Invoke(l_History, {l_Rows, EventArgs.Empty})
             Assert.Equal(1, l_Ctl.GetMoneHistoryCount() \ 2)
+            ' Edit > Undo moves the list's current row too, so the same row is a step forward again.
+            l_Ctl.HistoryUndo()
+            l_Rows.Items(1).Selected = True
+            l_History.GetType().GetMethod("LVHistory_Click", l_Flags).Invoke(l_History, {l_Rows, EventArgs.Empty})
+            Assert.Equal(1, l_Ctl.GetMoneHistoryCount() \ 2)
         Finally
             l_Main.Dispose()
             File.Delete(l_Path)
