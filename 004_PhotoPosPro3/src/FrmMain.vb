@@ -35,6 +35,10 @@ Public Class FrmMain
     Public SwitchProperties_ShowRulers As Boolean = ToolDefaults.Switch_ShowRulers
     Public SwitchProperties_AxisLines As Boolean = ToolDefaults.Switch_AxisLines
     Public SwitchProperties_ShowBrushEraserShade As Boolean = ToolDefaults.Switch_ShowBrushEraserShade
+    ' The fore and back styles the canvases draw, paint, fill and make layers with, chosen with the
+    ' two style pickers on the tool strip.
+    Public ForeStyle As New Cls2010Styles(True), BackStyle As New Cls2010Styles(True)
+    Private WithEvents ForeStylePicker As New CtlStylePicker, BackStylePicker As New CtlStylePicker
 
     ''' <summary>
     ''' The canvas of the active FrmImage; FrmImage sets it when it is hooked or activated.
@@ -237,17 +241,17 @@ Public Class FrmMain
         MenuEdit.DropDownItems.Add("&Delete", Nothing, OnImage(Sub(c) c.PreformDefualtDeleteAction()))
 
         MenuImage.DropDownItems.Add("&Resize...", Nothing, OnImage(Sub(c) c.Resize_ViaUserInterface()))
-        MenuImage.DropDownItems.Add("&Canvas Size and Resolution...", Nothing, OnImage(Sub(c) c.AdjustBoardSizeAndResolution_ViaUserInterface()))
+        MenuImage.DropDownItems.Add("&Canvas Size and Resolution...", Nothing, OnImage(Sub(c) c.AdjustBoardSizeAndResolution_ViaUserInterface(ForeStyle, BackStyle)))
         MenuImage.DropDownItems.Add("R&otate...", Nothing, OnImage(Sub(c) c.ApplyActionWithMiniPreviewViaUserInterface(MiniPreviewOnlyActionType.Rotate)))
         MenuImage.DropDownItems.Add("&Full Screen Preview", Nothing, AddressOf MenuFullScreenPreview_Click)
 
-        MenuLayer.DropDownItems.Add("&New Layer...", Nothing, OnImage(Sub(c) c.CreateNewLayer(ForeStyle:=Nothing)))
+        MenuLayer.DropDownItems.Add("&New Layer...", Nothing, OnImage(Sub(c) c.CreateNewLayer(ForeStyle, BackStyle)))
         MenuLayer.DropDownItems.Add("New Alpha &Mask...", Nothing, OnImage(Sub(c) c.CreateNewMask()))
         MenuLayer.DropDownItems.Add("Layer &Info...", Nothing, OnImage(Sub(c) c.EditActiveLayerInfo()))
         MenuLayer.DropDownItems.Add("&Save Objects...", Nothing, OnImage(Sub(c) c.SaveSelectedOrActiveObjectsToFile()))
         MenuLayer.DropDownItems.Add("&Load Objects...", Nothing, OnImage(Sub(c) c.LoadObjectsToFile()))
         MenuLayer.DropDownItems.Add("&Browse Objects...", Nothing, OnImage(Sub(c) c.BrowseObjectsDir(AppDataRoot & "\Creative Contents\Objects")))
-        AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(v) WithImage(Sub(c) c.ApplyVectorialActionViaUserInterface(v)))
+        AddEnumItems(MenuLayer.DropDownItems.Add("Layer &Effects"), GetType(VectorialEffectTypes), Sub(v) WithImage(Sub(c) c.ApplyVectorialActionViaUserInterface(v, ForeStyle, BackStyle)))
 
         MenuSelect.DropDownItems.Add("&All", Nothing, OnImage(Sub(c) c.SelectAllArea()))
         MenuSelect.DropDownItems.Add("&None", Nothing, OnImage(Sub(c) c.SelectNoneArea()))
@@ -279,6 +283,9 @@ Public Class FrmMain
         For Each l_Item As ToolStripItem In {MenuFile.DropDownItems(0), MenuFile.DropDownItems(2), MenuFile.DropDownItems(3), MenuEdit.DropDownItems(0), MenuEdit.DropDownItems(1), MenuEdit.DropDownItems(2), MenuEdit.DropDownItems(3), MenuEdit.DropDownItems(5), MenuFile.DropDownItems(10)}
             ToolStripMain.Items.Add(Replace(l_Item.Text, "&", ""), Nothing, Sub() l_Item.PerformClick())
         Next
+        ForeStylePicker.HookToStyleClass(ForeStyle) : BackStylePicker.HookToStyleClass(BackStyle)
+        ToolStripMain.Items.Add(New ToolStripControlHost(ForeStylePicker))
+        ToolStripMain.Items.Add(New ToolStripControlHost(BackStylePicker))
     End Sub
 
     ''' <summary>
@@ -334,6 +341,15 @@ Public Class FrmMain
             AddHandler .FacialRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
             AddHandler .RefineRecoveryBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
             AddHandler .FloodOrMagicFillObjectdNeeded, AddressOf CtlPPPImager_FillObjectNeeded
+            AddHandler .LinePropertiesObjectdNeeded, AddressOf CtlPPPImager_PropertiesObjectNeeded
+            AddHandler .CurvePropertiesObjectdNeeded, AddressOf CtlPPPImager_PropertiesObjectNeeded
+            AddHandler .CurveClosePropertiesObjectdNeeded, AddressOf CtlPPPImager_PropertiesObjectNeeded
+            AddHandler .ShapePropertiesObjectdNeeded, AddressOf CtlPPPImager_PropertiesObjectNeeded
+            AddHandler .RTFTextPropertiesObjectdNeeded, AddressOf CtlPPPImager_PropertiesObjectNeeded
+            AddHandler .TextOverPathPropertiesObjectdNeeded, AddressOf CtlPPPImager_PropertiesObjectNeeded
+            AddHandler .FillStyleNeeded, AddressOf CtlPPPImager_FillStyleNeeded
+            AddHandler .OutlineStyleNeeded, AddressOf CtlPPPImager_OutlineStyleNeeded
+            AddHandler .ColorSamplerPicked, AddressOf CtlPPPImager_ColorSamplerPicked
         End With
         l_Frm.Show()
         If l_Fill(l_Frm.CtlPPPImager1) Then
@@ -455,6 +471,40 @@ Public Class FrmMain
     ''' </summary>
     Private Sub CtlPPPImager_FillObjectNeeded(ByRef l_FillObj As Cls2010VectorialObject)
         l_FillObj = PaintBrush
+    End Sub
+
+    ''' <summary>
+    ''' The brush and the fills paint with the fore style, rendered into the brush when it changes.
+    ''' </summary>
+    Private Sub ForeStylePicker_NewStyleSelected(ByRef l_NewStyle As Cls2010Styles) Handles ForeStylePicker.NewStyleSelected
+        ForeStyle.CloneStyleTo(PaintBrush.FillStyle)
+        PaintBrush.RenderObjectToInnerBuffers(0, True, Nothing, False, False)
+    End Sub
+
+    ''' <summary>
+    ''' A new line, curve, shape or text takes the fore style; a shape is outlined with the back style.
+    ''' </summary>
+    Private Sub CtlPPPImager_PropertiesObjectNeeded(ByRef l_Obj As Cls2010VectorialObject)
+        ForeStyle.CloneStyleTo(l_Obj.FillStyle)
+        If l_Obj.ShapeOutlineStyle IsNot Nothing Then BackStyle.CloneStyleTo(l_Obj.ShapeOutlineStyle)
+    End Sub
+
+    Private Sub CtlPPPImager_FillStyleNeeded(ByRef l_Style As Cls2010Styles)
+        l_Style = ForeStyle
+    End Sub
+
+    Private Sub CtlPPPImager_OutlineStyleNeeded(ByRef l_Style As Cls2010Styles)
+        l_Style = BackStyle
+    End Sub
+
+    ''' <summary>
+    ''' The colour sampler's click sets the fore colour, or the back colour on a right click.
+    ''' </summary>
+    Private Sub CtlPPPImager_ColorSamplerPicked(ByVal PickedColor As Color, ByVal MouseRightClicked As Boolean)
+        Dim l_Picker As CtlStylePicker = If(MouseRightClicked, BackStylePicker, ForeStylePicker)
+        l_Picker.ActiveStyle.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_SolidColor
+        l_Picker.ActiveStyle.PosStyleType_m_SolidColor = PickedColor
+        l_Picker.UpdateDesObjStyle(False)
     End Sub
 
     ''' <summary>
@@ -638,7 +688,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub CtlLayersManage1_CreateNewLayerClicked() Handles CtlLayersManage1.CreateLayerNewEmptyLayerClicked, CtlLayersManage1.CreateNewLayerCustomizedClicked
-        ActiveCtlPPPImage.CreateNewLayer(ForeStyle:=Nothing)
+        ActiveCtlPPPImage.CreateNewLayer(ForeStyle, BackStyle)
     End Sub
 
     Private Sub CtlLayersManage1_CreateLayerMaskButtonClicked() Handles CtlLayersManage1.CreateLayerMaskButtonClicked
@@ -650,7 +700,7 @@ Public Class FrmMain
     End Sub
 
     Private Sub CtlLayersManage1_EditEffect(ByVal l_Effect As VectorialEffectTypes) Handles CtlLayersManage1.EditEffect
-        If ActiveCtlPPPImage IsNot Nothing Then ActiveCtlPPPImage.ApplyVectorialActionViaUserInterface(l_Effect)
+        If ActiveCtlPPPImage IsNot Nothing Then ActiveCtlPPPImage.ApplyVectorialActionViaUserInterface(l_Effect, ForeStyle, BackStyle)
     End Sub
 
     Private Sub CtlLayersManage1_ObjectCommonPropertiesChanged(ByVal PropertyChange As ClsChangeObjectPropertiesActionCommand.ObjectPropertyType) Handles CtlLayersManage1.ObjectCommonPropertiesChanged

@@ -30,6 +30,23 @@ Public Class ToolJobTests
         End Using
     End Sub
 
+    ''' <summary>A sampler click on the blue block makes blue the fore colour a flood fill and a line take.</summary>
+    <Fact>
+    Public Sub SampledForeColourFillsTheBlockAndDrawsTheLine()
+        Using l_Main As FrmMain = StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolColorSampler
+            DrawJobTests.Drag(l_Ctl, 30, 120, 30, 120)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolFloodFill
+            DrawJobTests.Drag(l_Ctl, 150, 30, 150, 30)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolLine
+            DrawJobTests.Drag(l_Ctl, 10, 40, 90, 40)
+            Dim l_Flat As Bitmap = Flat(l_Ctl)
+            Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(50, 40).ToArgb)
+            Assert.Equal(Color.Blue.ToArgb, l_Flat.GetPixel(150, 30).ToArgb)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub EraserStrokeClearsThePictureAlongTheDrag()
         Using l_Main As FrmMain = StartMainOnBlocks()
