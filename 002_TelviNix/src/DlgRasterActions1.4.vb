@@ -243,8 +243,6 @@ Partial Public Class DlgRasterActions1
             AdvHight = 0
         Else
             ChkAdvanced.Checked = False
-            PanelAdbavced.Visible = False
-            PanelFuncMode.Visible = False
             ' AdvHight is the advanced panel height in simple mode and 0 in advanced mode. Every
             ' height below subtracts it.
             AdvHight = PanelAdbavced.Height
@@ -2931,6 +2929,9 @@ Partial Public Class DlgRasterActions1
         '================================================================================================
         '================================================================================================
         BaseFormHeight = Me.Height + AdvHight
+        ' The panels hide only now that the form has its height: Mono lays out no hidden control,
+        ' so a panel hidden while the form shrinks stays put and shows below the edge later.
+        If AdvHight <> 0 Then PanelAdbavced.Visible = False : PanelFuncMode.Visible = False
 
         '================================================================================================
         '================================================================================================

@@ -551,11 +551,15 @@ Partial Module MdlBitmapFunctions
                 EdgeDetectHORIZONTALFast(l_Bmp, FilterSize, Nothing, InlineContour)
             Case PPPClassicEdgesDetectionMode.VerticalEdges
                 ' After a 90-degree rotation, vertical edges lie horizontally. For non-square
-                ' bitmaps, width and height swap until the rotation back.
+                ' bitmaps, width and height swap until the rotation back. Each turn works on a
+                ' clone: Mono's libgdiplus corrupts its heap turning a 24-bit bitmap that a
+                ' Graphics has drawn into, which a clone of it is not.
+                l_Bmp = l_Bmp.Clone
                 l_Bmp.RotateFlip(RotateFlipType.Rotate90FlipNone)
                 EdgeDetectHORIZONTALFast(l_Bmp, FilterSize, Nothing, InlineContour)
                 ' A 270-degree rotation undoes the 90-degree one, so the bitmap returns to its
                 ' original orientation and size.
+                l_Bmp = l_Bmp.Clone
                 l_Bmp.RotateFlip(RotateFlipType.Rotate270FlipNone)
         End Select
     End Function

@@ -70,6 +70,7 @@ Public Class FrmMain
     Public Sub StartUpPPPEditor(ByRef l_FrmWelcome As FrmWelcomeScreen, Optional ByVal l_FilesToOpen As IEnumerable(Of String) = Nothing)
         FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Temp")
         FileIO.FileSystem.CreateDirectory(AppFiltersPath) : FileIO.FileSystem.CreateDirectory(AppCurvesPath)
+        FileIO.FileSystem.CreateDirectory(AppDataRoot & "\Creative Contents\Objects")
         If Not FileIO.FileSystem.DirectoryExists(AppDataRoot & "\PhotoPosPhotographer\Effects") Then
             FileIO.FileSystem.CopyDirectory(My.Application.Info.DirectoryPath & "\PhotoPosPhotographer", AppDataRoot & "\PhotoPosPhotographer", True)
         End If
@@ -341,6 +342,9 @@ Public Class FrmMain
             Return l_Frm
         End If
         l_Frm.Dispose()
+        ' Mono raises no MdiChildActivate when a child is disposed and activates no other one, so
+        ' the canvas that the disposed form's Activated made active is handed on here.
+        If ActiveMdiChild Is Nothing Then FrmMain_MdiChildActivate(Me, EventArgs.Empty) Else ActiveMdiChild.Activate()
         Return Nothing
     End Function
 

@@ -108,4 +108,41 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>Effects, EdgeDetect, filter type Vertical Edges: the flat red quarter turns dark.</summary>
+    <Fact>
+    Public Sub VerticalEdgesDetectsEdgesAndLeavesTheProgramRunning()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of DlgRasterActions1)(Sub(f)
+                                                Field(f, "CmbExtraMode2").SelectedIndex = 2
+                                                Press(f, "BtnOK_Click")
+                                            End Sub)
+            l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.PPPClassis_EdgeDetect)
+            Assert.True(Flat(l_Ctl).GetPixel(30, 30).R < 100)
+        End Using
+    End Sub
+
+    ''' <summary>An effect dialog's Advanced box shows the blend and opacity area inside the dialog.</summary>
+    <Fact>
+    Public Sub AdvancedShowsTheBlendAndOpacityAreaInsideTheDialog()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Dim l_Shown As Boolean
+        Dim l_Dlg As Form = Nothing
+        Glbl_DlgRasterActions_AdvanceMode = False
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of DlgRasterActions1)(Sub(f)
+                                                l_Dlg = f
+                                                Field(f, "ChkAdvanced").Checked = True
+                                                Dim l_Panel As Control = Field(f, "PanelAdbavced")
+                                                l_Shown = l_Panel.Visible AndAlso l_Panel.Bottom <= f.ClientSize.Height
+                                                Press(f, "BtnCancel_Click")
+                                            End Sub)
+            l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.Sepia)
+            ' Its preview timers stop with it, before the window they draw on goes.
+            l_Dlg.Dispose()
+            Glbl_DlgRasterActions_AdvanceMode = False
+            Assert.True(l_Shown)
+        End Using
+    End Sub
+
 End Class

@@ -302,4 +302,35 @@ Public Class FileJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' File, Open of a file that opens nothing: afterwards a tool picked from the Tools menu
+    ''' throws nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub ToolsMenuWorksAfterAnOpenThatOpensNothing()
+        Dim l_Path As String = TempPath(".png")
+        File.WriteAllText(l_Path, "no picture")
+        Using l_Main As FrmMain = StartMain()
+            Assert.False(l_Main.OpenImageFromFile(l_Path))
+            CType(Field(l_Main, "MenuTools"), ToolStripMenuItem).DropDownItems(1).PerformClick()
+        End Using
+    End Sub
+
+    ''' <summary>Layer, Browse Objects on a new machine browses the program's objects folder.</summary>
+    <Fact>
+    Public Sub BrowseObjectsBrowsesTheObjectsFolder()
+        If TelviNix.MdlMain.RegKeyBrandUser = "" Then TelviNix.MdlMain.RegKeyBrandUser = "ProJobs.Tests"
+        Using l_Main As FrmMain = StartMain(BlocksFile())
+            Dim l_Browsed As String = Nothing
+            WhenShown(Of FrmObjectsTreeBrowser)(Sub(f)
+                                                    l_Browsed = Field(Field(f, "SolmeBexFilesExplorer1"), "ShellTreeView1").SelectedFolder
+                                                    f.Close()
+                                                End Sub)
+            For Each l_Item As ToolStripItem In CType(Field(l_Main, "MenuLayer"), ToolStripMenuItem).DropDownItems
+                If l_Item.Text = "&Browse Objects..." Then l_Item.PerformClick()
+            Next
+            Assert.Equal(Path.GetFullPath((AppDataRoot & "\Creative Contents\Objects").Replace("\", "/")), Path.GetFullPath(l_Browsed.Replace("\", "/")).TrimEnd("/"c))
+        End Using
+    End Sub
+
 End Class
