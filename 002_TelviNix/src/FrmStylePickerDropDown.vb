@@ -158,6 +158,12 @@ Public Class FrmStylePickerDropDown
         Else
             'INLINE FLOATING windows MODE--------------------------------------------
             If Me.Visible = False Then
+                ' Under Mono a form that leaves its owner (another owner, or the owner disposed)
+                ' has its window moved under Mono's hidden foster window, where it is never seen
+                ' again, so a new owner gets a new window; and ShowDialog disables every form that
+                ' has a window, hidden ones too, so the drop-down is enabled again.
+                If Me.IsHandleCreated AndAlso Me.Owner IsNot DialogOwnerForm Then Me.DestroyHandle()
+                Me.Enabled = True
                 If DialogOwnerForm Is Nothing Then
                     Me.Show()
                 Else

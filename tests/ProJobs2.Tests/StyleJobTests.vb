@@ -37,6 +37,45 @@ Public Class StyleJobTests
             Assert.Equal(Color.Red.ToArgb, Flat(l_Ctl).GetPixel(150, 120).ToArgb)
         End Using
     End Sub
+
+    ''' <summary>
+    ''' Layer, New Layer twice: each time Customize and the swatch open the style drop-down, which
+    ''' is then seen on the screen (its red cell) and takes clicks, and its close box hides it; OK.
+    ''' </summary>
+    <Fact>
+    Public Sub StyleDropDownShowsAgainInASecondDialog()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Dim l_Seen As New List(Of String)
+        Using l_Form As Form = NewEditor(l_Ctl)
+            For l_Round As Integer = 1 To 2
+                WhenShown(Function(f) TypeOf f Is FrmStylePickerDropDown AndAlso CType(Field(f, "TblSolidColors"), Control).Controls.Count > 2,
+                          Sub(f)
+                              f.Refresh()
+                              Application.DoEvents()
+                              For Each l_Cell As Control In CType(Field(f, "TblSolidColors"), Control).Controls
+                                  If l_Cell.BackColor.ToArgb = Color.Red.ToArgb Then
+                                      Using l_Shot As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(l_Shot)
+                                          g.CopyFromScreen(l_Cell.PointToScreen(New Point(l_Cell.Width \ 2, l_Cell.Height \ 2)), Point.Empty, New Size(1, 1))
+                                          l_Seen.Add(f.Enabled & " " & l_Shot.GetPixel(0, 0).Name)
+                                      End Using
+                                  End If
+                              Next
+                              f.Close()
+                              WhenShown(Of FrmAddNewLayer)(Sub(l_Dlg) Press(l_Dlg, "BtnOK_Click"))
+                          End Sub)
+                WhenShown(Of FrmAddNewLayer)(AddressOf OpenStyleDropDown)
+                l_Ctl.CreateNewLayer(ForeStyle:=Nothing)
+            Next
+            Assert.Equal(New String() {"True ffff0000", "True ffff0000"}, l_Seen.ToArray())
+        End Using
+    End Sub
+
+    ''' <summary>Customize, then a click on the style swatch of the New Layer dialog.</summary>
+    Private Shared Sub OpenStyleDropDown(ByVal l_Dlg As FrmAddNewLayer)
+        Dim l_Combined As Object = Field(l_Dlg, "CtlCombinedPicker1")
+        Field(l_Combined, "RDBtnCustomize").Checked = True
+        Press(Field(l_Combined, "CtlStylePicker1"), "BtnSelectStyle_Click")
+    End Sub
 End Class
 
 Public Class ColourJobTests
