@@ -25,7 +25,9 @@ Public Class SolmeBexHatchStyleCombo
 
     Private Sub SolmeBexImageCombo_DrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles Me.DrawItem
         If Not e.Index = -1 Then
-            Me.ItemHeight = ImageHe
+            ' Mono's ItemHeight setter redraws the combo even when the height is unchanged, which
+            ' raises this DrawItem again, without end.
+            If Me.ItemHeight <> ImageHe Then Me.ItemHeight = ImageHe
             e.DrawBackground()
             ' Index 0 shows "No Grid". Index n draws HatchStyle n - 1, so index 1 draws style 0
             ' and index 53 draws style 52. If the brush throws, only the background is drawn.

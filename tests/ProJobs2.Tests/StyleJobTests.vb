@@ -70,6 +70,33 @@ Public Class StyleJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Layer, New Layer: Customize, the style drop-down, the browse button of its Gradients row
+    ''' (offline here, which a message says), New: the style editor opens and is drawn, its hatch
+    ''' list included; Cancel.
+    ''' </summary>
+    <Fact>
+    Public Sub NewInTheGradientsBrowserOpensTheStyleEditor()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Dim l_Shown As Boolean
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Function(f) TypeOf f Is FrmStylePickerDropDown AndAlso CType(Field(f, "TblSolidColors"), Control).Controls.Count > 2,
+                      Sub(f)
+                          CloseMessageBoxes(New List(Of String), 1)
+                          CType(Field(f, "BtnBrowseGradients"), Button).PerformClick()
+                          CType(Field(Field(f, "CtlStyleBrowser1"), "TSBtnCreateNew"), ToolStripButton).PerformClick()
+                          f.Refresh()
+                          Application.DoEvents()
+                          l_Shown = CType(Field(f, "GBboxStyleEditor"), Control).Visible
+                          f.Close()
+                          WhenShown(Of FrmAddNewLayer)(Sub(l_Dlg) Press(l_Dlg, "BtnCancel_Click"))
+                      End Sub)
+            WhenShown(Of FrmAddNewLayer)(AddressOf OpenStyleDropDown)
+            l_Ctl.CreateNewLayer(ForeStyle:=Nothing)
+            Assert.True(l_Shown)
+        End Using
+    End Sub
+
     ''' <summary>Customize, then a click on the style swatch of the New Layer dialog.</summary>
     Private Shared Sub OpenStyleDropDown(ByVal l_Dlg As FrmAddNewLayer)
         Dim l_Combined As Object = Field(l_Dlg, "CtlCombinedPicker1")
