@@ -124,4 +124,31 @@ Public Class FrmMainTests
             File.Delete(l_Path)
         End Try
     End Sub
+
+    ''' <summary>
+    ''' Two images open; a click into the behind window (WM_PARENTNOTIFY of a left button down, as a
+    ''' click on its status bar or canvas sends) and back into the first: the menus act on the clicked one.
+    ''' </summary>
+    <Fact>
+    Public Sub ClickingAnImageWindowMakesItsCanvasTheActiveOne()
+        Dim l_A As String = MakeImageFile(40, 30), l_B As String = MakeImageFile(50, 30)
+        Dim l_Main As New FrmMain
+        Try
+            l_Main.Show()
+            l_Main.OpenImageFromFile(l_A)
+            Dim l_FrmA As Form = l_Main.ActiveCtlPPPImage.ParentForm
+            l_Main.OpenImageFromFile(l_B)
+            Dim l_WndProc As Reflection.MethodInfo = GetType(Form).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            For Each l_Frm As FrmImage In {l_FrmA, l_Main.ActiveCtlPPPImage.ParentForm}
+                l_WndProc.Invoke(l_Frm, {Message.Create(l_Frm.Handle, &H210, New IntPtr(&H201), IntPtr.Zero)})
+                Application.DoEvents()
+                Assert.Same(l_Frm, l_Main.ActiveMdiChild)
+                Assert.Same(l_Frm.CtlPPPImager1, l_Main.ActiveCtlPPPImage)
+            Next
+        Finally
+            l_Main.Dispose()
+            File.Delete(l_A)
+            File.Delete(l_B)
+        End Try
+    End Sub
 End Class
