@@ -1101,10 +1101,10 @@ namespace BelviVex
             return Edges(bmp, x, y, wid, hgt, size, size, inline, channel);
         }
 
-        /// <summary>As FastEdgeDetectImage, with a window along the rows only.</summary>
+        /// <summary>As FastEdgeDetectImage, with a window along the columns only, so it finds horizontal edges.</summary>
         public int FastEdgeDetectImage_Horizontal(Bitmap bmp, int x, int y, int wid, int hgt, int size, int inline)
         {
-            return Edges(bmp, x, y, wid, hgt, size, 1, inline, 0);
+            return Edges(bmp, x, y, wid, hgt, 1, size, inline, 0);
         }
 
         private static int Edges(Bitmap bmp, int x, int y, int wid, int hgt, int fw, int fh, int inline, int channel)

@@ -135,17 +135,25 @@ Public Class EditJobTests
         End Using
     End Sub
 
-    ''' <summary>Effects, EdgeDetect, filter type Vertical Edges: the flat red quarter turns dark.</summary>
-    <Fact>
-    Public Sub VerticalEdgesDetectsEdgesAndLeavesTheProgramRunning()
+    ''' <summary>
+    ''' Effects, EdgeDetect, filter type Horizontal (1) or Vertical (2) Edges: the quarters' edge in
+    ''' that direction stays lit, the other edge and the flat red quarter turn black.
+    ''' </summary>
+    <Theory>
+    <InlineData(1, 30, 74, 99, 30)>
+    <InlineData(2, 99, 30, 30, 74)>
+    Public Sub EdgesFilterTypeKeepsOnlyTheEdgesOfItsDirection(ByVal l_Mode As Integer, ByVal l_KeptX As Integer, ByVal l_KeptY As Integer, ByVal l_DroppedX As Integer, ByVal l_DroppedY As Integer)
         Dim l_Ctl As CtlPPPImager = Nothing
         Using l_Form As Form = NewEditor(l_Ctl)
             WhenShown(Of DlgRasterActions1)(Sub(f)
-                                                Field(f, "CmbExtraMode2").SelectedIndex = 2
+                                                Field(f, "CmbExtraMode2").SelectedIndex = l_Mode
                                                 Press(f, "BtnOK_Click")
                                             End Sub)
             l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.PPPClassis_EdgeDetect)
-            Assert.True(Flat(l_Ctl).GetPixel(30, 30).R < 100)
+            Dim l_Bmp As Bitmap = Flat(l_Ctl)
+            Assert.NotEqual(Color.Black.ToArgb(), l_Bmp.GetPixel(l_KeptX, l_KeptY).ToArgb())
+            Assert.Equal(Color.Black.ToArgb(), l_Bmp.GetPixel(l_DroppedX, l_DroppedY).ToArgb())
+            Assert.Equal(Color.Black.ToArgb(), l_Bmp.GetPixel(30, 30).ToArgb())
         End Using
     End Sub
 
