@@ -435,9 +435,6 @@ Partial Public Class CtlPPPImager
         lf = New Font("Arial", RulersFontSize)
         Dim sb As SolidBrush
         sb = New SolidBrush(RulersForecolor)
-        Dim sf As StringFormat
-        ' The Y ruler's labels are written vertically.
-        sf = New StringFormat(StringFormatFlags.DirectionVertical)
         Dim x As Integer
         For x = 0 To PicImgV.Width
             If (x - fX) Mod RulersBigGap_px = 0 Then
@@ -467,7 +464,12 @@ Partial Public Class CtlPPPImager
                 l_VAdpoX.ViewY = y + ViewAdapter.ViewY
                 l_Units.Y_InPixels = l_VAdpoX.RealY
                 l_MMY = Math.Round(l_Units.y_InCurrentUnits, 2)
-                gY.DrawString(l_MMY, lf, sb, New Point(-2, y + PicImgV.Top + 3), sf)
+                ' The Y ruler's labels are written vertically, turned a quarter clockwise. Mono's
+                ' libgdiplus draws no text with StringFormatFlags.DirectionVertical, so the turn is
+                ' made by the transform.
+                gY.TranslateTransform(lf.Height - 2, y + PicImgV.Top + 3) : gY.RotateTransform(90)
+                gY.DrawString(l_MMY, lf, sb, 0, 0)
+                gY.ResetTransform()
             ElseIf (y - fY) Mod l_MidGap = 0 Then
                 gY.DrawLine(p, 0.6F * RulersWiHe, y + PicImgV.Top, RulersWiHe, y + PicImgV.Top)
             ElseIf (y - fY) Mod l_SmallGap = 0 Then

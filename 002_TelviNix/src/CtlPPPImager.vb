@@ -379,30 +379,29 @@ Partial Public Class CtlPPPImager
     Private PointerScrollImage_RealYAsyncRefresh As Long
 
 
-    Public GridWi As Integer
-    Public GridHe As Integer
+    Public GridWi As Integer = 50
+    Public GridHe As Integer = 50
 
     ''' <summary>
-    ''' These colors also default to Color.Empty until set, and with alpha 0 they draw nothing
-    ''' visible.
+    ''' Each line is drawn solid in the first color, then dashed in the second over it.
     ''' </summary>
-    Public AxisLinesColor1 As Color
-    Public AxisLinesColor2 As Color
+    Public AxisLinesColor1 As Color = Color.Black
+    Public AxisLinesColor2 As Color = Color.White
 
-    Public GridLinesColor1 As Color
-    Public GridLinesColor2 As Color
+    Public GridLinesColor1 As Color = Color.Black
+    Public GridLinesColor2 As Color = Color.White
 
 
 
     Private l_RefreshGrid_RefreshPicImgV As Boolean
 
-    Private RulersWiHe As Integer
-    Private RulersFontSize As Single
-    Private RulersBackcolor1 As Color
-    Private RulersBackcolor2 As Color
-    Private RulersForecolor As Color
-    Private RulersMarkercolor As Color
-    Private RulersBigGap_px As Integer
+    Private RulersWiHe As Integer = 20
+    Private RulersFontSize As Single = 7
+    Private RulersBackcolor1 As Color = Color.White
+    Private RulersBackcolor2 As Color = Color.LightGray
+    Private RulersForecolor As Color = Color.Black
+    Private RulersMarkercolor As Color = Color.Red
+    Private RulersBigGap_px As Integer = 100
 
     Private CtlRtfEditor_LastMSGID As Integer
 

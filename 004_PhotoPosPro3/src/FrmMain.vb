@@ -286,6 +286,10 @@ Public Class FrmMain
         MenuView.DropDownItems.Add("&Novice Interface", Nothing, AddressOf MenuNoviceInterface_Click)
         MenuView.DropDownItems.Add("&Tip of the Day", Nothing, Sub() FrmTipOfTheDay.ShowTips(Me))
         MenuView.DropDownItems.Add("&Log", Nothing, AddressOf MenuLog_Click)
+        AddViewSwitch("&Rulers", SwitchProperties_ShowRulers, Sub(v) SwitchProperties_ShowRulers = v, Sub(c, v) c.Switch_ShowRulers = v)
+        AddViewSwitch("&Grid", SwitchProperties_ShowGrid, Sub(v) SwitchProperties_ShowGrid = v, Sub(c, v) c.Switch_ShowGrid = v)
+        AddViewSwitch("&Axis Lines", SwitchProperties_AxisLines, Sub(v) SwitchProperties_AxisLines = v, Sub(c, v) c.Switch_AxisLines = v)
+        AddViewSwitch("&Brush Shade", SwitchProperties_ShowBrushEraserShade, Sub(v) SwitchProperties_ShowBrushEraserShade = v, Sub(c, v) c.Switch_ShowBrushEraserShade = v)
 
         MenuWindow.DropDownItems.Add("&Cascade", Nothing, Sub() LayoutMdi(MdiLayout.Cascade))
         MenuWindow.DropDownItems.Add("&Tile", Nothing, Sub() LayoutMdi(MdiLayout.TileVertical))
@@ -378,6 +382,21 @@ Public Class FrmMain
             If l_Menu.DropDownItems.Count = 40 Then l_Menu = l_Menu.DropDownItems.Add("More")
             l_Menu.DropDownItems.Add(l_Field.Name, Nothing, Sub() l_Click(l_Value))
         Next
+    End Sub
+
+    ''' <summary>
+    ''' A checked View item for one of the canvases' view switches: a click keeps the new state with
+    ''' l_SetField, which each new image copies, and gives it to every open image with l_SetCanvas.
+    ''' </summary>
+    Private Sub AddViewSwitch(ByVal l_Text As String, ByVal l_Checked As Boolean, ByVal l_SetField As Action(Of Boolean), ByVal l_SetCanvas As Action(Of CtlPPPImager, Boolean))
+        Dim l_Item As New ToolStripMenuItem(l_Text) With {.CheckOnClick = True, .Checked = l_Checked}
+        AddHandler l_Item.Click, Sub()
+                                     l_SetField(l_Item.Checked)
+                                     For Each l_Frm As FrmImage In MdiChildren.OfType(Of FrmImage)
+                                         l_SetCanvas(l_Frm.CtlPPPImager1, l_Item.Checked)
+                                     Next
+                                 End Sub
+        MenuView.DropDownItems.Add(l_Item)
     End Sub
 
     Private Sub SetWorkingTool(ByVal l_Tool As CtlPPPImager.EditingToolType)

@@ -106,6 +106,26 @@ Public Class ToolJobTests
         End Using
     End Sub
 
+    ''' <summary>View's Rulers and Grid turn them on in the open image, which then draws them.</summary>
+    <Fact>
+    Public Sub ViewMenuRulersAndGridAreDrawnOnTheOpenImage()
+        Using l_Main As FrmMain = StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            Click(l_Main, "MenuView", "&Rulers")
+            Click(l_Main, "MenuView", "&Grid")
+            Assert.True(l_Ctl.Switch_ShowRulers And l_Ctl.Switch_ShowGrid)
+            Press(l_Ctl, "TimerRefreshRulers_Tick")
+            Press(l_Ctl, "TimerRefreshGrid_Tick")
+            Assert.True(CType(Field(l_Ctl, "PicRulersX"), PictureBox).Visible)
+            ' The Y ruler's labels lie left of where its marks start (12 px in), its big marks across.
+            Dim l_Ruler As Bitmap = CType(Field(l_Ctl, "PicRulersY"), PictureBox).Image
+            Dim l_Dark = Function(x As Integer) Enumerable.Range(0, l_Ruler.Height).Count(Function(y) l_Ruler.GetPixel(x, y).GetBrightness < 0.5)
+            Assert.True(l_Dark(5) > l_Dark(11))
+            Dim l_View As Bitmap = CType(Field(l_Ctl, "PicImgV"), PictureBox).Image
+            Assert.Contains(Color.Black.ToArgb, Enumerable.Range(0, l_View.Width).Select(Function(x) l_View.GetPixel(x, l_View.Height \ 2).ToArgb))
+        End Using
+    End Sub
+
     <Fact>
     Public Sub ToolsMenuOffersNoToolTheCanvasLeavesUnhandled()
         Using l_Main As FrmMain = StartMainOnBlocks()
