@@ -613,6 +613,7 @@ Public Class Cls2010TextOverPathVectorialObj
         Dim lTotLevels As Long
         Dim lRectF As RectangleF
         Dim lPathIterator As System.Drawing.Drawing2D.GraphicsPathIterator
+        Dim lIsClosed As Boolean
         Dim lPath As System.Drawing.Drawing2D.GraphicsPath
         Dim ltPath As System.Drawing.Drawing2D.GraphicsPath
         Dim p(3) As PointF
@@ -675,12 +676,12 @@ Public Class Cls2010TextOverPathVectorialObj
         lyRange = 10000
         lBmpWi = l_OutputBitmap.Width
         lBmpHe = l_OutputBitmap.Height
-        ' This loop runs SubpathCount times but advances by marker. A pass that gets no points is
-        ' dropped by the PointCount check.
+        ' Each pass takes one contour of one letter. Mono's libgdiplus sets no markers in AddString,
+        ' so walking by marker would put every contour of every letter into one polygon.
         For lLevel = 0 To lPathIterator.SubpathCount - 1
 
             ltPath = New System.Drawing.Drawing2D.GraphicsPath()
-            lPathIterator.NextMarker(ltPath)
+            lPathIterator.NextSubpath(ltPath, lIsClosed)
             ' Flattening turns curves into line segments, so each point can be moved on its own
             ' and the result joined with AddLines. Curve control points would otherwise be moved
             ' as if they were vertices.

@@ -91,4 +91,24 @@ Public Class TextJobTests
             Assert.False(l_Editor.Visible)
         End Using
     End Sub
+
+    ''' <summary>Columns of the top half with a pixel that is neither of its blocks' colours.</summary>
+    Private Shared Function InkedColumns(ByVal l_Ctl As CtlPPPImager) As List(Of Integer)
+        InkedTopHalf(l_Ctl)
+        Dim l_Flat As Bitmap = Flat(l_Ctl)
+        Return Enumerable.Range(0, 200 * 75).Where(Function(p) Not {Color.Red.ToArgb, Color.Lime.ToArgb}.Contains(l_Flat.GetPixel(p Mod 200, p \ 200).ToArgb)).Select(Function(p) p Mod 200).ToList
+    End Function
+
+    ''' <summary>Path text of two letters apart: nothing is filled midway between them.</summary>
+    <Fact>
+    Public Sub PathTextFillsItsLettersOnly()
+        Using l_Main As Photo_Pos_Pro_3.FrmMain = ToolJobTests.StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.TextOverPath
+            DrawJobTests.Drag(l_Ctl, 10, 10, 190, 60)
+            CType(Field(TelviNix.MdlMain.FrmTextOverPathEditor, "TxtPathText"), TextBox).Text = "I      I"
+            Dim l_Cols As List(Of Integer) = InkedColumns(l_Ctl)
+            Assert.DoesNotContain((l_Cols.Min + l_Cols.Max) \ 2, l_Cols)
+        End Using
+    End Sub
 End Class
