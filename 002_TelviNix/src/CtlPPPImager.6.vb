@@ -3,7 +3,7 @@ Partial Public Class CtlPPPImager
 
 
 
-    Private WithEvents l_CtlRtfEditor As New RichTextBox  'This is real invisible richtextbox control used while editing text, to give user feeling he is using regular rich text editor
+    Private WithEvents l_CtlRtfEditor As New RichTextBoxPrintCtrl.RichTextBoxPrintCtrl  'This is real invisible richtextbox control used while editing text, to give user feeling he is using regular rich text editor
 
 #Region "hide this part"
 

@@ -99,6 +99,21 @@ Public Class TextJobTests
         Return Enumerable.Range(0, 200 * 75).Where(Function(p) Not {Color.Red.ToArgb, Color.Lime.ToArgb}.Contains(l_Flat.GetPixel(p Mod 200, p \ 200).ToArgb)).Select(Function(p) p Mod 200).ToList
     End Function
 
+    ''' <summary>Typed text, selected, then AlignCenter on the tool strip: the text moves to the middle of its block.</summary>
+    <Fact>
+    Public Sub ToolStripAlignCenterCentresTheSelectedText()
+        Using l_Main As Photo_Pos_Pro_3.FrmMain = ToolJobTests.StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.RegularText
+            DrawJobTests.Drag(l_Ctl, 5, 5, 195, 145)
+            Type(l_Ctl, "Hi")
+            CType(Field(l_Ctl, "l_CtlRtfEditor"), RichTextBox).SelectAll()
+            CType(Field(l_Main, "ToolStripMain"), ToolStrip).Items.OfType(Of ToolStripButton).First(Function(b) b.Text = "AlignCenter").PerformClick()
+            Dim l_Cols As List(Of Integer) = InkedColumns(l_Ctl)
+            Assert.InRange((l_Cols.Min + l_Cols.Max) \ 2, 90, 110)
+        End Using
+    End Sub
+
     ''' <summary>Path text of two letters apart: nothing is filled midway between them.</summary>
     <Fact>
     Public Sub PathTextFillsItsLettersOnly()

@@ -90,9 +90,16 @@ Public Class RichTextBoxPrintCtrl
         pGraph2D.ReleaseHdc(hdc)
 
         ' Mono's RichTextBox does not print through EM_FORMATRANGE: nothing is drawn and 0 comes
-        ' back. The text is then drawn in the selection's font and colour into the same rectangle.
+        ' back. The text is then drawn in the selection's font, colour and alignment into the same
+        ' rectangle. Mono reads the empty line after the last \par as left-aligned, so a selection
+        ' of the whole text reads as Left: the alignment is read where the selection starts.
         If lResult = IntPtr.Zero AndAlso Text <> "" Then
-            pGraph2D.DrawString(Text, If(SelectionFont, Font), New SolidBrush(SelectionColor), New RectangleF(x, y, Wi, He))
+            Dim lSF As New StringFormat
+            Dim lSelLength As Integer = SelectionLength
+            SelectionLength = 0
+            lSF.Alignment = If(SelectionAlignment = HorizontalAlignment.Center, StringAlignment.Center, If(SelectionAlignment = HorizontalAlignment.Right, StringAlignment.Far, StringAlignment.Near))
+            SelectionLength = lSelLength
+            pGraph2D.DrawString(Text, If(SelectionFont, Font), New SolidBrush(SelectionColor), New RectangleF(x, y, Wi, He), lSF)
             lResult = New IntPtr(Len(Text))
         End If
 
@@ -103,6 +110,21 @@ Public Class RichTextBoxPrintCtrl
             Return lResult.ToInt32
         End If
     End Function
+
+    ''' <summary>
+    ''' Mono's RichTextBox writes no paragraph alignment into its RTF, though its reader takes \qc
+    ''' and \qr; the selection's alignment is then written after the first \pard.
+    ''' </summary>
+    Public Shadows Property Rtf As String
+        Get
+            Dim lQ As String = If(SelectionAlignment = HorizontalAlignment.Center, "\qc", If(SelectionAlignment = HorizontalAlignment.Right, "\qr", ""))
+            If lQ = "" OrElse InStr(MyBase.Rtf, lQ) > 0 Then Return MyBase.Rtf
+            Return Replace(MyBase.Rtf, "\pard", "\pard" & lQ, 1, 1)
+        End Get
+        Set(value As String)
+            MyBase.Rtf = value
+        End Set
+    End Property
 
 End Class
 End Namespace
