@@ -131,6 +131,9 @@ Public Class SolmeBexHelpBtn
 
         If TypeOf Me.Parent Is Form Then
             AddHandler CType(Me.Parent, Form).HelpRequested, AddressOf HelpRequested
+            ' Mono turns no F1 into a HelpRequested (Windows does, through WM_HELP), so the form's F1 key opens the help too.
+            CType(Me.Parent, Form).KeyPreview = True
+            AddHandler CType(Me.Parent, Form).KeyDown, Sub(s, e) If e.KeyCode = Keys.F1 Then HelpRequested(s, Nothing)
         End If
 
         MyBase.OnCreateControl()

@@ -166,4 +166,13 @@ Public Class FrmImage
         ' Mono's Process.Start(url) finds xdg-open on the PATH but never starts it, so xdg-open is started with the URL.
         Process.Start("xdg-open", HelpDefURL)
     End Sub
+
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        ' Mono turns no F1 into a HelpRequested (Windows does, through WM_HELP), so F1 raises it here.
+        If keyData = Keys.F1 Then
+            OnHelpRequested(New HelpEventArgs(MousePosition))
+            Return True
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
 End Class

@@ -11,6 +11,15 @@ Public Class FrmPPPStarterInterface
         Process.Start("xdg-open", TelviNix.MdlHelpRelateds.HelpDefURL & "?CallerInterface=PhotoPosPro_NoviceInterface")
     End Sub
 
+    Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        ' Mono turns no F1 into a HelpRequested (Windows does, through WM_HELP), so F1 raises it here.
+        If keyData = Keys.F1 Then
+            OnHelpRequested(New HelpEventArgs(MousePosition))
+            Return True
+        End If
+        Return MyBase.ProcessCmdKey(msg, keyData)
+    End Function
+
     Private Sub FrmPPPStarterInterface_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call MdlMain.LoadFormSizeAndLocation(Me, True, True)
 

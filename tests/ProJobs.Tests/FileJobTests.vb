@@ -78,6 +78,44 @@ Public Class FileJobTests
         End Try
     End Sub
 
+    ''' <summary>F1 on a control of a window, as the message loop hands the key over: command keys first, then the control.</summary>
+    Private Shared Sub PressF1(ByVal l_Ctl As Control)
+        Dim l_Msg As Message = Message.Create(l_Ctl.Handle, &H100, New IntPtr(Keys.F1), IntPtr.Zero)
+        If Not l_Ctl.PreProcessMessage(l_Msg) Then GetType(Control).GetMethod("WndProc", Flags).Invoke(l_Ctl, New Object() {l_Msg})
+    End Sub
+
+    ''' <summary>F1 in the novice window, an image window and a dialog with a help button opens the help (the xdg-open of stubs/ records it).</summary>
+    <Fact>
+    Public Sub F1OpensTheHelpInTheNoviceWindowAnImageWindowAndADialog()
+        Dim l_Urls As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), ".local/share/xdg-open-urls.txt")
+        File.Delete(l_Urls)
+        Environment.SetEnvironmentVariable("PATH", Path.GetFullPath(Path.GetDirectoryName(GetType(FileJobTests).Assembly.Location) & "/../../../../../stubs/xdg-open") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Try
+            Using l_Main As FrmMain = StartMain(BlocksFile()), l_Novice As New FrmPPPStarterInterface
+                SetGlobal("PPPMainEditorFrm", l_Main)
+                SetGlobal("PPPNoviceEditorFrm", l_Novice)
+                l_Novice.Show()
+                PressF1(Field(l_Novice, "CtlPPPPStarterInterface1"))
+                PressF1(Field(l_Main.MdiChildren(0), "CtlPPPImager1"))
+                WhenShown(Of Photo_Torbenix_Pro_3.FrmCreateNew)(Sub(f)
+                                                                     PressF1(Field(f, "CtlWiVal"))
+                                                                     Press(f, "BtnCancel_Click")
+                                                                 End Sub)
+                Menu(l_Main, "MenuNew_Click")
+            End Using
+        Finally
+            SetGlobal("PPPMainEditorFrm", Nothing)
+            SetGlobal("PPPNoviceEditorFrm", Nothing)
+        End Try
+        ' Each address comes from an xdg-open of its own, in whatever order they end; the start opens its own page too.
+        Dim l_Help As Func(Of String()) = Function() If(File.Exists(l_Urls), File.ReadAllLines(l_Urls).Where(Function(l) l.StartsWith(HelpDefURL)).OrderBy(Function(l) l).ToArray(), {})
+        Dim l_Until As Date = Now.AddSeconds(10)
+        Do While l_Help().Length < 3 AndAlso Now < l_Until
+            Threading.Thread.Sleep(100)
+        Loop
+        Assert.Equal({HelpDefURL, HelpDefURL, HelpDefURL & "?CallerInterface=PhotoPosPro_NoviceInterface"}, l_Help())
+    End Sub
+
     ''' <summary>
     ''' The wizard lists the server's templates (the web services stand-in on a free loopback port),
     ''' downloads the chosen one and opens it in a new image beside the one already open; Back on
