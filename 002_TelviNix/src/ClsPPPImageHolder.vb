@@ -390,8 +390,11 @@ Public Class ClsPPPImageHolder
     ''' RenderSelectedObjectsOnly keeps the selected and the active layers; RenderFullOpacity
     ''' ignores the layers' opacity; RenderLayersIDXs (",1,3,") keeps only the listed layers.
     ''' BorderFix widens the rectangle by that many pixels when choosing the layers to draw.
+    ''' CoverageBmp (black, of OutBmp's size) gathers the coverage as the layers are drawn; the
+    ''' normal layers then go onto what is still uncovered as the brush paints into transparent
+    ''' areas, so a partly covered pixel keeps its layer's colour rather than a mix with white.
     ''' </summary>
-    Public Sub RenderImageIntoBitmap(ByRef OutBmp As Bitmap, Optional ByVal RealX As Long = 0, Optional ByVal RealY As Long = 0, Optional ByVal RealWidth As Long = -1, Optional ByVal RealHeight As Long = -1, Optional ByVal AbsZoom As Long = 1, Optional ByVal RenderTransparentBG As Boolean = False, Optional ByVal ModeMaskRender As Boolean = False, Optional ByVal RenderSelectedObjectsOnly As Boolean = False, Optional ByVal RenderFullOpacity As Boolean = False, Optional ByVal RenderLayersIDXs As String = "", Optional ByVal BorderFix As Integer = 0)
+    Public Sub RenderImageIntoBitmap(ByRef OutBmp As Bitmap, Optional ByVal RealX As Long = 0, Optional ByVal RealY As Long = 0, Optional ByVal RealWidth As Long = -1, Optional ByVal RealHeight As Long = -1, Optional ByVal AbsZoom As Long = 1, Optional ByVal RenderTransparentBG As Boolean = False, Optional ByVal ModeMaskRender As Boolean = False, Optional ByVal RenderSelectedObjectsOnly As Boolean = False, Optional ByVal RenderFullOpacity As Boolean = False, Optional ByVal RenderLayersIDXs As String = "", Optional ByVal BorderFix As Integer = 0, Optional ByVal CoverageBmp As Bitmap = Nothing)
         If RealWidth < 0 Then RealWidth = l_ImageRealWidth
         If RealHeight < 0 Then RealHeight = l_ImageRealHeight
         ' Only a zoom below -1 shrinks; the view enlarges the map buffer itself.
@@ -470,7 +473,14 @@ Public Class ClsPPPImageHolder
             Dim l_Opacity As Long = 255
             If Not RenderFullOpacity Then l_Opacity = LimitValue(Ocvh.FillOpacity * 255 / 100, 0, 255)
 
-            h.PosAlphaMaskBlt24_WithZoom(OutBmp, OutBmp, l_Sprite, VMskBuffer, RenderDesX, RenderDesY, OutBmp.Width - RenderDesX, OutBmp.Height - RenderDesY, xSrcScr, ySrcScr, xSrcScr, ySrcScr, l_BlendMode, IIf(l_Shrink > 1, -l_Shrink, 1), False, l_Opacity, l_Highlight)
+            If CoverageBmp IsNot Nothing AndAlso l_BlendMode = 0 Then l_BlendMode = 200
+            h.PosAlphaMaskBlt24_WithZoom(OutBmp, IIf(CoverageBmp Is Nothing, OutBmp, CoverageBmp), l_Sprite, VMskBuffer, RenderDesX, RenderDesY, OutBmp.Width - RenderDesX, OutBmp.Height - RenderDesY, xSrcScr, ySrcScr, xSrcScr, ySrcScr, l_BlendMode, IIf(l_Shrink > 1, -l_Shrink, 1), False, l_Opacity, l_Highlight)
+            If CoverageBmp IsNot Nothing Then
+                Dim l_White As New Bitmap(VMscBuffer.Width, VMscBuffer.Height, PixelFormat.Format24bppRgb)
+                ClsBmp(l_White, Color.White)
+                h.PosAlphaMaskBlt24_WithZoom(CoverageBmp, CoverageBmp, l_White, VMskBuffer, RenderDesX, RenderDesY, OutBmp.Width - RenderDesX, OutBmp.Height - RenderDesY, xSrcScr, ySrcScr, xSrcScr, ySrcScr, 0, IIf(l_Shrink > 1, -l_Shrink, 1), False, l_Opacity, 0)
+                l_White.Dispose()
+            End If
 
             If ModeMaskRender Then l_Sprite.Dispose()
             If PopedPicBfr And VMscBuffer IsNot Nothing Then VMscBuffer.Dispose()
@@ -515,14 +525,14 @@ Public Class ClsPPPImageHolder
             l_Pic = GetFlatFrameThumnail(OutputSize, False, False)
             l_Msk = GetFlatFrameThumnail(OutputSize, False, True)
         Else
-            RenderImageIntoBitmap(l_Pic, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, False, False, False, "", 0)
-            RenderImageIntoBitmap(l_Msk, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, True, False, False, "", 0)
+            l_Msk = New Bitmap(CInt(l_ImageRealWidth), CInt(l_ImageRealHeight), PixelFormat.Format24bppRgb)
+            RenderImageIntoBitmap(l_Pic, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, False, False, False, "", 0, l_Msk)
         End If
-        ' Drawn rather than cloned: under Mono, Clone to another pixel format keeps the old one.
+        ' Neither cloned nor drawn: under Mono, Clone to another pixel format keeps the old one,
+        ' and a bitmap drawn into keeps premultiplied pixels, so the alpha set below would round
+        ' the colours. On the empty bitmap the higher value of each byte is the picture's.
         Dim l_Out As New Bitmap(l_Pic.Width, l_Pic.Height, PixelFormat.Format32bppArgb)
-        Using g As Graphics = Graphics.FromImage(l_Out)
-            g.DrawImage(l_Pic, 0, 0, l_Pic.Width, l_Pic.Height)
-        End Using
+        Call (New BelviVex.ClassBitmapFunctions1).BitBltHighValue(l_Out, l_Pic, 0, 0, l_Out.Width, l_Out.Height)
         SetSrcBitmap_As_DesBitmap_AlphaChannel(l_Out, l_Msk, 0, 0, CShort(l_Out.Width), CShort(l_Out.Height), 0, 0, 0)
         l_Pic.Dispose()
         l_Msk.Dispose()

@@ -220,12 +220,14 @@ Public Class ClsPPPImageHolderTests
         Dim l_Msk As Bitmap = SolidBitmap(20, 10, Color.White)
         Using g As Graphics = Graphics.FromImage(l_Msk)
             g.FillRectangle(Brushes.Black, 0, 0, 10, 10)
+            g.FillRectangle(Brushes.Gray, 5, 0, 5, 10)
         End Using
         l_Holder.CreateNew(SolidBitmap(20, 10, Color.Green), l_Msk, False)
         Dim l_Path As String = IO.Path.Combine(TestDir, "flat.png")
         Assert.True(l_Holder.SaveFlat(l_Path, 80, ""))
         Using l_Saved As New Bitmap(l_Path)
             Assert.Equal(0, CInt(l_Saved.GetPixel(3, 5).A))
+            Assert.Equal(Color.FromArgb(128, Color.Green), l_Saved.GetPixel(7, 5))
             Assert.Equal(255, CInt(l_Saved.GetPixel(15, 5).A))
             AssertColor(Color.Green, l_Saved.GetPixel(15, 5))
         End Using
