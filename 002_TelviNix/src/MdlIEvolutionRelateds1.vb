@@ -371,6 +371,9 @@ Public Module MdlIEvolutionRelateds1
                     useMask = True
                     bmpMask = New Bitmap(bmp.Width, bmp.Height, Imaging.PixelFormat.Format24bppRgb)
                     SetSrc32BitmapAlphaChannel_As_DesBitmap_CustomChannel(bmpMask, bmp, 0, 0, bmpMask.Width, bmpMask.Height, 0, 0)
+                    ' With its alpha in the mask, the picture is made opaque: drawn into the layer's 24-bit
+                    ' image it would otherwise lose the colour of a partly transparent pixel to black.
+                    CommonBitmapFunctions(bmp, CommonBitmapFunctionName.ApplyConstAlphaChannelValue, 255)
                 Else
                     useMask = False
                     cStyles.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_SolidColor

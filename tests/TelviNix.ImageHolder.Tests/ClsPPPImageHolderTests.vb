@@ -91,6 +91,21 @@ Public Class ClsPPPImageHolderTests
     End Sub
 
     <Fact>
+    Public Sub CreateNew_KeepsTheColourOfHalfTransparentPixels()
+        Dim l_Path As String = IO.Path.Combine(TestDir, "half.png")
+        Using l_Png As New Bitmap(1, 1, PixelFormat.Format32bppArgb)
+            l_Png.SetPixel(0, 0, Color.FromArgb(128, 200, 100, 50))
+            l_Png.Save(l_Path, ImageFormat.Png)
+        End Using
+        Dim l_Holder As New ClsPPPImageHolder
+        Assert.True(l_Holder.CreateNew(l_Path, "", False, False))
+        Assert.True(l_Holder.SaveFlat(l_Path, 80, ""))
+        Using l_Saved As New Bitmap(l_Path)
+            Assert.Equal(Color.FromArgb(128, 200, 100, 50), l_Saved.GetPixel(0, 0))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Render_ComposesLayersBottomToTop()
         Dim l_Out As Bitmap = Render(RedImageWithBlueSquare())
         Assert.Equal(40, l_Out.Width)
