@@ -311,6 +311,7 @@ Public Class FrmMain
     Private TextFontName As New ToolStripComboBox With {.DropDownStyle = ComboBoxStyle.DropDownList}
     Private TextFontSize As New ToolStripComboBox With {.Width = 50}
     Private TextStyleButtons As New Dictionary(Of RTFObjectPropertyName, ToolStripButton)
+    Private ToolStripText As New ToolStrip
     Private l_ShowingTextFormat As Boolean
 
     ''' <summary>
@@ -322,13 +323,16 @@ Public Class FrmMain
         TextFontSize.Items.AddRange(New Object() {8, 10, 12, 16, 20, 24, 32, 48, 72, 96})
         AddHandler TextFontName.SelectedIndexChanged, Sub() SetTextFormat(Sub(c) c.RTFSetSelectedFontName(TextFontName.Text))
         AddHandler TextFontSize.TextChanged, Sub() If IsNumeric(TextFontSize.Text) Then SetTextFormat(Sub(c) c.RTFSetSelectedFontSize(CSng(TextFontSize.Text)))
-        ToolStripMain.Items.AddRange({TextFontName, TextFontSize})
+        ToolStripText.Items.AddRange({TextFontName, TextFontSize})
         For Each l_Style As RTFObjectPropertyName In {RTFObjectPropertyName.RTFTextBold, RTFObjectPropertyName.RTFTextItalic, RTFObjectPropertyName.RTFTextUnderLine, RTFObjectPropertyName.RTFTextAlignLeft, RTFObjectPropertyName.RTFTextAlignCenter, RTFObjectPropertyName.RTFTextAlignRight}
             Dim l_Button As New ToolStripButton(Replace(l_Style.ToString, "RTFText", ""))
             AddHandler l_Button.Click, Sub() SetTextFormat(Sub(c) c.RTFSetSelectedTextStyle(l_Style, Not l_Button.Checked))
             TextStyleButtons.Add(l_Style, l_Button)
-            ToolStripMain.Items.Add(l_Button)
+            ToolStripText.Items.Add(l_Button)
         Next
+        ' On a strip of their own under the tool strip, which is too short for them: Mono draws the first
+        ' item a strip overflows over its first button.
+        Controls.Add(ToolStripText) : Controls.SetChildIndex(ToolStripText, Controls.GetChildIndex(ToolStripMain))
     End Sub
 
     Private Sub SetTextFormat(ByVal l_Action As Action(Of CtlPPPImager))

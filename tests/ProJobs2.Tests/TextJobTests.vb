@@ -61,13 +61,26 @@ Public Class TextJobTests
             Type(l_Ctl, "Hi")
             Dim l_Small As Integer = InkedTopHalf(l_Ctl)
             CType(Field(l_Ctl, "l_CtlRtfEditor"), RichTextBox).SelectAll()
-            Dim l_Strip As ToolStrip = Field(l_Main, "ToolStripMain")
+            Dim l_Strip As ToolStrip = Field(l_Main, "ToolStripText")
             Dim l_Bold As ToolStripButton = l_Strip.Items.OfType(Of ToolStripButton).First(Function(b) b.Text = "Bold")
             l_Strip.Items.OfType(Of ToolStripComboBox).Last.Text = "48"
             l_Bold.PerformClick()
             Assert.InRange(InkedTopHalf(l_Ctl), l_Small * 10, 200 * 75)
             Assert.True(l_Bold.Checked)
             Assert.Equal("48", l_Strip.Items.OfType(Of ToolStripComboBox).Last.Text)
+        End Using
+    End Sub
+
+    ''' <summary>Every item of the Pro window's menu and tool strips shows on its strip, none over another.</summary>
+    <Fact>
+    Public Sub ToolStripsShowEveryItemApart()
+        Using l_Main As Photo_Pos_Pro_3.FrmMain = ToolJobTests.StartMainOnBlocks()
+            Dim l_Items As ToolStripItem() = l_Main.Controls.OfType(Of ToolStrip).SelectMany(Function(s) s.Items.Cast(Of ToolStripItem)).ToArray
+            Assert.All(l_Items, Sub(i)
+                                    Assert.Equal(ToolStripItemPlacement.Main, i.Placement)
+                                    Assert.True(i.Owner.ClientRectangle.Contains(i.Bounds))
+                                    Assert.Single(l_Items, Function(j) j.Owner.RectangleToScreen(j.Bounds).IntersectsWith(i.Owner.RectangleToScreen(i.Bounds)))
+                                End Sub)
         End Using
     End Sub
 
