@@ -121,7 +121,7 @@ Public Class TextJobTests
             DrawJobTests.Drag(l_Ctl, 5, 5, 195, 145)
             Type(l_Ctl, "Hi")
             CType(Field(l_Ctl, "l_CtlRtfEditor"), RichTextBox).SelectAll()
-            CType(Field(l_Main, "ToolStripMain"), ToolStrip).Items.OfType(Of ToolStripButton).First(Function(b) b.Text = "AlignCenter").PerformClick()
+            CType(Field(l_Main, "ToolStripText"), ToolStrip).Items.OfType(Of ToolStripButton).First(Function(b) b.Text = "AlignCenter").PerformClick()
             Dim l_Cols As List(Of Integer) = InkedColumns(l_Ctl)
             Assert.InRange((l_Cols.Min + l_Cols.Max) \ 2, 90, 110)
         End Using
