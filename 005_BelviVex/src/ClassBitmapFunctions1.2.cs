@@ -781,8 +781,10 @@ namespace BelviVex
         /// bmpSel (nothing is cleared). A test takes part when its tolerance is above 0:
         /// brightness within tolLevel of level, red, green and blue within their tolerances of
         /// r, g, b, hue (0..255 scale) within tolHue of hue. With no test, the colour must equal
-        /// r, g, b. When a mask is given (read from mx,my on), its blue value, the pixel's alpha,
-        /// must lie within the largest tolerance of the alpha at the start. Returns the count.
+        /// r, g, b. When a mask is given (read from mx,my on) and a tolerance is above 0, its blue
+        /// value, the pixel's alpha, must lie within the largest tolerance of the alpha at the
+        /// start (so the exact fill around a framed selection is not stopped where the picture
+        /// ends).
         /// </summary>
         public int MagicWandSelectBrightnessLMask(Bitmap bmpSel, Bitmap bmpPic, Bitmap bmpMsk, int x, int y, int level = 0, int tolLevel = 0, int r = 0, int g = 0, int b = 0, int tolR = 0, int tolG = 0, int tolB = 0, int hue = -999, int tolHue = 0, int mx = 0, int my = 0)
         {
@@ -796,18 +798,13 @@ namespace BelviVex
         }
 
         /// <summary>
-        /// Super wand: the start pixel must lie within tol of r, g, b; each further pixel within
-        /// tol (every channel) of the neighbour it is reached from, so the selection follows
-        /// gradual changes.
+        /// Super wand: each joined pixel must lie within tol (every channel) of r, g, b, the
+        /// colour the caller took at the start, so a blurred edge does not lead it out of the area.
         /// </summary>
         public int MagicWandSelectBrightnessLMask_RelativeTol_RGB(Bitmap bmpSel, Bitmap bmpPic, Bitmap bmpMsk, int x, int y, int tol, int r, int g, int b, int mx = 0, int my = 0)
         {
             return MagicWandScan(bmpSel, bmpPic, bmpMsk, x, y, mx, my, true, (d, from, to) =>
-            {
-                if (from < 0)
-                    return Math.Abs(d[to] - b) <= tol && Math.Abs(d[to + 1] - g) <= tol && Math.Abs(d[to + 2] - r) <= tol;
-                return Math.Abs(d[to] - d[from]) <= tol && Math.Abs(d[to + 1] - d[from + 1]) <= tol && Math.Abs(d[to + 2] - d[from + 2]) <= tol;
-            }, tol);
+                Math.Abs(d[to] - b) <= tol && Math.Abs(d[to + 1] - g) <= tol && Math.Abs(d[to + 2] - r) <= tol, tol);
         }
 
         private delegate bool WandPixelTest(byte[] data, int from, int to);
@@ -848,7 +845,7 @@ namespace BelviVex
             using (LockSet ls = new LockSet())
             {
                 Pixels s = ls.Get(bmpSel), p = ls.Get(bmpPic), m = ls.Get(bmpMsk);
-                int a0 = m != null && m.Inside(x + mx, y + my) ? m.Data[m.At(x + mx, y + my)] : -1;
+                int a0 = tolAlpha > 0 && m != null && m.Inside(x + mx, y + my) ? m.Data[m.At(x + mx, y + my)] : -1;
                 Func<int, int, int, bool> accept = (px, py, from) =>
                 {
                     if (!test(p.Data, from, p.At(px, py))) return false;

@@ -102,12 +102,12 @@ namespace BelviVex.Tests
             Assert.Equal(12, f.MagicWandSelectBrightnessLMaskAll(sel, pic, null, 0, 0, 0, 0, 200, 0, 0, 20, 20, 20));
             Assert.Equal(Color.White.ToArgb(), sel.GetPixel(4, 2).ToArgb());
 
-            // The super wand follows a gradient of steps of 8 but stops at the jump to white.
+            // The super wand keeps within the tolerance of the start colour along a gradient of steps of 8.
             pic = new Bitmap(6, 1, PixelFormat.Format24bppRgb);
             for (int x = 0; x < 6; x++) pic.SetPixel(x, 0, Color.FromArgb(x * 8, x * 8, x * 8));
             pic.SetPixel(5, 0, Color.White);
             sel = Bmp(6, 1, Color.Black);
-            Assert.Equal(5, f.MagicWandSelectBrightnessLMask_RelativeTol_RGB(sel, pic, null, 0, 0, 10, 0, 0, 0));
+            Assert.Equal(2, f.MagicWandSelectBrightnessLMask_RelativeTol_RGB(sel, pic, null, 0, 0, 10, 0, 0, 0));
         }
 
         [Fact]

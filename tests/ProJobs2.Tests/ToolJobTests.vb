@@ -68,22 +68,22 @@ Public Class ToolJobTests
         l_Item.PerformClick()
     End Sub
 
-    ''' <summary>Each 200-pixel stroke, at a corner, leaves the far corner as it was.</summary>
+    ''' <summary>Each 200-pixel stroke takes the block under it, not the blocks beside it within its reach.</summary>
     <Fact>
     Public Sub SelectionBrushStrokeSelectsWhatDeleteClearsAndMagicEraserStrokeErasesABand()
         Using l_Main As FrmMain = StartMainOnBlocks()
             Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
             l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolBrushAreaSelection
-            DrawJobTests.Drag(l_Ctl, 0, 0, 20, 0)
+            DrawJobTests.Drag(l_Ctl, 10, 10, 30, 10)
             l_Ctl.PreformDefualtDeleteAction()
             l_Ctl.SelectNoneArea()
             l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMagicEraser
-            DrawJobTests.Drag(l_Ctl, 0, 150, 20, 150)
+            DrawJobTests.Drag(l_Ctl, 10, 140, 30, 140)
             Dim l_Flat As Bitmap = Flat(l_Ctl)
             Assert.NotEqual(Color.Red.ToArgb, l_Flat.GetPixel(10, 10).ToArgb)
             Assert.NotEqual(Color.Blue.ToArgb, l_Flat.GetPixel(10, 140).ToArgb)
-            Assert.Equal(Color.Lime.ToArgb, l_Flat.GetPixel(190, 10).ToArgb)
-            Assert.Equal(Color.Yellow.ToArgb, l_Flat.GetPixel(190, 140).ToArgb)
+            Assert.Equal(Color.Lime.ToArgb, l_Flat.GetPixel(110, 10).ToArgb)
+            Assert.Equal(Color.Yellow.ToArgb, l_Flat.GetPixel(110, 140).ToArgb)
         End Using
     End Sub
 
