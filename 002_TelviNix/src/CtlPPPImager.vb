@@ -106,9 +106,11 @@ Partial Public Class CtlPPPImager
     Private ImageLoaded As Boolean
     Private ViewAdapter As New ClsViewAdapter
 
-    Private InterfaceSqrSize As Integer
-    Private InterfaceRotateLineSize As Integer
-    Private InterfaceLineThicknessLineSize As Integer
+    ' In view pixels: half the side of a handle, and how far the rotate and line thickness grips
+    ' sit from their handle. The style handles (InterfaceExtraSqrSize) are drawn a little smaller.
+    Private InterfaceSqrSize As Integer = 4
+    Private InterfaceRotateLineSize As Integer = 20
+    Private InterfaceLineThicknessLineSize As Integer = 20
 
     ''' <summary>
     ''' A VisualStyleRenderer can only be constructed when visual styles are enabled and
@@ -122,7 +124,7 @@ Partial Public Class CtlPPPImager
     Private l_ScrollBarsVisible As Boolean
 
     Private l_RenderEffectsDuringTransform As Boolean
-    Private InterfaceExtraSqrSize As Integer
+    Private InterfaceExtraSqrSize As Integer = 3
 
     Private PicImgV_Image_Buffer As Bitmap
     Private l_ActiveEditingTool As EditingToolType

@@ -6,10 +6,10 @@ Imports System.Reflection
 ''' </summary>
 Public Class DrawJobTests
 
-    ''' <summary>Presses at (X1, Y1), moves to (X2, Y2) and lets go there, in image pixels.</summary>
+    ''' <summary>Points at (X1, Y1) and presses there, moves to (X2, Y2) and lets go there, in image pixels.</summary>
     Friend Shared Sub Drag(ByVal l_Ctl As CtlPPPImager, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal X2 As Integer, ByVal Y2 As Integer)
         Dim l_View As Object = Field(l_Ctl, "ViewAdapter")
-        For Each l_Step As Object() In {New Object() {"MouseDown", X1, Y1}, New Object() {"MouseMove", X2, Y2}, New Object() {"MouseUp", X2, Y2}}
+        For Each l_Step As Object() In {New Object() {"MouseMove", X1, Y1}, New Object() {"MouseDown", X1, Y1}, New Object() {"MouseMove", X2, Y2}, New Object() {"MouseUp", X2, Y2}}
             Dim l_Point As Object = Nothing
             l_View.ClonViewAdapterTo(l_Point)
             l_Point.RealX = l_Step(1)
@@ -63,6 +63,25 @@ Public Class DrawJobTests
                 Next
             Next
             Assert.True(l_Changed > 10)
+        End Using
+    End Sub
+
+    ''' <summary>The rotate handle sits 20 view pixels right of the right edge's middle (zoom 100).</summary>
+    <Fact>
+    Public Sub MoveToolDragOnTheRotateHandleTurnsTheShapeAndUndoRedoTakeItBackAndForth()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolShape
+            Drag(l_Ctl, 20, 20, 80, 60)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMoveRotateResize
+            Drag(l_Ctl, 50, 40, 50, 40)
+            Drag(l_Ctl, 100, 40, 50, 100)
+            Assert.Equal(Color.Red.ToArgb, Flat(l_Ctl).GetPixel(24, 24).ToArgb)
+            Assert.NotEqual(Color.Red.ToArgb, Flat(l_Ctl).GetPixel(50, 14).ToArgb)
+            l_Ctl.HistoryUndo()
+            Assert.NotEqual(Color.Red.ToArgb, Flat(l_Ctl).GetPixel(24, 24).ToArgb)
+            l_Ctl.HistoryRedo()
+            Assert.Equal(Color.Red.ToArgb, Flat(l_Ctl).GetPixel(24, 24).ToArgb)
         End Using
     End Sub
 End Class
