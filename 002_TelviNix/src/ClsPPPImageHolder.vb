@@ -464,9 +464,13 @@ Public Class ClsPPPImageHolder
             Dim l_Sprite As Bitmap = VMscBuffer
             Dim l_BlendMode As Long = Ocvh.BlendModePOS24_API_VALUE
             Dim l_Highlight As Integer = IIf(RenderTransparentBG, Ocvh.HighlightObject, 0)
+            Dim l_White As Bitmap = Nothing
+            If ModeMaskRender Or CoverageBmp IsNot Nothing Then
+                l_White = New Bitmap(VMscBuffer.Width, VMscBuffer.Height, PixelFormat.Format24bppRgb)
+                ClsBmp(l_White, Color.White)
+            End If
             If ModeMaskRender Then
-                l_Sprite = New Bitmap(VMscBuffer.Width, VMscBuffer.Height, PixelFormat.Format24bppRgb)
-                ClsBmp(l_Sprite, Color.White)
+                l_Sprite = l_White
                 l_BlendMode = 0
                 l_Highlight = 0
             End If
@@ -475,14 +479,9 @@ Public Class ClsPPPImageHolder
 
             If CoverageBmp IsNot Nothing AndAlso l_BlendMode = 0 Then l_BlendMode = 200
             h.PosAlphaMaskBlt24_WithZoom(OutBmp, IIf(CoverageBmp Is Nothing, OutBmp, CoverageBmp), l_Sprite, VMskBuffer, RenderDesX, RenderDesY, OutBmp.Width - RenderDesX, OutBmp.Height - RenderDesY, xSrcScr, ySrcScr, xSrcScr, ySrcScr, l_BlendMode, IIf(l_Shrink > 1, -l_Shrink, 1), False, l_Opacity, l_Highlight)
-            If CoverageBmp IsNot Nothing Then
-                Dim l_White As New Bitmap(VMscBuffer.Width, VMscBuffer.Height, PixelFormat.Format24bppRgb)
-                ClsBmp(l_White, Color.White)
-                h.PosAlphaMaskBlt24_WithZoom(CoverageBmp, CoverageBmp, l_White, VMskBuffer, RenderDesX, RenderDesY, OutBmp.Width - RenderDesX, OutBmp.Height - RenderDesY, xSrcScr, ySrcScr, xSrcScr, ySrcScr, 0, IIf(l_Shrink > 1, -l_Shrink, 1), False, l_Opacity, 0)
-                l_White.Dispose()
-            End If
+            If CoverageBmp IsNot Nothing Then h.PosAlphaMaskBlt24_WithZoom(CoverageBmp, CoverageBmp, l_White, VMskBuffer, RenderDesX, RenderDesY, OutBmp.Width - RenderDesX, OutBmp.Height - RenderDesY, xSrcScr, ySrcScr, xSrcScr, ySrcScr, 0, IIf(l_Shrink > 1, -l_Shrink, 1), False, l_Opacity, 0)
 
-            If ModeMaskRender Then l_Sprite.Dispose()
+            If l_White IsNot Nothing Then l_White.Dispose()
             If PopedPicBfr And VMscBuffer IsNot Nothing Then VMscBuffer.Dispose()
             If PopedMskBfr And VMskBuffer IsNot Nothing Then VMskBuffer.Dispose()
         Next

@@ -41,11 +41,7 @@ Public Class TextJobTests
 
     ''' <summary>Pixels of the top half that are neither of its blocks' colours.</summary>
     Private Shared Function InkedTopHalf(ByVal l_Ctl As CtlPPPImager) As Integer
-        For i As Integer = 1 To 15
-            Application.DoEvents() : Threading.Thread.Sleep(50)
-        Next
-        Dim l_Flat As Bitmap = Flat(l_Ctl)
-        Return Enumerable.Range(0, 200 * 75).Count(Function(p) Not {Color.Red.ToArgb, Color.Lime.ToArgb}.Contains(l_Flat.GetPixel(p Mod 200, p \ 200).ToArgb))
+        Return InkedColumns(l_Ctl).Count
     End Function
 
     ''' <summary>
@@ -105,9 +101,11 @@ Public Class TextJobTests
         End Using
     End Sub
 
-    ''' <summary>Columns of the top half with a pixel that is neither of its blocks' colours.</summary>
+    ''' <summary>The column of each pixel of the top half that is neither of its blocks' colours.</summary>
     Private Shared Function InkedColumns(ByVal l_Ctl As CtlPPPImager) As List(Of Integer)
-        InkedTopHalf(l_Ctl)
+        For i As Integer = 1 To 15
+            Application.DoEvents() : Threading.Thread.Sleep(50)
+        Next
         Dim l_Flat As Bitmap = Flat(l_Ctl)
         Return Enumerable.Range(0, 200 * 75).Where(Function(p) Not {Color.Red.ToArgb, Color.Lime.ToArgb}.Contains(l_Flat.GetPixel(p Mod 200, p \ 200).ToArgb)).Select(Function(p) p Mod 200).ToList
     End Function
