@@ -10,6 +10,8 @@ if [ "${1:-}" = "start" ]; then
     Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
     export DISPLAY=:99
     sleep 1
+    # A window manager, so that windows get title bars and a click activates the window under it.
+    openbox >/dev/null 2>&1 &
   fi
   # The stand-in for the vendor's web services on loopback; the program reaches it through its
   # Server\RootURL setting, kept by Mono under ~/.mono/registry in the key of the program's
