@@ -498,11 +498,11 @@ Public Class ClsPPPImageHolder
 
     ''' <summary>
     ''' The image fitted into OutputSize x OutputSize (never enlarged), keeping its aspect ratio.
+    ''' A given l_Full (the image rendered at full size) is fitted instead, and disposed.
     ''' </summary>
-    Public Function GetFlatFrameThumnail(Optional ByVal OutputSize As Single = 200, Optional ByVal RenderSelectedObjectsOnly As Boolean = False, Optional ByVal ModeMaskRender As Boolean = False) As Bitmap
+    Public Function GetFlatFrameThumnail(Optional ByVal OutputSize As Single = 200, Optional ByVal RenderSelectedObjectsOnly As Boolean = False, Optional ByVal ModeMaskRender As Boolean = False, Optional ByVal l_Full As Bitmap = Nothing) As Bitmap
         If Not IsValidImage Then Return Nothing
-        Dim l_Full As Bitmap = Nothing
-        RenderImageIntoBitmap(l_Full, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, ModeMaskRender, RenderSelectedObjectsOnly, False, "", 0)
+        If l_Full Is Nothing Then RenderImageIntoBitmap(l_Full, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, ModeMaskRender, RenderSelectedObjectsOnly, False, "", 0)
         Dim l_Ratio As Double = Math.Min(1, OutputSize / Math.Max(l_ImageRealWidth, l_ImageRealHeight))
         Dim l_Thumb As New Bitmap(CInt(Math.Max(1, l_ImageRealWidth * l_Ratio)), CInt(Math.Max(1, l_ImageRealHeight * l_Ratio)), PixelFormat.Format24bppRgb)
         Using g As Graphics = Graphics.FromImage(l_Thumb)
@@ -518,14 +518,12 @@ Public Class ClsPPPImageHolder
     ''' coverage.
     ''' </summary>
     Private Function GetFlatFrameWithAlpha(Optional ByVal OutputSize As Single = -1) As Bitmap
-        Dim l_Pic As Bitmap
-        Dim l_Msk As Bitmap
+        Dim l_Pic As Bitmap = Nothing
+        Dim l_Msk As New Bitmap(CInt(l_ImageRealWidth), CInt(l_ImageRealHeight), PixelFormat.Format24bppRgb)
+        RenderImageIntoBitmap(l_Pic, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, False, False, False, "", 0, l_Msk)
         If OutputSize > 0 Then
-            l_Pic = GetFlatFrameThumnail(OutputSize, False, False)
-            l_Msk = GetFlatFrameThumnail(OutputSize, False, True)
-        Else
-            l_Msk = New Bitmap(CInt(l_ImageRealWidth), CInt(l_ImageRealHeight), PixelFormat.Format24bppRgb)
-            RenderImageIntoBitmap(l_Pic, 0, 0, l_ImageRealWidth, l_ImageRealHeight, 1, False, False, False, False, "", 0, l_Msk)
+            l_Pic = GetFlatFrameThumnail(OutputSize, False, False, l_Pic)
+            l_Msk = GetFlatFrameThumnail(OutputSize, False, True, l_Msk)
         End If
         ' Neither cloned nor drawn: under Mono, Clone to another pixel format keeps the old one,
         ' and a bitmap drawn into keeps premultiplied pixels, so the alpha set below would round

@@ -106,6 +106,24 @@ Public Class ClsPPPImageHolderTests
     End Sub
 
     <Fact>
+    Public Sub SaveFlat_Ico_KeepsTheColourOfHalfTransparentPixels()
+        Dim l_Path As String = IO.Path.Combine(TestDir, "half.png")
+        Using l_Png As New Bitmap(300, 1, PixelFormat.Format32bppArgb)
+            For x As Integer = 0 To 299
+                l_Png.SetPixel(x, 0, Color.FromArgb(128, 200, 100, 50))
+            Next
+            l_Png.Save(l_Path, ImageFormat.Png)
+        End Using
+        Dim l_Holder As New ClsPPPImageHolder
+        Assert.True(l_Holder.CreateNew(l_Path, "", False, False))
+        Assert.True(l_Holder.SaveFlat(l_Path & ".ico", 80, ""))
+        Dim l_Bytes() As Byte = IO.File.ReadAllBytes(l_Path & ".ico")
+        Using l_Saved As New Bitmap(New IO.MemoryStream(l_Bytes, 22, l_Bytes.Length - 22))
+            Assert.Equal(Color.FromArgb(128, 200, 100, 50), l_Saved.GetPixel(128, 0))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Render_ComposesLayersBottomToTop()
         Dim l_Out As Bitmap = Render(RedImageWithBlueSquare())
         Assert.Equal(40, l_Out.Width)
