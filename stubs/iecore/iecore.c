@@ -1,14 +1,16 @@
 /*
  * Stand-in for iecore.dll, the native Windows imaging engine that part 001 (RenviTra.IEvolution)
  * calls through DllImport. It exports only the entry points the program's jobs reach, with the
- * signatures of TImageEnViewContainer.cs; codecs come from FreeImage. Every other entry point is
- * absent, so a call to it fails with EntryPointNotFoundException.
+ * signatures of TImageEnViewContainer.cs; codecs come from FreeImage, JPEG XR from jxrlib. Every
+ * other entry point is absent, so a call to it fails with EntryPointNotFoundException.
  *
  * Contract with the C# side: handles are uint64, bool is int32, Unicode strings are UTF-16
  * (turned into UTF-8 paths with '\' read as '/'), IERGB is three bytes b,g,r passed by value,
  * pixel formats are bits per pixel (24 or 32), file formats are the IEFileFormats values (-1:
  * detect by content when loading, by extension when saving).
  */
+/* before FreeImage.h: guiddef.h lays out a GUID otherwise once _WINDOWS_ is defined, as FreeImage.h does */
+#include <JXRGlue.h>
 #include <FreeImage.h>
 #include <math.h>
 #include <stdint.h>
@@ -109,6 +111,55 @@ static FIBITMAP *normalize(FIBITMAP *src)
 	return out;
 }
 
+/* JPEG XR goes through jxrlib: the JPEG-XR plugin of Debian's libfreeimage fails on every file.
+   The image comes as 24 bits, or 32 where the file has alpha; jxrlib's rows run top-down */
+static FIBITMAP *jxr_load(const char *path)
+{
+	PKImageDecode *dec;
+	PKFormatConverter *conv = NULL;
+	PKPixelInfo pi = { 0 };
+	FIBITMAP *dib = NULL;
+	I32 w, ht;
+	Float rx, ry;
+	if (PKCodecFactory_CreateDecoderFromFile(path, &dec) < 0) return NULL;
+	pi.pGUIDPixFmt = &dec->guidPixFormat;
+	PixelFormatLookup(&pi, LOOKUP_FORWARD);
+	int bpp = pi.grBit & PK_pixfmtHasAlpha ? 32 : 24;
+	dec->WMP.wmiSCP.uAlphaMode = bpp == 32 ? 2 : 0; /* else the alpha is not decoded */
+	dec->GetSize(dec, &w, &ht);
+	dec->GetResolution(dec, &rx, &ry);
+	PKRect r = { 0, 0, w, ht };
+	if (PKCodecFactory_CreateFormatConverter(&conv) >= 0 && conv->Initialize(conv, dec, NULL, bpp == 32 ? GUID_PKPixelFormat32bppBGRA : GUID_PKPixelFormat24bppBGR) >= 0 &&
+	    (dib = FreeImage_Allocate(w, ht, bpp, FI_RGBA_RED_MASK, FI_RGBA_GREEN_MASK, FI_RGBA_BLUE_MASK)) &&
+	    conv->Copy(conv, &r, FreeImage_GetBits(dib), FreeImage_GetPitch(dib)) >= 0) {
+		FreeImage_FlipVertical(dib);
+		FreeImage_SetDotsPerMeterX(dib, dpm_of(rx));
+		FreeImage_SetDotsPerMeterY(dib, dpm_of(ry));
+	} else if (dib) { FreeImage_Unload(dib); dib = NULL; }
+	if (conv) conv->Release(&conv);
+	dec->Release(&dec);
+	return dib;
+}
+
+/* dib (24 or 32 bits, the save's own copy: its rows are turned top-down) into a lossless JPEG XR file */
+static int jxr_save(FIBITMAP *dib, const char *path)
+{
+	struct WMPStream *s;
+	PKImageEncode *enc = NULL;
+	int bpp = FreeImage_GetBPP(dib), ht = FreeImage_GetHeight(dib);
+	CWMIStrCodecParam p = { .uiDefaultQPIndex = 1, .cfColorFormat = YUV_444, .bdBitDepth = BD_LONG, .olOverlap = OL_ONE, .uAlphaMode = bpp == 32 ? 2 : 0 };
+	FreeImage_FlipVertical(dib);
+	if (CreateWS_File(&s, path, "wb") < 0) return 0;
+	int ok = PKImageEncode_Create_WMP(&enc) >= 0 && enc->Initialize(enc, s, &p, sizeof p) >= 0 &&
+		enc->SetPixelFormat(enc, bpp == 32 ? GUID_PKPixelFormat32bppBGRA : GUID_PKPixelFormat24bppBGR) >= 0 &&
+		enc->SetSize(enc, FreeImage_GetWidth(dib), ht) >= 0 &&
+		enc->SetResolution(enc, dpi_of(FreeImage_GetDotsPerMeterX(dib)), dpi_of(FreeImage_GetDotsPerMeterY(dib))) >= 0 &&
+		enc->WritePixels(enc, ht, FreeImage_GetBits(dib), FreeImage_GetPitch(dib)) >= 0;
+	/* the encoder closes the stream */
+	if (enc) enc->Release(&enc); else s->Close(&s);
+	return ok;
+}
+
 static FREE_IMAGE_FORMAT detect(const char *path)
 {
 	FREE_IMAGE_FORMAT fif = FreeImage_GetFileType(path, 0);
@@ -197,7 +248,7 @@ EXPORT void TImageEnViewIOLoadFromFile(uint64_t h, const uint16_t *name, int32_t
 	View *v = V(h);
 	char *path = path_of(name);
 	FREE_IMAGE_FORMAT fif = fmt >= 0 ? fif_of(fmt) : detect(path);
-	FIBITMAP *dib = fif != FIF_UNKNOWN && FreeImage_FIFSupportsReading(fif) ? FreeImage_Load(fif, path, 0) : NULL;
+	FIBITMAP *dib = fif == FIF_JXR ? jxr_load(path) : fif != FIF_UNKNOWN && FreeImage_FIFSupportsReading(fif) ? FreeImage_Load(fif, path, 0) : NULL;
 	free(path);
 	if (!dib) return;
 	take_params(v, dib);
@@ -215,7 +266,7 @@ EXPORT void TImageEnViewIOParamsFromFile(uint64_t h, const uint16_t *name)
 	View *v = V(h);
 	char *path = path_of(name);
 	FREE_IMAGE_FORMAT fif = detect(path);
-	FIBITMAP *info = fif != FIF_UNKNOWN && FreeImage_FIFSupportsReading(fif) ? FreeImage_Load(fif, path, FIF_LOAD_NOPIXELS) : NULL;
+	FIBITMAP *info = fif == FIF_JXR ? jxr_load(path) : fif != FIF_UNKNOWN && FreeImage_FIFSupportsReading(fif) ? FreeImage_Load(fif, path, FIF_LOAD_NOPIXELS) : NULL;
 	free(path);
 	if (!info) return;
 	take_params(v, info);
@@ -235,6 +286,7 @@ static FIBITMAP *for_format(FIBITMAP *dib, FREE_IMAGE_FORMAT fif)
 		if (rgb != dib) FreeImage_Unload(rgb);
 		return out;
 	}
+	if (FreeImage_FIFSupportsExportBPP(fif, 1)) return FreeImage_Threshold(dib, 128);
 	return NULL;
 }
 
@@ -250,7 +302,7 @@ EXPORT void TImageEnViewIOSaveToFile(uint64_t h, const uint16_t *name, int32_t f
 		if (v->info) FreeImage_CloneMetadata(out, v->info);
 		if (v->params[P_DPIX] > 0) FreeImage_SetDotsPerMeterX(out, dpm_of(v->params[P_DPIX]));
 		if (v->params[P_DPIY] > 0) FreeImage_SetDotsPerMeterY(out, dpm_of(v->params[P_DPIY]));
-		if (!FreeImage_Save(fif, out, path, 0)) remove(path);
+		if (!(fif == FIF_JXR ? jxr_save(out, path) : FreeImage_Save(fif, out, path, 0))) remove(path);
 		FreeImage_Unload(out);
 	}
 	free(path);

@@ -2,6 +2,7 @@ using System;
 using System.Drawing;
 using System.Drawing.Imaging;
 using System.IO;
+using System.Linq;
 using Xunit;
 
 namespace RenviTra.IEvolution.Tests
@@ -79,6 +80,29 @@ namespace RenviTra.IEvolution.Tests
 			img.SaveImage(path, (IEFileFormats)(-1));
 			img.Dispose();
 			Assert.False(File.Exists(path));
+		}
+
+		[Theory]
+		[InlineData("copy.wbmp", new byte[] { 0, 0, 40, 20 }, false)]
+		[InlineData("copy.wdp", new byte[] { 0x49, 0x49, 0xBC, 0x01 }, true)]
+		public void WbmpAndJpegXrAreWrittenInTheirFormatAndLoadAgain(string target, byte[] head, bool colour)
+		{
+			string path = TestFile(target);
+			IEImage img = new IEImage();
+			using (Bitmap bmp = TwoColours()) img.CopyFromImage(bmp);
+			img.SaveImage(path, (IEFileFormats)(-1));
+			img.Dispose();
+			Assert.Equal(head, File.ReadAllBytes(path).Take(4));
+			IEImage back = new IEImage();
+			Assert.True(back.LoadImage(path));
+			using (Bitmap bmp = back.CreateBitmap())
+			{
+				Assert.Equal(new Size(40, 20), bmp.Size);
+				// WBMP is black and white: the red and the blue are both dark
+				Assert.Equal((colour ? Red : Color.Black).ToArgb(), bmp.GetPixel(2, 2).ToArgb());
+				Assert.Equal((colour ? Blue : Color.Black).ToArgb(), bmp.GetPixel(2, 15).ToArgb());
+			}
+			back.Dispose();
 		}
 
 		[Fact]
