@@ -581,14 +581,14 @@ Public Class FrmMain
 
     ''' <summary>
     ''' The text-over-path editor (the shared DlgTextOverPath) edits the text of a selected
-    ''' text-over-path object, drawn or picked; another object, or another tool (l_ToolAllows
-    ''' False), releases it.
+    ''' text-over-path object, drawn or picked; once hooked, it shows and hides itself as the
+    ''' selection changes. Another tool (l_ToolAllows False) releases it.
     ''' </summary>
     Private Sub FollowTextOverPath(ByVal l_Ctl As CtlPPPImager, ByVal l_ToolAllows As Boolean)
         Dim l_Obj As Cls2010VectorialObject = l_Ctl.ActiveVObjRef
         If l_ToolAllows AndAlso l_Obj IsNot Nothing AndAlso l_Obj.ObjectType = SelectionObjectType.type_TextOverPath AndAlso l_Obj.Selected Then
             l_Ctl.EnableTextOverPathEdit()
-        Else
+        ElseIf Not l_ToolAllows Then
             l_Ctl.DisableTextOverPathEdit()
         End If
     End Sub

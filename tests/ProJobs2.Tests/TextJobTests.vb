@@ -101,6 +101,20 @@ Public Class TextJobTests
         End Using
     End Sub
 
+    ''' <summary>A second and a third path drawn while the first one's editor is open are added, each with the editor open on it.</summary>
+    <Fact>
+    Public Sub PathsDrawnWhileThePathEditorIsOpenAreAdded()
+        Using l_Main As Photo_Pos_Pro_3.FrmMain = ToolJobTests.StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.TextOverPath
+            For i As Integer = 1 To 3
+                DrawJobTests.Drag(l_Ctl, 10, 40 * i - 30, 190, 40 * i)
+                Assert.Equal(1 + i, l_Ctl.ImageObjectsCount)
+                Assert.True(TelviNix.MdlMain.FrmTextOverPathEditor.Visible)
+            Next
+        End Using
+    End Sub
+
     ''' <summary>The column of each pixel of the top half that is neither of its blocks' colours.</summary>
     Private Shared Function InkedColumns(ByVal l_Ctl As CtlPPPImager) As List(Of Integer)
         For i As Integer = 1 To 15
