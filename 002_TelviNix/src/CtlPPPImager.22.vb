@@ -522,10 +522,10 @@ SkipFlip:
         ' it.
         If ExecEffectMode = ExecuteActionMode.AllLayers Then
 
-            ' Integer assignment rounds the halved size to even. A width of 801 gives 400, and a
-            ' width of 803 gives 402.
-            Dim TempCenterX As Integer = PPPImgActiveFrame.ImageRealWidth / 2
-            Dim TempCenterY As Integer = PPPImgActiveFrame.ImageRealHeight / 2
+            ' The centre keeps its half pixel: a width of 801 gives 400.5, so a layer that fills
+            ' the canvas stays on it.
+            Dim TempCenterX As Double = PPPImgActiveFrame.ImageRealWidth / 2
+            Dim TempCenterY As Double = PPPImgActiveFrame.ImageRealHeight / 2
             For j = 1 To PPPImgActiveFrame.GetLayersCount
                 l_Vobj = PPPImgActiveFrame.GetLayerRef(j)
                 ObjectHaveGroup = l_Vobj.RelatedGroupClassID <> 0

@@ -297,4 +297,22 @@ Public Class EditingTests
         Assert.Equal(Color.Red.ToArgb, l_Bmp.GetPixel(190, 50).ToArgb)
     End Sub
 
+    <Fact>
+    Public Sub FlipHThenFlipVMirrorAPictureOfOddSizeInPlace()
+        Dim l_Bmp As New Bitmap(3, 3, Imaging.PixelFormat.Format24bppRgb)
+        l_Bmp.SetPixel(0, 0, Color.Red)
+        l_Bmp.SetPixel(1, 0, Color.Lime)
+        l_Bmp.SetPixel(2, 0, Color.Blue)
+        Dim l_Mirrored() As Integer = {Color.Blue.ToArgb, Color.Lime.ToArgb, Color.Red.ToArgb}
+        Using l_Ctl As New CtlPPPImager
+            Assert.True(l_Ctl.CreateNewImage(l_Bmp))
+            l_Ctl.FlipObject(FlipMode.FilpH)
+            Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(l_Mirrored, {l_Flat.GetPixel(0, 0).ToArgb, l_Flat.GetPixel(1, 0).ToArgb, l_Flat.GetPixel(2, 0).ToArgb})
+            l_Ctl.FlipObject(FlipMode.FlipV)
+            l_Flat = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(l_Mirrored, {l_Flat.GetPixel(0, 2).ToArgb, l_Flat.GetPixel(1, 2).ToArgb, l_Flat.GetPixel(2, 2).ToArgb})
+        End Using
+    End Sub
+
 End Class
