@@ -239,7 +239,9 @@ BlackFill:      GdiP_EffectsDrawing.DrawRectangle(InX, InY, InW, InH, 1, Nothing
                     Else
 
                         ' With Clamp and no scale, angle or offset, the image is simply stretched
-                        ' to the block.
+                        ' to the block. Under Mono, libgdiplus's bilinear stretch rounds each value
+                        ' down (a picture and its negative, stretched, add up to 254, not 255) and
+                        ' blends the edge pixels of an enlarged image with the transparency beyond it.
                         If StyleCustomImageWrapMode = WrapMode.Clamp And StyleCustomImageScale = 100 And StyleCustomImageScaleX = 100 And StyleCustomImageScaleY = 100 And StyleCustomImageAngle = 0 And AutoOffsetPrec_X = 0 And AutoOffsetPrec_Y = 0 Then
                             GdiP_EffectsDrawing.Class_Related_Graphics.DrawImage(StyleCustomImage, 0, 0, CInt(InW), CInt(InH))
                         Else
