@@ -187,6 +187,8 @@ Public Class ClsPPPImageHolder
     ''' <summary>
     ''' Scales the whole image to NewWidth x NewHeight: every layer's place, and its size when it
     ''' is a bitmap or ResizeVectorialRelateds is set. ResizeTextFonts scales text-over-path fonts.
+    ''' A raster BitmapResizeAlgorytihm (not Default, the dialog's Smart) resamples each bitmap
+    ''' layer to its new size with it.
     ''' </summary>
     Public Sub VectorialFrameResize(ByVal NewWidth As Long, ByVal NewHeight As Long, Optional ByVal ResizeVectorialRelateds As Boolean = True, Optional ByVal ResizeTextFonts As Boolean = True, Optional ByVal ResizeEffectsLevel As Boolean = True, Optional ByVal BitmapResizeAlgorytihm As InterpolationMode = InterpolationMode.Default)
         If NewWidth < 1 Or NewHeight < 1 Or Not IsValidImage Then Exit Sub
@@ -204,6 +206,7 @@ Public Class ClsPPPImageHolder
                 l_Font.Size = l_Font.Size * Math.Min(l_RatioX, l_RatioY)
                 l_VObj.FontTextOverPath = l_Font
             End If
+            If BitmapResizeAlgorytihm <> InterpolationMode.Default And l_VObj.ObjectType = SelectionObjectType.type_VectorialBitmap Then l_VObj.Preset_VObjRasterEffects(False, BitmapResizeAlgorytihm)
             l_VObj.RenderObjectToInnerBuffers()
         Next
         For Each l_Group As ClsGroupVObj In ClcGroups

@@ -19,9 +19,12 @@ Public Class ResizeTests
             l_Props.SrcWiPx = 80
             l_Props.SrcHePx = 40
             l_Props.ResizeType = RenderPreviewImageMode.ModeEntireImage
+            l_Props.ResizeBitmapAlgorithm = Drawing2D.InterpolationMode.NearestNeighbor
             l_Ctl.ResizeActiveFrame(l_Props, False, False)
             Assert.Equal(40, l_Ctl.ActiveFrameWidthPx)
             Assert.Equal(20, l_Ctl.ActiveFrameHeightPx)
+            ' A raster algorithm resamples the layer's own bitmap
+            Assert.Equal(New Size(40, 20), l_Ctl.ActiveVObjRef.VecBitmap_Pic_Pointer.Size)
         End Using
     End Sub
 
