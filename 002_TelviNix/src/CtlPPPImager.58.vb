@@ -264,12 +264,13 @@ Partial Public Class CtlPPPImager
 
 
         ' Position and size are set after all clones, so no cloned value can replace the rectangle
-        ' computed above.
-        VObjRef.x1 = x1
-        VObjRef.y1 = y1
-
+        ' computed above. The size comes first: x1 and y1 place the centre by the current size, and
+        ' the cloned one is the preview's, negative when the path was dragged upward or leftward.
         VObjRef.Width = Wi
         VObjRef.Height = He
+
+        VObjRef.x1 = x1
+        VObjRef.y1 = y1
 
         VObjRef.BlendMode = TextOverPathProperties.BlendMode
         VObjRef.SharpFeather = TextOverPathProperties.SharpFeather

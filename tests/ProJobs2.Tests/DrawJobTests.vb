@@ -66,6 +66,24 @@ Public Class DrawJobTests
         End Using
     End Sub
 
+    ''' <summary>A path dragged from bottom left to top right carries its text as one dragged downward.</summary>
+    <Fact>
+    Public Sub TextOverPathToolDragUpwardDrawsItsText()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.TextOverPath
+            Drag(l_Ctl, 20, 110, 180, 20)
+            Dim l_Flat As Bitmap = Flat(l_Ctl)
+            Dim l_Changed As Integer = 0
+            For x As Integer = 20 To 179 Step 4
+                For y As Integer = 20 To 109 Step 4
+                    If Not {Color.Red, Color.Lime, Color.Blue, Color.Yellow}.Any(Function(c) c.ToArgb = l_Flat.GetPixel(x, y).ToArgb) Then l_Changed += 1
+                Next
+            Next
+            Assert.True(l_Changed > 10)
+        End Using
+    End Sub
+
     ''' <summary>The rotate handle sits 20 view pixels right of the right edge's middle (zoom 100).</summary>
     <Fact>
     Public Sub MoveToolDragOnTheRotateHandleTurnsTheShapeAndUndoRedoTakeItBackAndForth()
