@@ -100,6 +100,7 @@ Partial Public Class Cls2010VectorialObject
             l_ObjectNeedRasterizeBeforeRasterChange = True
 
             BkSAngle = Angle
+            Dim l_LineEnds() As Double = {Xl1, Yl1, Xl2, Yl2}
 
             Angle = 0
 
@@ -147,6 +148,9 @@ Partial Public Class Cls2010VectorialObject
             End Select
 
             Angle = BkSAngle
+            ' Setting a line's angle rounds its ends to whole pixels, so they are put back as they
+            ' were and rendering leaves the line where it was.
+            If ObjectType = SelectionObjectType.type_Line Then Xl1 = l_LineEnds(0) : Yl1 = l_LineEnds(1) : Xl2 = l_LineEnds(2) : Yl2 = l_LineEnds(3)
 
         End If
 

@@ -431,7 +431,9 @@ Partial Public Class CtlPPPImager
         If AddSelectActionToHistory Then Me.AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, "Move Objects", l_ActionCommand, False)
     End Sub
 
-    Public Sub ChangeLine_X1Y1_X2Y2_By(ByRef l_Vobj As Cls2010VectorialObject, ByVal dX1 As Double, ByVal dY1 As Double, ByVal dX2 As Double, ByVal dY2 As Double, Optional RefreshView As Boolean = True)
+    Public Sub ChangeLine_X1Y1_X2Y2_By(ByRef l_Vobj As Cls2010VectorialObject, ByVal dX1 As Double, ByVal dY1 As Double, ByVal dX2 As Double, ByVal dY2 As Double, Optional RefreshView As Boolean = True, Optional AddSelectActionToHistory As Boolean = False)
+        ' No action command carries line ends, so the line's full data is recorded before and after.
+        If AddSelectActionToHistory Then AddActionToHistory(HistoryAddActionType.Object_SelectedObjects_FULLDATA_RenderNEEDProperties_Changed_B, "Resize Objects", Nothing, False)
         Dim l_OldRect_ScreenPos As System.Drawing.Rectangle
         l_OldRect_ScreenPos = l_Vobj.Get_bmScreenRect
         '======================================================================
@@ -450,6 +452,7 @@ Partial Public Class CtlPPPImager
             Dim l_TotlaRect As System.Drawing.Rectangle = GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)
             RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotlaRect), False, 0)
         End If
+        If AddSelectActionToHistory Then AddActionToHistory(HistoryAddActionType.Object_SelectedObjects_FULLDATA_RenderNEEDProperties_Changed_A, "Resize Objects", Nothing, False)
 
     End Sub
     Public Sub ChangeLine_X1Y1_X2Y2_By_PreviewForMouseMoveEvent(ByRef l_Vobj As Cls2010VectorialObject, ByVal dX1 As Double, ByVal dY1 As Double, ByVal dX2 As Double, ByVal dY2 As Double)

@@ -243,11 +243,15 @@ Partial Public Class CtlPPPImager
     ''' <summary>
     ''' The history entry added before the change holds a clone of the command with the delta
     ''' negated, so a rotation of 30 records -30 there. The entry added after it holds the command
-    ''' itself.
+    ''' itself. For a line both entries hold its full data instead.
     ''' </summary>
     Public Sub RotateObjectByAngle(ByRef l_ActionCommand As ClsChangeObjectPropertiesActionCommand, Optional AddSelectActionToHistory As Boolean = True)
         Dim VObjRef As Cls2010VectorialObject
-        If AddSelectActionToHistory Then
+        ' A line's angle is read back from its ends, which a turn rounds to whole pixels, so turning
+        ' it back, or again after an undo, by the delta misses its angle.
+        Dim l_RecordLineEnds As Boolean = AddSelectActionToHistory AndAlso PPPImgActiveFrame_ActiveObject.ObjectType = SelectionObjectType.type_Line
+        If l_RecordLineEnds Then AddActionToHistory(HistoryAddActionType.Object_SelectedObjects_FULLDATA_RenderNEEDProperties_Changed_B, "Rotate Objects", Nothing, False)
+        If AddSelectActionToHistory And Not l_RecordLineEnds Then
             Dim EnvVal As New ClsChangeObjectPropertiesActionCommand
             l_ActionCommand.CloneTo(EnvVal)
             EnvVal.NewAngleOrDelta = -l_ActionCommand.NewAngleOrDelta
@@ -307,7 +311,11 @@ Partial Public Class CtlPPPImager
         End If
         ' Repaints unconditionally, even when only the active object was refreshed above.
         PicImgV.Refresh()
-        If AddSelectActionToHistory Then AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, "Rotate Objects", l_ActionCommand, False)
+        If l_RecordLineEnds Then
+            AddActionToHistory(HistoryAddActionType.Object_SelectedObjects_FULLDATA_RenderNEEDProperties_Changed_A, "Rotate Objects", Nothing, False)
+        ElseIf AddSelectActionToHistory Then
+            AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, "Rotate Objects", l_ActionCommand, False)
+        End If
     End Sub
     ''' <summary>
     ''' Draws a preview only. Every change to angle and center made below is put back after drawing,
@@ -335,6 +343,7 @@ Partial Public Class CtlPPPImager
                     If InStr(ActiveGroupsID, GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
                 Else
                     Angle_tmp = VObjRef.Angle
+                    Dim l_LineEnds() As Double = {VObjRef.Xl1, VObjRef.Yl1, VObjRef.Xl2, VObjRef.Yl2}
                     VObjRef.Angle = VObjRef.Angle + ObjAngaleDiff + IIf(VObjRef.Width < 0, 180, 0)
                     CPR_ViewAdapter.RealX = VObjRef.xCenter
                     CPR_ViewAdapter.RealY = VObjRef.yCenter
@@ -346,8 +355,10 @@ Partial Public Class CtlPPPImager
                     If VObjRef Is ActiveVObjRef Then
                         RefreshActiveObjectText(VObjRef, "Selected Object(s)", False, Nothing, Nothing, Nothing)
                     End If
-                    ' Restores the angle so the preview does not change the object.
+                    ' Restores the angle so the preview does not change the object. A line's
+                    ' ends, which setting its angle rounds to whole pixels, are put back as they were.
                     VObjRef.Angle = Angle_tmp
+                    If VObjRef.ObjectType = SelectionObjectType.type_Line Then VObjRef.Xl1 = l_LineEnds(0) : VObjRef.Yl1 = l_LineEnds(1) : VObjRef.Xl2 = l_LineEnds(2) : VObjRef.Yl2 = l_LineEnds(3)
                 End If
             End While
         End If

@@ -257,9 +257,9 @@ Partial Public Class CtlPPPImager
             Case ObjectResizeAndMoveModeEnum.RotateObjectBottomLeft, ObjectResizeAndMoveModeEnum.RotateObjectBottomMiddle, ObjectResizeAndMoveModeEnum.RotateObjectBottomRight, ObjectResizeAndMoveModeEnum.RotateObjectLeftMiddle, ObjectResizeAndMoveModeEnum.RotateObjectTopLeft
                 RotateObjectByAngle(l_HandleAngle, True)
             Case ObjectResizeAndMoveModeEnum.EditLine_Lx1y1ScaleX2Y2
-                ChangeLine_X1Y1_X2Y2_By(PPPImgActiveFrame_ActiveObject, MouseRealX - MouseDown_RealX, MouseRealY - MouseDown_RealY, 0, 0)
+                ChangeLine_X1Y1_X2Y2_By(PPPImgActiveFrame_ActiveObject, MouseRealX - MouseDown_RealX, MouseRealY - MouseDown_RealY, 0, 0, True, True)
             Case ObjectResizeAndMoveModeEnum.EditLine_Lx1y1ScaleX1Y1
-                ChangeLine_X1Y1_X2Y2_By(PPPImgActiveFrame_ActiveObject, 0, 0, MouseRealX - MouseDown_RealX, MouseRealY - MouseDown_RealY)
+                ChangeLine_X1Y1_X2Y2_By(PPPImgActiveFrame_ActiveObject, 0, 0, MouseRealX - MouseDown_RealX, MouseRealY - MouseDown_RealY, True, True)
             Case ObjectResizeAndMoveModeEnum.ClipObjectLeft, ObjectResizeAndMoveModeEnum.ClipObjectRight, ObjectResizeAndMoveModeEnum.ClipObjectUp, ObjectResizeAndMoveModeEnum.ClipObjectDown
                 If l_VObj IsNot Nothing Then ChangeObjectClippings_ByDelta(PPPImgActiveFrame.GetObjectIndex(l_VObj), l_DX, l_DY, l_Code, False, True, False, l_FlipH, l_FlipV, True)
             Case ObjectResizeAndMoveModeEnum.EditStyle_Move

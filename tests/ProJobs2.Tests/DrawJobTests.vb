@@ -84,4 +84,47 @@ Public Class DrawJobTests
             Assert.Equal(Color.Red.ToArgb, Flat(l_Ctl).GetPixel(24, 24).ToArgb)
         End Using
     End Sub
+
+    ''' <summary>The line's right end handle is its right end.</summary>
+    <Fact>
+    Public Sub MoveToolDragOfALineEndIsUndoneAndRedoneExactly()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolLine
+            Drag(l_Ctl, 10, 40, 190, 40)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMoveRotateResize
+            Drag(l_Ctl, 100, 40, 100, 40)
+            Dim l_Line As Cls2010VectorialObject = Field(l_Ctl, "PPPImgActiveFrame_ActiveObject")
+            Dim l_Ends = Function() String.Join(",", l_Line.Xl1, l_Line.Yl1, l_Line.Xl2, l_Line.Yl2)
+            Dim l_Drawn As String = l_Ends()
+            Drag(l_Ctl, 190, 40, 170, 100)
+            Dim l_Dragged As String = l_Ends()
+            Assert.NotEqual(l_Drawn, l_Dragged)
+            l_Ctl.HistoryUndo()
+            Assert.Equal(l_Drawn, l_Ends())
+            l_Ctl.HistoryRedo()
+            Assert.Equal(l_Dragged, l_Ends())
+        End Using
+    End Sub
+
+    ''' <summary>A line at 8.5 degrees, turned toward 59 by its rotate grip 20 view pixels beyond its right end.</summary>
+    <Fact>
+    Public Sub MoveToolTurnOfALineIsUndoneToItsAngleAndRedone()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolLine
+            Drag(l_Ctl, 60, 78, 140, 66)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMoveRotateResize
+            Drag(l_Ctl, 100, 72, 100, 72)
+            Dim l_Line As Cls2010VectorialObject = Field(l_Ctl, "PPPImgActiveFrame_ActiveObject")
+            Dim l_Drawn As Double = l_Line.Angle
+            Drag(l_Ctl, 159, 63, 131, 21)
+            Dim l_Turned As Double = l_Line.Angle
+            Assert.True(l_Turned > 50)
+            l_Ctl.HistoryUndo()
+            Assert.Equal(l_Drawn, l_Line.Angle)
+            l_Ctl.HistoryRedo()
+            Assert.Equal(l_Turned, l_Line.Angle)
+        End Using
+    End Sub
 End Class
