@@ -82,6 +82,13 @@ Partial Public Class Cls2010VectorialObject
                     If l_Value <> "" Then SetMemberFromDataString(Me, l_Item.Key, l_Value)
             End Select
         Next
+        ' A line's ends are its geometry. The Width, Angle and centre items set above move them by a
+        ' floored angle and whole pixels, so they are set again as written.
+        If ObjectType = SelectionObjectType.type_Line Then
+            For Each l_Item As KeyValuePair(Of String, String) In l_Items
+                If l_Item.Key Like "[XY]l[12]" Then SetMemberFromDataString(Me, l_Item.Key, l_Item.Value)
+            Next
+        End If
         ' The content holder draws with its own style objects, which the Create* methods share with
         ' FillStyle and ShapeOutlineStyle; the styles read above are shared with it the same way.
         Select Case ObjectType

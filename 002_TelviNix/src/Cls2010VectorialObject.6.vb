@@ -73,10 +73,10 @@ Partial Public Class Cls2010VectorialObject
         DataString = DataString & Itm_Splitter & "ShapeDrawStyle" & ItemNameValueStringSplitter & Me.ShapeDrawStyle
         DataString = DataString & Itm_Splitter & "ShapeOutlineW" & ItemNameValueStringSplitter & Me.ShapeOutlineW
         DataString = DataString & Itm_Splitter & "ShapeOutlineOpc" & ItemNameValueStringSplitter & Me.ShapeOutlineOpc
-        DataString = DataString & Itm_Splitter & "Xl1" & ItemNameValueStringSplitter & Me.Xl1
-        DataString = DataString & Itm_Splitter & "Yl1" & ItemNameValueStringSplitter & Me.Yl1
-        DataString = DataString & Itm_Splitter & "Xl2" & ItemNameValueStringSplitter & Me.Xl2
-        DataString = DataString & Itm_Splitter & "Yl2" & ItemNameValueStringSplitter & Me.Yl2
+        DataString = DataString & Itm_Splitter & "Xl1" & ItemNameValueStringSplitter & Me.Xl1.ToString("R")
+        DataString = DataString & Itm_Splitter & "Yl1" & ItemNameValueStringSplitter & Me.Yl1.ToString("R")
+        DataString = DataString & Itm_Splitter & "Xl2" & ItemNameValueStringSplitter & Me.Xl2.ToString("R")
+        DataString = DataString & Itm_Splitter & "Yl2" & ItemNameValueStringSplitter & Me.Yl2.ToString("R")
         DataString = DataString & Itm_Splitter & "LineW" & ItemNameValueStringSplitter & Me.LineW
         DataString = DataString & Itm_Splitter & "LineSCap" & ItemNameValueStringSplitter & Me.LineSCap
         DataString = DataString & Itm_Splitter & "LineECap" & ItemNameValueStringSplitter & Me.LineECap

@@ -186,7 +186,8 @@ Public Class ClsPPPImageHolder
 
     ''' <summary>
     ''' Scales the whole image to NewWidth x NewHeight: every layer's place, and its size when it
-    ''' is a bitmap or ResizeVectorialRelateds is set. ResizeTextFonts scales text-over-path fonts.
+    ''' is a bitmap or ResizeVectorialRelateds is set. ResizeTextFonts scales text-over-path fonts,
+    ''' and ResizeEffectsLevel the effects' levels, by the smaller ratio.
     ''' A raster BitmapResizeAlgorytihm (not Default, the dialog's Smart) resamples each bitmap
     ''' layer to its new size with it.
     ''' </summary>
@@ -205,6 +206,13 @@ Public Class ClsPPPImageHolder
                 Dim l_Font As MdlDeclare1.StdFont = l_VObj.FontTextOverPath
                 l_Font.Size = l_Font.Size * Math.Min(l_RatioX, l_RatioY)
                 l_VObj.FontTextOverPath = l_Font
+            End If
+            If ResizeEffectsLevel Then
+                Dim l_Scale As Double = Math.Min(l_RatioX, l_RatioY)
+                With l_VObj.VObjEffects
+                    .Shadow_Level *= l_Scale : .InnerShadow_Level *= l_Scale : .Glow_Level *= l_Scale : .InnerGlow_Level *= l_Scale
+                    .Outline_Level *= l_Scale : .Inline_Level *= l_Scale : .d3D_Level *= l_Scale : .Contour_Level *= l_Scale
+                End With
             End If
             If BitmapResizeAlgorytihm <> InterpolationMode.Default And l_VObj.ObjectType = SelectionObjectType.type_VectorialBitmap Then l_VObj.Preset_VObjRasterEffects(False, BitmapResizeAlgorytihm)
             l_VObj.RenderObjectToInnerBuffers()

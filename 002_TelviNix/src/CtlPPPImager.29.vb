@@ -512,6 +512,11 @@ Partial Public Class CtlPPPImager
         ' read while they are being written.
         TimerAsyncStyleTransform.Enabled = False 'Avoid multiple timer ticks
         Execute_TransformVObjStyle(AsyncTransformVObjStyle_VObjRef, AsyncTransformVObjStyle_VObjStryleTransformMode, AsyncTransformVObjStyle_BaseStyleParametersRef, AsyncTransformVObjStyle_xDelta, AsyncTransformVObjStyle_yDelta, AsyncTransformVObjStyle_AngleDelta, AsyncTransformVObjStyle_ScaleXYdelta, AsyncTransformVObjStyle_ScaleXdelta, AsyncTransformVObjStyle_ScaleYdelta, AsyncTransformVObjStyle_GradCenterPointXdelta, AsyncTransformVObjStyle_GradCenterPointYdelta, AsyncTransformVObjStyle_FastPreviewMode)
+        ' The final transform of a style drag closes the history entry its mouse-down recorded.
+        If Not AsyncTransformVObjStyle_FastPreviewMode Then
+            If AsyncTransformVObjStyle_VObjStryleTransformMode = StyleTransformMode.Transform_FillStyle Then AddActionToHistory(HistoryAddActionType.Object_ActiveObjectFillStyle_Changed_A, "Change Objects Style", Nothing, False)
+            If AsyncTransformVObjStyle_VObjStryleTransformMode = StyleTransformMode.Transform_ShapeOutlineStyle Then AddActionToHistory(HistoryAddActionType.Object_ActiveObjectOutlineStyle_Changed_A, "Change Objects Style", Nothing, False)
+        End If
         ' The references are cleared so the control does not keep the object or style alive after
         ' the transform.
         AsyncTransformVObjStyle_VObjRef = Nothing

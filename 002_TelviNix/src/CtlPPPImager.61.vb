@@ -275,8 +275,12 @@ Partial Public Class CtlPPPImager
             Case ObjectResizeAndMoveModeEnum.EditStyle_MoveGradCenterPoint
                 If l_VObj IsNot Nothing Then TransformVObjStyle(l_VObj, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, 0, 0, l_DX, l_DY, False)
             Case ObjectResizeAndMoveModeEnum.EditCurevPoint_MoveX1Y1 To ObjectResizeAndMoveModeEnum.EditCurevPoint_MoveLeftX2Y2Ter, ObjectResizeAndMoveModeEnum.Change_ShapeOutlineThickness, ObjectResizeAndMoveModeEnum.Change_CurveLineThickness
-                ' The drag already set the point or the thickness; the object is rendered with it.
-                If l_VObj IsNot Nothing Then l_VObj.RenderObjectToInnerBuffers(0, True, Nothing, False, False, False)
+                ' The drag already set the point or the thickness; the object is rendered with it,
+                ' and the "after" entry closes the one the mouse-down recorded.
+                If l_VObj IsNot Nothing Then
+                    l_VObj.RenderObjectToInnerBuffers(0, True, Nothing, False, False, False)
+                    AddActionToHistory(HistoryAddActionType.Object_SelectedObjectsRenderNEEDProperties_Changed_A, "Curve Point Change", Nothing, False)
+                End If
             Case ObjectResizeAndMoveModeEnum.Move_SelectedArea_Object
                 If l_MovedX <> 0 Or l_MovedY <> 0 Then
                     MoveSelectedAreaGroupCenterByXY(-l_MovedX, -l_MovedY, False)

@@ -431,6 +431,8 @@ Public Class FrmMain
         l_Frm.NewImageNeverSaved = l_NeverSaved
         l_Frm.AutoFitImageAfterLoad = True
         AddHandler l_Frm.CtlPPPImager1.PremiumFeatureRequested, AddressOf CtlPPPImager_PremiumFeatureRequested
+        ' The text-over-path editor hooked to this picture is released when the picture closes.
+        AddHandler l_Frm.FormClosed, Sub() If TextOverPathCtl Is l_Frm.CtlPPPImager1 Then l_Frm.CtlPPPImager1.DisableTextOverPathEdit()
         With l_Frm.CtlPPPImager1
             AddHandler .ForePaintBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
             AddHandler .BackPaintBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
@@ -582,16 +584,19 @@ Public Class FrmMain
     ''' <summary>
     ''' The text-over-path editor (the shared DlgTextOverPath) edits the text of a selected
     ''' text-over-path object, drawn or picked; once hooked, it shows and hides itself as the
-    ''' selection changes. Another tool (l_ToolAllows False) releases it.
+    ''' selection changes. Another tool (l_ToolAllows False) releases it, as does closing the
+    ''' picture it was last hooked to (TextOverPathCtl).
     ''' </summary>
     Private Sub FollowTextOverPath(ByVal l_Ctl As CtlPPPImager, ByVal l_ToolAllows As Boolean)
         Dim l_Obj As Cls2010VectorialObject = l_Ctl.ActiveVObjRef
         If l_ToolAllows AndAlso l_Obj IsNot Nothing AndAlso l_Obj.ObjectType = SelectionObjectType.type_TextOverPath AndAlso l_Obj.Selected Then
             l_Ctl.EnableTextOverPathEdit()
+            TextOverPathCtl = l_Ctl
         ElseIf Not l_ToolAllows Then
             l_Ctl.DisableTextOverPathEdit()
         End If
     End Sub
+    Private TextOverPathCtl As CtlPPPImager
 
     ''' <summary>
     ''' The brush and the fills paint with the fore style, rendered into the brush when it changes.

@@ -19,6 +19,27 @@ Public Class DrawJobTests
         Next
     End Sub
 
+    ''' <summary>The flattened picture's pixels once the control's timers (the style drag's) have run.</summary>
+    Private Shared Function Pixels(ByVal l_Ctl As CtlPPPImager) As Integer()
+        For i As Integer = 1 To 10
+            Application.DoEvents() : Threading.Thread.Sleep(20)
+        Next
+        Dim l_Flat As Bitmap = Flat(l_Ctl)
+        Return Enumerable.Range(0, l_Flat.Width * l_Flat.Height).Select(Function(p) l_Flat.GetPixel(p Mod l_Flat.Width, p \ l_Flat.Width).ToArgb).ToArray
+    End Function
+
+    ''' <summary>A drag that changes the picture, which one undo takes back and one redo does again, pixel for pixel.</summary>
+    Private Shared Sub DragIsUndoneAndRedoneExactly(ByVal l_Ctl As CtlPPPImager, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal X2 As Integer, ByVal Y2 As Integer)
+        Dim l_Before As Integer() = Pixels(l_Ctl)
+        Drag(l_Ctl, X1, Y1, X2, Y2)
+        Dim l_After As Integer() = Pixels(l_Ctl)
+        Assert.NotEqual(l_Before, l_After)
+        l_Ctl.HistoryUndo()
+        Assert.Equal(l_Before, Pixels(l_Ctl))
+        l_Ctl.HistoryRedo()
+        Assert.Equal(l_After, Pixels(l_Ctl))
+    End Sub
+
     <Fact>
     Public Sub LineToolDragDrawsALineAcrossThePictureThatOneUndoTakesAway()
         Dim l_Ctl As CtlPPPImager = Nothing
@@ -112,16 +133,7 @@ Public Class DrawJobTests
             Drag(l_Ctl, 10, 40, 190, 40)
             l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMoveRotateResize
             Drag(l_Ctl, 100, 40, 100, 40)
-            Dim l_Line As Cls2010VectorialObject = Field(l_Ctl, "PPPImgActiveFrame_ActiveObject")
-            Dim l_Ends = Function() String.Join(",", l_Line.Xl1, l_Line.Yl1, l_Line.Xl2, l_Line.Yl2)
-            Dim l_Drawn As String = l_Ends()
-            Drag(l_Ctl, 190, 40, 170, 100)
-            Dim l_Dragged As String = l_Ends()
-            Assert.NotEqual(l_Drawn, l_Dragged)
-            l_Ctl.HistoryUndo()
-            Assert.Equal(l_Drawn, l_Ends())
-            l_Ctl.HistoryRedo()
-            Assert.Equal(l_Dragged, l_Ends())
+            DragIsUndoneAndRedoneExactly(l_Ctl, 190, 40, 160, 130)
         End Using
     End Sub
 
@@ -134,15 +146,37 @@ Public Class DrawJobTests
             Drag(l_Ctl, 60, 78, 140, 66)
             l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMoveRotateResize
             Drag(l_Ctl, 100, 72, 100, 72)
-            Dim l_Line As Cls2010VectorialObject = Field(l_Ctl, "PPPImgActiveFrame_ActiveObject")
-            Dim l_Drawn As Double = l_Line.Angle
-            Drag(l_Ctl, 159, 63, 131, 21)
-            Dim l_Turned As Double = l_Line.Angle
-            Assert.True(l_Turned > 50)
-            l_Ctl.HistoryUndo()
-            Assert.Equal(l_Drawn, l_Line.Angle)
-            l_Ctl.HistoryRedo()
-            Assert.Equal(l_Turned, l_Line.Angle)
+            DragIsUndoneAndRedoneExactly(l_Ctl, 159, 63, 131, 21)
+            Assert.True(l_Ctl.ActiveVObjRef.Angle > 50)
+        End Using
+    End Sub
+
+    ''' <summary>A curve dragged from (30, 40) to (170, 110) has its second point at (79, 58).</summary>
+    <Fact>
+    Public Sub MoveToolDragOfACurvePointIsUndoneAndRedoneExactly()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolCurve
+            Drag(l_Ctl, 30, 40, 170, 110)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMoveRotateResize
+            DragIsUndoneAndRedoneExactly(l_Ctl, 79, 58, 90, 20)
+        End Using
+    End Sub
+
+    ''' <summary>
+    ''' With the style grips on, a shape's gradient is moved by its grip at (110, 46).
+    ''' </summary>
+    <Fact>
+    Public Sub MoveToolDragOfAStyleGripIsUndoneAndRedoneExactly()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolShape
+            Drag(l_Ctl, 20, 20, 120, 100)
+            l_Ctl.ActiveVObjRef.FillStyle.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Gradient
+            l_Ctl.ActiveVObjRef.RenderObjectToInnerBuffers()
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolMoveRotateResize
+            l_Ctl.ToolMoveRotateResizeTool_ExtraInterface = CtlPPPImager.ExtraVObjectInterfaceType.EditStyleInterface
+            DragIsUndoneAndRedoneExactly(l_Ctl, 110, 46, 80, 70)
         End Using
     End Sub
 End Class

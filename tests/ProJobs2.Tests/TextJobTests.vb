@@ -115,6 +115,21 @@ Public Class TextJobTests
         End Using
     End Sub
 
+    ''' <summary>Closing the picture the path editor is open on closes the editor.</summary>
+    <Fact>
+    Public Sub ClosingThePictureClosesItsPathEditor()
+        Using l_Main As Photo_Pos_Pro_3.FrmMain = ToolJobTests.StartMainOnBlocks()
+            Dim l_Ctl As CtlPPPImager = l_Main.ActiveCtlPPPImage
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.TextOverPath
+            DrawJobTests.Drag(l_Ctl, 10, 10, 190, 60)
+            Assert.True(TelviNix.MdlMain.FrmTextOverPathEditor.Visible)
+            ' The picture was changed: its "Save changes?" question is answered No.
+            WhenShown(Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) f.Controls.OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "No").PerformClick())
+            l_Ctl.ParentForm.Close()
+            Assert.False(TelviNix.MdlMain.FrmTextOverPathEditor.Visible)
+        End Using
+    End Sub
+
     ''' <summary>The column of each pixel of the top half that is neither of its blocks' colours.</summary>
     Private Shared Function InkedColumns(ByVal l_Ctl As CtlPPPImager) As List(Of Integer)
         For i As Integer = 1 To 15
