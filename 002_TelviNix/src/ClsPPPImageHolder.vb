@@ -187,7 +187,7 @@ Public Class ClsPPPImageHolder
     ''' <summary>
     ''' Scales the whole image to NewWidth x NewHeight: every layer's place, and its size when it
     ''' is a bitmap or ResizeVectorialRelateds is set. ResizeTextFonts scales text-over-path fonts,
-    ''' and ResizeEffectsLevel the effects' levels, by the smaller ratio.
+    ''' and ResizeEffectsLevel the effects' levels (the shadow's is its offset), by the smaller ratio.
     ''' A raster BitmapResizeAlgorytihm (not Default, the dialog's Smart) resamples each bitmap
     ''' layer to its new size with it.
     ''' </summary>
@@ -210,7 +210,7 @@ Public Class ClsPPPImageHolder
             If ResizeEffectsLevel Then
                 Dim l_Scale As Double = Math.Min(l_RatioX, l_RatioY)
                 With l_VObj.VObjEffects
-                    .Shadow_Level *= l_Scale : .InnerShadow_Level *= l_Scale : .Glow_Level *= l_Scale : .InnerGlow_Level *= l_Scale
+                    .ShadowLevel *= l_Scale : .InnerShadow_Level *= l_Scale : .Glow_Level *= l_Scale : .InnerGlow_Level *= l_Scale
                     .Outline_Level *= l_Scale : .Inline_Level *= l_Scale : .d3D_Level *= l_Scale : .Contour_Level *= l_Scale
                 End With
             End If

@@ -24,9 +24,9 @@ Partial Public Class DlgVectorialActions
         ' 4.
         CtlShadowLevel.Value = Math.Round(l_RelatedEffectsClass.ShadowLevel)
         CtlShadowLevel.DefaultValue = 5
-        CtlShadowBlur.Value = l_RelatedEffectsClass.Shadow_Opacity
+        CtlShadowBlur.Value = l_RelatedEffectsClass.Shadow_Blur
         CtlShadowBlur.DefaultValue = 25
-        CtlShadowOpacity.Value = l_RelatedEffectsClass.Shadow_Blur
+        CtlShadowOpacity.Value = l_RelatedEffectsClass.Shadow_Opacity
         CtlShadowOpacity.DefaultValue = 30
         ' The same delegate must be passed to AddHandler afterwards. Otherwise the checkbox stays
         ' silent for the rest of the dialog's life.
@@ -43,9 +43,9 @@ Partial Public Class DlgVectorialActions
         CtlInnerShadowAngle.DefualtValueValue = 315
         CtlInnerShadowLevel.Value = l_RelatedEffectsClass.InnerShadow_Level
         CtlInnerShadowLevel.DefaultValue = 5
-        CtlInnerShadowBlur.Value = l_RelatedEffectsClass.InnerShadow_Opacity
+        CtlInnerShadowBlur.Value = l_RelatedEffectsClass.InnerShadow_Blur
         CtlInnerShadowBlur.DefaultValue = 10
-        CtlInnerShadowOpacity.Value = l_RelatedEffectsClass.InnerShadow_Blur
+        CtlInnerShadowOpacity.Value = l_RelatedEffectsClass.InnerShadow_Opacity
         CtlInnerShadowOpacity.DefaultValue = 30
         CtlInnerShadowIntensity.Value = l_RelatedEffectsClass.InnerShadow_Intensity
         CtlInnerShadowIntensity.DefaultValue = 50

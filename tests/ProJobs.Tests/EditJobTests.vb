@@ -41,6 +41,24 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>A new level picked in the shadow dialog, opened on a layer's shadow, keeps its blur and opacity.</summary>
+    <Fact>
+    Public Sub ShadowDialogLevelKeepsTheShadowsBlurAndOpacity()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.SetShadow(l_Ctl.ActiveVObjRef, New Cls2010Styles(True), 10, 45, 5, 60)
+            ' The user picks level 12 and presses OK.
+            WhenShown(Of DlgVectorialActions)(Sub(f)
+                                                   Field(f, "CtlShadowLevel").Value = 12
+                                                   f.GetType().GetMethod("ShadowPropertiesChanged", Flags).Invoke(f, New Object() {0.0F})
+                                                   Press(f, "BtnOK_Click")
+                                               End Sub)
+            l_Ctl.ApplyVectorialActionViaUserInterface(VectorialEffectTypes.ShadowEffect, New Cls2010Styles(True), New Cls2010Styles(True))
+            Assert.Equal(5, l_Ctl.ActiveVObjRef.VObjEffects.Shadow_Blur)
+            Assert.Equal(60, l_Ctl.ActiveVObjRef.VObjEffects.Shadow_Opacity)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SelectionResizeDialogShrinksTheSelection()
         Dim l_Ctl As CtlPPPImager = Nothing

@@ -21,14 +21,14 @@ Public Class ResizeTests
             l_Props.ResizeType = RenderPreviewImageMode.ModeEntireImage
             l_Props.ResizeBitmapAlgorithm = Drawing2D.InterpolationMode.NearestNeighbor
             l_Props.ResizeEffectsLevel = True
-            l_Ctl.ActiveVObjRef.VObjEffects.Shadow_Level = 30
+            l_Ctl.SetShadow(l_Ctl.ActiveVObjRef, Color.Black, 30, 0)
             l_Ctl.ResizeActiveFrame(l_Props, False, False)
             Assert.Equal(40, l_Ctl.ActiveFrameWidthPx)
             Assert.Equal(20, l_Ctl.ActiveFrameHeightPx)
             ' A raster algorithm resamples the layer's own bitmap
             Assert.Equal(New Size(40, 20), l_Ctl.ActiveVObjRef.VecBitmap_Pic_Pointer.Size)
             ' and the effects' levels are halved with it
-            Assert.Equal(15, l_Ctl.ActiveVObjRef.VObjEffects.Shadow_Level)
+            Assert.Equal(15.0F, l_Ctl.ActiveVObjRef.VObjEffects.ShadowLevel)
         End Using
     End Sub
 
