@@ -210,7 +210,7 @@ Public Class ClsPPPImageHolder
             If ResizeEffectsLevel Then
                 Dim l_Scale As Double = Math.Min(l_RatioX, l_RatioY)
                 With l_VObj.VObjEffects
-                    .ShadowLevel *= l_Scale : .InnerShadow_Level *= l_Scale : .Glow_Level *= l_Scale : .InnerGlow_Level *= l_Scale
+                    .Shadow_OffsetX *= l_Scale : .Shadow_OffsetY *= l_Scale : .InnerShadow_Level *= l_Scale : .Glow_Level *= l_Scale : .InnerGlow_Level *= l_Scale
                     .Outline_Level *= l_Scale : .Inline_Level *= l_Scale : .d3D_Level *= l_Scale : .Contour_Level *= l_Scale
                 End With
             End If

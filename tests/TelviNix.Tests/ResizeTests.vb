@@ -21,14 +21,16 @@ Public Class ResizeTests
             l_Props.ResizeType = RenderPreviewImageMode.ModeEntireImage
             l_Props.ResizeBitmapAlgorithm = Drawing2D.InterpolationMode.NearestNeighbor
             l_Props.ResizeEffectsLevel = True
-            l_Ctl.SetShadow(l_Ctl.ActiveVObjRef, Color.Black, 30, 0)
+            l_Ctl.SetShadow(l_Ctl.ActiveVObjRef, Color.Black, 30, 90)
+            Dim l_Effects As Cls2010VObjEffects = l_Ctl.ActiveVObjRef.VObjEffects
+            Dim l_Shadow As New Point(l_Effects.Shadow_OffsetX, l_Effects.Shadow_OffsetY)
             l_Ctl.ResizeActiveFrame(l_Props, False, False)
             Assert.Equal(40, l_Ctl.ActiveFrameWidthPx)
             Assert.Equal(20, l_Ctl.ActiveFrameHeightPx)
             ' A raster algorithm resamples the layer's own bitmap
             Assert.Equal(New Size(40, 20), l_Ctl.ActiveVObjRef.VecBitmap_Pic_Pointer.Size)
-            ' and the effects' levels are halved with it
-            Assert.Equal(15.0F, l_Ctl.ActiveVObjRef.VObjEffects.ShadowLevel)
+            ' and the effects' levels (the shadow's offset) are halved with it
+            Assert.Equal(New Point(l_Shadow.X \ 2, l_Shadow.Y \ 2), New Point(l_Effects.Shadow_OffsetX, l_Effects.Shadow_OffsetY))
         End Using
     End Sub
 
