@@ -73,6 +73,7 @@ Partial Public Class Cls2010VectorialObject
         DataString = DataString & Itm_Splitter & "ShapeDrawStyle" & ItemNameValueStringSplitter & Me.ShapeDrawStyle
         DataString = DataString & Itm_Splitter & "ShapeOutlineW" & ItemNameValueStringSplitter & Me.ShapeOutlineW
         DataString = DataString & Itm_Splitter & "ShapeOutlineOpc" & ItemNameValueStringSplitter & Me.ShapeOutlineOpc
+        ' A line's ends are written to their last digit ("R"), so a line read back has exactly these ends.
         DataString = DataString & Itm_Splitter & "Xl1" & ItemNameValueStringSplitter & Me.Xl1.ToString("R")
         DataString = DataString & Itm_Splitter & "Yl1" & ItemNameValueStringSplitter & Me.Yl1.ToString("R")
         DataString = DataString & Itm_Splitter & "Xl2" & ItemNameValueStringSplitter & Me.Xl2.ToString("R")
