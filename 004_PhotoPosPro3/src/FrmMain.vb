@@ -431,8 +431,15 @@ Public Class FrmMain
         l_Frm.NewImageNeverSaved = l_NeverSaved
         l_Frm.AutoFitImageAfterLoad = True
         AddHandler l_Frm.CtlPPPImager1.PremiumFeatureRequested, AddressOf CtlPPPImager_PremiumFeatureRequested
-        ' The text-over-path editor hooked to this picture is released when the picture closes.
-        AddHandler l_Frm.FormClosed, Sub() If TextOverPathCtl Is l_Frm.CtlPPPImager1 Then l_Frm.CtlPPPImager1.DisableTextOverPathEdit()
+        ' The text-over-path editor hooked to this picture is released when the picture closes, and
+        ' so are the panels when it was the last one (Mono raises no MdiChildActivate then).
+        AddHandler l_Frm.FormClosed, Sub()
+                                         If TextOverPathCtl Is l_Frm.CtlPPPImager1 Then l_Frm.CtlPPPImager1.DisableTextOverPathEdit()
+                                         If ActiveCtlPPPImage Is l_Frm.CtlPPPImager1 AndAlso MdiChildren.All(Function(f) f Is l_Frm) Then
+                                             ActiveCtlPPPImage = Nothing
+                                             ChiledFormActivated()
+                                         End If
+                                     End Sub
         With l_Frm.CtlPPPImager1
             AddHandler .ForePaintBrushNeeded, AddressOf CtlPPPImager_BrushNeeded
             AddHandler .BackPaintBrushNeeded, AddressOf CtlPPPImager_BrushNeeded

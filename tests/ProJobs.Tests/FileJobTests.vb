@@ -366,6 +366,25 @@ Public Class FileJobTests
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Of three pictures, each one closed leaves the next active, with the Layers panel on it; once
+    ''' the last is closed, none is, the panel is empty and File, Save does nothing.
+    ''' </summary>
+    <Fact>
+    Public Sub ClosingThePicturesHandsThePanelsOnAndTheLastLeavesNone()
+        Using l_Main As FrmMain = StartMain(BlocksFile(), BlocksFile(), BlocksFile())
+            Dim l_Layers As Object = Field(l_Main, "CtlLayersManage1")
+            For i As Integer = 1 To 3
+                l_Main.ActiveCtlPPPImage.ParentForm.Close()
+                Application.DoEvents()
+                Assert.Same(l_Main.ActiveCtlPPPImage, Field(l_Layers, "l_ActiveLayersPPPImgCtl"))
+            Next
+            Assert.Null(l_Main.ActiveCtlPPPImage)
+            Assert.Empty(CType(Field(l_Layers, "PanleLayersList"), Control).Controls)
+            CType(Field(l_Main, "MenuFile"), ToolStripMenuItem).DropDownItems(3).PerformClick()
+        End Using
+    End Sub
+
     ''' <summary>Layer, Browse Objects on a new machine browses the program's objects folder.</summary>
     <Fact>
     Public Sub BrowseObjectsBrowsesTheObjectsFolder()
