@@ -23,7 +23,6 @@ Public Class ClsPPPImageHolder
     Private l_DPIx As Long = 96
     Private l_DPIy As Long = 96
     Private l_FPOSImageFilePW As String = ""
-    Private l_InnerKeyCounter As Long = 0
     Private l_LastLoadErrNumber As Integer = 0
     Private l_LastLoadErrMessage As String = ""
 
@@ -267,11 +266,16 @@ Public Class ClsPPPImageHolder
         Return True
     End Function
 
+    ''' <summary>
+    ''' The lowest free number, so an object that a redo adds again gets back the key it had,
+    ''' which the later history entries name.
+    ''' </summary>
     Private Function NewInnerKey(ByVal KeyPrefix As String, ByRef InCollection As Collection) As String
-        Do
-            l_InnerKeyCounter = l_InnerKeyCounter + 1
-            If Not InCollection.Contains(KeyPrefix & l_InnerKeyCounter) Then Return KeyPrefix & l_InnerKeyCounter
+        Dim l_Number As Long = 1
+        Do While InCollection.Contains(KeyPrefix & l_Number)
+            l_Number = l_Number + 1
         Loop
+        Return KeyPrefix & l_Number
     End Function
 
     Public Sub ReomoveObjectFromCollection(ByVal l_Key As String)

@@ -28,12 +28,27 @@ Public Class DrawJobTests
         Return Enumerable.Range(0, l_Flat.Width * l_Flat.Height).Select(Function(p) l_Flat.GetPixel(p Mod l_Flat.Width, p \ l_Flat.Width).ToArgb).ToArray
     End Function
 
-    ''' <summary>A drag that changes the picture, which one undo takes back and one redo does again, pixel for pixel.</summary>
+    ''' <summary>
+    ''' A drag that changes the picture, which one undo takes back and one redo does again, pixel for
+    ''' pixel; so do they once the whole history was undone, past the drawing, and redone.
+    ''' </summary>
     Private Shared Sub DragIsUndoneAndRedoneExactly(ByVal l_Ctl As CtlPPPImager, ByVal X1 As Integer, ByVal Y1 As Integer, ByVal X2 As Integer, ByVal Y2 As Integer)
         Dim l_Before As Integer() = Pixels(l_Ctl)
         Drag(l_Ctl, X1, Y1, X2, Y2)
         Dim l_After As Integer() = Pixels(l_Ctl)
         Assert.NotEqual(l_Before, l_After)
+        l_Ctl.HistoryUndo()
+        Assert.Equal(l_Before, Pixels(l_Ctl))
+        l_Ctl.HistoryRedo()
+        Assert.Equal(l_After, Pixels(l_Ctl))
+        Dim l_Steps As Integer = l_Ctl.GetMoneHistoryCount() \ 2
+        For i As Integer = 1 To l_Steps
+            l_Ctl.HistoryUndo()
+        Next
+        For i As Integer = 1 To l_Steps
+            l_Ctl.HistoryRedo()
+        Next
+        Assert.Equal(l_After, Pixels(l_Ctl))
         l_Ctl.HistoryUndo()
         Assert.Equal(l_Before, Pixels(l_Ctl))
         l_Ctl.HistoryRedo()
