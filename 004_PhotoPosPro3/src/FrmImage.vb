@@ -74,7 +74,7 @@ Public Class FrmImage
         TimerOnLoadSettings.Enabled = True
     End Sub
 
-    Private Sub FrmImage_Activated(sender As Object, e As System.EventArgs) Handles MyBase.Activated, MyBase.GotFocus
+    Friend Sub FrmImage_Activated(sender As Object, e As System.EventArgs) Handles MyBase.Activated, MyBase.GotFocus
         ' Makes this canvas the main window's active one, and refreshes the undo/redo buttons so
         ' they reflect this document. Under Mono a click that brings a child to the front raises no
         ' MdiChildActivate, nor always Activated (not on the first click back to the child opened

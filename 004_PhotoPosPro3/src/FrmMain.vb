@@ -432,12 +432,17 @@ Public Class FrmMain
         l_Frm.AutoFitImageAfterLoad = True
         AddHandler l_Frm.CtlPPPImager1.PremiumFeatureRequested, AddressOf CtlPPPImager_PremiumFeatureRequested
         ' The text-over-path editor hooked to this picture is released when the picture closes, and
-        ' so are the panels when it was the last one (Mono raises no MdiChildActivate then).
+        ' the panels go to the child made active in its place, or to none (Mono raises no
+        ' MdiChildActivate then, nor always Activated on that child).
         AddHandler l_Frm.FormClosed, Sub()
                                          If TextOverPathCtl Is l_Frm.CtlPPPImager1 Then l_Frm.CtlPPPImager1.DisableTextOverPathEdit()
-                                         If ActiveCtlPPPImage Is l_Frm.CtlPPPImager1 AndAlso MdiChildren.All(Function(f) f Is l_Frm) Then
-                                             ActiveCtlPPPImage = Nothing
-                                             ChiledFormActivated()
+                                         If ActiveCtlPPPImage Is l_Frm.CtlPPPImager1 Then
+                                             If TypeOf ActiveMdiChild Is FrmImage AndAlso ActiveMdiChild IsNot l_Frm Then
+                                                 CType(ActiveMdiChild, FrmImage).FrmImage_Activated(Me, EventArgs.Empty)
+                                             Else
+                                                 ActiveCtlPPPImage = Nothing
+                                                 ChiledFormActivated()
+                                             End If
                                          End If
                                      End Sub
         With l_Frm.CtlPPPImager1
