@@ -1,3 +1,5 @@
+Imports System.Globalization
+
 ''' <summary>
 ''' One gradient colour point: three channel values, an opacity and an X position.
 ''' </summary>
@@ -17,6 +19,7 @@ Public Class Cls2010AnuClr
         Dim LocalRString As String
 
         ' CStr formats the Doubles with the current culture, so 0.5 may be written as "0,5".
+        ' They are read back with the invariant culture first, then with the current one.
         LocalRString = CreatePPPInfoStrHeader("GradientStringData", 1.02, ClsAnuClrInfoStringItemSplitter, ClsAnuClrInfoStringValueSplitter) & _
         "Rch" & ClsAnuClrInfoStringValueSplitter & CStr(Rch) & ClsAnuClrInfoStringItemSplitter & _
         "Gch" & ClsAnuClrInfoStringValueSplitter & CStr(Gch) & ClsAnuClrInfoStringItemSplitter & _
@@ -37,9 +40,14 @@ Public Class Cls2010AnuClr
         Rch = l_Collection("Rch").FieldValue
         Gch = l_Collection("Gch").FieldValue
         Bch = l_Collection("Bch").FieldValue
-        PointOpacity = l_Collection("PointOpacity").FieldValue
-        PointX = l_Collection("PointX").FieldValue
+        PointOpacity = ParseStoredDouble(l_Collection("PointOpacity").FieldValue)
+        PointX = ParseStoredDouble(l_Collection("PointX").FieldValue)
         SetClassDataFromString = True
+    End Function
+    Private Shared Function ParseStoredDouble(ByVal Value As Object) As Double
+        Dim LocalResult As Double
+        If Double.TryParse(CStr(Value), NumberStyles.Float, CultureInfo.InvariantCulture, LocalResult) Then Return LocalResult
+        Return CDbl(Value)
     End Function
     ''' <summary>
     ''' Reuses an existing target instead of replacing it and copies through a text round trip. The
