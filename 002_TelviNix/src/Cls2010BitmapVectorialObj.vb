@@ -83,6 +83,7 @@ Public Class Cls2010BitmapVectorialObj
         Dim lBmp As New Bitmap(CInt(Me.Width), CInt(Me.Height), Imaging.PixelFormat.Format24bppRgb)
         Dim bGrph As Graphics = Graphics.FromImage(lBmp)
         bGrph.FillRectangle(Brushes.White, 0, 0, lBmp.Width, lBmp.Height)
+        bGrph.Dispose()
         Me.SetBitmapAndMask(lBmp)
         lBmp.Dispose()
         lBmp = Nothing
@@ -239,6 +240,7 @@ Public Class Cls2010BitmapVectorialObj
             Me.BitmapStyle.StyleCustomImageAngle = 0
             Me.BitmapStyle.StyleCustomImage_OffsetX_Prec = 0
             Me.BitmapStyle.StyleCustomImage_OffsetY_Prec = 0
+            bGr.Dispose()
             ' In disk-buffer mode the copy is written as PNG and then released.
             ' RenderVectorialBitmap_To_Bitmap reloads it from ClassPicPath.
             If l_BufferToHardDisk Then
@@ -289,6 +291,7 @@ Public Class Cls2010BitmapVectorialObj
             Me.BitmapMaskStyle.StyleCustomImageAngle = 0
             Me.BitmapMaskStyle.StyleCustomImage_OffsetX_Prec = 0
             Me.BitmapMaskStyle.StyleCustomImage_OffsetY_Prec = 0
+            bGr.Dispose()
             If l_BufferToHardDisk Then
                 If FileIO.FileSystem.FileExists(ClassMaskPath) Then FileIO.FileSystem.DeleteFile(ClassMaskPath)
                 Me.BitmapMaskStyle.StyleCustomImage.Save(ClassMaskPath, ImageFormat.Png)
@@ -311,6 +314,7 @@ Public Class Cls2010BitmapVectorialObj
             MaskStyle.CloneStyleTo(Me.BitmapMaskStyle)
             Me.BitmapMaskStyle.LimitStyleResolution = False
         Else
+            If Not Me.BitmapMaskStyle Is Nothing Then Me.BitmapMaskStyle.Dispose()
             Me.BitmapMaskStyle = Nothing
         End If
     End Sub
@@ -366,12 +370,14 @@ Public Class Cls2010BitmapVectorialObj
                 Me.BitmapStyle.Dispose()
                 Me.BitmapStyle.StyleCustomImage = Nothing
             End If
+            bGr.Dispose()
         End If
 
         If Not MaskStyle Is Nothing Then
             MaskStyle.CloneStyleTo(Me.BitmapMaskStyle)
             Me.BitmapMaskStyle.LimitStyleResolution = False
         Else
+            If Not Me.BitmapMaskStyle Is Nothing Then Me.BitmapMaskStyle.Dispose()
             Me.BitmapMaskStyle = Nothing
         End If
     End Sub
@@ -429,6 +435,7 @@ Public Class Cls2010BitmapVectorialObj
             Me.BitmapMaskStyle.StyleCustomImageAngle = 0
             Me.BitmapMaskStyle.StyleCustomImage_OffsetX_Prec = 0
             Me.BitmapMaskStyle.StyleCustomImage_OffsetY_Prec = 0
+            bGr.Dispose()
             If l_BufferToHardDisk Then
                 If FileIO.FileSystem.FileExists(ClassMaskPath) Then FileIO.FileSystem.DeleteFile(ClassMaskPath)
                 BitmapMaskStyle.Dispose()
