@@ -36,6 +36,7 @@ Public Class Cls2010EffectsGeoSpace1
         If l_Shadow_StyleHolder Is Nothing Or l_Shadow_Color.ToArgb <> 0 Then
             Dim Br As New SolidBrush(l_Shadow_Color)
             g.FillRectangle(Br, 0, 0, TPic2.Width, TPic2.Height)
+            Br.Dispose()
         Else
             l_Shadow_StyleHolder.SetPosStyler_Style_To_Bitmap(TPic2, 0, 0, TPic2.Width, TPic2.Height, _
                                                  CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full _
@@ -59,6 +60,7 @@ Public Class Cls2010EffectsGeoSpace1
         ' This overwrites the colour fill in TPic2 with the mask, so the fill must already have
         ' been used by the blend above. From here on TPic2 holds the shadow shape, not its colour.
         g.DrawImage(TPicMsk1, 0, 0, TPicMsk1.Width, TPicMsk1.Height)
+        g.Dispose()
         If MaskStyleBrush IsNot Nothing Then
             BitBltLowValueFast(TPic2, MaskStyleBrush, 0, 0, TPic2.Width, TPic2.Height, 0, 0)
         End If
@@ -354,6 +356,7 @@ Public Class Cls2010EffectsGeoSpace1
                 Tx = ((TPic3.Width - TPic4.Width) / 2) + (GrDelta * AngleRad)
                 Ty = ((TPic3.Height - TPic4.Height) / 2) + (GrDelta * AngleRad2)
                 BitBltHighValueFast(TPicMsk1, TPic4, Tx, Ty, TPic4.Width, TPic4.Height)
+                TPic4.Dispose()
                 TPic4 = Nothing
             Else
                 BitBltHighValueFast(TPicMsk1, TPic3, GrDelta * AngleRad, GrDelta * AngleRad2, TPicMsk1.Width, TPicMsk1.Height)
@@ -400,6 +403,7 @@ Public Class Cls2010EffectsGeoSpace1
                 Gg2.FillRectangle(Br, 0, 0, TPicLy1.Width, TPicLy1.Height)
                 Br = Nothing
                 SBM.PosAlphaMaskBlt24_WithZoom(TPic1, TPic1, TPicLy1, TPic4, Tx, Ty, TPic4.Width, TPic4.Height)
+                TPic4.Dispose()
                 TPic4 = Nothing
             Else
                 Dim PointColor As Long
@@ -998,10 +1002,15 @@ Public Class Cls2010EffectsGeoSpace1
         End Select
 
         Dim BlendDivisor As Single = 128 'Sum / Denominator multiplier, speeds up calculations.
+        Dim MatrixHandle As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(BlendMatrix1, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(BlendMatrix1, 0)
         ' The filter works from a copy, so source and target are separate bitmaps during the pass.
         Dim TPic4 As Bitmap = TPic3.Clone
-        SBM.AppalyFilter(TPic4, TPic3, BlendMatrix, BlendMatrix, MatrixPointer, , BlendDivisor)
+        Try
+            SBM.AppalyFilter(TPic4, TPic3, BlendMatrix, BlendMatrix, MatrixPointer, , BlendDivisor)
+        Finally
+            MatrixHandle.Free()
+        End Try
         If TPic4 IsNot Nothing Then TPic4.Dispose()
         TPic4 = Nothing
         If l_Quality > 2 Then
@@ -1195,6 +1204,7 @@ Public Class Cls2010EffectsGeoSpace1
         sbm.PosAlphaMaskBlt24_WithZoom(TPic1, TPic1, TPic2, InnerBevelSource, BevelXn, BevelYn, TPic1.Width, TPic1.Height, , , , , MdlBitmapFunctions.GET_BlendModePOS24_API_VALUE(Effect_BlendMode))
         '--------------------
         If EffectAngle <> Effects_Directions.EffectDirection_All Then
+            TPic2.Dispose()
             TPic2 = New Bitmap(TPic1.Width, TPic1.Height, Imaging.PixelFormat.Format24bppRgb)
             g = Graphics.FromImage(TPic2)
             If l_BackStyle Is Nothing Or l_BackColor.ToArgb <> 0 Then
@@ -1204,6 +1214,7 @@ Public Class Cls2010EffectsGeoSpace1
                 l_BackStyle.SetPosStyler_Style_To_Bitmap(TPic2, 0, 0, TPic2.Width, TPic2.Height, _
                                                     CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full _
                                                     )
+                If MaskStyleBrush IsNot Nothing Then MaskStyleBrush.Dispose()
                 MaskStyleBrush = New Bitmap(TPicMsk1.Width, TPicMsk1.Height, Imaging.PixelFormat.Format24bppRgb)
                 l_BackStyle.SetPosStyler_Mask_To_Bitmap(MaskStyleBrush, 0, 0, MaskStyleBrush.Width, MaskStyleBrush.Height, , _
                                                        ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible)
@@ -1227,18 +1238,18 @@ Public Class Cls2010EffectsGeoSpace1
                 BevelYn = -rDirectionRadiusSize * Math.Cos(EffectAngleRad)
             End If
             sbm.PosAlphaMaskBlt24_WithZoom(TPic1, TPic1, TPic2, InnerBevelSource, BevelXn, BevelYn, TPic1.Width, TPic1.Height, , , , , MdlBitmapFunctions.GET_BlendModePOS24_API_VALUE(Effect_BlendMode))
-            If InnerBevelSource IsNot Nothing Then
-                InnerBevelSource.Dispose()
-                InnerBevelSource = Nothing
-            End If
-            If TPic2 IsNot Nothing Then
-                TPic2.Dispose()
-                TPic2 = Nothing
-            End If
-            If MaskStyleBrush IsNot Nothing Then
-                MaskStyleBrush.Dispose()
-                MaskStyleBrush = Nothing
-            End If
+        End If
+        If InnerBevelSource IsNot Nothing Then
+            InnerBevelSource.Dispose()
+            InnerBevelSource = Nothing
+        End If
+        If TPic2 IsNot Nothing Then
+            TPic2.Dispose()
+            TPic2 = Nothing
+        End If
+        If MaskStyleBrush IsNot Nothing Then
+            MaskStyleBrush.Dispose()
+            MaskStyleBrush = Nothing
         End If
     End Sub
     '================================================================
@@ -1255,6 +1266,8 @@ Public Class Cls2010EffectsGeoSpace1
         ' keep existing values instead.
         ReDim TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         ' .NET stores the (x, y) array with y varying fastest, so the native routine sees cell (x,
         ' y) at flat index x * DesH + y. Both tables must keep this shape for the two pointers to
         ' match.
@@ -1264,8 +1277,12 @@ Public Class Cls2010EffectsGeoSpace1
         Dim SBM As New ClassBitmapFunctions1
 
         SBM.Matrix_FillDefualtTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
         Return True
 ExitFunc:
+        If TableHandle_xSrc.IsAllocated Then TableHandle_xSrc.Free()
+        If TableHandle_ySrc.IsAllocated Then TableHandle_ySrc.Free()
     End Function
     Public Sub SetMatrixPrespectiveTransform(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, ByVal PrespectiveX As Single, ByVal PrespectiveY As Single)
 
@@ -1274,23 +1291,31 @@ ExitFunc:
         ' is simply created. Existing cell values are kept and reach the native call.
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         ' Both perspective values are negated before the native call.
         SBM.Matrix_AddPerspectiveTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, -PrespectiveX, -PrespectiveY)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
 
     End Sub
     Public Sub SetMatrixTransformSwirl(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, Optional ByVal AngleEffect As Single = 270, Optional ByVal OffX As Single = 0, Optional ByVal OffY As Single = 0, Optional ByVal ResizeFactor As Single = 1, Optional ByVal RotateMode As Integer = 0, Optional ByVal HighQuality As Integer = 0)
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_AddSwirlTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, AngleEffect, OffX, OffY, ResizeFactor, RotateMode, HighQuality)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
 
     End Sub
 
@@ -1298,11 +1323,15 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_AddSwirlWAVETransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, AngleEffect, OffX, OffY, ResizeFactor, RotateMode, TransformMode, WaveFreq, WaveAmplitude, HighQuality)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
 
     End Sub
 
@@ -1312,6 +1341,8 @@ ExitFunc:
                                 Optional ByVal WaveFreq As Integer = 10, Optional ByVal WaveAmplitude As Integer = 10, Optional ByVal ResizeFactor As Single = 1)
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
@@ -1319,6 +1350,8 @@ ExitFunc:
         ' The shear builder sends the same WaveFreq and WaveAmplitude for both axes;
         ' SetMatrixTransformWaveFlag takes them per axis.
         SBM.Matrix_ShearXYTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, ResizeFactor, ShearXLevel, ShearYLevel, WaveModeX, WaveFreq, WaveAmplitude, WaveModeY, WaveFreq, WaveAmplitude)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
     End Sub
 
     Sub SetMatrixTransformWaveFlag(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1329,11 +1362,15 @@ ExitFunc:
                                 Optional ByVal ResizeFactor As Single = 1)
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_WaveFlagTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, ResizeFactor, WaveModeX, WaveXFreq, WaveXAmplitude, WaveModeY, WaveYFreq, WaveYAmplitude)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
     End Sub
 
     Sub SetMatrixTransformPinch(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1341,10 +1378,14 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformPinch(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, Level, OffsetX, OffsetY, RadiusPre)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
 
     End Sub
     Sub SetMatrixTransformLens(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1352,6 +1393,8 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
         Dim SBM As New ClassBitmapFunctions1
@@ -1359,6 +1402,8 @@ ExitFunc:
         ' Level is divided by 10 before the native call, so 50 becomes 5, as in both cylinder
         ' builders.
         SBM.Matrix_TransformLens(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, Level / 10, OffsetX, OffsetY, RadiusPre, BgMode)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
 
     End Sub
 
@@ -1367,11 +1412,15 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformCelenderX(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, Level / 10, OffsetX, RadiusPre)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
 
     End Sub
     Sub SetMatrixTransformCelenderY(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1379,10 +1428,14 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformCelenderY(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, Level / 10, OffsetY, RadiusPre)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
 
     End Sub
 
@@ -1396,11 +1449,15 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformRandom(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, LevelXPre, LevelYPre, ResizeFactor)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
     End Sub
 
     Sub SetMatrixTransformOffset(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1408,21 +1465,29 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformOffset(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, OffXPre, OffYPre, ResizeFactor)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
     End Sub
 
     Sub SetMatrixTransformPolar(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single)
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
+        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformPolar(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH)
+        TableHandle_xSrc.Free()
+        TableHandle_ySrc.Free()
     End Sub
 End Class
