@@ -624,7 +624,7 @@ L0:
         End If
         '-------------------------------------------------------------------------------------------------------------------------
         'GetAbsolutePathStringForGdiPDrawFunctions
-        StrDefinition = MdlPaths.GetAbsolutePathStringForGdiPDrawFunctions(Tmp_Pointapi, Shape_X, Shape_Y, Shape_X + Shape_Wi, Shape_X + Shape_He, False, 0, Tmp_PointAbsString, 0, 0, True)
+        StrDefinition = MdlPaths.GetAbsolutePathStringForGdiPDrawFunctions(Tmp_Pointapi, Shape_X, Shape_Y, Shape_X + Shape_Wi, Shape_Y + Shape_He, False, 0, Tmp_PointAbsString, 0, 0, True)
         '-------------------------------------------------------------------------------------------------------------------------
         l_GPath = New Drawing2D.GraphicsPath(Drawing2D.FillMode.Alternate)
         ' ##############################################################################
@@ -705,7 +705,7 @@ L0:
                     MdlPaths.CreatePath(Tmp_GradPointapi, MdlPaths.pathType.Geometric, 2, Tmp_GradPointAbsString, True, l_Def_Grad_Radial_X, l_Def_Grad_Radial_Y, l_UsedToSetGradStartMode)
                 End If
                 '--------------------------------------------------------------------------------------
-                Strbrush1 = MdlPaths.GetAbsolutePathStringForGdiPDrawFunctions(Tmp_GradPointapi, Shape_X, Shape_Y, Shape_X + Shape_Wi, Shape_X + Shape_He, False, 0, Tmp_GradPointAbsString, l_Def_Grad_Radial_X, l_Def_Grad_Radial_Y, True)
+                Strbrush1 = MdlPaths.GetAbsolutePathStringForGdiPDrawFunctions(Tmp_GradPointapi, Shape_X, Shape_Y, Shape_X + Shape_Wi, Shape_Y + Shape_He, False, 0, Tmp_GradPointAbsString, l_Def_Grad_Radial_X, l_Def_Grad_Radial_Y, True)
                 l_BrushGpath = New Drawing2D.GraphicsPath(Drawing2D.FillMode.Alternate)
                 '-------------------------------------------------------
                 TranslateStringPathToGdiPlusPath(l_BrushGpath, Strbrush1)
@@ -872,7 +872,7 @@ L0:
             TLinearGradientBrush.TranslateTransform(-l_GradCenterX, -l_GradCenterY, Drawing2D.MatrixOrder.Append)
             TLinearGradientBrush.RotateTransform(RotateAngle, Drawing2D.MatrixOrder.Append)
             '------------------------------------------------------------------
-            TLinearGradientBrush.ScaleTransform(lscaleRatioY, lscaleRatioX, Drawing2D.MatrixOrder.Append)
+            TLinearGradientBrush.ScaleTransform(lscaleRatioX, lscaleRatioY, Drawing2D.MatrixOrder.Append)
             '------------------------------------------------------------------
             TLinearGradientBrush.TranslateTransform(l_GradCenterX, l_GradCenterY, Drawing2D.MatrixOrder.Append)
         Else
@@ -880,7 +880,7 @@ L0:
             TPathGradientBrush.TranslateTransform(-l_GradCenterX, -l_GradCenterY, Drawing2D.MatrixOrder.Append)
             ' Path brushes scale before they rotate, so the squeeze follows the rotated shape,
             ' unlike the linear brush above.
-            TPathGradientBrush.ScaleTransform(lscaleRatioY, lscaleRatioX, Drawing2D.MatrixOrder.Append)
+            TPathGradientBrush.ScaleTransform(lscaleRatioX, lscaleRatioY, Drawing2D.MatrixOrder.Append)
             TPathGradientBrush.RotateTransform(RotateAngle, Drawing2D.MatrixOrder.Append)
             '------------------------------------------------------------------
             TPathGradientBrush.TranslateTransform(l_GradCenterX, l_GradCenterY, Drawing2D.MatrixOrder.Append)
@@ -956,6 +956,7 @@ L0:
         '-----------------------------------------------------------------------
         If objBG_Tbrush1 IsNot Nothing Then objBG_Tbrush1.Dispose() : objBG_Tbrush1 = Nothing
         If TPathGradientBrush IsNot Nothing Then TPathGradientBrush.Dispose() : TPathGradientBrush = Nothing
+        If TLinearGradientBrush IsNot Nothing Then TLinearGradientBrush.Dispose() : TLinearGradientBrush = Nothing
         If l_GPath IsNot Nothing Then l_GPath.Dispose() : l_GPath = Nothing
         If l_BrushGpath IsNot Nothing Then l_BrushGpath.Dispose() : l_BrushGpath = Nothing
         '--------------------------------
@@ -1025,6 +1026,7 @@ L0:
         If ObjSolidBrush1 IsNot Nothing Then ObjSolidBrush1.Dispose() : ObjSolidBrush1 = Nothing
         If ObjSolidBrush2 IsNot Nothing Then ObjSolidBrush2.Dispose() : ObjSolidBrush2 = Nothing
         If ObjTextureBrush IsNot Nothing Then ObjTextureBrush.Dispose() : ObjTextureBrush = Nothing
+        If SpanBmp IsNot Nothing Then SpanBmp.Dispose() : SpanBmp = Nothing
         If TmpBmp IsNot Nothing Then TmpBmp.Dispose() : TmpBmp = Nothing
         '--------------------------------
     End Sub
@@ -1103,6 +1105,7 @@ L0:
         Related_Graphics.FillRectangle(ObjTextureBrush, X, Y, Wi, He)
         '------------------------------
         If ObjTextureBrush Is Nothing = False Then ObjTextureBrush.Dispose() : ObjTextureBrush = Nothing
+        If TmpGrapgics Is Nothing = False Then TmpGrapgics.Dispose() : TmpGrapgics = Nothing
         If TmpBitmap Is Nothing = False Then TmpBitmap.Dispose() : TmpBitmap = Nothing
     End Sub
 
@@ -1198,7 +1201,9 @@ L0:
                 MdlBitmapFunctions.CommonBitmapFunctions(HBmp, MdlBitmapFunctions.CommonBitmapFunctionName.ApplyTmpAlphaChannelOpacity, CByte(Opacity))
             Else
                 TmpBmp = New Bitmap(HBmp.Width, HBmp.Height, Imaging.PixelFormat.Format32bppArgb)
-                Graphics.FromImage(TmpBmp).DrawImage(HBmp, 0, 0, HBmp.Width, HBmp.Height)
+                Using TmpGr As Graphics = Graphics.FromImage(TmpBmp)
+                    TmpGr.DrawImage(HBmp, 0, 0, HBmp.Width, HBmp.Height)
+                End Using
                 MdlBitmapFunctions.CommonBitmapFunctions(TmpBmp, MdlBitmapFunctions.CommonBitmapFunctionName.ApplyTmpAlphaChannelOpacity, CByte(Opacity))
             End If
         End If
@@ -1228,7 +1233,9 @@ L0:
                 MdlBitmapFunctions.CommonBitmapFunctions(HBmp, MdlBitmapFunctions.CommonBitmapFunctionName.ApplyTmpAlphaChannelOpacity, CByte(Opacity))
             Else
                 TmpBmp = New Bitmap(HBmp.Width, HBmp.Height, Imaging.PixelFormat.Format32bppArgb)
-                Graphics.FromImage(TmpBmp).DrawImage(HBmp, 0, 0, HBmp.Width, HBmp.Height)
+                Using TmpGr As Graphics = Graphics.FromImage(TmpBmp)
+                    TmpGr.DrawImage(HBmp, 0, 0, HBmp.Width, HBmp.Height)
+                End Using
                 MdlBitmapFunctions.CommonBitmapFunctions(TmpBmp, MdlBitmapFunctions.CommonBitmapFunctionName.ApplyTmpAlphaChannelOpacity, CByte(Opacity))
             End If
         End If
@@ -1343,6 +1350,7 @@ L0:
                 ObjLineverGradBrush.InterpolationColors = objColorBlend
                 '-------------------------------------------------------------------
                 Related_Graphics.FillPolygon(ObjLineverGradBrush, PointsArr, Drawing2D.FillMode.Alternate)
+                ObjLineverGradBrush.Dispose() : ObjLineverGradBrush = Nothing
                 '-------------------------------------------------------------------
             Else
                 Related_Graphics.FillPolygon(TmpSolidBrush, PointsArr, Drawing2D.FillMode.Alternate)
@@ -1410,6 +1418,7 @@ L0:
                 ObjLineverGradBrush.InterpolationColors = objColorBlend
                 '-------------------------------------------------------------------
                 Related_Graphics.FillPath(ObjLineverGradBrush, ObjGPath)
+                ObjLineverGradBrush.Dispose() : ObjLineverGradBrush = Nothing
             Else
                 Related_Graphics.FillPath(TmpSolidBrush, ObjGPath)
             End If
@@ -1425,6 +1434,7 @@ L0:
             End If
             Related_Graphics.DrawPath(TmpPen, ObjGPath)
         End If
+        If ObjGPath IsNot Nothing Then ObjGPath.Dispose() : ObjGPath = Nothing
         '----------------------------------------------------------------------------------------
         If TmpSolidBrush Is Nothing = False Then TmpSolidBrush.Dispose() : TmpSolidBrush = Nothing
         If TmpPen Is Nothing = False Then TmpPen.Dispose() : TmpPen = Nothing
@@ -1441,7 +1451,7 @@ L0:
         BlurEffect = CreateEffect(GdiPlusAPI.eEffects.BlurEffect)
         '-----------------------------------------------------------------------------------
         If BlurEffect <> 0 Then
-            TmpHandle = New Runtime.InteropServices.HandleRef(pBitmap, pBitmap.GetType.GetField("nativePath", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pBitmap))
+            TmpHandle = New Runtime.InteropServices.HandleRef(pBitmap, GetType(Image).GetField("nativeImage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(pBitmap))
             ' A status of 0 means success, and only then is the effect applied.
             If SetBlurParameters(BlurEffect, 10) = 0 Then
                 GdiPlusAPI.GdipBitmapApplyEffect(TmpHandle, BlurEffect, 0, 0, 0, 0)

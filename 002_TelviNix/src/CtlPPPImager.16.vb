@@ -174,8 +174,7 @@ Partial Public Class CtlPPPImager
                                 Case ObjectResizeAndMoveModeEnum.EditStyle_Move
                                     ' Each style mode fills one slot of the same argument
                                     ' list, in this order: move X and Y, angle, scale XY,
-                                    ' scale Y, scale X, gradient centre X and Y. The Y scale
-                                    ' slot comes before the X one. Rotation passes the
+                                    ' scale X, scale Y, gradient centre X and Y. Rotation passes the
                                     ' absolute cursor angle; the other modes pass offsets from
                                     ' the press point.
                                     TransformVObjStyle(Tmp_VObjRefPnt, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, Tmp_MouseMoveDeltaX, Tmp_MouseMoveDeltaY, 0, 0, 0, 0, 0, 0, True)
@@ -184,9 +183,9 @@ Partial Public Class CtlPPPImager
                                 Case ObjectResizeAndMoveModeEnum.EditStyle_ScaleXY
                                     TransformVObjStyle(Tmp_VObjRefPnt, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, Tmp_MouseMoveDeltaX, 0, 0, 0, 0, True)
                                 Case ObjectResizeAndMoveModeEnum.EditStyle_ScaleX
-                                    TransformVObjStyle(Tmp_VObjRefPnt, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, 0, Tmp_MouseMoveDeltaX, 0, 0, True)
+                                    TransformVObjStyle(Tmp_VObjRefPnt, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, Tmp_MouseMoveDeltaX, 0, 0, 0, True)
                                 Case ObjectResizeAndMoveModeEnum.EditStyle_ScaleY
-                                    TransformVObjStyle(Tmp_VObjRefPnt, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, Tmp_MouseMoveDeltaY, 0, 0, 0, True)
+                                    TransformVObjStyle(Tmp_VObjRefPnt, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, 0, Tmp_MouseMoveDeltaY, 0, 0, True)
                                 Case ObjectResizeAndMoveModeEnum.EditStyle_MoveGradCenterPoint
                                     TransformVObjStyle(Tmp_VObjRefPnt, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, 0, 0, Tmp_MouseMoveDeltaX, Tmp_MouseMoveDeltaY, True)
                                 ' This range covers every enum value between the two named

@@ -269,9 +269,9 @@ Partial Public Class CtlPPPImager
             Case ObjectResizeAndMoveModeEnum.EditStyle_ScaleXY
                 If l_VObj IsNot Nothing Then TransformVObjStyle(l_VObj, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, l_DX, 0, 0, 0, 0, False)
             Case ObjectResizeAndMoveModeEnum.EditStyle_ScaleX
-                If l_VObj IsNot Nothing Then TransformVObjStyle(l_VObj, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, 0, l_DX, 0, 0, False)
+                If l_VObj IsNot Nothing Then TransformVObjStyle(l_VObj, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, l_DX, 0, 0, 0, False)
             Case ObjectResizeAndMoveModeEnum.EditStyle_ScaleY
-                If l_VObj IsNot Nothing Then TransformVObjStyle(l_VObj, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, l_DY, 0, 0, 0, False)
+                If l_VObj IsNot Nothing Then TransformVObjStyle(l_VObj, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, 0, l_DY, 0, 0, False)
             Case ObjectResizeAndMoveModeEnum.EditStyle_MoveGradCenterPoint
                 If l_VObj IsNot Nothing Then TransformVObjStyle(l_VObj, MouseDown_Interact_StyleTransforMode, MouseDown_InteractFillStyle, 0, 0, 0, 0, 0, 0, l_DX, l_DY, False)
             Case ObjectResizeAndMoveModeEnum.EditCurevPoint_MoveX1Y1 To ObjectResizeAndMoveModeEnum.EditCurevPoint_MoveLeftX2Y2Ter, ObjectResizeAndMoveModeEnum.Change_ShapeOutlineThickness, ObjectResizeAndMoveModeEnum.Change_CurveLineThickness
