@@ -37,10 +37,11 @@ Public Class Cls2010Gradient
 
             Try
                 ' A False result or an exception from the text parser makes the file be re-read in
-                ' the older Input-based format. Only that fallback sets GradFilePath; a successful
-                ' text load leaves it unchanged.
+                ' the older Input-based format. Both paths set GradFilePath to the loaded file.
                 If SetClassDataFromString(TmpStrData) = False Then
                     LoadGradient_OLDVB6(TmpFileName)
+                Else
+                    GradFilePath = TmpFileName
                 End If
             Catch ex As Exception
                 LoadGradient_OLDVB6(TmpFileName)
@@ -61,6 +62,7 @@ Public Class Cls2010Gradient
             Dim cls As Long
 
             FileOpen(1, TmpFileName, OpenMode.Input)
+            Try
             ' Legacy layout: a count, then five values per stop: R, G, B, opacity percent, X
             ' percent. The collection is already cleared, so an error part way through leaves only
             ' the stops read so far.
@@ -80,7 +82,9 @@ Public Class Cls2010Gradient
                 ClcGrd.Add(tmpAnuClr)
                 tmpAnuClr = Nothing
             Next cls
-            FileClose(1)
+            Finally
+                FileClose(1)
+            End Try
             GradFilePath = TmpFileName
         End If
     End Sub
@@ -274,8 +278,8 @@ Public Class Cls2010Gradient
         CurGchDl = CurGch
         CurBchDl = CurBch
         CurCopDl = CurPoC
-        ' The two stops of the chosen segment need different PointX, since their difference is the
-        ' divisor. Slopes are per percent of length.
+        ' Slopes are per percent of length. Two stops at the same PointX count as one percent apart.
+        If NextPoX = CurPoX Then NextPoX = CurPoX + 1
         Delta_R = (NextRch - CurRch) / (NextPoX - CurPoX)
         Delta_G = (NextGch - CurGch) / (NextPoX - CurPoX)
         Delta_B = (NextBch - CurBch) / (NextPoX - CurPoX)
@@ -449,6 +453,7 @@ Public Class Cls2010Gradient
             If CurrX >= Pos1_X And CurrX <= Pos2_X Then
                 'В этом отрезке интересующая нас точка
                 Gradient_Width = Pos2_X - Pos1_X
+                If Gradient_Width = 0 Then Gradient_Width = 1
                 '
                 Dim Delta_R As Double
                 Dim Delta_G As Double
@@ -743,10 +748,12 @@ Public Class Cls2010Gradient
         If l_InPrevGrad Is Nothing Or ForcePreviewImageRefresh = True Then
             ' Both working bitmaps are 24-bit. Colors go into one, and opacity goes as gray levels
             ' into the other, which is passed as the alpha source for the 32-bit result below.
+            If l_InPrevGrad IsNot Nothing Then l_InPrevGrad.Dispose()
             l_InPrevGrad = New System.Drawing.Bitmap(GradPrevImageWi, GradPrevImageHe, Drawing.Imaging.PixelFormat.Format24bppRgb)
             RefeshWasForced = True
         End If
         If l_GradPrevBMP_ALPHA Is Nothing Or ForcePreviewImageRefresh = True Then
+            If l_GradPrevBMP_ALPHA IsNot Nothing Then l_GradPrevBMP_ALPHA.Dispose()
             l_GradPrevBMP_ALPHA = New System.Drawing.Bitmap(GradPrevImageWi, GradPrevImageHe, Drawing.Imaging.PixelFormat.Format24bppRgb)
             RefeshWasForced = True
         End If
@@ -790,7 +797,10 @@ Public Class Cls2010Gradient
                 ColorBlend.Positions = PointsPositions
                 lgb.InterpolationColors = ColorBlend
                 '-----------------
-                Drawing.Graphics.FromImage(l_InPrevGrad).FillRectangle(lgb, 0, 0, l_InPrevGrad.Width, l_InPrevGrad.Height)
+                Using TmpGfx As Drawing.Graphics = Drawing.Graphics.FromImage(l_InPrevGrad)
+                    TmpGfx.FillRectangle(lgb, 0, 0, l_InPrevGrad.Width, l_InPrevGrad.Height)
+                End Using
+                lgb.Dispose()
                 '-----------------
                 Dim lgb_A As Drawing.Drawing2D.LinearGradientBrush
                 Dim ColorBlend_A As Drawing.Drawing2D.ColorBlend
@@ -801,7 +811,10 @@ Public Class Cls2010Gradient
                 ColorBlend_A.Positions = PointsPositions_A
                 lgb_A.InterpolationColors = ColorBlend_A
                 '-----------------
-                Drawing.Graphics.FromImage(l_GradPrevBMP_ALPHA).FillRectangle(lgb_A, 0, 0, l_GradPrevBMP_ALPHA.Width, l_GradPrevBMP_ALPHA.Height)
+                Using TmpGfx_A As Drawing.Graphics = Drawing.Graphics.FromImage(l_GradPrevBMP_ALPHA)
+                    TmpGfx_A.FillRectangle(lgb_A, 0, 0, l_GradPrevBMP_ALPHA.Width, l_GradPrevBMP_ALPHA.Height)
+                End Using
+                lgb_A.Dispose()
 
                 '-------------------------------------------
             End If
@@ -818,7 +831,10 @@ Public Class Cls2010Gradient
             ResGrafix.DrawImage(GetGradPrevBMP, New Rectangle(0, 0, RimgScaled.Width, RimgScaled.Height), New Rectangle(0, 0, GetGradPrevBMP.Width - 1, GetGradPrevBMP.Height - 1), Drawing.GraphicsUnit.Pixel)
             'Клспирование РЕсайз изорбражения
             '-------------------
+            ResGrafix.Dispose()
+            Dim TmpPrevBmp As Bitmap = GetGradPrevBMP
             GetGradPrevBMP = RimgScaled.Clone
+            TmpPrevBmp.Dispose()
             RimgScaled.Dispose()
             RimgScaled = Nothing
         End If
