@@ -121,13 +121,15 @@ Public Class Cls2010PathVectorial
                 ' first: the bounds move to the origin, then stretch to l_Wi by l_He. Bounds at
                 ' (10,20) sized 50x25 with a 100x100 target give scale 2,4, mapping (10,20) to
                 ' (0,0) and (60,45) to (100,100).
-                mx.Scale(CDbl(l_Wi) / CDbl(l_path_bounds.Width), CDbl(l_He) / CDbl(l_path_bounds.Height))
+                ' An axis with zero bound size keeps scale 1 and is only moved to the origin.
+                mx.Scale(CSng(IIf(l_path_bounds.Width = 0, 1, CDbl(l_Wi) / CDbl(l_path_bounds.Width))), CSng(IIf(l_path_bounds.Height = 0, 1, CDbl(l_He) / CDbl(l_path_bounds.Height))))
                 ' A negative size mirrors the path, and the extra shift by one bound width brings
                 ' it back to positive coordinates. With l_Wi = -100 and the bounds above, x 10
                 ' maps to 100 and x 60 maps to 0.
                 mx.Translate(-l_path_bounds.Left + CSng(IIf(l_Wi < 0, Math.Abs(l_path_bounds.Width) * -1, 0)), -l_path_bounds.Top + CSng(IIf(l_He < 0, Math.Abs(l_path_bounds.Height) * -1, 0)))
 
                 l_ClsPath.Transform(mx)
+                mx.Dispose()
 
                 ' Recomputed after every transform so ContourLen and the points GetCountourPointXY
                 ' walks match the current size.
@@ -155,6 +157,8 @@ Public Class Cls2010PathVectorial
 
         Dim l_PathPoints() As PointF
         l_PathPoints = l_PathFlatten.PathPoints
+        l_PathFlatten.Dispose()
+        tmpPath.Dispose()
 
 
         ' Closed paths repeat the first point so the last-to-first segment is measured and split
