@@ -81,6 +81,7 @@ Public Class Cls2010PatternTexture
         ' If the file is missing, the current image is kept unchanged.
         If IsFileExist(Me.lImageFilePath) = True Then
 
+            If Me.lImage IsNot Nothing Then Me.lImage.Dispose()
             Me.lImage = Nothing
             Me.lImage = New Bitmap(Me.lImageFilePath)
 
@@ -122,7 +123,9 @@ Public Class Cls2010PatternTexture
         DesPatternTextureCls.l_ScaleRatioX = Me.l_ScaleRatioX
         DesPatternTextureCls.l_ScaleRatioY = Me.l_ScaleRatioY
         DesPatternTextureCls.lRotateAngle = Me.lRotateAngle
+        Dim lOldImage As Bitmap = DesPatternTextureCls.lImage
         DesPatternTextureCls.lImage = CType(Me.lImage.Clone(), Bitmap)
+        If lOldImage IsNot Nothing AndAlso lOldImage IsNot Me.lImage Then lOldImage.Dispose()
         DesPatternTextureCls.l_StyleCustomTexturePattern_OffsetX_Prec = Me.l_StyleCustomTexturePattern_OffsetX_Prec
         DesPatternTextureCls.l_StyleCustomTexturePattern_OffsetY_Prec = Me.l_StyleCustomTexturePattern_OffsetY_Prec
         DesPatternTextureCls.lIntensity = Me.lIntensity
