@@ -84,10 +84,11 @@ Public Class Cls2010RtfTextVectorialObj
             End Try
             '''''''''''''''''''''''''''''''
             E_As_String = E_IR_Text.Text
-            ' Text that is empty or contains only spaces, CRLF and tabs is replaced by the
+            E_IR_Text.Dispose()
+            ' Text that is empty or contains only spaces, line breaks and tabs is replaced by the
             ' empty-text constant, so the layer never holds blank content. Otherwise the original
             ' value is stored unchanged.
-            If (E_As_String = "") Or (Replace(Replace(Replace(E_As_String, " ", ""), vbCrLf, ""), vbTab, "") = "") Then
+            If (E_As_String = "") Or (Replace(Replace(Replace(Replace(E_As_String, " ", ""), vbCrLf, ""), vbLf, ""), vbTab, "") = "") Then
                 l_RTF_Text = Rtf_Text_Empty_Const
             Else
                 l_RTF_Text = value
@@ -254,7 +255,10 @@ Public Class Cls2010RtfTextVectorialObj
                 IR_GraphChDC = RTB1.RenderToBitmap(lSelectionBmp, (SurfaceSecurityBorder - EffectsSecurityBorder), (SurfaceSecurityBorder - EffectsSecurityBorder), Math.Abs(l_Width), Math.Abs(l_Height))
                 '''''''''''''
                 Dim g As Graphics = Graphics.FromImage(lSelectionMaskBmp)
-                g.FillRectangle(New SolidBrush(SystemColors.Highlight), 0, 0, lSelectionMaskBmp.Width, lSelectionMaskBmp.Height)
+                Dim lHighlightBrush As New SolidBrush(SystemColors.Highlight)
+                g.FillRectangle(lHighlightBrush, 0, 0, lSelectionMaskBmp.Width, lSelectionMaskBmp.Height)
+                lHighlightBrush.Dispose()
+                g.Dispose()
                 ''''''''''''''''''
                 Dim l_ClsBitmapFunctions As BelviVex.ClassBitmapFunctions1 = New BelviVex.ClassBitmapFunctions1
 
@@ -277,8 +281,10 @@ Public Class Cls2010RtfTextVectorialObj
                     CharCaretPos = RTB1.GetPositionFromCharIndex(l_RelatedRTFeditor.SelectionStart + (l_RelatedRTFeditor.SelectionLength))
                     g = Graphics.FromImage(lImgRTB)
                     g.FillRectangle(Brushes.Black, CharCaretPos.X, CharCaretPos.Y, 2, RTB1.SelectionFont.Height)
+                    g.Dispose()
                     g = Graphics.FromImage(lSelectionMaskBmp)
                     g.FillRectangle(Brushes.White, CharCaretPos.X, CharCaretPos.Y, 2, RTB1.SelectionFont.Height)
+                    g.Dispose()
                 End If
                 ''''''''
                 If lSelectionBmp IsNot Nothing Then
@@ -344,6 +350,7 @@ Public Class Cls2010RtfTextVectorialObj
                 Else
                     g.FillRectangle(Brushes.White, l_MyCaretPosR.X + l_MyCaretPosR.Width - 1, l_MyCaretPosR.Y, 4, l_MyCaretPosR.Height)
                 End If
+                g.Dispose()
                 g = Nothing
                 l_ClsBitmapFunctions = Nothing
             End If
@@ -393,9 +400,11 @@ Public Class Cls2010RtfTextVectorialObj
             Dim l_Pointer As IntPtr
             Dim l_ClsBitmapFunctions As BelviVex.ClassBitmapFunctions1 = New BelviVex.ClassBitmapFunctions1
 
+            Dim l_LutHandle As GCHandle = GCHandle.Alloc(gArr, GCHandleType.Pinned)
             l_Pointer = Marshal.UnsafeAddrOfPinnedArrayElement(gArr, 0)
             ' The same table is applied to R, G and B.
             Call l_ClsBitmapFunctions.ApplayRgb3Lut(lImgRTB, l_Pointer, l_Pointer, l_Pointer)
+            l_LutHandle.Free()
 
         End If
 
@@ -502,6 +511,7 @@ L2:
             lMsk.Dispose()
         End If
         lMsk = Nothing
+        g.Dispose()
     End Sub
     Public Sub RenderRtfTextPreivewSemiTransTo_Bitmap_Old16082012(ByRef l_Bmp As Bitmap, ByVal xCtr As Long, ByVal yCtr As Long, ByVal l_AbsZoom As Long, ByVal DColor As Color, ByVal DOpacity As Long)
         Dim VB6_6ChannelMode As Boolean = True
@@ -538,6 +548,7 @@ L2:
             lMsk.Dispose()
         End If
         lMsk = Nothing
+        g.Dispose()
     End Sub
 
     Private l_Width As Long
