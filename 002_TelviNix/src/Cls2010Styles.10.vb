@@ -80,7 +80,9 @@ Partial Public Class Cls2010Styles
         Dim G As Drawing.Graphics = Graphics.FromImage(StyleCustomImage)
 
         G.DrawImage(B, 0, 0)
+        G.Dispose()
         If StyleCustomImageMask IsNot Nothing Then
+            B.Dispose()
             B = Nothing
             B = New Bitmap(CInt(Wi), CInt(He), StyleCustomImageMask.PixelFormat)
             SetPosStyler_Mask_To_Bitmap(B, 0, 0, B.Width, B.Height, False, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full, False, False, False, 0, -1, -1, Drawing2D.InterpolationMode.Default, False) ''--------bitmap immagine------Chiama le principali routine di settaggio stile
@@ -89,6 +91,7 @@ Partial Public Class Cls2010Styles
 
             Dim G2 As Drawing.Graphics = Graphics.FromImage(StyleCustomImageMask)
             G2.DrawImage(B, 0, 0)
+            G2.Dispose()
         End If
         ' Unlike FlattenStyle, this leaves ScaleX, ScaleY and the auto offsets unchanged.
         PosStyleType_SelectedStyle = MdlPosStyler.PosStyleType.PosStyleType_Custom_Image
@@ -156,7 +159,9 @@ EndStep:
                     ' The area is drawn at its stored X and Y at its own pixel size. Width and
                     ' Height are read but not used for scaling.
                     G.DrawImage(B, R.X, R.Y)
+                    B.Dispose()
                 End If
+                G.Dispose()
             End If
         End If
 
