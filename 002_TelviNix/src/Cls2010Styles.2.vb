@@ -46,8 +46,8 @@ Partial Public Class Cls2010Styles
                     W1 = SrcW / MasterRatio
                 End If
             End If
-            ' 24bpp, so the temporary render carries no alpha.
-            DestImage = New Bitmap(W1, H1, Imaging.PixelFormat.Format24bppRgb)
+            ' 32bpp with alpha, so pixels left undrawn stay transparent in the temporary render.
+            DestImage = New Bitmap(W1, H1, Imaging.PixelFormat.Format32bppArgb)
             GdiP_EffectsDrawing.SetImageBitmap(DestImage)
             Needed_Redim = True
         Else
@@ -310,9 +310,11 @@ BlackFill:      GdiP_EffectsDrawing.DrawRectangle(InX, InY, InW, InH, 1, Nothing
             ' image, since x1 and y1 were zeroed, and serves as the source. For example, a
             ' 1000x500 render is stretched back over a 3000x1500 region.
             DestImage2.DrawImage(DestImage, SrcRect, DestRect, GraphicsUnit.Pixel)
+            DestImage2.Dispose()
         End If
 
         GdiP_EffectsDrawing = Nothing
+        If DestImage IsNot Nothing Then DestImage.Dispose()
         DestImage = Nothing
 
         ' Runs after the copy back, so the final pixels in l_Bitmap are converted.
@@ -334,7 +336,8 @@ BlackFill:      GdiP_EffectsDrawing.DrawRectangle(InX, InY, InW, InH, 1, Nothing
             l_StylePrevImage = Nothing
             l_StylePrevImage = New Bitmap(PrevImageW, PrevImageH, Imaging.PixelFormat.Format24bppRgb)
             Dim DestImage3 As Graphics = Graphics.FromImage(l_StylePrevImage)
-            DestImage3.DrawImage(l_Bitmap, New Rectangle(0, 0, l_StylePrevImage.Width, l_StylePrevImage.Height), New Rectangle(x1, y1, InW, InH), GraphicsUnit.Pixel)
+            DestImage3.DrawImage(l_Bitmap, New Rectangle(0, 0, l_StylePrevImage.Width, l_StylePrevImage.Height), If(Needed_Redim, New Rectangle(DestX, DestY, InW * MasterRatio, InH * MasterRatio), New Rectangle(x1, y1, InW, InH)), GraphicsUnit.Pixel)
+            DestImage3.Dispose()
         End If
     End Sub
 
