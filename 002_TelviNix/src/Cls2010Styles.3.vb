@@ -165,10 +165,11 @@ Partial Public Class Cls2010Styles
 
 
 
-            ' This returns at once, so the texture, hatch, copy-back to l_Bitmap and preview
-            ' steps never run for a transparent fill.
+            ' This returns early, so the texture, hatch and preview steps never run for a
+            ' transparent fill. A reduced mask is first copied back to l_Bitmap.
             Case PosStyleType.PosStyleType_Transparent ' NO COLOR
                 GdiPMask.DrawRectangle(OffsetXInterior, OffsetYInterior, InW, InH, 1, Nothing, Color.FromArgb(255, 0, 0, 0), False, True, PenAlignment.Inset, DashStyle.Solid)
+                If DrawOnPrevMask = True Then CopyReducedMaskBack(l_Bitmap, l_StyleImageMaskReduced, New Rectangle(x1, y1, W1, H1), New Rectangle(SrcX, SrcY, DestW, DestH), FastPreviewMode)
                 Exit Sub
 
             Case PosStyleType.PosStyleType_Custom_Gradient ' CUSTOM GRADIENT
@@ -227,9 +228,12 @@ Partial Public Class Cls2010Styles
 
                 End Select
 
-                ' When only the gradient mask is wanted, this returns before texture, hatch,
-                ' copy-back and preview, the same as the transparent case.
-                If DrawOnlyGradMask = True Then Exit Sub ' Printing Mask
+                ' When only the gradient mask is wanted, this returns before texture, hatch
+                ' and preview, the same as the transparent case.
+                If DrawOnlyGradMask = True Then ' Printing Mask
+                    If DrawOnPrevMask = True Then CopyReducedMaskBack(l_Bitmap, l_StyleImageMaskReduced, New Rectangle(x1, y1, W1, H1), New Rectangle(SrcX, SrcY, DestW, DestH), FastPreviewMode)
+                    Exit Sub
+                End If
 
             Case PosStyleType.PosStyleType_Custom_Pattern  ' TEXTURE PATTERN
 
@@ -567,6 +571,7 @@ Partial Public Class Cls2010Styles
             End If
 
             GrPBmpRs.DrawImage(l_StyleImageMaskReduced, dst_rt, src_rt, GraphicsUnit.Pixel)
+            GrPBmpRs.Dispose()
 
         End If
 
@@ -595,10 +600,25 @@ Partial Public Class Cls2010Styles
             l_StylePrevImageMask = New Bitmap(PrevImageW, PrevImageH, PixelFormat.Format24bppRgb)
             Dim GrPBmpRs As Graphics = Graphics.FromImage(l_StylePrevImageMask)
             ' The area x1, y1, InW, InH of the target is scaled to PrevImageW x PrevImageH.
+            If DrawOnPrevMask = True Then
+                x1 = SrcX
+                y1 = SrcY
+                InW = InW * m_CurrScale
+                InH = InH * m_CurrScale
+            End If
             GrPBmpRs.DrawImage(l_Bitmap, New Rectangle(0, 0, l_StylePrevImageMask.Width, l_StylePrevImageMask.Height), New Rectangle(x1, y1, InW, InH), GraphicsUnit.Pixel)
+            GrPBmpRs.Dispose()
 
         End If
 
+    End Sub
+
+    Private Sub CopyReducedMaskBack(l_Target As Bitmap, l_Reduced As Bitmap, SrcRect As Rectangle, DestRect As Rectangle, FastPreviewMode As Boolean)
+        Using GrPBmpRs As Graphics = Graphics.FromImage(l_Target)
+            If FastPreviewMode = True Then GrPBmpRs.InterpolationMode = InterpolationMode.NearestNeighbor Else GrPBmpRs.InterpolationMode = InterpolationMode.Bilinear
+            GrPBmpRs.DrawImage(l_Reduced, DestRect, SrcRect, GraphicsUnit.Pixel)
+        End Using
+        l_Reduced.Dispose()
     End Sub
 
 
