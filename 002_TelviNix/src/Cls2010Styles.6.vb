@@ -74,7 +74,7 @@ Partial Public Class Cls2010Styles
         d = d & CStr(Grad_InvertColorOrder) & InfoSplitterTag(-1)
         d = d & MdlPaths.ConvPath(HQGdiP_ShapePath_Str) & InfoSplitterTag(-1)
         d = d & MdlPaths.ConvPath(HQGdiP_GradShapePath_Str) & InfoSplitterTag(-1)
-        d = d & MdlPaths.ConvPath(HQGdiP_GradRadialPath_Str) & CStr(l_GradScaleRatioX) & InfoSplitterTag(-1)
+        d = d & MdlPaths.ConvPath(HQGdiP_GradRadialPath_Str) & InfoSplitterTag(-1)
         d = d & CStr(l_GradScaleRatioX) & InfoSplitterTag(-1)
         d = d & CStr(l_GradScaleRatioY) & InfoSplitterTag(-1)
         ' These two empty fields keep the field count of the global section fixed before its end
