@@ -41,6 +41,7 @@ Partial Public Class Cls2010Styles
 
         tmpStyleData = Split(ClsStylesStringData, oVersionSplitter)
         VersionData = Split(tmpStyleData(0), InfoSplitterTag(ItemVersion))
+        If UBound(VersionData) < 1 Then Exit Function
         ' Only these tags are accepted. Any other header returns False and changes nothing.
         If VersionData(0) = "PPP_ClsStyles_Data" And (VersionData(1) = "V1.00" Or VersionData(1) = "V1.01" Or VersionData(1) = "V1.02" Or VersionData(1) = "V1.03" Or VersionData(1) = "V1.04" Or VersionData(1) = "V1.05" Or VersionData(1) = "V1.06" Or VersionData(1) = "V1.07" Or VersionData(1) = "V1.08" Or VersionData(1) = "V1.09" Or VersionData(1) = "V1.1") Then
             ' Strips the leading "V", so "V1.05" gives 1.05 and "V1.1" gives 1.1, the only
