@@ -316,8 +316,8 @@ LoadNoPrev:
     End Function
 
     Public Function SetClassDataFromBasicGradientFile(GradientFile As String, Optional SaveStylePrevImageFileName As String = "") As Boolean
-        ' With On Error Resume Next, a failing LoadGradient does not stop it, and the function
-        ' still returns True.
+        ' With On Error Resume Next, a failing LoadGradient does not stop it, so Err is checked
+        ' after it and the function then returns False.
         On Error Resume Next
 
         SetClassDataFromBasicGradientFile = False
@@ -325,7 +325,9 @@ LoadNoPrev:
         ' ResetClass already raises NewStyleLoaded, so listeners receive that event twice per
         ' load.
         ResetClass(False)
+        Err.Clear()
         PosStyle_Gradient.LoadGradient(GradientFile)
+        If Err.Number <> 0 Then Exit Function
         PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Gradient
         PosStyleType_m_GradColors = PosStyleGradColorsType.PosStyleGradColorsType_CustomColors
         PosStyleType_m_GradShape = PosStyleGradShapeMode.PosStyleGradShapeMode_GradMode_Linear
@@ -359,6 +361,7 @@ LoadNoPrev:
 
     Public Sub ScaleStyleCustomImage(Optional OutW As Integer = -1, Optional OutH As Integer = -1, Optional DraftQuality As Boolean = False)
 
+        If StyleCustomImageScaled IsNot Nothing Then StyleCustomImageScaled.Dispose()
         StyleCustomImageScaled = Nothing
         ' Returns with no scaled copy when both axis scales are 100 and neither fit mode 1000 nor
         ' 1001 is set, or whenever the wrap mode is Clamp. Callers must handle
@@ -420,6 +423,7 @@ LoadNoPrev:
             End If
 
             igf.DrawImage(StyleCustomImage, rdest, rsrc, GraphicsUnit.Pixel)
+            igf.Dispose()
 
             If StyleCustomImageScaled IsNot Nothing Then StyleCustomImageScaled.Dispose()
             StyleCustomImageScaled = Nothing
@@ -429,7 +433,9 @@ LoadNoPrev:
             StyleCustomImageScaled = New Bitmap(OutW, OutH, PixelFormat.Format24bppRgb)
             Dim g2 As Graphics = Graphics.FromImage(StyleCustomImageScaled)
 
-            g2.FillRectangle(New SolidBrush(StyleCustomImageBackColor), 0, 0, OutW, OutH)
+            Using bgBrush As New SolidBrush(StyleCustomImageBackColor)
+                g2.FillRectangle(bgBrush, 0, 0, OutW, OutH)
+            End Using
             ' Option Strict Off turns any nonzero remainder into True, so 0, 360 and 720 skip
             ' rotation. The angle is negated and applied about the output centre.
             If StyleCustomImageAngle Mod 360 Then
@@ -440,6 +446,7 @@ LoadNoPrev:
             ' Offsets are percentages of the output size, added after centring. With a 400 wide
             ' output, a 200 wide image and 10% offset, x = 100 + 40 = 140.
             g2.DrawImage(ImgBackBmp, CInt((OutW - Temp_MM2W) / 2) + (StyleCustomImage_OffsetX_Prec * OutW / 100), CInt((OutH - Temp_MM2H) / 2) + (StyleCustomImage_OffsetY_Prec * OutH / 100), CSng(CInt(Temp_MM2W)), CSng(CInt(Temp_MM2H)))
+            g2.Dispose()
             ImgBackBmp.Dispose()
             ImgBackBmp = Nothing
             ' In modes 1000 and 1001 this returns before the mask code, so
@@ -472,8 +479,10 @@ LoadNoPrev:
                 GImg2.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
             End If
             GImg2.DrawImage(StyleCustomImage, rdest2, rsrc2, GraphicsUnit.Pixel)
+            GImg2.Dispose()
 
             ' Cleared on every call, so it stays Nothing when there is no mask.
+            If StyleCustomImageMaskScaled IsNot Nothing Then StyleCustomImageMaskScaled.Dispose()
             StyleCustomImageMaskScaled = Nothing
 
             If Not StyleCustomImageMask Is Nothing Then
@@ -497,6 +506,7 @@ LoadNoPrev:
                     GImg2.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
                 End If
                 GImg2.DrawImage(StyleCustomImageMask, rdest2, rsrc2, GraphicsUnit.Pixel)
+                GImg2.Dispose()
             End If
 
         End If
