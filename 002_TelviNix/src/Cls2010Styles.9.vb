@@ -381,8 +381,12 @@ Partial Public Class Cls2010Styles
         ' empty rectangle leaves both at full size. The cropped versions replace the cache, so
         ' later calls without a refresh return the cropped size.
         If l_SelectionRect.Width > 0 And l_SelectionRect.Height > 0 Then
-            l_StylePrevImage = l_StylePrevImage.Clone(l_SelectionRect, l_StylePrevImage.PixelFormat)
-            l_StylePrevImageMask = l_StylePrevImageMask.Clone(l_SelectionRect, l_StylePrevImageMask.PixelFormat)
+            l_TempPrevImage = l_StylePrevImage
+            l_StylePrevImage = l_TempPrevImage.Clone(l_SelectionRect, l_TempPrevImage.PixelFormat)
+            l_TempPrevImage.Dispose()
+            l_TempPrevImage = l_StylePrevImageMask
+            l_StylePrevImageMask = l_TempPrevImage.Clone(l_SelectionRect, l_TempPrevImage.PixelFormat)
+            l_TempPrevImage.Dispose()
         End If
 
         ' The returned bitmap is a new 32bpp ARGB copy that can carry the mask as alpha. The
@@ -461,6 +465,9 @@ Partial Public Class Cls2010Styles
                             Call SetSrcBitmap_As_DesBitmap_AlphaChannel(pOutputBmp, l_ImageB, 0, 0, pOutputBmp.Width, pOutputBmp.Height, 0, 0, 0)
                             'also release this pic
                             If Not l_ImageB Is Nothing Then l_ImageB.Dispose() : l_ImageB = Nothing
+                            GetFileFastStylePreviewWithoutLoadStyleToClass = True
+                        Else
+                            If Not l_ImageA Is Nothing Then l_ImageA.Dispose() : l_ImageA = Nothing
                         End If
 
                     End If
