@@ -526,6 +526,7 @@ Public Class Cls2010TextOverPathVectorialObj
         ' rounds.
         Dim lDesRect As New Rectangle(xCtr - ((Math.Abs(xDes) / 2)), yCtr - ((Math.Abs(yDes) / 2)), xDes, yDes)
         lGrph.DrawImage(tBmp, lDesRect, lSrcRect, Drawing.GraphicsUnit.Pixel)
+        lGrph.Dispose()
         '---------------------------------
         If tBmp IsNot Nothing Then
             tBmp.Dispose()
@@ -730,6 +731,7 @@ Public Class Cls2010TextOverPathVectorialObj
                 'ENTER THE NEW TRANSLATED LINE TO THE LINE COLLECTION
                 lCollPaths.Add(p)
             End If
+            ltPath.Dispose()
             ltPath = Nothing
         Next
 
@@ -776,6 +778,12 @@ Public Class Cls2010TextOverPathVectorialObj
         ' contour.
         lPath.FillMode = System.Drawing.Drawing2D.FillMode.Winding
         lG.FillPath(lSBrh, lPath)
+
+        lG.Dispose()
+        lSBrh.Dispose()
+        lPath.Dispose()
+        lPathIterator.Dispose()
+        tPath.Dispose()
 
 
     End Sub
@@ -1083,7 +1091,7 @@ Public Class Cls2010TextOverPathVectorialObj
     End Property
 
     ''' <summary>
-    ''' Ids from 2000 reuse the name of the id 1000 lower with "3D " in front, e.g.
+    ''' Ids from 2000 reuse the name of the matching flat id with "3D " in front, e.g.
     ''' CustomPath_Heart_3D (2005) gives "3D Heart". Ids without a case return Nothing.
     ''' </summary>
     Public Function GetPathFriendlyNameForView(PathID As TextOverPath_PathType) As String
@@ -1170,7 +1178,22 @@ Public Class Cls2010TextOverPathVectorialObj
                     GetPathFriendlyNameForView = "Horse (2)"
             End Select
         Else
-            GetPathFriendlyNameForView = "3D " & GetPathFriendlyNameForView(PathID - 1000)
+            Select Case PathID
+                Case TextOverPath_PathType.CustomPath_Dog1_3D
+                    GetPathFriendlyNameForView = "3D Dog"
+                Case TextOverPath_PathType.CustomPath_Cat1_3D
+                    GetPathFriendlyNameForView = "3D Cat"
+                Case TextOverPath_PathType.CustomPath_Tarnegol1_3D
+                    GetPathFriendlyNameForView = "3D Tarnegol"
+                Case TextOverPath_PathType.CustomPath_Dog2_3D To TextOverPath_PathType.CustomPath_Dog5_3D
+                    GetPathFriendlyNameForView = "3D " & GetPathFriendlyNameForView(PathID - 1002)
+                Case TextOverPath_PathType.CustomPath_Dog6_3D
+                    GetPathFriendlyNameForView = "3D Dog (5)"
+                Case Is > TextOverPath_PathType.CustomPath_Dog6_3D
+                    GetPathFriendlyNameForView = "3D " & GetPathFriendlyNameForView(PathID - 1003)
+                Case Else
+                    GetPathFriendlyNameForView = "3D " & GetPathFriendlyNameForView(PathID - 1000)
+            End Select
         End If
     End Function
 
