@@ -222,7 +222,7 @@ Partial Public Class Cls2010VObjEffects
                 End If
             End If
 
-            If TransformMatrix_Enable And lPic.Width = TransformMatrix_He Or lPic.Height = TransformMatrix_He Then
+            If TransformMatrix_Enable AndAlso lPic.Width = TransformMatrix_Wi AndAlso lPic.Height = TransformMatrix_He Then
 
                 Dim ptrTr As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
                 Dim ptrTy As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
@@ -266,7 +266,9 @@ Partial Public Class Cls2010VObjEffects
 
                     TranFunctionV.PosAlphaMaskBlt24(lPic, lPic, nBGActiveLayerOver, CalcTrMskBMP, 0, 0, nBGActiveLayerOver.Width, nBGActiveLayerOver.Height, 0, 0, 0, 0, 0, 0, 0)
 
+                    CalcTrMskBMP.Dispose()
                     CalcTrMskBMP = Nothing
+                    nBGActiveLayerOver.Dispose()
                     nBGActiveLayerOver = Nothing
 
                 End If
