@@ -217,7 +217,7 @@ Partial Public Class Cls2010VObjEffects
             RStr = RStr & EffInfo.Value & ","
         Next
 
-        RStr = Mid(RStr, 1, Len(RStr) - 1)
+        If Len(RStr) > 0 Then RStr = Mid(RStr, 1, Len(RStr) - 1)
         GetEffectsRenderSqeunceString = RStr
     End Function
 #End Region
