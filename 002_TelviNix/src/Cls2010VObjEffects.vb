@@ -316,6 +316,7 @@ Partial Public Class Cls2010VObjEffects ' Effects Declaraions
                 Paint_StyleHolder = Nothing
             End If
             If DeepD3_Depth3DColorsGrd IsNot Nothing Then
+                DeepD3_Depth3DColorsGrd.Dispose()
                 DeepD3_Depth3DColorsGrd = Nothing
             End If
             If TransforomObjectBGStyle IsNot Nothing Then
