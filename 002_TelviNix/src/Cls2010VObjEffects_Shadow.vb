@@ -185,7 +185,7 @@ Partial Public Class Cls2010VObjEffects
                             ' rebuilt whenever the picture size changes.
                             If (lPic.Width <> TransformMatrix_Wi Or lPic.Height <> TransformMatrix_He) Then GenerateTransformationMatrix(lPic.Width, lPic.Height)
                         End If
-                        If TransformMatrix_Enable = True And lPic.Width = TransformMatrix_He Or lPic.Height = TransformMatrix_He Then
+                        If TransformMatrix_Enable = True And lPic.Width = TransformMatrix_Wi And lPic.Height = TransformMatrix_He Then
                             Dim efX As IntPtr
                             efX = Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
                             Dim efy As IntPtr
