@@ -579,8 +579,6 @@ Partial Public Class Cls2010VectorialObject
         Set(value As Cls2010TextOverPathVectorialObj.TextOverPath_PathType)
             l_TextOverPath_Path = value
 
-            l_AutoPathLenFixedSpace = CInt(value)
-
             If Not vTextOverPath Is Nothing Then vTextOverPath.pathType = l_TextOverPath_Path
 
         End Set
