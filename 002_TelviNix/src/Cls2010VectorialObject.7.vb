@@ -333,6 +333,7 @@ ErrorHandler:
         StrPrevFileStr = GetVObjDataToString(SaveBitmapBuffersDataForFastLoad, IncludePreviewSmallBitmapsBufferData, True, VObjBitmapBuffersCompresstionFormat, True, CompressForTemplate)
 
         'ABRIR EL ARCHIVO Y ESCRIBIR SU CONTENIDO
+        If System.IO.File.Exists(VObjFileName) Then System.IO.File.Delete(VObjFileName)
         FileOpen(1, VObjFileName, OpenMode.Binary) : FilePut(1, StrPrevFileStr) : FileClose(1)
 
         ' This line is reached only after the write succeeds, so the function returns True
