@@ -560,7 +560,7 @@ Partial Public Class Cls2010VectorialObject
         TempStr3 = TempStr1 & "\Images"
         ' Collapses the doubled separator produced when the page directory already ends with a
         ' backslash.
-        TempStr3 = Replace(TempStr3, "\\", "\")
+        TempStr3 = If(Left(TempStr1, 2) = "\\", "\", "") & Replace(TempStr3, "\\", "\")
         If Dir(TempStr3, FileAttribute.Directory) = "" Then
             MkDir(TempStr3)
         End If
@@ -641,6 +641,7 @@ Partial Public Class Cls2010VectorialObject
                     l_javaImgPicStr = l_javaImgPicStr & "Pic_MouseDown_" & TempStr4 & ".src=" & Chr(34) & GetRelativePath(TempHTML_MouseDownAbsPath, TempStr1, True) & Chr(34) & vbCrLf
                     STempHtmlScript = STempHtmlScript & " onmousedown=" & Chr(34) & "javascript:document['" & TempStr4 & "'].src=Pic_MouseDown_" & TempStr4 & ".src" & Chr(34) & " "
                 End If
+                Temp1VObj.Dispose()
                 Temp1VObj = Nothing
                 IsMouseDown = True
             End If
@@ -651,6 +652,7 @@ Partial Public Class Cls2010VectorialObject
                     l_javaImgPicStr = l_javaImgPicStr & "Pic_MouseOver_" & TempStr4 & ".src=" & Chr(34) & GetRelativePath(TempHTML_MouseOverAbsPath, TempStr1, True) & Chr(34) & vbCrLf
                     STempHtmlScript = STempHtmlScript & " onmouseover=" & Chr(34) & "javascript:document['" & TempStr4 & "'].src=Pic_MouseOver_" & TempStr4 & ".src" & Chr(34) & " "
                 End If
+                Temp2VObj.Dispose()
                 Temp2VObj = Nothing
                 IsMouseOver = True
             End If
@@ -662,7 +664,7 @@ Partial Public Class Cls2010VectorialObject
             End If
 
             If IsMouseDown = True And Me.HTML_Attr_LinkToURL = "" Then
-                STempHtmlScript = STempHtmlScript & " onmouseup=" & Chr(34) & "javascript:document['" & TempStr4 & "'].src=Pic_MouseOver_" & TempStr4 & ".src" & Chr(34) & " "
+                STempHtmlScript = STempHtmlScript & " onmouseup=" & Chr(34) & "javascript:document['" & TempStr4 & "'].src=" & If(IsMouseOver, "Pic_MouseOver_", "Pic_") & TempStr4 & ".src" & Chr(34) & " "
             End If
 
             ' When a link is set, the script handlers are placed on the <A> element; without a
@@ -695,7 +697,12 @@ Partial Public Class Cls2010VectorialObject
                 StrHTMLMainHeadScript = StrHTMLMainHeadScript & "// Preload " & Me.ObjectName & "(" & ObjectKEY & ") Images" & vbCrLf & l_javaImgPicStr & vbCrLf
             End If
 
+            ExportVObjToHTML = True
+
         End If
+
+        If Not Temp1VObj Is Nothing Then Temp1VObj.Dispose()
+        If Not Temp2VObj Is Nothing Then Temp2VObj.Dispose()
 
     End Function
 
