@@ -237,8 +237,6 @@ Partial Public Class Cls2010VectorialObject : Implements IDisposable
         l_AutoStyleRightColor = Color.FromArgb(255, 0, 0, 255)
         Visible = True
         BlendMode = VObj_BlendMode.VObj_Blend_Normal
-        PicBfr = Nothing
-        MskBfr = Nothing
         If PicBfr Is Nothing = False Then
             PicBfr.Dispose()
             PicBfr = Nothing
