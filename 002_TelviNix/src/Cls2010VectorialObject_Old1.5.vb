@@ -15,10 +15,14 @@ Partial Public Class Cls2010VectorialObject_Old1
 
         Dim VObjectsBuffer As String = GetVObjDataToString(SaveBitmapBuffersDataForFastLoad, IncludePreviewSmallBitmapsBufferData, True, VObjBitmapBuffersCompresstionFormat)
 
+        If System.IO.File.Exists(VObjFileName) Then System.IO.File.Delete(VObjFileName)
         FileOpen(1, VObjFileName, OpenMode.Binary)
-        ' Binary mode writes the string's characters with no length prefix.
-        FilePut(1, VObjectsBuffer)
-        FileClose(1)
+        Try
+            ' Binary mode writes the string's characters with no length prefix.
+            FilePut(1, VObjectsBuffer)
+        Finally
+            FileClose(1)
+        End Try
 
         SaveVObjToFile = True
 
