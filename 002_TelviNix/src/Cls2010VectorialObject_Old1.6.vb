@@ -60,7 +60,7 @@ Partial Public Class Cls2010VectorialObject_Old1
         l_LastLoadedFile_Had_VObjBimapsBuffersInfo = False
         ' The fast path reads the preview items at fixed positions 45, 46, 51, 52, 79 and 80. It
         ' accepts them only when all six item names match. Otherwise the name scan below is used.
-        If UBound(ArrTmp) >= 52 Then 'Quan hi havia arreglo 
+        If UBound(ArrTmp) >= 80 Then 'Quan hi havia arreglo 
 
             Dim ArrPreviewBitmapPicBuffer
             Dim ArrPreviewBitmapMaskBuffer
