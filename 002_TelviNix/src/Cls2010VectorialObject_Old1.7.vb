@@ -251,7 +251,7 @@ Partial Public Class Cls2010VectorialObject_Old1
 
         ' Collapses the doubled separator that appears when the page directory already ends in a
         ' backslash.
-        tmpPngDir = Replace(tmpPngDir, "\\", "\")
+        tmpPngDir = Left(tmpPngDir, 1) & Replace(Mid(tmpPngDir, 2), "\\", "\")
         ' MkDir creates one level only, so Images must exist before the per-page subfolder below.
         If Dir(tmpPngDir, FileAttribute.Directory) = "" Then MkDir(tmpPngDir)
         tmpPngDir = tmpPngDir & "\" & tmpFileName
@@ -350,7 +350,7 @@ Partial Public Class Cls2010VectorialObject_Old1
             If HasMouseOver Then tmpScriptStr = tmpScriptStr & " onmouseout=""javascript:document['" & tmpObjKey & "'].src=Pic_" & tmpObjKey & ".src"" "
 
             If HasMouseDown And Me.HTML_Attr_LinkToURL = "" Then
-                tmpScriptStr = tmpScriptStr & " onmouseup=""javascript:document['" & tmpObjKey & "'].src=Pic_MouseOver_" & tmpObjKey & ".src"" "
+                tmpScriptStr = tmpScriptStr & " onmouseup=""javascript:document['" & tmpObjKey & "'].src=" & If(HasMouseOver, "Pic_MouseOver_", "Pic_") & tmpObjKey & ".src"" "
             End If
 
             ' With a link the handlers sit on the <A> tag; without one they go on the IMG at the
@@ -379,6 +379,7 @@ Partial Public Class Cls2010VectorialObject_Old1
             ' Appends rather than replaces, so one head script can collect preload lines from
             ' every exported object.
             If tmpTagJavaScriptStr <> "" Then StrHTMLMainHeadScript = StrHTMLMainHeadScript & "// Preload " & Me.ObjectName & "(" & Me.ObjectKEY & ") Images" & vbCrLf & tmpTagJavaScriptStr & vbCrLf
+            ExportVObjToHTML = True
 
         End If
     End Function
