@@ -492,13 +492,15 @@ Partial Public Class Cls2010VectorialObject_Old1
                 PicBfr = New Bitmap(lPic.Width, lPic.Height, Imaging.PixelFormat.Format24bppRgb)
                 Dim tmpPicBfrGraph As Graphics = Graphics.FromImage(PicBfr)
                 tmpPicBfrGraph.DrawImage(lPic, 0, 0, PicBfr.Width, PicBfr.Height)
+                tmpPicBfrGraph.Dispose()
 
                 'AjoÃ­Â»Ã†es para melhorar aprovetamento de RAM
                 If Me.BufferMemory = vObjBufferMemoryConsts.Memory_Disk Then PushPicBfrToDisk()
 
-                MskBfr = New Bitmap(lMsk.Width, lPic.Height, Imaging.PixelFormat.Format24bppRgb)
+                MskBfr = New Bitmap(lMsk.Width, lMsk.Height, Imaging.PixelFormat.Format24bppRgb)
                 Dim tmpMskBfrGraph As Graphics = Graphics.FromImage(MskBfr)
                 tmpMskBfrGraph.DrawImage(lMsk, 0, 0, MskBfr.Width, MskBfr.Height)
+                tmpMskBfrGraph.Dispose()
 
                 If Me.BufferMemory = vObjBufferMemoryConsts.Memory_Disk Then PushMskBfrToDisk()
                 If Me.BufferMemory = vObjBufferMemoryConsts.Memory_Disk Then
