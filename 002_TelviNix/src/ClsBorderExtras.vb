@@ -56,7 +56,7 @@ Public Class ClsBorderExtras
             End If
             ' Storing the ratio instead of the absolute value is what lets the border scale with
             ' the parent.
-            Cliping_BorderLeftPre = (value / ParentObjWi) * 100
+            If ParentObjWi <> 0 Then Cliping_BorderLeftPre = (value / ParentObjWi) * 100
         End Set
     End Property
 
@@ -89,7 +89,7 @@ Public Class ClsBorderExtras
                 If value > 0 Then value = 0
                 If value < (0.49 * ParentObjWi) Then value = 0.49 * ParentObjWi
             End If
-            Cliping_BorderRightPre = (value / ParentObjWi) * 100
+            If ParentObjWi <> 0 Then Cliping_BorderRightPre = (value / ParentObjWi) * 100
         End Set
     End Property
 
@@ -122,7 +122,7 @@ Public Class ClsBorderExtras
                 If value > 0 Then value = 0
                 If value < (0.49 * ParentObjHe) Then value = 0.49 * ParentObjHe
             End If
-            Cliping_BorderBottomPre = (value / ParentObjHe) * 100
+            If ParentObjHe <> 0 Then Cliping_BorderBottomPre = (value / ParentObjHe) * 100
         End Set
     End Property
     Public ReadOnly Property Cliping_BorderTopABS_WithFlip As Double
@@ -148,7 +148,7 @@ Public Class ClsBorderExtras
                 If value > 0 Then value = 0
                 If value < (0.49 * ParentObjHe) Then value = 0.49 * ParentObjHe
             End If
-            Cliping_BorderTopPre = (value / ParentObjHe) * 100
+            If ParentObjHe <> 0 Then Cliping_BorderTopPre = (value / ParentObjHe) * 100
         End Set
     End Property
 
