@@ -91,7 +91,7 @@ LoadAsVB6Filter_ByDefault:
                 FileClose(1)
                 l_FilterWasInitOK = True
             Catch ex As Exception
-
+                FileClose(1)
             End Try
         End If
     End Sub
