@@ -16,15 +16,17 @@ Public Class ClsCropRatioField
 
     Public Function GetFieldName(Optional l_UnitsName As EnumUnitsName = EnumUnitsName.Inches) As String
         Dim GCF_Val As Integer
-        ' CInt rounds half to even before GCF, so 8.5 counts as 8.
-        GCF_Val = GCF(CInt(CropRatio_Wi), CInt(CropRatio_He))
+        ' Sides are taken in hundredths before GCF, so 8.5 counts as 850.
+        Dim Wi_Hundredths As Integer = CInt(Math.Round(CropRatio_Wi * 100))
+        Dim He_Hundredths As Integer = CInt(Math.Round(CropRatio_He * 100))
+        GCF_Val = GCF(Wi_Hundredths, He_Hundredths)
         Dim ClsGeometricUnitsObj As ClsGeometricUnits
         ClsGeometricUnitsObj = New ClsGeometricUnits
         ' The unit label comes from the parameter, not from CropRatio_Units.
         ClsGeometricUnitsObj.Units = l_UnitsName
-        ' If GCF_Val is 2, then 8 x 10 in inches gives "(8 x 10) In, 4:5 Ratio".
+        ' If GCF_Val is 200, then 8 x 10 in inches gives "(8 x 10) In, 4:5 Ratio".
         GetFieldName = "(" & Math.Round(CropRatio_Wi, 2) & " x " & Math.Round(CropRatio_He, 2) &
-        IIf(AdditionalInfo = "", "", " | " & AdditionalInfo) & ") " & ClsGeometricUnitsObj.UnitsName & ", " & Math.Round(CropRatio_Wi / GCF_Val) & ":" & Math.Round(CropRatio_He / GCF_Val) & " Ratio"
+        IIf(AdditionalInfo = "", "", " | " & AdditionalInfo) & ") " & ClsGeometricUnitsObj.UnitsName & ", " & (Wi_Hundredths \ GCF_Val) & ":" & (He_Hundredths \ GCF_Val) & " Ratio"
     End Function
 
 
