@@ -137,7 +137,7 @@ Public Class ClsFloodFillActionCommand
         MagicWand_Properties.WandCloseHolesTreshHold = PPPInfoDic.Item("MagicWand_Properties.WandCloseHolesTreshHold").FieldValue
         MagicWand_Properties.WandSelectionMode = PPPInfoDic.Item("MagicWand_Properties.WandSelectionMode").FieldValue
         MagicWand_Properties.WandSelectContourOnly = PPPInfoDic.Item("MagicWand_Properties.WandSelectContourOnly").FieldValue
-        MagicWand_Properties.FillOpacity = PPPInfoDic.Item("MagicWand_Properties.FillOpacity").FieldValue
+        MagicWand_Properties.FillOpacity = PPPInfoDic.Item("MagicWand_Properties.FillOpacity ").FieldValue
         MagicWand_Properties.FillDensity = PPPInfoDic.Item("MagicWand_Properties.FillDensity").FieldValue
         MagicWand_Properties.FillBlendMode = PPPInfoDic.Item("MagicWand_Properties.FillBlendMode").FieldValue
         MagicWand_Properties.FillAsContinuesPattren = PPPInfoDic.Item("MagicWand_Properties.FillAsContinuesPattren").FieldValue
