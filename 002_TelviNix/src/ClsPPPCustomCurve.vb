@@ -156,7 +156,7 @@ Public Class ClsPPPCustomCurve
         Dim cPID As Integer
         Dim tStr2 As String = ""
         For cPID = 0 To UBound(GraphPoints)
-            tStr2 = tStr2 & GraphPoints(cPID).X & "," & GraphPoints(cPID).Y & "~"
+            tStr2 = tStr2 & GraphPoints(cPID).X.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & GraphPoints(cPID).Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & "~"
         Next
         ' Drops the trailing "~" after the last pair.
         tStr2 = Mid(tStr2, 1, Len(tStr2) - 1)
@@ -209,8 +209,8 @@ Public Class ClsPPPCustomCurve
         Dim vct2 As String()
         For LdID = 0 To UBound(GraphPoints)
             vct2 = Split(vct(LdID), ",")
-            GraphPoints(LdID).X = CType(vct2(0), Single)
-            GraphPoints(LdID).Y = CType(vct2(1), Single)
+            GraphPoints(LdID).X = Single.Parse(vct2(0), System.Globalization.CultureInfo.InvariantCulture)
+            GraphPoints(LdID).Y = Single.Parse(vct2(1), System.Globalization.CultureInfo.InvariantCulture)
         Next
 
         Me.CurveVectorialPath.CreatePath_AsCurve(GraphPoints, CurveTens, False, TranslateToPathCoords_FixedHeight_Mode.Mode_Normal)
@@ -403,12 +403,13 @@ ErrLn:
     Public Function GetFunctionY_value_FromX(xValue As Double) As Double
         ' Flatten runs on a clone so the stored path keeps its curve segments. The 0.05 flatness
         ' turns the curve into short straight segments for linear interpolation.
-        Dim GP As New Drawing2D.GraphicsPath
+        Dim GP As Drawing2D.GraphicsPath
         GP = CurveVectorialPath.ClsPath.Clone
         GP.Flatten(Nothing, 0.05F)
 
         Dim TmPnts() As PointF = GP.PathPoints
 
+        GP.Dispose()
         Dim ix As Integer
         Dim X1, X2, Y1, sAdd, Y_end As Double
         ' Returns 0 when xValue lies outside every segment, since Y_end is never set. The value is
@@ -431,10 +432,11 @@ ErrLn:
 
         Dim GrayRect(255) As Byte
 
-        Dim GP As New Drawing2D.GraphicsPath
+        Dim GP As Drawing2D.GraphicsPath
         GP = CurveVectorialPath.ClsPath.Clone
         GP.Flatten(Nothing, 0.05F)
         Dim TmPnts() As PointF = GP.PathPoints
+        GP.Dispose()
 
         Dim ix, ib As Integer
         Dim X1, X2, Y1, sAdd, Y_end, sX, sY As Double
@@ -454,8 +456,8 @@ ErrLn:
 
 
                 If ix >= X1 And ix <= X2 Then
-                    Y1 = TmPnts(ib - 1).Y * sY
-                    sAdd = (TmPnts(ib).Y * sY - Y1) / (X2 - X1)
+                    Y1 = (TmPnts(ib - 1).Y - Me.Y_AxisMin) * sY
+                    sAdd = ((TmPnts(ib).Y - Me.Y_AxisMin) * sY - Y1) / (X2 - X1)
                     Y_end = Y1 + sAdd * (ix - X1)
                     ' Clamping keeps the value in the Byte range. CType to Byte rounds to the
                     ' nearest integer and throws above 255.
@@ -474,9 +476,14 @@ ErrLn:
         Next
 
         Dim bFn As New BelviVex.ClassBitmapFunctions1()
-        Dim hl As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(GrayRect, 0)
-        ' The table goes to the bitmap routine as the address of its first element. The routine
-        ' maps the input channel to the output channel on both bitmap and mask.
-        bFn.ApplayCurvesLut(l_SrcBmp, l_SrcMsk, hl, InputChannel, OutputChannel)
+        Dim gh As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(GrayRect, Runtime.InteropServices.GCHandleType.Pinned)
+        Try
+            Dim hl As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(GrayRect, 0)
+            ' The table goes to the bitmap routine as the address of its first element. The routine
+            ' maps the input channel to the output channel on both bitmap and mask.
+            bFn.ApplayCurvesLut(l_SrcBmp, l_SrcMsk, hl, InputChannel, OutputChannel)
+        Finally
+            gh.Free()
+        End Try
     End Function
 End Class
