@@ -222,7 +222,7 @@ L0:
     Public Overloads Sub RenderObjectToInnerBuffers(Optional ByVal RenderMode As VObj_RenderState = VObj_RenderState.VObj_RenderNormal,
                                         Optional ByVal RenderEffectsChain As Boolean = True, Optional ByRef l_RelatedRTFeditor As RichTextBox = Nothing,
                                         Optional ByVal ShowTextCaret As Boolean = False, Optional ByVal FastPreviewMode As Boolean = False)
-        RenderObjectTobitmap(Me.hDib_PicBfr, Me.hDIB_PicMsk, RenderMode, RenderEffectsChain, l_RelatedRTFeditor, ShowTextCaret, FastPreviewMode)
+        RenderObjectTobitmap(Me.hDib_PicBfr, Me.hDIB_PicMsk, RenderMode, RenderEffectsChain, l_RelatedRTFeditor, ShowTextCaret, FastPreviewMode, False)
 
         Me.RenderExtraBrushStuff(Me.hDIB_PicMsk)
 
@@ -272,7 +272,9 @@ L0:
                     l_BFH.ApplyTmpAnuRlOpacity(l_Dib5, 128)
                     MdlBitmapMemoryBltFunctions.BitBltBlueChHighValueFast(l_Dib5, l_BrushMsk)
             End Select
-            System.Drawing.Graphics.FromImage(l_BrushMsk).DrawImage(l_Dib5, 0, 0)
+            Using l_MskGraphic As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(l_BrushMsk)
+                l_MskGraphic.DrawImage(l_Dib5, 0, 0)
+            End Using
             l_Dib5.Dispose()
             l_Dib5 = Nothing
         End If
@@ -447,6 +449,7 @@ L0:
 
                 ' Centres the unrotated tip on the larger canvas before the rotation applies.
                 l_graphic.DrawImage(l_BrushPic, CInt(l_RotationXSCale / 2 - l_BrushPic.Width / 2), CInt(l_RotationYSCale / 2 - l_BrushPic.Height / 2))
+                l_graphic.Dispose()
 
                 ' The caller's bitmap is disposed and swapped for the rotated canvas.
                 If l_BrushPic Is Nothing = False Then l_BrushPic.Dispose() : l_BrushPic = Nothing
@@ -470,6 +473,7 @@ L0:
                 l_graphic.TranslateTransform(-(l_RotationXSCale / 2), -(l_RotationYSCale / 2))
 
                 l_graphic.DrawImage(l_BrushMsk, CInt(l_RotationXSCale / 2 - l_BrushMsk.Width / 2), CInt(l_RotationYSCale / 2 - l_BrushMsk.Height / 2))
+                l_graphic.Dispose()
 
                 If l_BrushMsk Is Nothing = False Then l_BrushMsk.Dispose() : l_BrushMsk = Nothing
                 l_BrushMsk = l_RotatedwhTmpVretexObject
@@ -491,6 +495,7 @@ L0:
             Dim l_graphic As Graphics
             l_graphic = Graphics.FromImage(l_Bufr)
             l_graphic.DrawImage(l_BrushMsk, CInt(l_Bufr.Width / 2 - l_BrushMsk.Width / 2), CInt(l_Bufr.Height / 2 - l_BrushMsk.Height / 2))
+            l_graphic.Dispose()
             MdlBitmapFunctions.BlurNormalFast(l_Bufr, lFeath - 100, Nothing, MdlBitmapFunctions.ChannelMask.All_Channels)
 
             If l_BrushMsk Is Nothing = False Then l_BrushMsk.Dispose() : l_BrushMsk = Nothing
@@ -560,6 +565,7 @@ L0:
 
     Public Sub CreateTextureBrush(ByVal OffsetX As Integer, ByVal OffsetY As Integer)
         Dim pnx, pny As Single
+        If l_GdiPTextureBrush Is Nothing = False Then l_GdiPTextureBrush.Dispose()
         l_GdiPTextureBrush = Nothing
         If CanvasTexture.lImage Is Nothing = False Then
             'Apply alpha/depth eddects
@@ -631,6 +637,7 @@ L0:
     End Sub
 
     Public Sub CreatePattenrBrush(ByVal OffsetX As Integer, ByVal OffsetY As Integer)
+        If l_GdiPpattenrBrush IsNot Nothing Then l_GdiPpattenrBrush.Dispose()
         l_GdiPpattenrBrush = Nothing
         ' Needs both rendered buffers, or no pattern brush is made.
         If Me.hDib_PicBfr Is Nothing = False And Me.hDIB_PicMsk Is Nothing = False Then
@@ -714,12 +721,16 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Always rebuilds from PosStyle_Pattern settings, whichever branch of CreatePattenrBrush made
-    ''' the brush.
+    ''' Rebuilds from PosStyle_Pattern settings when a fill style with a pattern image is set;
+    ''' otherwise the brush is created again with the new offsets.
     ''' </summary>
     Public Sub TranslatePatternBrush(ByVal OffsetX As Integer, ByVal OffsetY As Integer)
         Dim pnx As Single, pny As Single
         If l_GdiPpattenrBrush Is Nothing = False Then
+            If Me.FillStyle Is Nothing OrElse Me.FillStyle.PosStyle_Pattern.lImage Is Nothing Then
+                CreatePattenrBrush(OffsetX, OffsetY)
+                Exit Sub
+            End If
             l_GdiPpattenrBrush.ResetTransform()
             'Organize scale and flip vertors
             Dim sX, sY As Single
