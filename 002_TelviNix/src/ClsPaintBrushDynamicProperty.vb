@@ -259,6 +259,7 @@ Public Class ClsPaintBrushDynamicPropertiesSet
         CType(DynmicPropsClc.Item("DynamicOpacity"), ClsPaintBrushDynamicProperty).SetClassDataFromString(l_PropDic.Item("DynamicOpacity").FieldValue)
         CType(DynmicPropsClc.Item("DynamicFeather"), ClsPaintBrushDynamicProperty).SetClassDataFromString(l_PropDic.Item("DynamicFeather").FieldValue)
         CType(DynmicPropsClc.Item("DynamicDensity"), ClsPaintBrushDynamicProperty).SetClassDataFromString(l_PropDic.Item("DynamicDensity").FieldValue)
+        SetClassDataFromString = True
         Exit Function
 UnSucssesulLoad:
         Select Case Err.Number
