@@ -146,9 +146,12 @@ Public Class ClsPosNumTBox
         Dim l_NewValue As Single = CheckAndFixValue(Me.Text, True)
 
         If CStr(l_NewValue) <> Me.Text Then
+            Dim l_ValueChanged As Boolean = (l_NewValue <> l_LastValidValue)
             l_LastValidValue = l_NewValue
             Me.Text = CStr(l_NewValue)
-            RaiseEvent NewValueSelected(l_LastValidValue)
+            If l_ValueChanged Then
+                RaiseEvent NewValueSelected(l_LastValidValue)
+            End If
         End If
 
     End Sub
