@@ -302,12 +302,15 @@ Public Class ClsResourcesBuffer
         End If
 
         If l_ResourceKeyDataTypeStr = "Cls2010PatternTexture" Then
+            l_Resource_Object = New Cls2010PatternTexture
             CType(l_Resource_Object, Cls2010PatternTexture).SetClassDataFromString(l_ResourceKeyDataStr)
         End If
 
 
         If l_ResourceKeyDataTypeStr = "Bitmap" Then
-            SetImageFromString(CType(l_Resource_Object, Bitmap), l_ResourceKeyDataStr, -1, -1)
+            Dim l_LoadedBitmap As Bitmap = Nothing
+            SetImageFromString(l_LoadedBitmap, l_ResourceKeyDataStr, -1, -1)
+            l_Resource_Object = l_LoadedBitmap
         End If
 
 
