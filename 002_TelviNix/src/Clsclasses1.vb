@@ -132,20 +132,23 @@ Public Class ClsHistoryItem
     Public AutoRunNextUndoRedoAction As Boolean = False
     Private Shared l_HistoryItemsInstanceCounter As Long = 0
     Private WithEvents l_Worker As New System.ComponentModel.BackgroundWorker
+    Private Shared ReadOnly l_FileLock As New Object
 
 
     ' IDisposable
     Protected Overridable Sub Dispose(ByVal disposing As Boolean)
-        If Not Me.disposedValue Then
-            Me.HistoryScriptData = ""
-            ' Deletes the script buffer written by the worker, so the file lives only as long as
-            ' this item.
-            If FileIO.FileSystem.FileExists(l_FileBufferPath) Then
-                FileIO.FileSystem.DeleteFile(l_FileBufferPath)
-            End If
+        SyncLock l_FileLock
+            If Not Me.disposedValue Then
+                Me.HistoryScriptData = ""
+                ' Deletes the script buffer written by the worker, so the file lives only as long as
+                ' this item.
+                If FileIO.FileSystem.FileExists(l_FileBufferPath) Then
+                    FileIO.FileSystem.DeleteFile(l_FileBufferPath)
+                End If
 
-        End If
-        Me.disposedValue = True
+            End If
+            Me.disposedValue = True
+        End SyncLock
     End Sub
 
 #Region " IDisposable Support "
@@ -241,10 +244,14 @@ Public Class ClsHistoryItem
         If FileIO.FileSystem.DirectoryExists(AppHistoryPath) = False Then
             FileIO.FileSystem.CreateDirectory(AppHistoryPath)
         End If
-        FileSystem.FileOpen(1, l_FileBufferPath, OpenMode.Binary)
-        FileSystem.FilePut(1, HistoryScriptData)
-        FileSystem.FileClose(1)
-        HistoryScriptData = "Script_Bufferd"
+        SyncLock l_FileLock
+            If Not Me.disposedValue Then
+                FileSystem.FileOpen(1, l_FileBufferPath, OpenMode.Binary)
+                FileSystem.FilePut(1, HistoryScriptData)
+                FileSystem.FileClose(1)
+                HistoryScriptData = "Script_Bufferd"
+            End If
+        End SyncLock
     End Sub
 
 
