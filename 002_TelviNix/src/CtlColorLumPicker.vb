@@ -54,6 +54,8 @@ Public Class CtlColorLumPicker
         Dim g As Graphics
         g = Graphics.FromImage(PicLum1.Image)
         g.FillRectangle(m_LinearGradientBrush, 0, 0, PicLum1.Image.Width, PicLum1.Image.Height)
+        g.Dispose()
+        m_LinearGradientBrush.Dispose()
     End Sub
 
     Public Property BaseColor() As Drawing.Color
