@@ -199,7 +199,9 @@ Public Class CtlColorPicker
                 Byero.DrawTransparentBG_Bmp(0, 0, bBitmap.Width, bBitmap.Height, 1, 10, 10, Nothing, Nothing, 0, 0)
                 ClsBmp(bBitmap, value)
 
+                Dim OldImage As Image = PicSelectedColor.Image
                 PicSelectedColor.Image = bBitmap
+                If OldImage IsNot Nothing Then OldImage.Dispose()
                 PicSelectedColor.BackColor = value
 
                 bBitmap = Nothing
