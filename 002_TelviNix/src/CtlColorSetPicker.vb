@@ -30,11 +30,15 @@ Public Class CtlColorSetPicker
             l_HookedGrad.GradPrevImageHe = Pic1.Height
 
 
+            Dim l_OldBackImage As Image = Pic1.BackgroundImage
+            Dim l_OldPrevImage As Image = Pic1.Image
             Pic1.BackgroundImage = New Bitmap(Pic1.Width, Pic1.Height)
+            If Not (l_OldBackImage Is Nothing) Then l_OldBackImage.Dispose()
             Dim l_GdiPlusDraw As New Cls2010GdiPlusDraw
             l_GdiPlusDraw.SetImageBitmap(Pic1.BackgroundImage)
             l_GdiPlusDraw.DrawTransparentBG_Bmp(0, 0, Pic1.BackgroundImage.Width, Pic1.BackgroundImage.Height, 1, 15, 15, , , 0, 0)
             Pic1.Image = l_HookedGrad.GetGradPrevBMP(True)
+            If Not (l_OldPrevImage Is Nothing) AndAlso Not (l_OldPrevImage Is Pic1.Image) Then l_OldPrevImage.Dispose()
 
 
             If RaiseGradColorSetEventChange = True Then
