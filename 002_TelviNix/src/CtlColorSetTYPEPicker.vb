@@ -62,7 +62,9 @@ Public Class CtlColorSetTYPEPicker
     If l_HookedStyle Is Nothing Then Exit Sub
     Dim l_Gradient As New Cls2010Gradient
     Dim l_GDIP As New TelviNix.Cls2010GdiPlusDraw
+    Dim l_OldBackground As Image = Pic1.BackgroundImage
     Pic1.BackgroundImage = New Bitmap(Pic1.Width, Pic1.Height)
+    If l_OldBackground IsNot Nothing Then l_OldBackground.Dispose()
     l_GDIP.SetImageBitmap(Pic1.BackgroundImage)
     ' The checkerboard goes into BackgroundImage and the gradient into Image, so transparent parts
     ' of the gradient show the pattern.
@@ -82,7 +84,9 @@ Public Class CtlColorSetTYPEPicker
     End Select
     l_Gradient.GradPrevImageWi = Pic1.Width
     l_Gradient.GradPrevImageHe = Pic1.Height
+    Dim l_OldImage As Image = Pic1.Image
     Pic1.Image = l_Gradient.GetGradPrevBMP(True, True)
+    If l_OldImage IsNot Nothing Then l_OldImage.Dispose()
     Pic1.Refresh()
   End Sub
 
