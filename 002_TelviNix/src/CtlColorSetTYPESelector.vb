@@ -178,39 +178,55 @@ Public Class CtlColorSetTYPESelector
         l_tmpGradient.GradPrevImageWi = PictureBox1.Width
         l_tmpGradient.GradPrevImageHe = PictureBox1.Height
         l_tmpGradient.Set2ColorsLinearGradients(l_StyleHolder.c2ColorsGrad_Clr1, l_StyleHolder.c2ColorsGrad_Clr2)
+        Dim l_OldImg As Image = PictureBox1.Image
         PictureBox1.Image = l_tmpGradient.GetGradPrevBMP(True, True)
+        DisposeImage(l_OldImg)
 
         l_tmpGradient.GradPrevImageWi = PictureBox2.Width
         l_tmpGradient.GradPrevImageHe = PictureBox2.Height
         l_tmpGradient.Set3ColorsLinearGradients(l_StyleHolder.c3ColorsGrad_Clr1, l_StyleHolder.c3ColorsGrad_Clr2, l_StyleHolder.c3ColorsGrad_Clr3)
+        l_OldImg = PictureBox2.Image
         PictureBox2.Image = l_tmpGradient.GetGradPrevBMP(True, True)
+        DisposeImage(l_OldImg)
 
         ' A checkerboard goes on the BackgroundImage so the transparent end of the fade shows
         ' through the Image drawn on top.
+        l_OldImg = PictureBox3.BackgroundImage
         PictureBox3.BackgroundImage = New Bitmap(PictureBox3.Width, PictureBox3.Height)
+        DisposeImage(l_OldImg)
         l_GdiDraw.SetImageBitmap(PictureBox3.BackgroundImage)
-        l_GdiDraw.DrawTransparentBG_Bmp(0, 0, PictureBox3.Image.Width, PictureBox3.Image.Height, 1, 15, 15, Nothing, Nothing, 0, 0)
+        l_GdiDraw.DrawTransparentBG_Bmp(0, 0, PictureBox3.BackgroundImage.Width, PictureBox3.BackgroundImage.Height, 1, 15, 15, Nothing, Nothing, 0, 0)
         l_tmpGradient.GradPrevImageWi = PictureBox3.Width
         l_tmpGradient.GradPrevImageHe = PictureBox3.Height
         ' Same RGB with alpha 0, e.g. Red (A255,R255,G0,B0) fades to (A0,R255,G0,B0).
         l_tmpGradient.Set2ColorsLinearGradients(l_StyleHolder.cTransFadeGrad_Clr1, Color.FromArgb(0, l_StyleHolder.cTransFadeGrad_Clr1))
+        l_OldImg = PictureBox3.Image
         PictureBox3.Image = l_tmpGradient.GetGradPrevBMP(True, True)
+        DisposeImage(l_OldImg)
 
+        l_OldImg = PictureBox4.BackgroundImage
         PictureBox4.BackgroundImage = New Bitmap(PictureBox4.Width, PictureBox4.Height)
+        DisposeImage(l_OldImg)
         l_GdiDraw.SetImageBitmap(PictureBox4.BackgroundImage)
-        l_GdiDraw.DrawTransparentBG_Bmp(0, 0, PictureBox4.Image.Width, PictureBox4.Image.Height, 1, 15, 15, Nothing, Nothing, 0, 0)
+        l_GdiDraw.DrawTransparentBG_Bmp(0, 0, PictureBox4.BackgroundImage.Width, PictureBox4.BackgroundImage.Height, 1, 15, 15, Nothing, Nothing, 0, 0)
         l_StyleHolder.PosStyle_Gradient.CloneGradTo(l_tmpGradient)
 
         ' The size is set after the clone, so the preview matches PictureBox4 whatever the clone
         ' copies.
         l_tmpGradient.GradPrevImageWi = PictureBox4.Width
         l_tmpGradient.GradPrevImageHe = PictureBox4.Height
+        l_OldImg = PictureBox4.Image
         PictureBox4.Image = l_tmpGradient.GetGradPrevBMP(True, True)
+        DisposeImage(l_OldImg)
 
         PictureBox1.Refresh()
         PictureBox2.Refresh()
         PictureBox3.Refresh()
         PictureBox4.Refresh()
+    End Sub
+
+    Private Sub DisposeImage(ByVal l_Img As Image)
+        If l_Img IsNot Nothing Then l_Img.Dispose()
     End Sub
 #End Region
 
