@@ -288,7 +288,10 @@ l0:
                 End If
             End If
         Catch ex As Exception
-
+            If l_MsgBoxResult = MsgBoxResult.Yes Then
+                l_MsgBoxResult = MsgBoxResult.Cancel
+                MsgBox("CtlColorSetsBrowseEdit.SaveGradientColorSet Error: " & ex.Message)
+            End If
         End Try
         l_TempCancelAutoDropDownHide = False
     End Sub
