@@ -37,19 +37,22 @@ Public Class CtlColorWheel
             l_Colors(l_AngleIndex) = System.Drawing.Color.FromArgb(GdiPlusAPI.GetRGB_VB2GDIP(HSLToRGB(l_AngleIndex, 100, 100), 255))
          Next
          'Create Gradient Brush
+         Dim l_OldImage As System.Drawing.Image = .Image
          .Image = New Bitmap(.Width, .Height, PixelFormat.Format24bppRgb)
+         If l_OldImage IsNot Nothing Then l_OldImage.Dispose()
          'Drawing objects
-         With Graphics.FromImage(.Image)
+         Using l_Graphics As Graphics = Graphics.FromImage(.Image)
+         With l_Graphics
             Dim l_Box As Pen
             Dim l_Ellipse As Integer
             Dim l_MarginX As Integer
             Dim l_MarginY As Integer
             .SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
             'Resetting canvas background color
-            .FillRectangle(New SolidBrush(SystemColors.Control), -1, -1, Me.PicColorWheel.Image.Width + 1, Me.PicColorWheel.Image.Height + 1)
+            .FillRectangle(SystemBrushes.Control, -1, -1, Me.PicColorWheel.Image.Width + 1, Me.PicColorWheel.Image.Height + 1)
             l_GradientBrush = New PathGradientBrush(l_Points)
             l_GradientBrush.CenterColor = System.Drawing.Color.FromArgb(255, 255, 255, 255)
-            l_GradientBrush.CenterPoint = New PointF(l_CenterX + l_WheelMargins, l_CenterY + l_WheelMargins)
+            l_GradientBrush.CenterPoint = New PointF(l_CenterX + l_WheelMargins - 2, l_CenterY + l_WheelMargins - 2)
             l_GradientBrush.SurroundColors = l_Colors
             ' The outset pen paints a margin-wide band of the control color just outside the
             ' ellipse.
@@ -63,7 +66,10 @@ Public Class CtlColorWheel
             'Paint color wheel
             .FillEllipse(l_GradientBrush, l_MarginX, l_MarginY, l_Ellipse, l_Ellipse)
             .DrawEllipse(l_Box, l_MarginX, l_MarginY, l_Ellipse, l_Ellipse)
+            l_Box.Dispose()
+            l_GradientBrush.Dispose()
          End With
+         End Using
       End With
    End Sub
 
