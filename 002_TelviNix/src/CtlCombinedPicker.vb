@@ -80,7 +80,9 @@ Public Class CtlCombinedPicker
     Public Sub InitCustomStyle(ByRef l_CustomeStyle As Cls2010Styles, Optional ByVal SelectCustomStyleAsDefualt As Boolean = False)
         CtlStylePicker1.HookToStyleClass(l_CustomeStyle, True)
         ' Raises the CheckedChanged handlers, which raise SelectedStyleChanged.
-        Me.RDBtnCustomize.Checked = True
+        If SelectCustomStyleAsDefualt = True Then
+            Me.RDBtnCustomize.Checked = True
+        End If
     End Sub
 
     ''' <summary>
@@ -310,6 +312,7 @@ Public Class CtlCombinedPicker
             g.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
 
             g.DrawImage(VirginBmp, DestRect, SourceRect, GraphicsUnit.Pixel)
+            g.Dispose()
 
             ' A vectorial bitmap object takes the image directly. Any other object gets it as a
             ' custom image fill, with scale, angle and offsets reset.
@@ -318,6 +321,7 @@ Public Class CtlCombinedPicker
             Else
                 l_Vobj.FillStyle.StyleCustomImage = New Bitmap(IconBmp.Width, IconBmp.Height, Imaging.PixelFormat.Format24bppRgb)
                 CloneBitmapUsingGraphics(IconBmp, l_Vobj.FillStyle.StyleCustomImage, , , , Drawing2D.InterpolationMode.Bilinear)
+                IconBmp.Dispose()
                 l_Vobj.FillStyle.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Image
                 l_Vobj.FillStyle.StyleCustomImagePath = ""
                 l_Vobj.FillStyle.StyleCustomImageScale = 100
