@@ -54,7 +54,13 @@ ErrorHandler:
         RemoveHandler TxtFilterBias.TextChanged, AddressOf TxtFilterBias_TextChanged
         RemoveHandler DataGridView1.CellValueChanged, AddressOf DataGridView1_CellValueChanged
 
-        If PharsePPP_INFO_STRING(ClsConvolutionFilter_ClsStringData, l_Collection) = False Then Exit Function
+        If PharsePPP_INFO_STRING(ClsConvolutionFilter_ClsStringData, l_Collection) = False Then
+            AddHandler TxtIterations.TextChanged, AddressOf TxtIterations_TextChanged
+            AddHandler TxtFilterK.TextChanged, AddressOf TxtFilterK_TextChanged
+            AddHandler TxtFilterBias.TextChanged, AddressOf TxtFilterBias_TextChanged
+            AddHandler DataGridView1.CellValueChanged, AddressOf DataGridView1_CellValueChanged
+            Exit Function
+        End If
         TxtFilterName.Text = l_Collection("l_FileFilterName").FieldValue
         TxtIterations.Text = l_Collection("l_FilterIterations").FieldValue
         TxtFilterK.Text = l_Collection("l_FilterKValue").FieldValue
@@ -100,6 +106,10 @@ ErrorHandler:
         Select Case Err.Number
             Case -1002002
                 SetControlLayout = False
+                AddHandler TxtIterations.TextChanged, AddressOf TxtIterations_TextChanged
+                AddHandler TxtFilterK.TextChanged, AddressOf TxtFilterK_TextChanged
+                AddHandler TxtFilterBias.TextChanged, AddressOf TxtFilterBias_TextChanged
+                AddHandler DataGridView1.CellValueChanged, AddressOf DataGridView1_CellValueChanged
             Case Else
                 Resume Next
         End Select
