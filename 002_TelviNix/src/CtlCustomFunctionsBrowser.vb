@@ -30,6 +30,8 @@ Public Class CtlCustomFunctionsBrowser
         ApplySkin(Me, True)
         If FileIO.FileSystem.DirectoryExists(l_BrowseDir) Then
             ' The images are cloned so the caller may dispose its own copies after this call.
+            If l_PrevImage IsNot Nothing Then l_PrevImage.Dispose()
+            If l_PrevMask IsNot Nothing Then l_PrevMask.Dispose()
             If PrevImage Is Nothing Then
                 l_PrevImage = Nothing
             Else
@@ -213,6 +215,7 @@ Public Class CtlCustomFunctionsBrowser
                         ' pixels.
                         MdlBitmapFunctions.SetSrcBitmap_As_DesBitmap_AlphaChannel(l_Bmp, l_PrevMask, 0, 0, CShort(l_PrevMask.Width), CShort(l_PrevMask.Height), 0, 0, 0)
                     End If
+                    l_PreviewBmp.Dispose()
                     l_PreviewBmp = l_Bmp
             End Select
         End If
