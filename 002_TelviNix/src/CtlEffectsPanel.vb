@@ -85,6 +85,20 @@ Public Class CtlEffectsPanel
             ' while the boxes are cleared.
             FillRenderSequenceList(l_ActiveEffectsPPPImgCtl.ActiveVObjRef)
 
+        Else
+            TimerRenderEffectsSequenceChange.Enabled = False
+            Shadow_Enabled = False
+            ChkInnerShadow_Enabled = False
+            Glow_Enabled = False
+            InnerGlow_Enabled = False
+            Bevel_Enabled = False
+            Inline_Enabled = False
+            ChkOutline_Enabled = False
+            Deep3D_Enabled = False
+            Perspective_Enabled = False
+            Emboos_Enabled = False
+            Paint_Enabled = False
+            ListBox1.Items.Clear()
         End If
     End Sub
 
