@@ -96,6 +96,9 @@ Public Class CtlHistoryManage
 
     End Sub
 
+    Private l_RowFontRegular As Font
+    Private l_RowFontCurrent As Font
+
     Public Sub RefreshColors()
         If LVHistory.SelectedItems Is Nothing = False Then
             If LVHistory.Items.Count > 0 AndAlso LVHistory.SelectedItems.Count > 0 Then
@@ -106,11 +109,15 @@ Public Class CtlHistoryManage
 
                 ' The current row is drawn bold and underlined and every other row regular, all at
                 ' 8 pt.
+                If l_RowFontRegular Is Nothing Then
+                    l_RowFontRegular = New Font(LVHistory.Font.Name, 8, FontStyle.Regular)
+                    l_RowFontCurrent = New Font(LVHistory.Font.Name, 8, FontStyle.Bold Or FontStyle.Underline)
+                End If
                 For i = 0 To LVHistory.Items.Count - 1
                     If i <> tmpSelIndex Then
-                        LVHistory.Items(i).Font = New Font(LVHistory.Items(i).Font.Name, 8, FontStyle.Regular)
+                        LVHistory.Items(i).Font = l_RowFontRegular
                     Else
-                        LVHistory.Items(i).Font = New Font(LVHistory.Items(i).Font.Name, 8, FontStyle.Bold Or FontStyle.Underline)
+                        LVHistory.Items(i).Font = l_RowFontCurrent
                     End If
                 Next i
                 LVHistory.Refresh()
