@@ -74,6 +74,9 @@ Public Class CtlLayersManage
     ''' </summary>
     Public Sub HookToPPPImgCtl(ByRef pPPPImgCtl As CtlPPPImager)
         If pPPPImgCtl Is Nothing Then
+            For l_CtlIndex As Integer = Me.PanleLayersList.Controls.Count - 1 To 0 Step -1
+                Me.PanleLayersList.Controls(l_CtlIndex).Dispose()
+            Next l_CtlIndex
             Me.PanleLayersList.Controls.Clear()
 
             Me.CtlEditCurvesSet1.DisableControl()
@@ -138,7 +141,9 @@ Public Class CtlLayersManage
                 Else
                     TCount = PanleLayersList.Controls.Count - l_ActiveFrame.GetLayersCount
                     For I = 1 To TCount
-                        PanleLayersList.Controls.Remove(PanleLayersList.Controls(PanleLayersList.Controls.Count - 1))
+                        Dim l_RemovedLine As Control = PanleLayersList.Controls(PanleLayersList.Controls.Count - 1)
+                        PanleLayersList.Controls.Remove(l_RemovedLine)
+                        l_RemovedLine.Dispose()
                     Next I
                 End If
 
@@ -455,7 +460,7 @@ Public Class CtlLayersManage
 
                     Select Case ProperyToUpdate
                         Case SingleLayerPropertyType.LayerName
-                            l_SinglePPPLine.Name = .ObjectName
+                            l_SinglePPPLine.FillLineInfo(l_ActiveLayersPPPImgCtl.GetLayerVObjRef(I), Me.l_ActiveLayersPPPImgCtl, False, False)
 
                         Case SingleLayerPropertyType.LayerOpacity
                             l_SinglePPPLine.Opacity = .FillOpacity
@@ -787,11 +792,12 @@ Public Class CtlLayersManage
                     ' The set is named after the file without its extension and dot. "Warm.pcrvs"
                     ' is 10 characters; with a 5-character extension, 10 - 5 - 1 = 4 gives "Warm".
                     l_EditedCurveSet.CurvesSetName = Mid(FileIO.FileSystem.GetName(l_OFD.FileName), 1, Len(FileIO.FileSystem.GetName(l_OFD.FileName)) - Len(GetFileExt(FileIO.FileSystem.GetName(l_OFD.FileName))) - 1)
-                    ' Any exception from saving is swallowed, and the folder is remembered only
+                    ' Any exception from saving is shown to the user, and the folder is remembered only
                     ' after a successful save.
                     l_EditedCurveSet.SaveCurveSet(l_OFD.FileName)
                     AppLayerVectorialCurvesPath = FileIO.FileSystem.GetParentPath(l_OFD.FileName)
                 Catch ex As Exception
+                    MsgBox(ex.Message)
                 End Try
             End If
         End If
