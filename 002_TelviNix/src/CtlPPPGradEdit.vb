@@ -120,6 +120,10 @@ Public Class CtlPPPGradEdit
             If TypeOf CurCtl Is Button Then
                 If Mid(CurCtl.Name, 1, 11) = "BtnGrdPoint" Then
                     Me.Controls.Remove(CurCtl)
+                    If CType(CurCtl, Button).Image IsNot Nothing Then
+                        CType(CurCtl, Button).Image.Dispose()
+                    End If
+                    CurCtl.Dispose()
                 End If
             End If
 
@@ -197,11 +201,20 @@ Public Class CtlPPPGradEdit
 
             myTypGraphic.DrawRectangle(myPen, 0, 0, myBit.Width, myBit.Height)
 
+            myPen.Dispose()
+            myTypGraphic.Dispose()
+
         End If
 
         l_PointBtn.ImageAlign = ContentAlignment.MiddleCenter
 
+        Dim l_OldImage As System.Drawing.Image = l_PointBtn.Image
+
         l_PointBtn.Image = myBit
+
+        If l_OldImage IsNot Nothing Then
+            l_OldImage.Dispose()
+        End If
 
         myBit = Nothing
 
