@@ -34,15 +34,19 @@ Public Class CtlPPPGradPreview
     End Sub
 
     Private Sub CtlPPPGradEdit_Resize(sender As Object, e As System.EventArgs) Handles Me.Resize
+        If l_GradPrevBMP_RGB IsNot Nothing Then l_GradPrevBMP_RGB.Dispose()
         l_GradPrevBMP_RGB = Nothing
         ' Resize rebuilds all three bitmaps at the new size. RefreshGradPrevBMP only creates them
         ' when they are Nothing, so without this they would keep the old size.
         l_GradPrevBMP_RGB = New Bitmap(PicGradPrev1.Width, PicGradPrev1.Height, Imaging.PixelFormat.Format24bppRgb)
 
+        If l_GradPrevBMP_ALPHA IsNot Nothing Then l_GradPrevBMP_ALPHA.Dispose()
         l_GradPrevBMP_ALPHA = Nothing
         l_GradPrevBMP_ALPHA = New Bitmap(PicGradPrev1.Width, PicGradPrev1.Height, Imaging.PixelFormat.Format24bppRgb)
 
+        Dim l_OldPrevImage As Image = PicGradPrev1.Image
         PicGradPrev1.Image = Nothing
+        If l_OldPrevImage IsNot Nothing Then l_OldPrevImage.Dispose()
         PicGradPrev1.Image = New Bitmap(PicGradPrev1.Width, PicGradPrev1.Height, Imaging.PixelFormat.Format24bppRgb)
 
         RefreshGradPrevBMP()
@@ -114,7 +118,10 @@ Public Class CtlPPPGradPreview
 
                 l_GradPrevBMP_LGB_RGB.InterpolationColors = l_GradPrevBMP_LGB_CBR_RGB
                 'draw gradient
-                Graphics.FromImage(l_GradPrevBMP_RGB).FillRectangle(l_GradPrevBMP_LGB_RGB, 0, 0, l_GradPrevBMP_RGB.Width, l_GradPrevBMP_RGB.Height)
+                Using l_GradPrevBMP_GFX_RGB As Graphics = Graphics.FromImage(l_GradPrevBMP_RGB)
+                    l_GradPrevBMP_GFX_RGB.FillRectangle(l_GradPrevBMP_LGB_RGB, 0, 0, l_GradPrevBMP_RGB.Width, l_GradPrevBMP_RGB.Height)
+                End Using
+                l_GradPrevBMP_LGB_RGB.Dispose()
 
                 Dim l_GradPrevBMP_LGB_ALPHA As New Drawing2D.LinearGradientBrush(New Point(0, 0), New Point(l_GradPrevBMP_RGB.Width, 0), Color.Black, Color.White)
                 'fill gradient
@@ -125,7 +132,10 @@ Public Class CtlPPPGradPreview
 
                 l_GradPrevBMP_LGB_ALPHA.InterpolationColors = l_GradPrevBMP_LGB_CBR_ALPHA
                 'draw gradient
-                Graphics.FromImage(l_GradPrevBMP_ALPHA).FillRectangle(l_GradPrevBMP_LGB_ALPHA, 0, 0, l_GradPrevBMP_ALPHA.Width, l_GradPrevBMP_ALPHA.Height)
+                Using l_GradPrevBMP_GFX_ALPHA As Graphics = Graphics.FromImage(l_GradPrevBMP_ALPHA)
+                    l_GradPrevBMP_GFX_ALPHA.FillRectangle(l_GradPrevBMP_LGB_ALPHA, 0, 0, l_GradPrevBMP_ALPHA.Width, l_GradPrevBMP_ALPHA.Height)
+                End Using
+                l_GradPrevBMP_LGB_ALPHA.Dispose()
             End With
         End If
     End Sub
