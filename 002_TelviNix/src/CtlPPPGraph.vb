@@ -230,11 +230,11 @@ Public Class CtlPPPGraph
     End Sub
 
     Private Function GetIverseX(ByVal xSrc As Object) As Integer
-        GetIverseX = PicGraph.Width = xSrc
+        GetIverseX = PicGraph.Width - xSrc
     End Function
 
     Private Function GetIverseY(ByVal ySrc As Object) As Integer
-        GetIverseY = PicGraph.Width = ySrc
+        GetIverseY = PicGraph.Height - ySrc
     End Function
 
     Public GraphBodyBackColor As Color = SystemColors.ControlDarkDark
