@@ -27,7 +27,9 @@ Partial Public Class CtlPPPImager
         PPPImgActiveFrame.RenderImageIntoBitmap(l_bm, ViewAdapter.RealX, ViewAdapter.RealY, ViewAdapter.RealWidth, ViewAdapter.RealHeight, ViewAdapter.Abs_Zoom, True, False, False, False, "", BorderFix)
         '================================================
         If ViewAdapter.RealX <= 0 And ViewAdapter.RealY <= 0 And ViewAdapter.RealWidth >= ActiveFrameWidthPx And ViewAdapter.RealHeight >= ActiveFrameHeightPx And ViewAdapter.Zoom < 100 Then
-            Graphics.FromImage(l_bm).DrawRectangle(New Pen(SystemColors.Control), ViewAdapter.RealX, ViewAdapter.RealY, ViewAdapter.RealWidth - 1, ViewAdapter.RealHeight - 1)
+            Using l_gb As Graphics = Graphics.FromImage(l_bm), l_pen As New Pen(SystemColors.Control)
+                l_gb.DrawRectangle(l_pen, ViewAdapter.RealX, ViewAdapter.RealY, ViewAdapter.RealWidth - 1, ViewAdapter.RealHeight - 1)
+            End Using
         End If
         
         '================================================
@@ -63,6 +65,7 @@ Partial Public Class CtlPPPImager
             l_g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
         End If
         l_g.DrawImage(l_bm, l_r2, l_r, GraphicsUnit.Pixel)
+        l_g.Dispose()
         '================================================
         FixViewBug()
         '================================================
@@ -133,14 +136,15 @@ Partial Public Class CtlPPPImager
         l_r2.Y = NewViewAdapter.ViewY
         l_r2.Width = NewViewAdapter.ViewWidth
         l_r2.Height = NewViewAdapter.ViewHeight
-        ' The test here is strict (< 200), while the full redraw uses <= 200, so at exactly 200
-        ' strips redrawn here use nearest neighbour.
-        If ViewAdapter.Zoom < 200 Then
+        ' The test here matches the full redraw (<= 200), so strips redrawn here use the same
+        ' interpolation as the rest of the view.
+        If ViewAdapter.Zoom <= 200 Then
             l_g.InterpolationMode = Drawing2D.InterpolationMode.Bilinear
         Else
             l_g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
         End If
         l_g.DrawImage(l_bm, l_r2, l_r, GraphicsUnit.Pixel)
+        l_g.Dispose()
         '================================================
         FixViewBug()
         '================================================
@@ -344,15 +348,20 @@ Partial Public Class CtlPPPImager
         ' two-tone line through the last mouse position.
         If Me.Switch_AxisLines = True Then
 
+            p.Dispose()
             p = New Pen(AxisLinesColor1, 1)
             g.DrawLine(p, 0, Last_MouseMove_ViewY, PicImgV.Image.Width, Last_MouseMove_ViewY)
             g.DrawLine(p, Last_MouseMove_ViewX, 0, Last_MouseMove_ViewX, PicImgV.Image.Height)
 
+            pdo.Dispose()
             pdo = New Pen(AxisLinesColor2, 1)
             pdo.DashStyle = Drawing2D.DashStyle.Dash
             g.DrawLine(pdo, 0, Last_MouseMove_ViewY, PicImgV.Image.Width, Last_MouseMove_ViewY)
             g.DrawLine(pdo, Last_MouseMove_ViewX, 0, Last_MouseMove_ViewX, PicImgV.Image.Height)
         End If
+        g.Dispose()
+        p.Dispose()
+        pdo.Dispose()
         If l_RefreshGrid_RefreshPicImgV = True Then
             PicImgV.Visible = True
             PicImgV.Refresh()
@@ -395,11 +404,13 @@ Partial Public Class CtlPPPImager
         PicRulersX.Left = 0
         PicRulersX.Width = Math.Max(Me.Width, 1)
         PicRulersX.Height = RulersWiHe - 1
+        If Not (PicRulersX.Image Is Nothing) Then PicRulersX.Image.Dispose()
         PicRulersX.Image = New Bitmap(PicRulersX.Width, PicRulersX.Height, Imaging.PixelFormat.Format32bppArgb)
         PicRulersY.Top = 0
         PicRulersY.Left = 0
         PicRulersY.Width = RulersWiHe - 1
         PicRulersY.Height = Math.Max(Me.Height, 1)
+        If Not (PicRulersY.Image Is Nothing) Then PicRulersY.Image.Dispose()
         PicRulersY.Image = New Bitmap(PicRulersY.Width, PicRulersY.Height, Imaging.PixelFormat.Format32bppArgb)
         '
         '
@@ -479,6 +490,13 @@ Partial Public Class CtlPPPImager
             End If
 
         Next
+        gX.Dispose()
+        gY.Dispose()
+        lgbX.Dispose()
+        lgbY.Dispose()
+        p.Dispose()
+        lf.Dispose()
+        sb.Dispose()
         PicRulersX.Visible = True
         PicRulersY.Visible = True
         PicRulersX.Refresh()
@@ -616,6 +634,8 @@ Partial Public Class CtlPPPImager
             l_VAdpo.ViewWidth = Math.Abs(dx) + 2
             RefresfPartOfViewRect(l_VAdpo)
         End If
+        g.Dispose()
+        l_bm.Dispose()
         RefreshGridDirectSlow()
 
     End Sub
@@ -664,6 +684,8 @@ Partial Public Class CtlPPPImager
             l_VAdpo.ViewHeight = Math.Abs(dy) + 2
             RefresfPartOfViewRect(l_VAdpo)
         End If
+        g.Dispose()
+        l_bm.Dispose()
         RefreshGridDirectSlow()
     End Sub
     Private Sub VScrl1_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
