@@ -108,11 +108,13 @@ Partial Public Class CtlPPPImager
         '##### do this if needed to resize
         If Not Tmp1Bmp Is Nothing AndAlso (ResizeOutputImageForThumb = True And OutWi >= 1 And OutHe >= 1 And (OutWi > Tmp1Bmp.Width Or OutHe > Tmp1Bmp.Height)) Then
             If Not Tmp1Bmp Is Nothing Then
-                ResizeBitmap_ForThumb(Tmp1Bmp, OutBmp, OutWi, OutWi, InterpolationMode.HighQualityBicubic)
+                ResizeBitmap_ForThumb(Tmp1Bmp, OutBmp, OutWi, OutHe, InterpolationMode.HighQualityBicubic)
+                If Not OutBmp Is Tmp1Bmp Then Tmp1Bmp.Dispose()
                 Tmp1Bmp = OutBmp : OutBmp = Nothing
 
                 If Not MskBmp Is Nothing Then
-                    ResizeBitmap_ForThumb(MskBmp, OutBmp, OutWi, OutWi, InterpolationMode.HighQualityBicubic)
+                    ResizeBitmap_ForThumb(MskBmp, OutBmp, OutWi, OutHe, InterpolationMode.HighQualityBicubic)
+                    If Not OutBmp Is MskBmp Then MskBmp.Dispose()
                     MskBmp = OutBmp : OutBmp = Nothing
                 End If
             End If
@@ -125,6 +127,8 @@ Partial Public Class CtlPPPImager
             Tmp1Bmp.Dispose()
             Tmp1Bmp = Nothing
             Call SetSrcBitmap_As_DesBitmap_AlphaChannel_AnyBitmapSlow(Tmp2Bmp, MskBmp, 0, 0, Tmp2Bmp.Width, Tmp2Bmp.Height, 0, 0, 0)
+            MskBmp.Dispose()
+            MskBmp = Nothing
         End If
 
         '##### return output
@@ -653,18 +657,24 @@ Partial Public Class CtlPPPImager
                 NewTmpTakeBmp = Nothing
 
                 Dim RezBmp As New Bitmap(PicImgV.Width, PicImgV.Height, PixelFormat.Format24bppRgb)
-                Call Graphics.FromImage(RezBmp).DrawImage(NewTmpRetBmp, VisibleCropViewRect.bmScreenLeft, VisibleCropViewRect.bmScreenTop)
+                Using RezGr As Graphics = Graphics.FromImage(RezBmp)
+                    Call RezGr.DrawImage(NewTmpRetBmp, VisibleCropViewRect.bmScreenLeft, VisibleCropViewRect.bmScreenTop)
+                End Using
                 NewTmpRetBmp = Nothing
 
                 'dark the entire image
                 Dim RezNegMask As New Bitmap(PicImgV.Width, PicImgV.Height, PixelFormat.Format24bppRgb)
-                Call Graphics.FromImage(RezNegMask).FillRectangle(New HatchBrush(HatchStyle.DiagonalCross, Color.FromArgb(255, 128, 128, 128), Color.FromArgb(255, 64, 64, 64)), 0, 0, RezNegMask.Width, RezNegMask.Height)
+                Using NegGr As Graphics = Graphics.FromImage(RezNegMask), NegBrush As New HatchBrush(HatchStyle.DiagonalCross, Color.FromArgb(255, 128, 128, 128), Color.FromArgb(255, 64, 64, 64))
+                    Call NegGr.FillRectangle(NegBrush, 0, 0, RezNegMask.Width, RezNegMask.Height)
+                End Using
 
                 Dim tMsk As New BelviVex.ClassBitmapFunctions1
 
                 Call tMsk.NegativeBitmap(RezBmp)
 
                 Call tMsk.PosAlphaMaskBlt24_WithZoom(PicImgV.Image, PicImgV.Image, RezNegMask, RezBmp, 0, 0, PicImgV.Image.Width, PicImgV.Image.Height, 0, 0, 0, 0, 5, 1, 0, 220, 0)
+                RezNegMask.Dispose()
+                RezBmp.Dispose()
             End If
 
 
