@@ -63,6 +63,7 @@ Partial Public Class CtlPPPImager
             ' The temporary mask is written back into the layer's own mask over its full size,
             ' starting at 0, 0.
             BitOp1.BitBltLowValueForChannel(ActiveLayer.hDC_PicMsk, TempLayerMask, 0, 0, TempLayerMask.Width, TempLayerMask.Height, 0, 0, 0)
+            TempLayerMask.Dispose()
             ActiveLayer.RasterizeObject(True, True, True, False, True)
             'Change Layer Mask
         Next LayerIndex
@@ -158,6 +159,7 @@ Partial Public Class CtlPPPImager
                     Dim NewBitmap As Bitmap = New Bitmap(ImgLstToosIcons.Images("ZoomCursor.png"))
                     l_ActiveToolDefaultCursor = Nothing
                     l_ActiveToolDefaultCursor = New Cursor(NewBitmap.GetHicon)
+                    NewBitmap.Dispose()
                     PPPImgActiveFrame_ActiveObject_DrawMoveResizeRotateInterface = True
                     l_ToolAllowsTransformSelectedAreas = SelectedAreasTransformMode.TransformSelection_Without_Content
                 Case EditingToolType.ToolMoveRotateResize
@@ -408,6 +410,7 @@ Partial Public Class CtlPPPImager
                     ResizeBitmap(NewBitmap, 75, System.Drawing.Drawing2D.InterpolationMode.Bilinear)
                     l_ActiveToolDefaultCursor = Nothing
                     l_ActiveToolDefaultCursor = New Cursor(NewBitmap.GetHicon)
+                    NewBitmap.Dispose()
                     PicImgV.Cursor = l_ActiveToolDefaultCursor
             End Select
             RefreshObjectInterface_WitoutRefreshImage(True)
