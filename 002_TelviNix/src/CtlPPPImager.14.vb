@@ -181,9 +181,9 @@ Partial Public Class CtlPPPImager
                                    OptionalMouseMoveOrTransformAction = ObjectResizeAndMoveModeEnum.EditStyle_ScaleX Or
                                    OptionalMouseMoveOrTransformAction = ObjectResizeAndMoveModeEnum.EditStyle_ScaleY Then
 
-                                    ' The branch depends on the object's fill style type,
-                                    ' while the angle is read from the snapshot taken above.
-                                    Select Case TLayR.FillStyle.PosStyleType_SelectedStyle
+                                    ' The branch depends on the snapshot's style type, and
+                                    ' the angle is read from the snapshot taken above.
+                                    Select Case MouseDown_InteractFillStyle.PosStyleType_SelectedStyle
                                         Case PosStyleType.PosStyleType_Custom_Gradient
                                             ' Gradients use their rotation angle only for
                                             ' single-axis scaling; move and rotate start from 0.
@@ -643,10 +643,10 @@ Partial Public Class CtlPPPImager
                                 RasterizeObjectsBeforePaint(True)
                             End If
                         Else
-                            ' The offset is measured when either component is zero. With the
+                            ' The offset is measured when both components are zero. With the
                             ' source at (100, 50) and a press at (160, 80), the offset becomes
                             ' (60, 30) and then stays fixed for later presses.
-                            If Glbl_CloneBrushSrc.DesOffX = 0 Or Glbl_CloneBrushSrc.DesOffY = 0 Then
+                            If Glbl_CloneBrushSrc.DesOffX = 0 And Glbl_CloneBrushSrc.DesOffY = 0 Then
                                 Glbl_CloneBrushSrc.DesOffX = CInt(MouseDown_RealX - Glbl_CloneBrushSrc.SrcX)
                                 Glbl_CloneBrushSrc.DesOffY = CInt(MouseDown_RealY - Glbl_CloneBrushSrc.SrcY)
                             End If
