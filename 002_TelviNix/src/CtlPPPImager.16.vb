@@ -308,9 +308,12 @@ Partial Public Class CtlPPPImager
                 ' snapped screen position is read back from the arrays.
                 Dim X_ptrs(0) As Integer, Y_ptrs(0) As Integer
                 X_ptrs(0) = e.X : Y_ptrs(0) = e.Y
-                Dim X_ptr As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(X_ptrs, 0)
-                Dim Y_ptr As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(Y_ptrs, 0)
-                MagicDetector.MagicDetect(PicImgV.Image, X_ptr, Y_ptr, Tool_CustomAreaSelection_Propetries.SelectionMagicDetectWinSize, Tool_CustomAreaSelection_Propetries.SelectionMagicDetectMinTH)
+                Dim X_hnd As GCHandle = GCHandle.Alloc(X_ptrs, GCHandleType.Pinned), Y_hnd As GCHandle = GCHandle.Alloc(Y_ptrs, GCHandleType.Pinned)
+                Try
+                    MagicDetector.MagicDetect(PicImgV.Image, X_hnd.AddrOfPinnedObject(), Y_hnd.AddrOfPinnedObject(), Tool_CustomAreaSelection_Propetries.SelectionMagicDetectWinSize, Tool_CustomAreaSelection_Propetries.SelectionMagicDetectMinTH)
+                Finally
+                    X_hnd.Free() : Y_hnd.Free()
+                End Try
                 Tmp_CurActiveVObjOrGroupView.ViewX = X_ptrs(0) : Tmp_CurActiveVObjOrGroupView.ViewY = Y_ptrs(0)
 
                 ' e.X is relative to PicImgV; adding ViewAdapter.ViewX puts the snapped point
@@ -444,9 +447,14 @@ Partial Public Class CtlPPPImager
                         ' Only positions inside PicImgV are handed to MagicDetect; samples
                         ' outside add no point.
                         If X_ptrs(0) >= 0 And Y_ptrs(0) >= 0 And X_ptrs(0) < PicImgV.Width And Y_ptrs(0) < PicImgV.Height Then
-                            Dim X_ptr As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(X_ptrs, 0)
-                            Dim Y_ptr As IntPtr = Marshal.UnsafeAddrOfPinnedArrayElement(Y_ptrs, 0)
-                            MagicDetector.MagicDetect(PicImgV.Image, X_ptr, Y_ptr, Tool_CustomAreaSelection_Propetries.SelectionMagicDetectWinSize, Tool_CustomAreaSelection_Propetries.SelectionMagicDetectMinTH)
+                            Dim X_hnd As GCHandle = GCHandle.Alloc(X_ptrs, GCHandleType.Pinned), Y_hnd As GCHandle = GCHandle.Alloc(Y_ptrs, GCHandleType.Pinned)
+                            Dim X_ptr As IntPtr = X_hnd.AddrOfPinnedObject()
+                            Dim Y_ptr As IntPtr = Y_hnd.AddrOfPinnedObject()
+                            Try
+                                MagicDetector.MagicDetect(PicImgV.Image, X_ptr, Y_ptr, Tool_CustomAreaSelection_Propetries.SelectionMagicDetectWinSize, Tool_CustomAreaSelection_Propetries.SelectionMagicDetectMinTH)
+                            Finally
+                                X_hnd.Free() : Y_hnd.Free()
+                            End Try
                             If X_ptr <> X_ptrs(0) Or Y_ptr <> Y_ptrs(0) Then
                                 ' The snapped screen position has the view origin added back,
                                 ' undoing the subtraction above, before its real coordinates
@@ -604,6 +612,7 @@ Partial Public Class CtlPPPImager
                     If Tool_SelectionBrush_Propetries.MaxFilterWiHe > 0 Then
                         MagicDetector.AppalyMaximunFilter(TmpBrushBMP_BufferPic_TMP_2, TmpBrushBMP_BufferMsk_TMP_3, Tool_SelectionBrush_Propetries.MaxFilterWiHe, Tool_SelectionBrush_Propetries.MaxFilterWiHe)
                     Else
+                        TmpBrushBMP_BufferMsk_TMP_3.Dispose()
                         TmpBrushBMP_BufferMsk_TMP_3 = TmpBrushBMP_BufferPic_TMP_2.Clone
                     End If
 
@@ -611,6 +620,7 @@ Partial Public Class CtlPPPImager
                     ' The brush lands on SelMaskBrushBuffer at the cursor minus half the
                     ' buffer, relative to the view's real origin.
                     MagicDetector.PosAlphaMaskBlt24_WithZoom(SelMaskBrushBuffer, SelMaskBrushBuffer, VObjSelectionBrushBuffer.hDC_PicBfr, TmpBrushBMP_BufferMsk_TMP_3, MouseRealX - (VObjSelectionBrushBuffer.hDC_PicBfr.Width / 2) - ViewAdapter.RealX, MouseRealY - (VObjSelectionBrushBuffer.hDC_PicBfr.Height / 2) - ViewAdapter.RealY, VObjSelectionBrushBuffer.hDC_PicBfr.Width, VObjSelectionBrushBuffer.hDC_PicBfr.Height, 0, 0, 0, 0)
+                    TmpBrushBMP_BufferPic_TMP_1.Dispose() : TmpBrushBMP_BufferPic_TMP_2.Dispose() : TmpBrushBMP_BufferMsk_TMP_3.Dispose()
 
                     Select Case Tool_SelectionBrush_Propetries.BrushMagicType
                         Case MagicBrushType.SelectObjectViaCountor_FromOutside
@@ -639,6 +649,7 @@ Partial Public Class CtlPPPImager
                     PicImgV.Refresh()
                 End If
                 MagicDetector = Nothing
+                Tmp_g2.Dispose() : TmpBrushBMP_BufferPic_TMP.Dispose() : TmpBrushBMP_BufferMsk_TMP.Dispose()
             End If
         End If
 
@@ -865,8 +876,10 @@ Partial Public Class CtlPPPImager
             g.DrawLine(BgBrushPen, MouseDown_ViewX, MouseDown_ViewY, e.X, e.Y)
             ' Angle from the press point to the cursor, shown with one decimal.
             Dim TmpAngle As Double = FindAngleDeg(e.X - MouseDown_ViewX, e.Y - MouseDown_ViewY)
-            g.DrawString(Format(TmpAngle, "0.0") & "°", New Font("Arial", 8), Brushes.Black, New Point(MouseDown_ViewX - 8, MouseDown_ViewY + 6))
-            g.DrawString(Format(TmpAngle, "0.0") & "°", New Font("Arial", 8), Brushes.White, New Point(MouseDown_ViewX - 7, MouseDown_ViewY + 7))
+            Dim AngleFont As New Font("Arial", 8)
+            g.DrawString(Format(TmpAngle, "0.0") & "°", AngleFont, Brushes.Black, New Point(MouseDown_ViewX - 8, MouseDown_ViewY + 6))
+            g.DrawString(Format(TmpAngle, "0.0") & "°", AngleFont, Brushes.White, New Point(MouseDown_ViewX - 7, MouseDown_ViewY + 7))
+            AngleFont.Dispose() : DashPen.Dispose() : BgBrushPen.Dispose() : g.Dispose()
             RefreshCropRectView(True)
             PicImgV.Refresh()
         End If
@@ -960,7 +973,7 @@ Partial Public Class CtlPPPImager
             TmpShapeviewCtlProp.RealHeight = Tmp_VRY2 - Tmp_VRY1
 
             ' Same side equalising for shape IDs 1 and 3 as the standard selection.
-            If DrawnObjPrev.ShapeLibrary = pathType.Geometric And (DrawnObjPrev.ShapeID = 1 Or DrawnObjPrev.ShapeID = 3) Then
+            If DrawnObjPrev IsNot Nothing AndAlso (DrawnObjPrev.ShapeLibrary = pathType.Geometric And (DrawnObjPrev.ShapeID = 1 Or DrawnObjPrev.ShapeID = 3)) Then
                 Dim Tmp_ShapeModSize As Long = 0.707 * Math.Sqrt(TmpShapeviewCtlProp.RealWidth ^ 2 + TmpShapeviewCtlProp.RealHeight ^ 2)
                 Try
                     TmpShapeviewCtlProp.RealWidth = ((Tmp_ShapeModSize) * Math.Abs(TmpShapeviewCtlProp.RealWidth)) / TmpShapeviewCtlProp.RealWidth
@@ -1235,7 +1248,9 @@ Partial Public Class CtlPPPImager
 
                 If Not InBrushPic Is Nothing Then
                     UpdateBrushesSaveToHistoryRect(InBrushPic.Width, InBrushPic.Height)
+                    If InBrushPic IsNot CtlBrushPicBfr Then InBrushPic.Dispose()
                 End If
+                If InBrushMsk IsNot Nothing AndAlso InBrushMsk IsNot CtlBrushMskBfr Then InBrushMsk.Dispose()
                 ' The last dab position drives both the interval test and the start of the
                 ' next stroke.
                 LastStrokeRealX = MouseRealX : LastStrokeRealY = MouseRealY
@@ -1335,6 +1350,7 @@ Partial Public Class CtlPPPImager
                 If Tool_MagicEraser_Propetries.MaxFilterWiHe > 0 Then
                     MagicDetector.AppalyMaximunFilter(TmpBrushBMP_BufferPic_TMP_2, TmpBrushBMP_BufferMsk_TMP_3, Tool_MagicEraser_Propetries.MaxFilterWiHe, Tool_MagicEraser_Propetries.MaxFilterWiHe)
                 Else
+                    TmpBrushBMP_BufferMsk_TMP_3.Dispose()
                     TmpBrushBMP_BufferMsk_TMP_3 = TmpBrushBMP_BufferPic_TMP_2.Clone
                 End If
 
@@ -1345,6 +1361,7 @@ Partial Public Class CtlPPPImager
                 PaintBrushPreformPaintStroke(VObjSelectionBrushBuffer.hDC_PicBfr, TmpBrushBMP_BufferMsk_TMP_3, CLng(MouseRealX), CLng(MouseRealY), 0, True, 1)
 
                 UpdateBrushesSaveToHistoryRect(VObjSelectionBrushBuffer.hDC_PicBfr.Width, VObjSelectionBrushBuffer.hDC_PicBfr.Height)
+                TmpBrushBMP_BufferPic_TMP_1.Dispose() : TmpBrushBMP_BufferPic_TMP_2.Dispose() : TmpBrushBMP_BufferMsk_TMP_3.Dispose()
 
             End If
         End If
@@ -1384,7 +1401,7 @@ Partial Public Class CtlPPPImager
                 Dim TmpMouseRealX As Integer = MouseRealX, TmpMouseRealY As Integer = MouseRealY
                 Select Case BrushToolProperties.DrawOnInputSource
                     Case BurhSorceInputMode.SelectAndDrawOnFirstVisibleLayer
-                        TmpMouseRealX = TmpMouseRealX - (EraserVObj.hDC_PicBfr.Width / 2) : TmpMouseRealY = TmpMouseRealY - (EraserVObj.hDC_PicBfr.Height / 2)
+                        TmpMouseRealX = TmpMouseRealX - (BrushVObj.hDC_PicBfr.Width / 2) : TmpMouseRealY = TmpMouseRealY - (BrushVObj.hDC_PicBfr.Height / 2)
                         Dim Tmp_VobjLayer As Cls2010VectorialObject = ActiveVObjRef
                         PaintBrushPreformPaintStroke(Tmp_VobjLayer, Tmp_InBrushPic, Tmp_InBrushMsk, TmpMouseRealX, TmpMouseRealY, BrushVObj.BlendMode, 0, True, BrushVObj.FillOpacity, IIf(BrushVObj.RenderCanvasTexture = True, BrushVObj.CanavasGdiPTextureBrush, Nothing))
 
@@ -1396,6 +1413,7 @@ Partial Public Class CtlPPPImager
 
                 End Select
                 UpdateBrushesSaveToHistoryRect(CtlBrushPicBfr.Width, CtlBrushPicBfr.Height)
+                CloneSrcBuff_X2.Dispose()
                 LastStrokeRealX = MouseRealX : LastStrokeRealY = MouseRealY
             End If
         End If
@@ -1537,6 +1555,10 @@ Partial Public Class CtlPPPImager
                     MagicDetector.PosAlphaMaskBlt24_WithZoom(CtlBrushPicBfr, CtlBrushPicBfr, X_Src_Right_BMP, X_Src_Right_BMP_Mask, 0, 0, CtlBrushPicBfr.Width, CtlBrushPicBfr.Height, 0, 0, 0, 0)
                 End If
                 MagicDetector = Nothing
+                g3.Dispose() : g4.Dispose() : DrawLinerGradQuater.Dispose() : DrawLinerGradV_Quater.Dispose()
+                CloneSrcBuff_X2_Mask_X.Dispose() : CloneSrcBuff_X2_Mask_Y.Dispose()
+                X_Src_Left_BMP.Dispose() : X_Src_Right_BMP.Dispose() : X_Src_Up_BMP.Dispose() : X_Src_Down_BMP.Dispose()
+                X_Src_Left_BMP_Mask.Dispose() : X_Src_Right_BMP_Mask.Dispose() : X_Src_Up_BMP_Mask.Dispose() : X_Src_Down_BMP_Mask.Dispose()
                 Dim CloneSrcBuff_X2 As New Bitmap(CtlBrushPicBfr.Width, CtlBrushPicBfr.Height, CtlBrushPicBfr.PixelFormat)
                 ' The stroke mask comes from a fresh render of the brush area with the extra
                 ' True flag.
@@ -1559,6 +1581,7 @@ Partial Public Class CtlPPPImager
 
                 End Select
                 UpdateBrushesSaveToHistoryRect(CtlBrushPicBfr.Width, CtlBrushPicBfr.Height)
+                CloneSrcBuff_X2.Dispose()
             End If
         End If
 
@@ -1568,11 +1591,11 @@ Partial Public Class CtlPPPImager
                 Dim TmpRrealX1 As Integer = CInt(MouseRealX - (BrushVObj.hDC_PicBfr.Width / 2)), TmpRealY1 As Integer = CInt(MouseRealY - (BrushVObj.hDC_PicBfr.Height / 2))
                 PPPImgActiveFrame.RenderImageIntoBitmap(CtlBrushPicBfr, TmpRrealX1, TmpRealY1, BrushVObj.hDC_PicBfr.Width, BrushVObj.hDC_PicBfr.Height, 1)
 
-                ' Strips half the brush size, offset by half the brush from its top-left
-                ' corner on each side. With a 40 px brush at x 100, the left strip spans
-                ' 80..99 and the right strip 120..139.
-                Dim X_Src_Target_Left As New Rectangle(CInt(TmpRrealX1 - (BrushVObj.hDC_PicBfr.Width / 2)), TmpRealY1, CInt(BrushVObj.hDC_PicBfr.Width / 2), BrushVObj.hDC_PicBfr.Height), X_Src_Target_Right As New Rectangle(CInt(TmpRrealX1 + (BrushVObj.hDC_PicBfr.Width / 2)), TmpRealY1, CInt(BrushVObj.hDC_PicBfr.Width / 2), BrushVObj.hDC_PicBfr.Height)
-                Dim X_Src_Target_Top As New Rectangle(TmpRrealX1, CInt(TmpRealY1 - (BrushVObj.hDC_PicBfr.Height / 2)), BrushVObj.hDC_PicBfr.Width, CInt(BrushVObj.hDC_PicBfr.Height / 2)), X_Src_Target_Down As New Rectangle(TmpRrealX1, CInt(TmpRealY1 + (BrushVObj.hDC_PicBfr.Height / 2)), BrushVObj.hDC_PicBfr.Width, CInt(BrushVObj.hDC_PicBfr.Height / 2))
+                ' Strips half the brush size, lying just outside the brush on each side.
+                ' With a 40 px brush at x 100, the left strip spans
+                ' 80..99 and the right strip 140..159.
+                Dim X_Src_Target_Left As New Rectangle(CInt(TmpRrealX1 - (BrushVObj.hDC_PicBfr.Width / 2)), TmpRealY1, CInt(BrushVObj.hDC_PicBfr.Width / 2), BrushVObj.hDC_PicBfr.Height), X_Src_Target_Right As New Rectangle(TmpRrealX1 + BrushVObj.hDC_PicBfr.Width, TmpRealY1, CInt(BrushVObj.hDC_PicBfr.Width / 2), BrushVObj.hDC_PicBfr.Height)
+                Dim X_Src_Target_Top As New Rectangle(TmpRrealX1, CInt(TmpRealY1 - (BrushVObj.hDC_PicBfr.Height / 2)), BrushVObj.hDC_PicBfr.Width, CInt(BrushVObj.hDC_PicBfr.Height / 2)), X_Src_Target_Down As New Rectangle(TmpRrealX1, TmpRealY1 + BrushVObj.hDC_PicBfr.Height, BrushVObj.hDC_PicBfr.Width, CInt(BrushVObj.hDC_PicBfr.Height / 2))
                 Dim X_Src_Left_BMP As New Bitmap(X_Src_Target_Left.Width, X_Src_Target_Left.Height, CtlBrushPicBfr.PixelFormat), X_Src_Right_BMP As New Bitmap(X_Src_Target_Right.Width, X_Src_Target_Right.Height, CtlBrushPicBfr.PixelFormat)
                 Dim X_Src_Up_BMP As New Bitmap(X_Src_Target_Top.Width, X_Src_Target_Top.Height, CtlBrushPicBfr.PixelFormat), X_Src_Down_BMP As New Bitmap(X_Src_Target_Down.Width, X_Src_Target_Down.Height, CtlBrushPicBfr.PixelFormat)
 
@@ -1617,7 +1640,8 @@ Partial Public Class CtlPPPImager
 
                 ' All four strips are blended, in the order up, left, down, right; later ones
                 ' cover earlier ones where they overlap. The masks are flipped before down and
-                ' right so the gradient starts from the opposite side.
+                ' right so the gradient starts from the opposite side, and those two strips are
+                ' placed against the bottom and right edges.
                 BitBltBlueChLowValueFast(X_Src_Up_BMP_Mask, CloneSrcBuff_X2_Mask_Y)
                 MagicDetector.PosAlphaMaskBlt24_WithZoom(CtlBrushPicBfr, CtlBrushPicBfr, X_Src_Up_BMP, X_Src_Up_BMP_Mask, 0, 0, CtlBrushPicBfr.Width, CtlBrushPicBfr.Height, 0, 0, 0, 0)
                 BitBltBlueChLowValueFast(X_Src_Left_BMP_Mask, CloneSrcBuff_X2_Mask_X)
@@ -1626,9 +1650,9 @@ Partial Public Class CtlPPPImager
                 CloneSrcBuff_X2_Mask_X.RotateFlip(RotateFlipType.RotateNoneFlipX) : CloneSrcBuff_X2_Mask_Y.RotateFlip(RotateFlipType.RotateNoneFlipY)
 
                 BitBltBlueChLowValueFast(X_Src_Down_BMP_Mask, CloneSrcBuff_X2_Mask_Y)
-                MagicDetector.PosAlphaMaskBlt24_WithZoom(CtlBrushPicBfr, CtlBrushPicBfr, X_Src_Down_BMP, X_Src_Down_BMP_Mask, 0, 0, CtlBrushPicBfr.Width, CtlBrushPicBfr.Height, 0, 0, 0, 0)
+                MagicDetector.PosAlphaMaskBlt24_WithZoom(CtlBrushPicBfr, CtlBrushPicBfr, X_Src_Down_BMP, X_Src_Down_BMP_Mask, 0, BrushVObj.hDC_PicBfr.Height - X_Src_Down_BMP.Height, CtlBrushPicBfr.Width, CtlBrushPicBfr.Height, 0, 0, 0, 0)
                 BitBltBlueChLowValueFast(X_Src_Right_BMP_Mask, CloneSrcBuff_X2_Mask_X)
-                MagicDetector.PosAlphaMaskBlt24_WithZoom(CtlBrushPicBfr, CtlBrushPicBfr, X_Src_Right_BMP, X_Src_Right_BMP_Mask, 0, 0, CtlBrushPicBfr.Width, CtlBrushPicBfr.Height, 0, 0, 0, 0)
+                MagicDetector.PosAlphaMaskBlt24_WithZoom(CtlBrushPicBfr, CtlBrushPicBfr, X_Src_Right_BMP, X_Src_Right_BMP_Mask, BrushVObj.hDC_PicBfr.Width - X_Src_Right_BMP.Width, 0, CtlBrushPicBfr.Width, CtlBrushPicBfr.Height, 0, 0, 0, 0)
 
                 Dim CloneSrcBuff_X2 As New Bitmap(CtlBrushPicBfr.Width, CtlBrushPicBfr.Height, CtlBrushPicBfr.PixelFormat)
                 PPPImgActiveFrame.RenderImageIntoBitmap(CloneSrcBuff_X2, TmpRrealX1, TmpRealY1, BrushVObj.hDC_PicBfr.Width, BrushVObj.hDC_PicBfr.Height, 1, False, True)
@@ -1779,7 +1803,9 @@ Partial Public Class CtlPPPImager
                 Tmp_AxisLines_WhitePen.DashStyle = Drawing2D.DashStyle.Dash
                 g3.DrawLine(Tmp_AxisLines_WhitePen, 0, e.Y, PicImgV.Image.Width, e.Y)
                 g3.DrawLine(Tmp_AxisLines_WhitePen, e.X, 0, e.X, PicImgV.Image.Height)
+                Tmp_AxisLines_BlackPen.Dispose() : Tmp_AxisLines_WhitePen.Dispose()
             End If
+            g3.Dispose()
             If SelectedArea Then AnimanteSelArea()
             If Switch_ShowGrid = True Then RefreshGrid(False)
             PicImgV.Visible = True
@@ -1813,6 +1839,7 @@ Partial Public Class CtlPPPImager
             TmpVertCursorCrs(2).X = CInt(0.5 * RulersWiHe) : TmpVertCursorCrs(2).Y = e.Y + Me.PicImgV.Top + 4
             hk.FillPolygon(New SolidBrush(RulersMarkercolor), TmpVertCursorCrs)
             hk.DrawPolygon(New Pen(RulersForecolor), TmpVertCursorCrs)
+            jk.Dispose() : hk.Dispose()
 
         End If
 
