@@ -116,7 +116,7 @@ L0:
         ' Only a Locked mask forces the visible-pixel test on the active object. Every other lock
         ' mode accepts any point inside its rect.
         GetIfPointIsOverAvtiveOrSelectedObject_WithMackLockMode = GetIfPointIsOverActiveObject_ViaRealCoards(l_RealX, l_RealY,
-                                                                                                             IIf(ActiveVObjRef.MaskLockMode = MaskLockOptions.MaskIs_Locked,
+                                                                                                             IIf(ActiveVObjRef IsNot Nothing AndAlso ActiveVObjRef.MaskLockMode = MaskLockOptions.MaskIs_Locked,
                                                                                                              True, False))
 
     End Function
@@ -530,7 +530,7 @@ L3:     If lActiveOBJ Is Nothing Then GoTo L4
 
         ' These type tests are not exclusive; a later match overwrites ObjectString.
         If TypeOf lActiveOBJ Is InteractedObjectProperties Then
-            ObjectString = GetSizeAndLocationText(CType(l_OBJ, InteractedObjectProperties), lTitleText, ObjectSizeAndLocationInViewValues, p_OutXY, p_OutSize)
+            ObjectString = GetSizeAndLocationText(CType(lActiveOBJ, InteractedObjectProperties), lTitleText, ObjectSizeAndLocationInViewValues, p_OutXY, p_OutSize)
         End If
 
         If TypeOf lActiveOBJ Is Cls2010VectorialObject Then
@@ -586,7 +586,7 @@ L4:     p_RetActiveOBJ = lActiveOBJ
             lp_OutXY.X_InPixels = il_X - il_Wi / 2 : lp_OutXY.Y_InPixels = il_Y - il_He / 2
             ObjectString = TitleText & ": (" & Format(lp_OutXY.x_InCurrentUnits, lFormatString) & "," & Format(lp_OutXY.y_InCurrentUnits, lFormatString) & ")" & _
                                             " - (" & Format(lp_OutXY.x_InCurrentUnits + lp_OutSize.x_InCurrentUnits, lFormatString) & "," & Format(lp_OutXY.y_InCurrentUnits + lp_OutSize.y_InCurrentUnits, lFormatString) & ")" & _
-                                            " = (" & Format$(lp_OutSize.x_InCurrentUnits, "") & " x " & Format$(lp_OutSize.y_InCurrentUnits, "") & ") " & lp_OutSize.UnitsName
+                                            " = (" & Format$(lp_OutSize.x_InCurrentUnits, lFormatString) & " x " & Format$(lp_OutSize.y_InCurrentUnits, lFormatString) & ") " & lp_OutSize.UnitsName
         Else
             lp_OutXY.X_InPixels = il_X : lp_OutXY.Y_InPixels = il_Y
             ObjectString = TitleText & ": (xc,yc " & Format(lp_OutXY.x_InCurrentUnits, lFormatString) & "," & Format(lp_OutXY.y_InCurrentUnits, lFormatString) & ")" & _
