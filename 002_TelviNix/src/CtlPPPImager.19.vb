@@ -294,7 +294,7 @@ Partial Public Class CtlPPPImager
                         Dim l_MelmeRix1 As String = l_ActiveObject.RelatedGroupClassID & "~"
                         ' Each group ID is added only once, however many of its members are
                         ' selected, so a group is moved only once.
-                        If InStr(l_StrToChekCurrentGroups, l_MelmeRix1) = 0 Then
+                        If InStr("~" & l_StrToChekCurrentGroups, "~" & l_MelmeRix1) = 0 Then
                             l_StrToChekCurrentGroups = l_StrToChekCurrentGroups & l_MelmeRix1
                         End If
                     Else
@@ -388,7 +388,7 @@ Partial Public Class CtlPPPImager
                     ' group. Moving it here as well would shift it twice.
                     If l_ActiveGrp.Selected Then
                         Dim l_MelmeRix1 As String = l_ActiveObject.RelatedGroupClassID & "~"
-                        If InStr(l_StrToChekCurrentGroups, l_MelmeRix1) = 0 Then
+                        If InStr("~" & l_StrToChekCurrentGroups, "~" & l_MelmeRix1) = 0 Then
                             l_StrToChekCurrentGroups = l_StrToChekCurrentGroups & l_MelmeRix1
                         End If
                     Else
@@ -524,7 +524,7 @@ Partial Public Class CtlPPPImager
                         Dim l_MelmeRix1 As String = l_ActiveObject.RelatedGroupClassID & "~"
                         ' Each group ID is added only once, however many of its members are
                         ' selected, so a group is rotated only once.
-                        If InStr(l_StrToChekCurrentGroups, l_MelmeRix1) = 0 Then
+                        If InStr("~" & l_StrToChekCurrentGroups, "~" & l_MelmeRix1) = 0 Then
                             l_StrToChekCurrentGroups = l_StrToChekCurrentGroups & l_MelmeRix1
                         End If
                     Else
@@ -539,13 +539,14 @@ Partial Public Class CtlPPPImager
                 RefresfALLViewRect(False, True, False, 1)
             End If
         Else
-            Me.RotateObjectByAngle(PPPImgActiveFrame_ActiveObject, NewObjAngale, True)
+            Me.RotateObjectToAngle(PPPImgActiveFrame_ActiveObject, NewObjAngale, True)
         End If
         If l_StrToChekCurrentGroups <> "" Then
             Dim l_GrpStrArr() As String = Split(l_StrToChekCurrentGroups, "~")
             Dim l_GrpIdx As Long
             For l_GrpIdx = 0 To UBound(l_GrpStrArr) - 1
                 Dim l_ActiveGrp As ClsGroupVObj = Me.PPPImgActiveFrame.GetGroupRef(l_GrpStrArr(l_GrpIdx))
+                Dim l_AngleDiff As Double = NewObjAngale - l_ActiveGrp.Angle
                 l_ActiveGrp.Angle = NewObjAngale
                 ' The group center is read once before the loop, so every member turns about the
                 ' same pivot.
@@ -561,9 +562,9 @@ Partial Public Class CtlPPPImager
                     LObj_xCenter = l_ActiveObject.xCenter
                     LObj_yCenter = l_ActiveObject.yCenter
                     ' Each member takes the group's angle, and its center is rotated about the
-                    ' group center by NewObjAngale.
+                    ' group center by the change in the group's angle.
                     RotateObjectToAngle(l_ActiveObject, NewObjAngale, False)
-                    RotateSinglePointDBL(LocalCenterX, LocalCenterY, LObj_xCenter, LObj_yCenter, NewObjAngale, LOut_X, LOut_Y, 0, False)
+                    RotateSinglePointDBL(LocalCenterX, LocalCenterY, LObj_xCenter, LObj_yCenter, l_AngleDiff, LOut_X, LOut_Y, 0, False)
                     l_ActiveObject.xCenter = LOut_X
                     l_ActiveObject.yCenter = LOut_Y
                 Next
