@@ -85,7 +85,7 @@ Partial Public Class CtlPPPImager
                     ' Each group ID is added once, as "~"-terminated text, so every selected group
                     ' is rotated exactly once in the group pass below, however many of its members
                     ' are selected.
-                    If InStr(ActiveGroupsID, GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
+                    If InStr("~" & ActiveGroupsID, "~" & GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
                 Else
                     Call RotateObjectAroundCustomAxis(VObjRef, ObjAngaleDiff, AxisX, AxisY, False)
                 End If
@@ -148,7 +148,7 @@ Partial Public Class CtlPPPImager
 
                 xVObjRef = PPPImgActiveFrame.GetGroupRef(VObjRef.RelatedGroupClassID)
                 GroupIDStr = CStr(VObjRef.RelatedGroupClassID) & "~"
-                If InStr(ActiveGroupsID, GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
+                If InStr("~" & ActiveGroupsID, "~" & GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
             End If
         Next
         If ActiveGroupsID = "" And RefreshView Then RefresfALLViewRect(False, True, False, 1)
@@ -267,7 +267,7 @@ Partial Public Class CtlPPPImager
                 If VObjRef.RelatedGroupClassID <> 0 AndAlso PPPImgActiveFrame.GetGroupRef(VObjRef.RelatedGroupClassID).Selected Then
                     Dim GroupIDStr As String
                     GroupIDStr = CStr(VObjRef.RelatedGroupClassID) & "~"
-                    If InStr(ActiveGroupsID, GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
+                    If InStr("~" & ActiveGroupsID, "~" & GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
                 Else
                     ' An object whose Width is negative gets an extra 180 degrees. A delta of 15
                     ' on an object with Width -40 turns it by 195.
@@ -340,7 +340,7 @@ Partial Public Class CtlPPPImager
                 If VObjRef.RelatedGroupClassID <> 0 AndAlso PPPImgActiveFrame.GetGroupRef(VObjRef.RelatedGroupClassID).Selected Then
                     Dim GroupIDStr As String
                     GroupIDStr = CStr(VObjRef.RelatedGroupClassID) & "~"
-                    If InStr(ActiveGroupsID, GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
+                    If InStr("~" & ActiveGroupsID, "~" & GroupIDStr) = 0 Then ActiveGroupsID = ActiveGroupsID & GroupIDStr
                 Else
                     Angle_tmp = VObjRef.Angle
                     Dim l_LineEnds() As Double = {VObjRef.Xl1, VObjRef.Yl1, VObjRef.Xl2, VObjRef.Yl2}
@@ -499,7 +499,7 @@ Partial Public Class CtlPPPImager
                 ' Height follows the new width ratio. Width 100 becoming 120 gives a ratio of 1.2,
                 ' so a height of 50 becomes 60. The deltas are then rewritten from the real
                 ' change: Wi = 20 and He = 50 - 60 = -10.
-                Ratio = l_Vobj.Width / mm
+                If mm <> 0 Then Ratio = l_Vobj.Width / mm Else Ratio = 1
 
                 Dim HeightBackUp As Double
                 HeightBackUp = l_Vobj.Height
@@ -528,13 +528,13 @@ Partial Public Class CtlPPPImager
                     l_Vobj.x1 = OldObjX
                     l_Vobj.y1 = OldObjY + ObjDelta_He
                 Case ObjectResizeAndMoveModeEnum.ResizeObjectNW
-                    l_Vobj.x1 = OldObjX - ObjDelta_Wi
+                    l_Vobj.x1 = OldObjX + If(KeepAspectRatio_WhenResizeFromCorners, -ObjDelta_Wi, ObjDelta_Wi)
                     l_Vobj.y1 = OldObjY + ObjDelta_He
                 Case ObjectResizeAndMoveModeEnum.ResizeObjectSE
                     l_Vobj.x1 = OldObjX
                     l_Vobj.y1 = OldObjY
                 Case ObjectResizeAndMoveModeEnum.ResizeObjectSW
-                    l_Vobj.x1 = OldObjX - ObjDelta_Wi
+                    l_Vobj.x1 = OldObjX + If(KeepAspectRatio_WhenResizeFromCorners, -ObjDelta_Wi, ObjDelta_Wi)
                     l_Vobj.y1 = OldObjY
             End Select
         End If
