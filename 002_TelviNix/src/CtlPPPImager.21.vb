@@ -87,12 +87,14 @@ Partial Public Class CtlPPPImager
                     Case ObjectResizeAndMoveModeEnum.ResizeObjectNW
                         l_Group.Width = l_Group.Width - ObjDelta_Wi
                         l_Group.Height = l_Group.Height - ObjDelta_He
+                        ObjDelta_Wi = -ObjDelta_Wi
                     Case ObjectResizeAndMoveModeEnum.ResizeObjectSE
                         l_Group.Width = l_Group.Width + ObjDelta_Wi
                         l_Group.Height = l_Group.Height + ObjDelta_He
                     Case ObjectResizeAndMoveModeEnum.ResizeObjectSW
                         l_Group.Width = l_Group.Width - ObjDelta_Wi
                         l_Group.Height = l_Group.Height + ObjDelta_He
+                        ObjDelta_Wi = -ObjDelta_Wi
                 End Select
             Else
                 Delta_ObjHypothenuse = System.Math.Sqrt(System.Math.Pow(ObjDelta_Wi, 2) + System.Math.Pow(ObjDelta_He, 2))
@@ -378,7 +380,7 @@ Partial Public Class CtlPPPImager
                         ' Each group ID is appended only once, followed by "~", so "3~7~" lists
                         ' groups 3 and 7.
                         tmpObjIDXS = CStr(l_VObj.RelatedGroupClassID) & "~"
-                        If InStr(ObjIDXs, tmpObjIDXS) = 0 Then
+                        If InStr("~" & ObjIDXs, "~" & tmpObjIDXS) = 0 Then
                             ObjIDXs = ObjIDXs & tmpObjIDXS
                         End If
                     Else
@@ -587,7 +589,7 @@ Partial Public Class CtlPPPImager
                     If PPPImgActiveFrame.GetGroupRef(l_VObj.RelatedGroupClassID).Selected Then
                         Dim tmpObjIDXS As String
                         tmpObjIDXS = CStr(l_VObj.RelatedGroupClassID) & "~"
-                        If InStr(ObjIDXs, tmpObjIDXS) = 0 Then
+                        If InStr("~" & ObjIDXs, "~" & tmpObjIDXS) = 0 Then
                             ObjIDXs = ObjIDXs & tmpObjIDXS
                         End If
 
