@@ -430,7 +430,7 @@ Partial Public Class CtlPPPImager
                         ' whole below. Members of an unselected group are flipped on their own.
                         If PPPImgActiveFrame.GetGroupRef(l_Vobj.RelatedGroupClassID).Selected Then
                             Dim GroupClassID As String = CStr(l_Vobj.RelatedGroupClassID) & "~"
-                            If InStr(AddedGrops, GroupClassID) = 0 Then
+                            If InStr("~" & AddedGrops, "~" & GroupClassID) = 0 Then
                                 AddedGrops = AddedGrops & GroupClassID
                             End If
                             GoTo SkipFlip
@@ -458,7 +458,7 @@ SkipFlip:
                 If ObjectHaveGroup Then
                     GroupRefrence = PPPImgActiveFrame.GetGroupRef(l_Vobj.RelatedGroupClassID)
                     Dim GroupClassID As String = CStr(l_Vobj.RelatedGroupClassID) & "~"
-                    If InStr(AddedGrops, GroupClassID) = 0 Then
+                    If InStr("~" & AddedGrops, "~" & GroupClassID) = 0 Then
                         AddedGrops = AddedGrops & GroupClassID
                     End If
                 Else
