@@ -278,7 +278,7 @@ Inherits System.Windows.Forms.UserControl
     Public Function SetObjectCurveProperties(ByVal PropertyToChange As LineObjectProperyName, ByVal NewPropertyValue As Long, Optional ByVal RefreshView As Boolean = True, Optional ByVal AddChangeToHistory As Boolean = True) As Boolean
         'all curve properties/options are stored as line properties
 
-        Call SetObjectLineProperties(PropertyToChange, NewPropertyValue, RefreshView, AddChangeToHistory)
+        SetObjectCurveProperties = SetObjectLineProperties(PropertyToChange, NewPropertyValue, RefreshView, AddChangeToHistory)
 
     End Function
 
