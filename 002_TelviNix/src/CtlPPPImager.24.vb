@@ -55,6 +55,7 @@ Partial Public Class CtlPPPImager
             Do While GetNextSelectedObject(i, l_Vobj) = True
                 ' RefreshView is False here so each object does not redraw itself. The union of
                 ' their rectangles is redrawn once after the loop.
+                Dim OldObjRect As Rectangle = l_Vobj.Get_bmScreenRect
                 SetShadow(l_Vobj, ShadowStyle, ShadowLevel, ShadowAngledDeg, ShadowBlur, ShadowOpacity, _
                           HighQuality, False, Effect_BlendMode, EffectDensity, _
                           ContourCurvesSet_Enabled, CountourCurvesSet)
@@ -63,9 +64,10 @@ Partial Public Class CtlPPPImager
                 ' stays empty when the partial refresh runs.
                 If FoundAnyObj = False Then
                     FoundAnyObj = True
-                    AffectedRect = l_Vobj.Get_bmScreenRect
+                    AffectedRect = GetTotalRect(OldObjRect, l_Vobj.Get_bmScreenRect, AdditionalFrameBorderToRefresh)
                 Else
-                    AffectedRect = GetTotalRect(AffectedRect, l_Vobj.Get_bmScreenRect, AdditionalFrameBorderToRefresh)
+                    AffectedRect = GetTotalRect(AffectedRect, GetTotalRect(OldObjRect, l_Vobj.Get_bmScreenRect, _
+                                                AdditionalFrameBorderToRefresh), AdditionalFrameBorderToRefresh)
                 End If
             Loop
 
@@ -232,15 +234,17 @@ Partial Public Class CtlPPPImager
         If ObjectSelected = True Then
             Do While GetNextSelectedObject(i, l_Vobj) = True
 
+                Dim OldObjRect As Rectangle = l_Vobj.Get_bmScreenRect
                 SetInnerShadow(l_Vobj, ShadowStyle, ShadowLevel, ShadowAngledDeg, ShadowBlur, ShadowOpacity, _
                                EffectIntensity, HighQuality, False, Effect_BlendMode, EffectDensity, _
                                ContourCurvesSet_Enabled, CountourCurvesSet)
 
                 If FoundAnyObj = False Then
                     FoundAnyObj = True
-                    AffectedRect = l_Vobj.Get_bmScreenRect
+                    AffectedRect = GetTotalRect(OldObjRect, l_Vobj.Get_bmScreenRect, AdditionalFrameBorderToRefresh)
                 Else
-                    AffectedRect = GetTotalRect(AffectedRect, l_Vobj.Get_bmScreenRect, AdditionalFrameBorderToRefresh)
+                    AffectedRect = GetTotalRect(AffectedRect, GetTotalRect(OldObjRect, l_Vobj.Get_bmScreenRect, _
+                                                AdditionalFrameBorderToRefresh), AdditionalFrameBorderToRefresh)
                 End If
             Loop
 
