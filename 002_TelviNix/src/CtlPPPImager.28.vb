@@ -384,8 +384,9 @@ Partial Public Class CtlPPPImager
             SetAddRenderSequenceChange_FromSequenceString(PPPImgActiveFrame_ActiveObject, SqeunceStr, True)
         End If
 
-        ' This A entry with its action command is added whether or not AddEffectActionToHistory is
+        ' This A entry with its action command is added only when AddEffectActionToHistory is
         ' True.
+        If AddEffectActionToHistory = True Then
         Dim l_ObjectChangedCommand As String
         Dim l_ActionCommand As ClsActionCommand
 
@@ -400,6 +401,7 @@ Partial Public Class CtlPPPImager
         l_ObjectChangedCommand = ""
         AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, "Vectorial Effects Render Sequence Changed", l_ActionCommand, False)
         l_ActionCommand = Nothing
+        End If
 
     End Sub
 #End Region
@@ -452,9 +454,9 @@ Partial Public Class CtlPPPImager
                     Call RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(AdjustedViewRect), False, 0)
                 End If
 
-            End If
+                If AddChangeToHistory Then AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, "Text(s) Changed", l_ActionCommand, False)
 
-            If AddChangeToHistory Then AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, "Text(s) Changed", l_ActionCommand, False)
+            End If
 
         End With
 
