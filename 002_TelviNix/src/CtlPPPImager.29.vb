@@ -210,7 +210,7 @@ Partial Public Class CtlPPPImager
 
             ImageAspectRatio = l_ImageBuffer.Width / l_ImageBuffer.Height
 
-            VobjBmAspectRatio = l_Vobj.Width / l_Vobj.Height
+            VobjBmAspectRatio = Math.Abs(l_Vobj.Width / l_Vobj.Height)
             Dim l_RectSrc As System.Drawing.Rectangle
             Dim l_RectDes As System.Drawing.Rectangle
 
@@ -264,6 +264,7 @@ Partial Public Class CtlPPPImager
             l_RectDes = New Rectangle(0, 0, l_bmBackLayerIMG_Clone.Width, l_bmBackLayerIMG_Clone.Height)
             g.InterpolationMode = InterpolationMode.Bilinear
             g.DrawImage(l_ImageBuffer, l_RectDes, l_RectSrc, GraphicsUnit.Pixel)
+            g.Dispose()
 
             If l_Vobj.ObjectType = SelectionObjectType.type_VectorialBitmap Then
 
@@ -271,6 +272,7 @@ Partial Public Class CtlPPPImager
             Else
                 l_Vobj.FillStyle.StyleCustomImage = New Bitmap(l_bmBackLayerIMG_Clone.Width, l_bmBackLayerIMG_Clone.Height, PixelFormat.Format24bppRgb)
                 CloneBitmapUsingGraphics(l_bmBackLayerIMG_Clone, l_Vobj.FillStyle.StyleCustomImage, -1, -1, False, InterpolationMode.Bilinear)
+                l_bmBackLayerIMG_Clone.Dispose()
 
                 l_Vobj.FillStyle.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Image
                 ' The fill now uses the in-memory bitmap. Its path is cleared, and the old scale,
@@ -308,6 +310,7 @@ Partial Public Class CtlPPPImager
                 RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotalAreaToRefresh), False, 0)
             End If
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
 
     End Sub
