@@ -209,8 +209,8 @@ Partial Public Class CtlPPPImager
                     ' still re-rendered below.
                     If BaseStyleParameters.PosStyle_Pattern Is Nothing Then Exit Select
 
-                    xStyle.AutoOffsetPrec_X = CSng(BaseStyleParameters.StyleCustomImage_OffsetX_Prec + (xDelta * 100) / xStyle.PosStyle_Pattern.lImage.Width / (xStyle.PosStyle_Pattern.lResizeRetio / 100))
-                    xStyle.AutoOffsetPrec_Y = CSng(BaseStyleParameters.StyleCustomImage_OffsetY_Prec + (yDelta * 100) / xStyle.PosStyle_Pattern.lImage.Height / (xStyle.PosStyle_Pattern.lResizeRetio / 100))
+                    xStyle.AutoOffsetPrec_X = CSng(BaseStyleParameters.AutoOffsetPrec_X + (xDelta * 100) / xStyle.PosStyle_Pattern.lImage.Width * (xStyle.PosStyle_Pattern.lResizeRetio / 100))
+                    xStyle.AutoOffsetPrec_Y = CSng(BaseStyleParameters.AutoOffsetPrec_Y + (yDelta * 100) / xStyle.PosStyle_Pattern.lImage.Height * (xStyle.PosStyle_Pattern.lResizeRetio / 100))
 
                     xStyle.PosStyle_Pattern.lRotateAngle = CLng(BaseStyleParameters.PosStyle_Pattern.lRotateAngle + AngleDelta)
 
