@@ -405,8 +405,10 @@ Partial Public Class CtlPPPImager
 
                         Dim i1 As Integer
                         For i1 = 1 To 3
-                            G1.FillEllipse(New SolidBrush(InterfaceColorSet.MoveResizePoint_Interface_Color1), l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i1, 2) - InterfaceSqrSize, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i1, 2) - InterfaceSqrSize, InterfaceSqrSize * 2, InterfaceSqrSize * 2)
-                            G1.DrawEllipse(New Pen(InterfaceColorSet.MoveResizePoint_Interface_Color2), l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i1, 2) - InterfaceSqrSize, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i1, 2) - InterfaceSqrSize, InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                            Using hBrush As New SolidBrush(InterfaceColorSet.MoveResizePoint_Interface_Color1), hPen As New Pen(InterfaceColorSet.MoveResizePoint_Interface_Color2)
+                                G1.FillEllipse(hBrush, l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i1, 2) - InterfaceSqrSize, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i1, 2) - InterfaceSqrSize, InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                G1.DrawEllipse(hPen, l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i1, 2) - InterfaceSqrSize, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i1, 2) - InterfaceSqrSize, InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                            End Using
                         Next
                     Else
                         'Make the moveresize point draw same effect as crop mode, this is a trick 
@@ -473,8 +475,10 @@ Partial Public Class CtlPPPImager
                         ' All nine slots, including the centre (2,2), get square handles here.
                         For j1 = 1 To 3
                             For i1 = 1 To 3
-                                G1.FillRectangle(New SolidBrush(InterfaceColorSet.MoveResizePoint_Interface_Color1), l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i1, j1) - InterfaceSqrSize, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i1, j1) - InterfaceSqrSize, InterfaceSqrSize * 2, InterfaceSqrSize * 2)
-                                G1.DrawRectangle(New Pen(InterfaceColorSet.MoveResizePoint_Interface_Color2), l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i1, j1) - InterfaceSqrSize, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i1, j1) - InterfaceSqrSize, InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                Using hBrush As New SolidBrush(InterfaceColorSet.MoveResizePoint_Interface_Color1), hPen As New Pen(InterfaceColorSet.MoveResizePoint_Interface_Color2)
+                                    G1.FillRectangle(hBrush, l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i1, j1) - InterfaceSqrSize, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i1, j1) - InterfaceSqrSize, InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                    G1.DrawRectangle(hPen, l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i1, j1) - InterfaceSqrSize, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i1, j1) - InterfaceSqrSize, InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                End Using
                             Next
                         Next
                     End If
@@ -522,19 +526,23 @@ Partial Public Class CtlPPPImager
                                 '-----------------------------------------------------
                                 'Paints the point
                                 If i = l_Vobj.ActiveCurvePointIndex Then
-                                    G1.FillEllipse(New SolidBrush(InterfaceColorSet.CurveControlPoint_Interface_Color1), _
-                                                   l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
-                                                   InterfaceSqrSize * 2, InterfaceSqrSize * 2)
-                                    G1.DrawEllipse(New Pen(InterfaceColorSet.CurveControlPoint_Interface_Color2, 3), _
-                                                   l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
-                                                   InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                    Using hBrush As New SolidBrush(InterfaceColorSet.CurveControlPoint_Interface_Color1), hPen As New Pen(InterfaceColorSet.CurveControlPoint_Interface_Color2, 3)
+                                        G1.FillEllipse(hBrush, _
+                                                       l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
+                                                       InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                        G1.DrawEllipse(hPen, _
+                                                       l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
+                                                       InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                    End Using
                                 Else
-                                    G1.FillEllipse(New SolidBrush(InterfaceColorSet.CurveControlPoint_Interface_Color1), _
-                                                   l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
-                                                   InterfaceSqrSize * 2, InterfaceSqrSize * 2)
-                                    G1.DrawEllipse(New Pen(InterfaceColorSet.CurveControlPoint_Interface_Color2), _
-                                                   l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
-                                                   InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                    Using hBrush As New SolidBrush(InterfaceColorSet.CurveControlPoint_Interface_Color1), hPen As New Pen(InterfaceColorSet.CurveControlPoint_Interface_Color2)
+                                        G1.FillEllipse(hBrush, _
+                                                       l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
+                                                       InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                        G1.DrawEllipse(hPen, _
+                                                       l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
+                                                       InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                    End Using
                                 End If
                             Next i
                         End If 'Not TempPoints Is Nothign
@@ -702,6 +710,7 @@ Partial Public Class CtlPPPImager
                 G1.FillRectangle(Brushes.Black, l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i, j) - InterfaceSqrSize * 2, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i, j) - InterfaceSqrSize, InterfaceSqrSize * 4, InterfaceSqrSize * 2)
                 G1.DrawRectangle(Pens.White, l_Vobj.VObjVisualInterface.InterfaceSquarePointsX(i, j) - InterfaceSqrSize * 2, l_Vobj.VObjVisualInterface.InterfaceSquarePointsY(i, j) - InterfaceSqrSize, InterfaceSqrSize * 4, InterfaceSqrSize * 2)
         End Select
+        G1.Dispose()
     End Sub
     '-----------------------------------------------------------------------------------------------------------------
     '-----------------------------------------------------------------------------------------------------------------
