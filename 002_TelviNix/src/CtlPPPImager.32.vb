@@ -177,6 +177,8 @@ Partial Public Class CtlPPPImager
 
                 g.DrawRectangle(l_Pen2, l_p1X, l_p1Y, l_Width * BaseWidthDir, l_Height * BaseHeigthDir)
                 g.DrawRectangle(l_Pen1, l_p1X, l_p1Y, l_Width * BaseWidthDir, l_Height * BaseHeigthDir)
+                l_Pen1.Dispose()
+                l_Pen2.Dispose()
 
             End If
 
@@ -194,6 +196,11 @@ Partial Public Class CtlPPPImager
                        l_Group.GroupVisualInterface.InterfaceRotatePointX, _
                        l_Group.GroupVisualInterface.InterfaceRotatePointY)
 
+            l_LinePen.Dispose()
+
+            Dim l_PointBrush As New SolidBrush(colors.MoveResizePoint_Interface_Color1)
+            Dim l_PointPen As New Pen(colors.MoveResizePoint_Interface_Color2)
+
             ' In clip editing the squares are skipped, but the rotation knob and the menu button
             ' are still drawn.
             If l_ToolMoveRotateResizeTool_ExtraInterface <> ExtraVObjectInterfaceType.EditClipInteface Then
@@ -201,13 +208,13 @@ Partial Public Class CtlPPPImager
                     For CollPointX As Integer = 1 To 3
                         ' Each handle is centred on its point with a side of 2 * InterfaceSqrSize.
                         ' A size of 4 gives an 8x8 square starting 4 px up and left of the point.
-                        g.FillRectangle(New SolidBrush(colors.MoveResizePoint_Interface_Color1), l_Group.GroupVisualInterface.InterfaceSquarePointsX(CollPointX, CollPointY) _
+                        g.FillRectangle(l_PointBrush, l_Group.GroupVisualInterface.InterfaceSquarePointsX(CollPointX, CollPointY) _
                                         - InterfaceSqrSize, _
                                         l_Group.GroupVisualInterface.InterfaceSquarePointsY(CollPointX, CollPointY) _
                                         - InterfaceSqrSize, _
                                         InterfaceSqrSize * 2, InterfaceSqrSize * 2)
 
-                        g.DrawRectangle(New Pen(colors.MoveResizePoint_Interface_Color2), l_Group.GroupVisualInterface.InterfaceSquarePointsX(CollPointX, CollPointY) _
+                        g.DrawRectangle(l_PointPen, l_Group.GroupVisualInterface.InterfaceSquarePointsX(CollPointX, CollPointY) _
                                         - InterfaceSqrSize, _
                                         l_Group.GroupVisualInterface.InterfaceSquarePointsY(CollPointX, CollPointY) _
                                         - InterfaceSqrSize, _
@@ -216,17 +223,20 @@ Partial Public Class CtlPPPImager
                 Next
             End If
             ' The rotation knob uses the same size and colours as the square handles.
-            g.FillEllipse(New SolidBrush(colors.MoveResizePoint_Interface_Color1), l_Group.GroupVisualInterface.InterfaceRotatePointX _
+            g.FillEllipse(l_PointBrush, l_Group.GroupVisualInterface.InterfaceRotatePointX _
                           - InterfaceSqrSize, _
                           l_Group.GroupVisualInterface.InterfaceRotatePointY _
                           - InterfaceSqrSize, _
                           InterfaceSqrSize * 2, InterfaceSqrSize * 2)
 
-            g.DrawEllipse(New Pen(colors.MoveResizePoint_Interface_Color2), l_Group.GroupVisualInterface.InterfaceRotatePointX _
+            g.DrawEllipse(l_PointPen, l_Group.GroupVisualInterface.InterfaceRotatePointX _
                           - InterfaceSqrSize, _
                           l_Group.GroupVisualInterface.InterfaceRotatePointY _
                           - InterfaceSqrSize, _
                           InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+
+            l_PointBrush.Dispose()
+            l_PointPen.Dispose()
 
             If Switch_EnableVOBjContextMenu = True Then
                 ' Bilinear interpolation smooths the menu bitmap as it is scaled to 16x16.
@@ -234,6 +244,7 @@ Partial Public Class CtlPPPImager
                 g.DrawImage(InterfaceMenuBmp, l_Group.GroupVisualInterface.InterfaceMenuButtonPointX - 4, l_Group.GroupVisualInterface.InterfaceMenuButtonPointY - 4, 16, 16)
 
             End If
+            g.Dispose()
 
         End If
 
