@@ -103,7 +103,7 @@ LookForHotPoints:
                         ' after all ungrouped objects, so a loose object's handle wins over a
                         ' group frame.
                         Dim mTmpSearchingCard As String = CStr(mTmpObj.RelatedGroupClassID) + "~"
-                        If InStr(SelectedGroupsTagStr, mTmpSearchingCard) = 0 Then SelectedGroupsTagStr = SelectedGroupsTagStr + mTmpSearchingCard
+                        If InStr("~" & SelectedGroupsTagStr, "~" & mTmpSearchingCard) = 0 Then SelectedGroupsTagStr = SelectedGroupsTagStr + mTmpSearchingCard
 
                     Else
 
@@ -139,6 +139,7 @@ LookForHotPoints:
                     MouseInteractedInterfaceAngleCenterX = mTmpGroupObj.xCenter
                     MouseInteractedInterfaceAngleCenterY = mTmpGroupObj.yCenter
                     OptionalMouseMoveOrTransformAction_RelatedObjOrGroupKey = "GroupInnerCollection_KeyID=" & mTmpGroupObj.GroupInnerCollection_KeyID
+                    mTmpObj = Nothing
 
                     If mTmpGroupObj.Width < 0 Then MouseSetedHandeWiMirror = True
                     If mTmpGroupObj.Height < 0 Then MouseSetedHandeHeMirror = True
@@ -195,6 +196,7 @@ LookForHotPoints:
                     If PPPSelectedAreas_Group.Width < 0 Then MouseSetedHandeWiMirror = True
                     If PPPSelectedAreas_Group.Height < 0 Then MouseSetedHandeHeMirror = True
                     Base_Flag = SelAreaInterfaceValue
+                    mTmpObj = Nothing
 
                 End If
 
@@ -407,16 +409,16 @@ FinishHotPoint:
 
             HotPointRotation = CLng(HotPointRotation + MouseInteractedInterfaceAngle)
 
-            ' Results at or above 337.5 are shifted down by 337.5, and results at or below -22.5
-            ' are shifted up by 337.5. This happens once only, and CLng rounds halves to even.
-            ' Example: a NW handle (135) on an object turned 240 degrees gives 375, then 37.5,
-            ' then 38, so SizeNESW.
+            ' Results at or above 337.5 are shifted down by 360, and results at or below -22.5
+            ' are shifted up by 360. This happens once only, and CLng rounds halves to even.
+            ' Example: a NW handle (135) on an object turned 240 degrees gives 375, then 15,
+            ' so SizeWE.
             If HotPointRotation >= 360 / 16 * 15 Then
-                HotPointRotation = CLng(HotPointRotation - (360 / 16 * 15))
+                HotPointRotation = CLng(HotPointRotation - 360)
             End If
 
             If HotPointRotation <= -(360 / 16 * 1) Then
-                HotPointRotation = CLng(HotPointRotation + (360 / 16 * 15))
+                HotPointRotation = CLng(HotPointRotation + 360)
             End If
 
             ' Neighbouring ranges share their end values and Select Case takes the first match, so
@@ -482,8 +484,8 @@ FinishHotPoint:
             End If
         End If
 
-        ' mTmpObj holds the last object the loops examined. It stays Nothing when the crop frame
-        ' was hit or no object was looked at.
+        ' mTmpObj holds the last object the loops examined. It is Nothing when the crop frame, a
+        ' group frame or the selection area was hit, or no object was looked at.
         If Not mTmpObj Is Nothing Then
             If mTmpObj.ObjectLock = Cls2010VectorialObject.VObj_Lock_Type.LockObject_MoveRotateResize Then
                 ' Under a move/rotate/resize lock, every "P-" handle, rotate handle and thickness
