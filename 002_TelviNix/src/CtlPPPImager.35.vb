@@ -49,11 +49,10 @@ Partial Public Class CtlPPPImager
         If SelectionShapeLib = MdlPaths.pathType.Geometric And (SelectionShepeID = 1 Or SelectionShepeID = 3) Then
             ' For shape IDs 1 and 3, both sides become about diagonal/√2, and each keeps the sign
             ' of its drag direction. For example, W=30 and H=40 give a diagonal of 50 and SelSq
-            ' 35, so the shape is 35 by 35; W=-30 gives -35. Both sides must be nonzero, because
-            ' 0/0 yields NaN, which cannot convert to Integer.
+            ' 35, so the shape is 35 by 35; W=-30 gives -35. A side of zero stays zero.
             Dim SelSq As Long = 0.707 * Math.Sqrt((Pl_W ^ 2) + (Pl_H ^ 2))
-            Pl_W = (SelSq * Math.Abs(Pl_W)) / Pl_W
-            Pl_H = (SelSq * Math.Abs(Pl_H)) / Pl_H
+            Pl_W = SelSq * Math.Sign(Pl_W)
+            Pl_H = SelSq * Math.Sign(Pl_H)
         End If
 
         VObj.CreateVShape(Pl_W, Pl_H, SelectionAntiAlias, 100, SelectionFeatherLevel, 100, 100, 1, ShapeDrawStyle.Fill, SelectionShapeLib, SelectionShepeID, l_Style, Nothing, l_Angle)
@@ -162,7 +161,10 @@ Partial Public Class CtlPPPImager
                 Selg = Graphics.FromImage(SelectAreaBitmap)
                 ' The polygon is always painted white; the mode's colour travels in l_Style
                 ' instead.
-                Selg.FillPolygon(New SolidBrush(Color.FromArgb(255, 255, 255, 255)), SelectionPoints)
+                Using SelBrush As New SolidBrush(Color.FromArgb(255, 255, 255, 255))
+                    Selg.FillPolygon(SelBrush, SelectionPoints)
+                End Using
+                Selg.Dispose()
 
                 VObj.CreateVecBitmap(l_Style, SelectAreaBitmap, Pl_W, Pl_H, 100, l_Angle, 0, 0, 0, 0,
                                          SelectionAntiAlias, SelectionFeatherLevel, SelectionSharpFeather, StyleWarpMode.WM_Clamp)
@@ -343,6 +345,7 @@ Partial Public Class CtlPPPImager
         Dim tmpBitmap As Bitmap = New Bitmap(VectorObject.PicBfr_Width, VectorObject.PicBfr_Height, PixelFormat.Format24bppRgb)
         l_ActionCommand.p_FloodFillFillStyle.SetPosStyler_Mask_To_Bitmap(tmpBitmap, 0, 0, tmpBitmap.Width, tmpBitmap.Height, False)
         MdlBitmapMemoryBltFunctions.BitBltBlueChLowValueFast(VectorObject.hDC_PicMsk, tmpBitmap)
+        tmpBitmap.Dispose()
         ' History for the fill goes only through this call, under the name Flood Fill.
         DrawObjectDirectlyOnLayer(VectorObject, AddSelectActionToHistory, "Flood Fill")
 
