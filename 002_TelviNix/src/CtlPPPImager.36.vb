@@ -178,6 +178,7 @@ Partial Public Class CtlPPPImager
                         BiFn1In.BitBltHighValue(SelectAreaBfrIn, BufferIEvMwIn, CShort(BufferIEvMwPosIn.X), CShort(BufferIEvMwPosIn.Y), CShort(BufferIEvMwIn.Width), CShort(BufferIEvMwIn.Height), CShort(0), CShort(0))
                         BufferIEvMwIn.Dispose() : BufferIEvMwIn = Nothing
                     End If
+                    If W_CloseHolesTreshHold > 0 Then PicBfr.Dispose()
 
                     ' An empty bound, with zero width or height, means no pixel matched. In that
                     ' case the function returns False and p_RetSelectedAreaObj is left unchanged.
@@ -317,7 +318,7 @@ SkipMagicWandSelect:
             BufferIEvMw.Dispose() : BufferIEvMw = Nothing
         End If
 
-        PicBoxBfr = Nothing : MskBoxBfr = Nothing
+        PicBoxBfr.Dispose() : MskBoxBfr.Dispose() : PicBoxBfr = Nothing : MskBoxBfr = Nothing
 
 
         Dim SelectRectangleBound As Rectangle = BiFn1.SelectionRectBoundDetect(SelectAreaBfr)
@@ -526,6 +527,8 @@ SkipMagicWandSelect:
 
                     End Select
 
+                    If W_CloseHolesTreshHold > 0 Then PicBfr.Dispose()
+
                     ' The contour pass frames a copy of the mask with a one-pixel black border,
                     ' which makes the seed (0,0) black and joins every edge pixel into one ring.
                     ' It then clears the mask, fills from (0,0) with all tolerances at zero, and
@@ -534,6 +537,7 @@ SkipMagicWandSelect:
                         Dim TmpBmpIn As Bitmap = DirectCast(SelectAreaBfrIn.Clone, Bitmap)
                         With Graphics.FromImage(TmpBmpIn)
                             .DrawRectangle(Pens.Black, 0, 0, TmpBmpIn.Width - 1, TmpBmpIn.Height - 1)
+                            .Dispose()
                         End With
                         BiFn1In.ClearBitmap(SelectAreaBfrIn)
                         BiFn1In.MagicWandSelectBrightnessLMask(SelectAreaBfrIn, TmpBmpIn, MskBfr, CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0))
@@ -549,7 +553,9 @@ SkipMagicWandSelect:
 
                         ' Unlike the function above, this path always crops to the selection
                         ' bound.
-                        SelectAreaBfrIn = SelectAreaBfrIn.Clone(W_SelectRectangleBoundIn, SelectAreaBfrIn.PixelFormat)
+                        Dim CroppedAreaBfrIn As Bitmap = SelectAreaBfrIn.Clone(W_SelectRectangleBoundIn, SelectAreaBfrIn.PixelFormat)
+                        SelectAreaBfrIn.Dispose()
+                        SelectAreaBfrIn = CroppedAreaBfrIn
 
 
                         Dim NewStyleIn As New Cls2010Styles(True)
@@ -658,6 +664,7 @@ SkipMagicWandSelect:
             Dim TmpBmp As Bitmap = DirectCast(SelectAreaBfr.Clone, Bitmap)
             With Graphics.FromImage(TmpBmp)
                 .DrawRectangle(Pens.Black, 0, 0, TmpBmp.Width - 1, TmpBmp.Height - 1)
+                .Dispose()
             End With
             BiFn1.ClearBitmap(SelectAreaBfr)
             BiFn1.MagicWandSelectBrightnessLMask(SelectAreaBfr, TmpBmp, MskBoxBfr, CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0), CShort(0))
