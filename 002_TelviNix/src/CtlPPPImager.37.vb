@@ -24,6 +24,7 @@ Partial Public Class CtlPPPImager
         Dim lx_SelAreaBitmap As Bitmap
         Dim lx_Boolean As Boolean
         Dim lx_bitblt_bigger As Bitmap
+        Dim lx_PaddedBitmap As Bitmap
         Dim l_ClassBitmapFunctions1 As New BelviVex.ClassBitmapFunctions1
         Dim RectSizeLocation As Rectangle
         Dim l_ClsVobjFeatherExpandContract As Cls2010VectorialObject
@@ -46,6 +47,7 @@ Partial Public Class CtlPPPImager
         Else
             l_Graphics.DrawImage(SelAreaMsk_RealMaskBuffer, SelAreaMsk_RealMaskSizeLocation.X + CInt(l_ActionCommand.ActionExtraDBLParm1), SelAreaMsk_RealMaskSizeLocation.Y + CInt(l_ActionCommand.ActionExtraDBLParm1))
         End If
+        l_Graphics.Dispose()
 
 
         Select Case l_ActionCommand.ActionType
@@ -61,6 +63,7 @@ Partial Public Class CtlPPPImager
                     l_ClassBitmapFunctions1.NegativeBitmap(lx_SelAreaBitmap, 0)
                     BitBltBlueChLowValueFast(l_SelectionBitmap, lx_SelAreaBitmap)
                 End If
+                lx_SelAreaBitmap.Dispose()
 
             Case GeneralActionTypes.SelectionFindCountor
 
@@ -71,6 +74,7 @@ Partial Public Class CtlPPPImager
                 lx_bitblt_bigger = l_SelectionBitmap.Clone
                 BlurGaussianFast(lx_bitblt_bigger, 3, 5, Nothing, MdlBitmapFunctions.ChannelMask.All_Channels)
                 BitBltBlueChLowValueFast(l_SelectionBitmap, lx_bitblt_bigger)
+                lx_bitblt_bigger.Dispose()
             Case GeneralActionTypes.SelectionContentArea
                 PPPImgActiveFrame.RenderImageIntoBitmap(l_SelectionBitmap, 0, 0, ActiveFrameWidthPx, ActiveFrameHeightPx, 1, False, True, True, False, "", 0)
             Case GeneralActionTypes.SelectionTransArea
@@ -83,9 +87,12 @@ Partial Public Class CtlPPPImager
         RectSizeLocation = l_ClassBitmapFunctions1.SelectionRectBoundDetect(l_SelectionBitmap)
 
         If (RectSizeLocation.Width > 0) And (RectSizeLocation.Height > 0) Then
+            lx_PaddedBitmap = l_SelectionBitmap
             l_SelectionBitmap = l_SelectionBitmap.Clone(RectSizeLocation, l_SelectionBitmap.PixelFormat)
+            lx_PaddedBitmap.Dispose()
         Else
 
+            l_SelectionBitmap.Dispose()
             SelectNoneArea(RefreshView, AddSelectActionToHistory)
             ReSetLastUndoRedoHistoryItemDesctiprion("Selection Invert")
             Exit Sub
@@ -307,7 +314,7 @@ Partial Public Class CtlPPPImager
                 TmpVobject = Nothing
 
                 If AddSelectActionToHistory Then
-                    AddActionToHistory(HistoryAddActionType.SelectedAreas_Change_B, "Select Area", Nothing, False)
+                    AddActionToHistory(HistoryAddActionType.SelectedAreas_Change_A, "Select Area", Nothing, False)
                 End If
 
             End If
@@ -457,6 +464,7 @@ Partial Public Class CtlPPPImager
         Dim SelAreaMsk_ViewBuffer_AUX As New Bitmap(CInt(ViewAdapter.MapBufferWidth), CInt(ViewAdapter.MapBufferHeight), PixelFormat.Format24bppRgb)
         RenderViewSelectedArea(SelAreaMsk_ViewBuffer_AUX, ViewAdapter.RealX, ViewAdapter.RealY, ViewAdapter.RealWidth, ViewAdapter.RealHeight, ViewAdapter.Abs_Zoom)
 
+        If SelAreaMsk_ViewBuffer IsNot Nothing Then SelAreaMsk_ViewBuffer.Dispose()
         SelAreaMsk_ViewBuffer = New Bitmap(PicImgV.Image.Width, PicImgV.Image.Height, PixelFormat.Format24bppRgb)
 
         Dim SelAreaMsk_ViewBuffer_GraphicObj As Graphics = Graphics.FromImage(SelAreaMsk_ViewBuffer)
@@ -488,6 +496,8 @@ Partial Public Class CtlPPPImager
             SelAreaMsk_ViewBuffer_GraphicObj.InterpolationMode = System.Drawing.Drawing2D.InterpolationMode.NearestNeighbor
         End If
         SelAreaMsk_ViewBuffer_GraphicObj.DrawImage(SelAreaMsk_ViewBuffer_AUX, DestinationRectangle, SourceRectangle, GraphicsUnit.Pixel)
+        SelAreaMsk_ViewBuffer_GraphicObj.Dispose()
+        SelAreaMsk_ViewBuffer_AUX.Dispose()
 
         ViewAdapter.ClonViewAdapterTo(SelAreaMsk_ViewRendererAdapter)
         ' Clearing this flag lets the next tick draw the handles again over the new view.
@@ -587,7 +597,10 @@ Partial Public Class CtlPPPImager
             Dim tmp_SelAreaMsk_RealMaskBuffer_Graphics As Graphics = Graphics.FromImage(tmp_SelAreaMsk_RealMaskBuffer)
 
 
-            tmp_SelAreaMsk_RealMaskBuffer_Graphics.DrawImage(SelAreaMsk_RealMaskBuffer.Clone, SelAreaMsk_RealMaskSizeLocation.X, SelAreaMsk_RealMaskSizeLocation.Y)
+            Dim tmp_MaskClone As Bitmap = SelAreaMsk_RealMaskBuffer.Clone
+            tmp_SelAreaMsk_RealMaskBuffer_Graphics.DrawImage(tmp_MaskClone, SelAreaMsk_RealMaskSizeLocation.X, SelAreaMsk_RealMaskSizeLocation.Y)
+            tmp_MaskClone.Dispose()
+            tmp_SelAreaMsk_RealMaskBuffer_Graphics.Dispose()
 
 
         End If
