@@ -52,8 +52,12 @@ Partial Public Class CtlPPPImager
         ' Both bitmaps are trimmed to the same bounds. If the bounds are empty, nothing is trimmed
         ' and rectBnd stays zero, so the offsets below add nothing.
         If rectBnd.Width > 0 And rectBnd.Height > 0 Then
-            ObjBMP = ObjBMP.Clone(rectBnd, ObjBMP.PixelFormat)
-            ObjAlpha = ObjAlpha.Clone(rectBnd, ObjAlpha.PixelFormat)
+            Dim TrimBMP As Bitmap = ObjBMP.Clone(rectBnd, ObjBMP.PixelFormat)
+            ObjBMP.Dispose()
+            ObjBMP = TrimBMP
+            Dim TrimAlpha As Bitmap = ObjAlpha.Clone(rectBnd, ObjAlpha.PixelFormat)
+            ObjAlpha.Dispose()
+            ObjAlpha = TrimAlpha
         End If
 
         '2) RUN DELETE FUNCTION NEXT
