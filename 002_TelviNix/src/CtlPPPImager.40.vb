@@ -419,6 +419,7 @@ Partial Public Class CtlPPPImager
                     ' because Clone is called on it directly.
                     Dim Bmp As Bitmap = CType(MskBmp.Clone, Bitmap)
                     ApplyImageOverlay(l_Pic, Bmp, MskBmp, Param1, Param2, l_Msk, xDes, yDes, OutputBlendMode, OutputOpacity, l_Subsampling)
+                    Bmp.Dispose()
                 End If
 
         End Select
