@@ -253,6 +253,8 @@ Partial Public Class CtlPPPImager
                 End If
             End If
         End If
+
+        If Not l_TextureOrMaskStyle Is Nothing AndAlso l_selAreaReal IsNot Nothing Then l_selAreaReal.Dispose()
     End Function
 
     ''' <summary>
