@@ -98,6 +98,8 @@ Partial Public Class CtlPPPImager
             If ObjectSelected Then
                 Do While GetNextSelectedObject(ObjIdx, CurObj)
                     If GetVObjViewVisibleBitmapArea(CurObj, VisArea) Then
+                        MaskOffX = 0
+                        MaskOffY = 0
                         ' The object is matched against the selection rectangle with inclusive
                         ' edges. Only an overlapping object can take the selection mask as its
                         ' StyleMask.
@@ -181,7 +183,7 @@ Partial Public Class CtlPPPImager
                                     Case RasterActionMode.RunActionOnObjectMask
                                         CurObj.RenderObjectTobitmap(BakMsk, BakPic, 0, True, Nothing, False, False, False)
                                 End Select
-                                BakMsk = Nothing
+                                If l_PreviewCommandMode <> RasterActionMode.RunActionOnObjectBitmapANDMask Then BakMsk = Nothing
                             End If
 
                             WrkPic = Nothing
@@ -247,7 +249,9 @@ Partial Public Class CtlPPPImager
                                 If MskGr IsNot Nothing Then
                                     MskGr.InterpolationMode = Drawing2D.InterpolationMode.Low
                                     MskGr.DrawImage(WrkMsk, VisArea.X, VisArea.Y, VisArea.Width, VisArea.Height)
+                                    MskGr.Dispose()
                                 End If
+                                PicGr.Dispose()
                             End If
                             WrkPic = Nothing
                             WrkMsk = Nothing
@@ -347,7 +351,7 @@ Partial Public Class CtlPPPImager
                             Case RasterActionMode.RunActionOnObjectMask
                                 PPPImgActiveFrame_ActiveObject.RenderObjectTobitmap(BakMsk, BakPic, 0, True, Nothing, False, False, False)
                         End Select
-                        BakMsk = Nothing
+                        If l_PreviewCommandMode <> RasterActionMode.RunActionOnObjectBitmapANDMask Then BakMsk = Nothing
                     End If
 
                     WrkPic = Nothing
@@ -398,7 +402,9 @@ Partial Public Class CtlPPPImager
                         If ActMskGr IsNot Nothing Then
                             ActMskGr.InterpolationMode = Drawing2D.InterpolationMode.Low
                             ActMskGr.DrawImage(WrkMsk, ActVisArea.X, ActVisArea.Y, ActVisArea.Width, ActVisArea.Height)
+                            ActMskGr.Dispose()
                         End If
+                        ActPicGr.Dispose()
                     End If
                     WrkPic = Nothing
                     WrkMsk = Nothing
@@ -428,9 +434,12 @@ Partial Public Class CtlPPPImager
                                 ObjGr = Graphics.FromImage(CurObj.VObjBufferMsk)
                         End Select
                         ObjGr.DrawImage(BakPic, 0, 0, BakPic.Width, BakPic.Height)
+                        ObjGr.Dispose()
                         ObjGr = Nothing
                         If l_PreviewCommandMode = RasterActionMode.RunActionOnObjectBitmapANDMask Then
-                            Graphics.FromImage(CurObj.VObjBufferMsk).DrawImage(BakMsk, 0, 0, BakMsk.Width, BakMsk.Height)
+                            Using MskObjGr As Graphics = Graphics.FromImage(CurObj.VObjBufferMsk)
+                                MskObjGr.DrawImage(BakMsk, 0, 0, BakMsk.Width, BakMsk.Height)
+                            End Using
                         End If
                         BakPic = Nothing
                         BakMsk = Nothing
@@ -460,9 +469,12 @@ Partial Public Class CtlPPPImager
                             ObjGr = Graphics.FromImage(PPPImgActiveFrame_ActiveObject.VObjBufferMsk)
                     End Select
                     ObjGr.DrawImage(BakPic, 0, 0, BakPic.Width, BakPic.Height)
+                    ObjGr.Dispose()
                     ObjGr = Nothing
                     If l_PreviewCommandMode = RasterActionMode.RunActionOnObjectBitmapANDMask Then
-                        Graphics.FromImage(PPPImgActiveFrame_ActiveObject.VObjBufferMsk).DrawImage(BakMsk, 0, 0, BakMsk.Width, BakMsk.Height)
+                        Using MskObjGr As Graphics = Graphics.FromImage(PPPImgActiveFrame_ActiveObject.VObjBufferMsk)
+                            MskObjGr.DrawImage(BakMsk, 0, 0, BakMsk.Width, BakMsk.Height)
+                        End Using
                     End If
                     BakPic = Nothing
                     BakMsk = Nothing
