@@ -259,6 +259,7 @@ Partial Public Class CtlPPPImager
         End If
 
         If l_PreLoadedFrmAddNewLayer Is Nothing Then
+            l_FrmAddNewLayer.Dispose()
             l_FrmAddNewLayer = Nothing
         End If
 
@@ -343,6 +344,7 @@ Partial Public Class CtlPPPImager
             End If
 
 
+            If l_Bmp IsNot Nothing Then l_Bmp.Dispose()
             ' A layer wider than the board is scaled to 90% of the board width, keeping its
             ' aspect: board 1000x800 and layer 2000x1000 gives 900x450.
             If l_VObj.Width > PPPImgActiveFrame.ImageRealWidth Then
@@ -530,8 +532,12 @@ Partial Public Class CtlPPPImager
             Dim l_BoundRectY As Integer = 0
 
             If l_BoundRect.Width > 0 And l_BoundRect.Height > 0 Then
+                Dim l_FullBmp As Bitmap = l_Bmp
                 l_Bmp = l_Bmp.Clone(l_BoundRect, l_Bmp.PixelFormat)
+                l_FullBmp.Dispose()
+                l_FullBmp = l_BmpMask
                 l_BmpMask = l_BmpMask.Clone(l_BoundRect, l_BmpMask.PixelFormat)
+                l_FullBmp.Dispose()
                 l_BoundRectX = l_BoundRect.X
                 l_BoundRectY = l_BoundRect.Y
 
@@ -557,6 +563,8 @@ Partial Public Class CtlPPPImager
             'Create New Projected Image and place it at the top
             Dim l_MergedVobj As New Cls2010VectorialObject
             l_MergedVobj.CreateVecBitmap(l_Bmp, l_BmpMask)
+            l_Bmp.Dispose()
+            l_BmpMask.Dispose()
             l_MergedVobj.bmScreenLeft = l_BoundRectX
             l_MergedVobj.bmScreenTop = l_BoundRectY
             ' A fresh paste key for the merged layer.
@@ -644,7 +652,7 @@ Partial Public Class CtlPPPImager
         Dim l_ActionCommand As New ClsChangeObjectPropertiesActionCommand
         l_ActionCommand.SetActionCommand(ClsChangeObjectPropertiesActionCommand.ObjectPropertyType.ObjectLinkToStylePicker, LinkToStylePicker)
 
-        SetObjectsLinkToStylePicker(l_ActionCommand, SaveActionToHistory)
+        SetObjectsLinkToStylePicker = SetObjectsLinkToStylePicker(l_ActionCommand, SaveActionToHistory)
         l_ActionCommand = Nothing
 
     End Function
