@@ -45,10 +45,14 @@ Partial Public Class CtlPPPImager
         Dim OffY As Long = l_ActionCommand.OffY
         Dim NewDPI As Long = l_ActionCommand.NewDPI
         Dim GeoUnits As New ClsGeometricUnits
-        GeoUnits.DPI = l_ActionCommand.NewDPI
+        If NewDPI > 0 Then
+            GeoUnits.DPI = NewDPI
+        Else
+            GeoUnits.DPI = DPI
+        End If
         GeoUnits.Units = l_ActionCommand.Units
-        ' Offsets are converted to pixels at the requested DPI, not the current one, so units
-        ' such as inches are measured at the new resolution.
+        ' Offsets are converted to pixels at the requested DPI, or the current one when none
+        ' is given, so units such as inches are measured at the new resolution.
         GeoUnits.x_InCurrentUnits = OffX
         GeoUnits.y_InCurrentUnits = OffY
         OffX = CLng(GeoUnits.X_InPixels)
@@ -176,8 +180,14 @@ Partial Public Class CtlPPPImager
             ' keep the fill.
             l_MarginsStyle.SetPosStyler_Style_To_Bitmap(NewBmp, 0, 0, NewBmp.Width, NewBmp.Height, CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full, False, False, False, 0, -1, -1, InterpolationMode.Default, False)
             l_MarginsStyle.SetPosStyler_Mask_To_Bitmap(NewMask, 0, 0, NewMask.Width, NewMask.Height, False, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, ClsGdiDraw_Mask_Channel.ClsGdiDraw_Channel_Visible, CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full, False, False, False, 0, -1, -1, InterpolationMode.Default, False)
-            Graphics.FromImage(NewBmp).DrawImage(SrcBmp, CSng(OffsetX), CSng(OffsetY))
-            Graphics.FromImage(NewMask).DrawImage(SrcMask, CSng(OffsetX), CSng(OffsetY))
+            Using GBmp As Graphics = Graphics.FromImage(NewBmp)
+                GBmp.DrawImage(SrcBmp, CSng(OffsetX), CSng(OffsetY))
+            End Using
+            Using GMask As Graphics = Graphics.FromImage(NewMask)
+                GMask.DrawImage(SrcMask, CSng(OffsetX), CSng(OffsetY))
+            End Using
+            SrcBmp.Dispose()
+            SrcMask.Dispose()
             l_VObj.FillStyle.StyleCustomImage = NewBmp
             If l_VObj.VectBitmapMaskStyle IsNot Nothing Then
                 l_VObj.VectBitmapMaskStyle.StyleCustomImage = NewMask
@@ -295,6 +305,7 @@ Partial Public Class CtlPPPImager
             l_Tool_ColorSampler_Properties = value
             ' The sample buffer is reallocated at the sampler size. SampleColorAt reads this
             ' buffer, so this property must be set before sampling.
+            If ColorSamplerBmpBuffer IsNot Nothing Then ColorSamplerBmpBuffer.Dispose()
             ColorSamplerBmpBuffer = New Bitmap(l_Tool_ColorSampler_Properties.ToolSamplerSize.Width, l_Tool_ColorSampler_Properties.ToolSamplerSize.Height, PixelFormat.Format24bppRgb)
         End Set
     End Property
@@ -337,17 +348,28 @@ Partial Public Class CtlPPPImager
         ' separately only when requested.
         SampledColor = Color.FromArgb(255, SampleBmp.GetPixel(PixX, PixY))
         ' A second render with a different flag is scaled into the same sample bitmap. Alpha
-        ' is then taken from the blue channel of the top-left pixel.
+        ' is then taken from the blue channel of the same pixel read for the colour.
         If IncludeAlphaChannel Then
             If SampleFromAllLayers Then
                 PPPImgActiveFrame.RenderImageIntoBitmap(ColorSamplerBmpBuffer, SampleX, SampleY, ColorSamplerBmpBuffer.Width, ColorSamplerBmpBuffer.Height, 1, False, True, False, False, "", 0)
             Else
                 PPPImgActiveFrame.RenderImageIntoBitmap(ColorSamplerBmpBuffer, SampleX, SampleY, ColorSamplerBmpBuffer.Width, ColorSamplerBmpBuffer.Height, 1, False, True, True, False, "", 0)
             End If
+            If PixX > 0 Or PixY > 0 Then
+                ' The blur above replaced SampleBmp, so the mask is drawn through a Graphics of
+                ' the current one.
+                Dim l_Interpolation As InterpolationMode = SampleG.InterpolationMode
+                SampleG.Dispose() : SampleG = Graphics.FromImage(SampleBmp) : SampleG.InterpolationMode = l_Interpolation
+            End If
             SampleG.DrawImage(ColorSamplerBmpBuffer, DestRect, SrcRect, GraphicsUnit.Pixel)
-            Dim AlphaPixel As Color = SampleBmp.GetPixel(0, 0)
+            If PixX > 0 Or PixY > 0 Then
+                MdlBitmapFunctions.BlurNormalFast(SampleBmp, 7, Nothing, MdlBitmapFunctions.ChannelMask.All_Channels)
+            End If
+            Dim AlphaPixel As Color = SampleBmp.GetPixel(PixX, PixY)
             SampledColor = Color.FromArgb(AlphaPixel.B, SampledColor)
         End If
+        SampleG.Dispose()
+        SampleBmp.Dispose()
         Return SampledColor
     End Function
 
