@@ -48,7 +48,7 @@ Partial Public Class CtlPPPImager
         Dim PercentsCompleted As Integer
         Dim Status As String
 
-        Dim RetStatusStrExec As String
+        Dim RetStatusStrExec As String = WasError
 
         ' Fields come in triples of type name, description and data, after two leading fields that
         ' are skipped. With 12 fields (UBound 11) the steps start at j = 2, 5 and 8.
@@ -200,7 +200,10 @@ Err:
             End If
         End If
 
-        FileOpen(1, "C:\Documents and Settings\Sample User\Local Settings\Application Data\Photo Pos Pro 4\AppData\Scripts\Misc\Script1.Pscr", OpenMode.Binary, OpenAccess.Default)
+        Dim ScriptFile As String = MdlMain.AppScriptsPath & "\Script1.Pscr"
+        If System.IO.File.Exists(ScriptFile) Then System.IO.File.Delete(ScriptFile)
+
+        FileOpen(1, ScriptFile, OpenMode.Binary, OpenAccess.Default)
 
         FilePut(1, Str)
 
