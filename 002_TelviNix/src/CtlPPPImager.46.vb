@@ -350,6 +350,7 @@ Partial Public Class CtlPPPImager
                 If l_TempBitmap IsNot Nothing Then
                     l_GeneratedSriptStr = l_GeneratedSriptStr & "PreivewImage" & PPPMiscValueItemSplitter & Get_Bitmap_ImagePNGString(l_TempBitmap) & PPPMiscInfoItemSplitter
                     l_GeneratedSriptStr = l_GeneratedSriptStr & "PreivewImageBG" & PPPMiscValueItemSplitter & PreivewImageBG & PPPMiscInfoItemSplitter
+                    l_TempBitmap.Dispose()
                 End If
             End If
 
