@@ -463,6 +463,7 @@ nomore:
                 Dim mg As Graphics
                 mg = Graphics.FromImage(PicBfr)
                 mg.DrawImage(lPic, 0, 0, PicBfr.Width, PicBfr.Height)
+                mg.Dispose()
 
                 If BufferMemory = vObjBufferMemoryConsts.Memory_Disk Or BufferMemory = vObjBufferMemoryConsts.MemoryRam_CompressedBinaryArr Then
 
@@ -474,10 +475,11 @@ nomore:
                 If Not MskBfr Is Nothing Then MskBfr.Dispose()
                 MskBfr = Nothing
 
-                MskBfr = New Bitmap(lMsk.Width, lPic.Height, Imaging.PixelFormat.Format24bppRgb)
+                MskBfr = New Bitmap(lMsk.Width, lMsk.Height, Imaging.PixelFormat.Format24bppRgb)
                 Dim mgn As Graphics
                 mgn = Graphics.FromImage(MskBfr)
                 mgn.DrawImage(lMsk, 0, 0, MskBfr.Width, MskBfr.Height)
+                mgn.Dispose()
 
 
                 If BufferMemory = vObjBufferMemoryConsts.Memory_Disk Or BufferMemory = vObjBufferMemoryConsts.MemoryRam_CompressedBinaryArr Then
