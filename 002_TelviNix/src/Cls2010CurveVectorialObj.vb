@@ -890,10 +890,10 @@ CurvesAppPIArrayNULL:
             Dim ByZ As String
             ByZ = ""
             For u = 0 To UBound(CurvePointsPre)
-                ByZ = ByZ & CurvePointsPre(u).X & "," & CurvePointsPre(u).Y & ","
+                ByZ = ByZ & CurvePointsPre(u).X.ToString(System.Globalization.CultureInfo.InvariantCulture) & "," & CurvePointsPre(u).Y.ToString(System.Globalization.CultureInfo.InvariantCulture) & ","
             Next
-            ' Mid drops the trailing comma. Numbers are written with the current culture's
-            ' formatting.
+            ' Mid drops the trailing comma. Numbers are written with the invariant culture, so a
+            ' decimal comma never splits a value.
             CurvePointsString = Mid(ByZ, 1, Len(ByZ) - 1)
         End Get
         Set(ByVal s As String)
@@ -903,8 +903,8 @@ CurvesAppPIArrayNULL:
                 Dim Ar() As String
                 Dim I As Integer
                 Dim g As Integer
-                ' Values are read as x, y pairs and converted implicitly under Option Strict Off,
-                ' and each point is clamped as in SetCurvePointRealValue.
+                ' Values are read as x, y pairs with the invariant culture, and each point is
+                ' clamped as in SetCurvePointRealValue.
                 Ar = Split(s, ",")
                 g = 0
                 Erase CurvePointsPre
@@ -912,21 +912,21 @@ CurvesAppPIArrayNULL:
                     ' The array grows by one element per pair.
                     ReDim Preserve CurvePointsPre(g)
                     If (Me.Width > 0) Then
-                        CurvePointsPre(g).X = Ar(I)
+                        CurvePointsPre(g).X = Single.Parse(Ar(I), System.Globalization.CultureInfo.InvariantCulture)
                         If (CurvePointsPre(g).X < 0) Then CurvePointsPre(g).X = 0
                         If (CurvePointsPre(g).X > Me.Width) Then CurvePointsPre(g).X = Me.Width
                     Else
-                        CurvePointsPre(g).X = Ar(I)
+                        CurvePointsPre(g).X = Single.Parse(Ar(I), System.Globalization.CultureInfo.InvariantCulture)
                         If (CurvePointsPre(g).X > 0) Then CurvePointsPre(g).X = 0
                         If (CurvePointsPre(g).X < Me.Width) Then CurvePointsPre(g).X = Me.Width
                     End If
 
                     If (Me.Height > 0) Then
-                        CurvePointsPre(g).Y = Ar(I + 1)
+                        CurvePointsPre(g).Y = Single.Parse(Ar(I + 1), System.Globalization.CultureInfo.InvariantCulture)
                         If (CurvePointsPre(g).Y < 0) Then CurvePointsPre(g).Y = 0
                         If (CurvePointsPre(g).Y > Me.Height) Then CurvePointsPre(g).Y = Me.Height
                     Else
-                        CurvePointsPre(g).Y = Ar(I + 1)
+                        CurvePointsPre(g).Y = Single.Parse(Ar(I + 1), System.Globalization.CultureInfo.InvariantCulture)
                         If (CurvePointsPre(g).Y > 0) Then CurvePointsPre(g).Y = 0
                         If (CurvePointsPre(g).Y < Me.Height) Then CurvePointsPre(g).Y = Me.Height
                     End If
