@@ -43,6 +43,10 @@ Public Class ObjectAndScriptJobTests
         Dim l_Ctl As CtlPPPImager = Nothing
         Using l_Form As Form = NewEditor(l_Ctl)
             Assert.Equal(Color.Lime.ToArgb(), l_Ctl.SampleColorAt(150, 30).ToArgb())
+            Dim l_Props As CtlPPPImager.SamplerToolProperties = l_Ctl.Tool_Sampler_Properties
+            l_Props.ToolSamplerSize = New Size(9, 9)
+            l_Ctl.Tool_Sampler_Properties = l_Props
+            Assert.Equal(Color.Lime.ToArgb(), l_Ctl.SampleColorAt(150, 30, True, True).ToArgb())
         End Using
     End Sub
 
@@ -66,12 +70,26 @@ Public Class ObjectAndScriptJobTests
         Try
             Dim l_Script As String = RecordNegativeScript(l_Dir)
             Using l_Form As Form = NewEditor(l_Ctl)
+                Dim l_Status As String = "none"
+                AddHandler l_Ctl.ScriptEnded, Sub(ErrLog As String) l_Status = ErrLog
                 l_Ctl.ExecuteActionsScript(l_Script)
                 Assert.Equal(Color.Cyan.ToArgb(), Flat(l_Ctl).GetPixel(10, 10).ToArgb())
+                Assert.True(l_Status = "")
             End Using
         Finally
             Directory.Delete(l_Dir, True)
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ScriptThatCannotBeOpenedEndsWithAnErrorStatus()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            Dim l_Status As String = ""
+            AddHandler l_Ctl.ScriptEnded, Sub(ErrLog As String) l_Status = ErrLog
+            l_Ctl.ExecuteActionsScript(Path.Combine(TempPath(""), "missing.Pscr"))
+            Assert.Contains("Error", l_Status)
+        End Using
     End Sub
 
     <Fact>

@@ -315,4 +315,31 @@ Public Class EditingTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub RotateToAnAngleTwiceLeavesTheLayerAtThatAngle()
+        Using l_Ctl As New CtlPPPImager
+            Assert.True(l_Ctl.CreateNewImage(TwoColourBitmap()))
+            l_Ctl.RotateObjectToAngle(30)
+            l_Ctl.RotateObjectToAngle(30)
+            Assert.Equal(30.0, l_Ctl.ActiveVObjRef.Angle)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ChangesThatMakeNoUndoStepLeaveTheNextEditUndoable()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            ' Text on the picture layer changes nothing; the render sequence is set without history.
+            l_Ctl.SetRTFtext("x")
+            l_Ctl.FlipObject(FlipMode.FilpH)
+            Assert.Equal(Color.Blue.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(50, 50).ToArgb)
+            l_Ctl.HistoryUndo()
+            Assert.Equal(Color.Red.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(50, 50).ToArgb)
+            l_Ctl.SetAddRenderSequenceChange_FromSequenceString(AddEffectActionToHistory:=False)
+            l_Ctl.FlipObject(FlipMode.FilpH)
+            l_Ctl.HistoryUndo()
+            Assert.Equal(Color.Red.ToArgb, l_Ctl.GetEntireImageFlatView.GetPixel(50, 50).ToArgb)
+        End Using
+    End Sub
+
 End Class

@@ -45,4 +45,30 @@ Public Class ResizeTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub CanvasSizeInInchesWithoutADPIKeepsThePictureDPI()
+        Using l_Ctl As New CtlPPPImager
+            Assert.True(l_Ctl.CreateNewImage(New Bitmap(80, 40, Imaging.PixelFormat.Format24bppRgb)))
+            Dim l_DPI As Double = l_Ctl.DPI
+            l_Ctl.AdjustBoardSizeAndResolution(ImageSizingMode.ModeAbsolute, EnumUnitsName.Inches, 2, 1, PPPContentAlignment.TopLeft, 0, 0, 0, False, Nothing, False, False)
+            Assert.Equal(CInt(2 * l_DPI), l_Ctl.ActiveFrameWidthPx)
+            Assert.Equal(CInt(l_DPI), l_Ctl.ActiveFrameHeightPx)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CornerResizeWithoutAspectKeepsTheRightEdge()
+        Using l_Ctl As New CtlPPPImager
+            Assert.True(l_Ctl.CreateNewImage(New Bitmap(80, 40, Imaging.PixelFormat.Format24bppRgb)))
+            Dim l_VObj As Cls2010VectorialObject = l_Ctl.ActiveVObjRef
+            Dim l_Right As Double = l_VObj.x1 + l_VObj.Width
+            l_Ctl.ChangeObjectByWiHe_ByDelta(10, 0, False, ObjectResizeAndMoveModeEnum.ResizeObjectNW)
+            Assert.Equal(70.0, l_VObj.Width)
+            Assert.Equal(l_Right, l_VObj.x1 + l_VObj.Width)
+            l_Ctl.ChangeObjectByWiHe_ByDelta(10, 0, False, ObjectResizeAndMoveModeEnum.ResizeObjectSW)
+            Assert.Equal(60.0, l_VObj.Width)
+            Assert.Equal(l_Right, l_VObj.x1 + l_VObj.Width)
+        End Using
+    End Sub
+
 End Class
