@@ -28,6 +28,9 @@ Public Class DataStringTests
         l_Style.PosStyleType_SelectedStyle = MdlPosStyler.PosStyleType.PosStyleType_SolidColor
         Assert.False(l_Style.SetClassDataFromString("", True))
         Assert.Equal(MdlPosStyler.PosStyleType.PosStyleType_SolidColor, l_Style.PosStyleType_SelectedStyle)
+        l_Style.PosStyleType_SelectedStyle = MdlPosStyler.PosStyleType.PosStyleType_Custom_Gradient
+        Assert.False(l_Style.SetClassDataFromString("not a style", True))
+        Assert.Equal(MdlPosStyler.PosStyleType.PosStyleType_Custom_Gradient, l_Style.PosStyleType_SelectedStyle)
     End Sub
 
     <Fact>
@@ -68,6 +71,63 @@ Public Class DataStringTests
         Assert.Equal(Color.FromArgb(255, 90, 80, 70).ToArgb, l_Read.FillStyle.PosStyleType_m_SolidColor.ToArgb)
         Assert.True(l_Read.VObjEffects.Shadow_Enabled)
         Assert.Equal(l_Str, l_Read.GetVObjDataToString(False, False))
+    End Sub
+
+    <Fact>
+    Public Sub MagicWandRecordKeepsItsFillOpacity()
+        Dim l_Props As New CtlPPPImager.MagicWandSelectionToolProperties
+        l_Props.FillOpacity = 37
+        Dim l_Cmd As New ClsFloodFillActionCommand
+        l_Cmd.SetActionCommand(l_Props, 10, 20, Nothing)
+
+        Dim l_Read As New ClsFloodFillActionCommand
+        Assert.True(l_Read.SetClassDataFromString(l_Cmd.GetClassDataToString()))
+        Assert.Equal(37, l_Read.MagicWand_Properties.FillOpacity)
+    End Sub
+
+    <Fact>
+    Public Sub ResourcesReadBackWithTheirBitmapAndPattern()
+        IO.Directory.CreateDirectory(MdlMain.AppDataRoot)
+        Dim l_Buffer As New ClsResourcesBuffer
+        l_Buffer.AddResource("Picture", New Bitmap(30, 20))
+        Dim l_Pattern As New Cls2010PatternTexture
+        l_Pattern.LName = "Bricks"
+        l_Buffer.AddResource("Pattern", l_Pattern)
+
+        Dim l_Read As New ClsResourcesBuffer
+        Assert.True(l_Read.SetClassDataFromString(l_Buffer.GetClassDataToString()))
+        Assert.Equal(New Size(30, 20), Assert.IsType(Of Bitmap)(l_Read.GetResource("Picture")).Size)
+        Assert.Equal("Bricks", Assert.IsType(Of Cls2010PatternTexture)(l_Read.GetResource("Pattern")).LName)
+    End Sub
+
+    <Fact>
+    Public Sub CurvePointsAndGradientStopsReadBackUnderADecimalComma()
+        Dim l_Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+            Dim l_Stop As New Cls2010AnuClr
+            l_Stop.PointX = 50.5
+            Dim l_StopStr As String = l_Stop.GetClassDataToString()
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+
+            Dim l_Curve As New ClsPPPCustomCurve
+            l_Curve.SetPointValue(1, New PointF(30.5F, 15.25F))
+            Dim l_CurveCopy As ClsPPPCustomCurve = Nothing
+            l_Curve.CloneTo(l_CurveCopy)
+            Assert.Equal(New PointF(30.5F, 15.25F), l_CurveCopy.GetPointValue(1))
+
+            Dim l_Path As New Cls2010CurveVectorialObj
+            l_Path.SetCurvePointRealValue(1, New PointF(30.5F, 15.25F))
+            Dim l_PathCopy As New Cls2010CurveVectorialObj
+            l_PathCopy.CurvePointsString = l_Path.CurvePointsString
+            Assert.Equal(New PointF(30.5F, 15.25F), l_PathCopy.GetCurvePointRealValue(1))
+
+            Dim l_StopRead As New Cls2010AnuClr
+            Assert.True(l_StopRead.SetClassDataFromString(l_StopStr))
+            Assert.Equal(50.5, l_StopRead.PointX)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = l_Culture
+        End Try
     End Sub
 
 End Class
