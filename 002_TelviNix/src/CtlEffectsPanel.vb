@@ -54,17 +54,7 @@ Public Class CtlEffectsPanel
             ' With an area selected, every box is cleared and its button disabled. The object's
             ' own effect flags are left untouched because the setters detach the handler.
             If l_ActiveEffectsPPPImgCtl.SelectedArea = True Then
-                Shadow_Enabled = False
-                ChkInnerShadow_Enabled = False
-                Glow_Enabled = False
-                InnerGlow_Enabled = False
-                Bevel_Enabled = False
-                Inline_Enabled = False
-                ChkOutline_Enabled = False
-                Deep3D_Enabled = False
-                Perspective_Enabled = False
-                Emboos_Enabled = False
-                Paint_Enabled = False
+                ClearEffectBoxes()
             Else
                 'Sets the current effect flags to reflect the current vobject's settings
                 Shadow_Enabled = l_ActiveEffectsPPPImgCtl.ActiveVObjRef.VObjEffects.Shadow_Enabled
@@ -87,19 +77,23 @@ Public Class CtlEffectsPanel
 
         Else
             TimerRenderEffectsSequenceChange.Enabled = False
-            Shadow_Enabled = False
-            ChkInnerShadow_Enabled = False
-            Glow_Enabled = False
-            InnerGlow_Enabled = False
-            Bevel_Enabled = False
-            Inline_Enabled = False
-            ChkOutline_Enabled = False
-            Deep3D_Enabled = False
-            Perspective_Enabled = False
-            Emboos_Enabled = False
-            Paint_Enabled = False
+            ClearEffectBoxes()
             ListBox1.Items.Clear()
         End If
+    End Sub
+
+    Private Sub ClearEffectBoxes()
+        Shadow_Enabled = False
+        ChkInnerShadow_Enabled = False
+        Glow_Enabled = False
+        InnerGlow_Enabled = False
+        Bevel_Enabled = False
+        Inline_Enabled = False
+        ChkOutline_Enabled = False
+        Deep3D_Enabled = False
+        Perspective_Enabled = False
+        Emboos_Enabled = False
+        Paint_Enabled = False
     End Sub
 
     Private Sub CheckBox_CheckedChanged(sender As Object, e As EventArgs)
