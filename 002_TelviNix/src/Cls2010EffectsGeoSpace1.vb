@@ -1256,6 +1256,21 @@ Public Class Cls2010EffectsGeoSpace1
     'New lens deflect matrix func
     '================================================================
 
+    ''' <summary>
+    ''' Pins both source-coordinate tables, so a native builder writes through addresses that
+    ''' cannot move. FreeTables releases them.
+    ''' </summary>
+    Private Shared Function PinTables(ByVal TransformMatrix_xSrc(,) As Single, ByVal TransformMatrix_ySrc(,) As Single) As Runtime.InteropServices.GCHandle()
+        Return New Runtime.InteropServices.GCHandle() {Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned), _
+                                                       Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)}
+    End Function
+    Private Shared Sub FreeTables(ByVal TableHandles() As Runtime.InteropServices.GCHandle)
+        If TableHandles Is Nothing Then Exit Sub
+        For Each TableHandle As Runtime.InteropServices.GCHandle In TableHandles
+            If TableHandle.IsAllocated Then TableHandle.Free()
+        Next
+    End Sub
+
     Public Function SetTransformMatrix(ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single) As Boolean
         'OK This function is used to create shared matrix values/picture source parm. This fixes the problem of consequence live picture change while using dynamic layers.
         On Error GoTo ExitFunc
@@ -1266,8 +1281,7 @@ Public Class Cls2010EffectsGeoSpace1
         ' keep existing values instead.
         ReDim TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         ' .NET stores the (x, y) array with y varying fastest, so the native routine sees cell (x,
         ' y) at flat index x * DesH + y. Both tables must keep this shape for the two pointers to
         ' match.
@@ -1277,12 +1291,10 @@ Public Class Cls2010EffectsGeoSpace1
         Dim SBM As New ClassBitmapFunctions1
 
         SBM.Matrix_FillDefualtTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
         Return True
 ExitFunc:
-        If TableHandle_xSrc.IsAllocated Then TableHandle_xSrc.Free()
-        If TableHandle_ySrc.IsAllocated Then TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
     End Function
     Public Sub SetMatrixPrespectiveTransform(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, ByVal PrespectiveX As Single, ByVal PrespectiveY As Single)
 
@@ -1291,31 +1303,27 @@ ExitFunc:
         ' is simply created. Existing cell values are kept and reach the native call.
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         ' Both perspective values are negated before the native call.
         SBM.Matrix_AddPerspectiveTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, -PrespectiveX, -PrespectiveY)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
 
     End Sub
     Public Sub SetMatrixTransformSwirl(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, Optional ByVal AngleEffect As Single = 270, Optional ByVal OffX As Single = 0, Optional ByVal OffY As Single = 0, Optional ByVal ResizeFactor As Single = 1, Optional ByVal RotateMode As Integer = 0, Optional ByVal HighQuality As Integer = 0)
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_AddSwirlTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, AngleEffect, OffX, OffY, ResizeFactor, RotateMode, HighQuality)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
 
     End Sub
 
@@ -1323,15 +1331,13 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_AddSwirlWAVETransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, AngleEffect, OffX, OffY, ResizeFactor, RotateMode, TransformMode, WaveFreq, WaveAmplitude, HighQuality)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
 
     End Sub
 
@@ -1341,8 +1347,7 @@ ExitFunc:
                                 Optional ByVal WaveFreq As Integer = 10, Optional ByVal WaveAmplitude As Integer = 10, Optional ByVal ResizeFactor As Single = 1)
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
@@ -1350,8 +1355,7 @@ ExitFunc:
         ' The shear builder sends the same WaveFreq and WaveAmplitude for both axes;
         ' SetMatrixTransformWaveFlag takes them per axis.
         SBM.Matrix_ShearXYTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, ResizeFactor, ShearXLevel, ShearYLevel, WaveModeX, WaveFreq, WaveAmplitude, WaveModeY, WaveFreq, WaveAmplitude)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
     End Sub
 
     Sub SetMatrixTransformWaveFlag(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1362,15 +1366,13 @@ ExitFunc:
                                 Optional ByVal ResizeFactor As Single = 1)
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_WaveFlagTransform(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, ResizeFactor, WaveModeX, WaveXFreq, WaveXAmplitude, WaveModeY, WaveYFreq, WaveYAmplitude)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
     End Sub
 
     Sub SetMatrixTransformPinch(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1378,14 +1380,12 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformPinch(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, Level, OffsetX, OffsetY, RadiusPre)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
 
     End Sub
     Sub SetMatrixTransformLens(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1393,8 +1393,7 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
         Dim SBM As New ClassBitmapFunctions1
@@ -1402,8 +1401,7 @@ ExitFunc:
         ' Level is divided by 10 before the native call, so 50 becomes 5, as in both cylinder
         ' builders.
         SBM.Matrix_TransformLens(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, Level / 10, OffsetX, OffsetY, RadiusPre, BgMode)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
 
     End Sub
 
@@ -1412,15 +1410,13 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformCelenderX(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, Level / 10, OffsetX, RadiusPre)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
 
     End Sub
     Sub SetMatrixTransformCelenderY(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1428,14 +1424,12 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformCelenderY(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, Level / 10, OffsetY, RadiusPre)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
 
     End Sub
 
@@ -1449,15 +1443,13 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformRandom(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, LevelXPre, LevelYPre, ResizeFactor)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
     End Sub
 
     Sub SetMatrixTransformOffset(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single, _
@@ -1465,29 +1457,25 @@ ExitFunc:
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformOffset(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH, OffXPre, OffYPre, ResizeFactor)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
     End Sub
 
     Sub SetMatrixTransformPolar(ByVal SrcW As Integer, ByVal SrcH As Integer, ByVal DesW As Integer, ByVal DesH As Integer, ByRef TransformMatrix_xSrc(,) As Single, ByRef TransformMatrix_ySrc(,) As Single)
 
         ReDim Preserve TransformMatrix_xSrc(DesW - 1, DesH - 1)
         ReDim Preserve TransformMatrix_ySrc(DesW - 1, DesH - 1)
-        Dim TableHandle_xSrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_xSrc, Runtime.InteropServices.GCHandleType.Pinned)
-        Dim TableHandle_ySrc As Runtime.InteropServices.GCHandle = Runtime.InteropServices.GCHandle.Alloc(TransformMatrix_ySrc, Runtime.InteropServices.GCHandleType.Pinned)
+        Dim TableHandles() As Runtime.InteropServices.GCHandle = PinTables(TransformMatrix_xSrc, TransformMatrix_ySrc)
         Dim MatrixPointer_xSrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_xSrc, 0)
         Dim MatrixPointer_ySrc As IntPtr = Runtime.InteropServices.Marshal.UnsafeAddrOfPinnedArrayElement(TransformMatrix_ySrc, 0)
 
         Dim SBM As New ClassBitmapFunctions1
         SBM.Matrix_TransformPolar(MatrixPointer_xSrc, MatrixPointer_ySrc, DesW, DesH, SrcW, SrcH)
-        TableHandle_xSrc.Free()
-        TableHandle_ySrc.Free()
+        FreeTables(TableHandles)
     End Sub
 End Class
