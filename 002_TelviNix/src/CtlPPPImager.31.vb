@@ -525,25 +525,15 @@ Partial Public Class CtlPPPImager
 
                                 '-----------------------------------------------------
                                 'Paints the point
-                                If i = l_Vobj.ActiveCurvePointIndex Then
-                                    Using hBrush As New SolidBrush(InterfaceColorSet.CurveControlPoint_Interface_Color1), hPen As New Pen(InterfaceColorSet.CurveControlPoint_Interface_Color2, 3)
-                                        G1.FillEllipse(hBrush, _
-                                                       l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
-                                                       InterfaceSqrSize * 2, InterfaceSqrSize * 2)
-                                        G1.DrawEllipse(hPen, _
-                                                       l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
-                                                       InterfaceSqrSize * 2, InterfaceSqrSize * 2)
-                                    End Using
-                                Else
-                                    Using hBrush As New SolidBrush(InterfaceColorSet.CurveControlPoint_Interface_Color1), hPen As New Pen(InterfaceColorSet.CurveControlPoint_Interface_Color2)
-                                        G1.FillEllipse(hBrush, _
-                                                       l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
-                                                       InterfaceSqrSize * 2, InterfaceSqrSize * 2)
-                                        G1.DrawEllipse(hPen, _
-                                                       l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
-                                                       InterfaceSqrSize * 2, InterfaceSqrSize * 2)
-                                    End Using
-                                End If
+                                ' The active point is drawn with a 3 px outline, the others with a 1 px one.
+                                Using hBrush As New SolidBrush(InterfaceColorSet.CurveControlPoint_Interface_Color1), hPen As New Pen(InterfaceColorSet.CurveControlPoint_Interface_Color2, If(i = l_Vobj.ActiveCurvePointIndex, 3, 1))
+                                    G1.FillEllipse(hBrush, _
+                                                   l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
+                                                   InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                    G1.DrawEllipse(hPen, _
+                                                   l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).X - InterfaceSqrSize, l_Vobj.VObjVisualInterface.IntrefaceCurvePoints(i).Y - InterfaceSqrSize, _
+                                                   InterfaceSqrSize * 2, InterfaceSqrSize * 2)
+                                End Using
                             Next i
                         End If 'Not TempPoints Is Nothign
                     End If 'Draw curva poits
