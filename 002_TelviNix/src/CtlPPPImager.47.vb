@@ -52,8 +52,10 @@ Partial Public Class CtlPPPImager
                     ' If the detected bounds are empty, the full-frame bitmaps are kept uncropped.
                     Dim SelRect As Rectangle = New BelviVex.ClassBitmapFunctions1().SelectionRectBoundDetect(MergedBmpMsk)
                     If SelRect.Width > 0 And SelRect.Height > 0 Then
+                        Dim FullBmp As Bitmap = MergedBmp, FullBmpMsk As Bitmap = MergedBmpMsk
                         MergedBmp = MergedBmp.Clone(SelRect, MergedBmp.PixelFormat)
                         MergedBmpMsk = MergedBmpMsk.Clone(SelRect, MergedBmpMsk.PixelFormat)
+                        FullBmp.Dispose() : FullBmpMsk.Dispose()
                     End If
                 End If
 
@@ -96,8 +98,10 @@ Partial Public Class CtlPPPImager
                 ' The crop applies only when the mask has non-empty bounds; otherwise the whole
                 ' rectangle of the selected area is copied.
                 If SelRect.Width > 0 And SelRect.Height > 0 Then
+                    Dim FullColor As Bitmap = Rect_RealMaskColor, FullMask As Bitmap = Rect_RealMaskBitmap
                     Rect_RealMaskColor = Rect_RealMaskColor.Clone(SelRect, Rect_RealMaskColor.PixelFormat)
                     Rect_RealMaskBitmap = Rect_RealMaskBitmap.Clone(SelRect, Rect_RealMaskBitmap.PixelFormat)
+                    FullColor.Dispose() : FullMask.Dispose()
                 End If
 
                 Glbl_CopyHelpBuffer = Nothing : Glbl_CopyHelpBuffer = New ClsClipboardCopyHelper
@@ -139,7 +143,12 @@ Partial Public Class CtlPPPImager
             '*****************************************************
             Call GetActiveOrSelectedBound_bmRect()
 
-            Dim TmpBuffBmp As Bitmap = IIf((ActiveVObjRef.hDib_PicBfr Is Nothing) = False, ActiveVObjRef.hDib_PicBfr.Clone, New Bitmap(1, 1, System.Drawing.Imaging.PixelFormat.Format24bppRgb))
+            Dim TmpBuffBmp As Bitmap
+            If (ActiveVObjRef Is Nothing) = False AndAlso (ActiveVObjRef.hDib_PicBfr Is Nothing) = False Then
+                TmpBuffBmp = ActiveVObjRef.hDib_PicBfr.Clone
+            Else
+                TmpBuffBmp = New Bitmap(1, 1, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+            End If
             ' The clipboard and the helper hold the same bitmap instance, which paste hands back
             ' to the helper.
             SetClipboardImage(TmpBuffBmp)
@@ -222,7 +231,7 @@ Partial Public Class CtlPPPImager
     Sub PasteIntoCurrentImage(Optional ByRef l_DefFillStyle As Cls2010Styles = Nothing, Optional ByVal SavePasteActionToHistory As Boolean = True, Optional ByVal RefreshView As Boolean = True)
         Dim l_ActionCommand As New ClsActionCommand()
         l_ActionCommand.SetActionCommand("Paste Into Current Image", "Paste Into Current Image", GeneralActionTypes.PasteIntoCurrentImage, ExecuteActionMode.DefAutoExecute, 0)
-        PasteIntoCurrentImage_ViaAction(l_ActionCommand, l_DefFillStyle, SavePasteActionToHistory, True)
+        PasteIntoCurrentImage_ViaAction(l_ActionCommand, l_DefFillStyle, SavePasteActionToHistory, RefreshView)
         l_ActionCommand = Nothing
     End Sub
 
@@ -356,7 +365,7 @@ Partial Public Class CtlPPPImager
 
         ' An object wider than the frame is scaled to 90% of the frame width with its aspect ratio
         ' kept. Example: frame 1000, object 2000x1200 gives 900x540.
-        If TmpsVectObj.Width > PPPImgActiveFrame.ImageRealWidth Then
+        If (TmpsVectObj Is Nothing) = False AndAlso TmpsVectObj.Width > PPPImgActiveFrame.ImageRealWidth Then
             Dim NewWidthDef_RealScale As Double = PPPImgActiveFrame.ImageRealWidth * 0.9
             Dim NewHeightDef_RealScale As Double = (NewWidthDef_RealScale / TmpsVectObj.Width) * TmpsVectObj.Height
             TmpsVectObj.Width = NewWidthDef_RealScale
@@ -367,7 +376,7 @@ Partial Public Class CtlPPPImager
         ' This check runs after the width check, so both can apply. Example: frame 1000x500,
         ' object 2000x1200 becomes 900x540, then the height 540 exceeds 500 and the result is
         ' 750x450.
-        If TmpsVectObj.Height > PPPImgActiveFrame.ImageRealHeight Then
+        If (TmpsVectObj Is Nothing) = False AndAlso TmpsVectObj.Height > PPPImgActiveFrame.ImageRealHeight Then
             Dim NewHeightDef_RealScale As Double = PPPImgActiveFrame.ImageRealHeight * 0.9
             Dim NewWidthDef_RealScale As Double = (NewHeightDef_RealScale / TmpsVectObj.Height) * TmpsVectObj.Width
             TmpsVectObj.Width = NewWidthDef_RealScale
@@ -466,6 +475,7 @@ Partial Public Class CtlPPPImager
                             AddActionToHistory(HistoryAddActionType.ObjectChangedByActionCommand_Change_A, "Paste as New Area Selection", l_ActionCommand)
                         End If
                     End If
+                    ImgFromClip.Dispose()
                 End If
             End If
         End If
@@ -490,7 +500,6 @@ Partial Public Class CtlPPPImager
         If iData.GetDataPresent(DataFormats.Bitmap) And SelectedArea = True Then
 
             If iData.GetDataPresent(DataFormats.Bitmap) Then
-                If (Glbl_CopyHelpBuffer Is Nothing) = False Then
 
                     Dim ImgFromClip As Bitmap = iData.GetData(DataFormats.Bitmap)
 
@@ -499,6 +508,7 @@ Partial Public Class CtlPPPImager
                     Dim DefFillStyle As New Cls2010Styles(True)
                     DefFillStyle.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Image
                     DefFillStyle.StyleCustomImage = ImgFromClip.Clone
+                    ImgFromClip.Dispose()
                     DefFillStyle.StyleCustomImageWrapMode = WrapMode.Clamp
 
                     ' The mask must be refreshed before its buffer and location are read at the
@@ -528,7 +538,6 @@ Partial Public Class CtlPPPImager
                     ' The area selection is cleared after the paste, and this is recorded in
                     ' history when SavePasteActionToHistory is True.
                     SelectNoneArea(RefreshView, SavePasteActionToHistory)
-                End If
             End If
         End If
     End Sub
@@ -536,7 +545,7 @@ Partial Public Class CtlPPPImager
     Sub PasteObjectProperties(Optional ByVal SavePasteActionToHistory As Boolean = True, Optional ByVal RefreshView As Boolean = True)
         Dim l_ActionCommand As New ClsActionCommand()
         l_ActionCommand.SetActionCommand("Paste Object Properties", "Paste Object Properties", GeneralActionTypes.PasteObjectProperties, ExecuteActionMode.DefAutoExecute, 0)
-        PasteObjectPropertiesStyle_ViaAction(l_ActionCommand, SavePasteActionToHistory)
+        PasteObjectPropertiesStyle_ViaAction(l_ActionCommand, SavePasteActionToHistory, RefreshView)
         l_ActionCommand = Nothing
     End Sub
 
