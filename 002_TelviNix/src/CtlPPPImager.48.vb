@@ -228,13 +228,13 @@ Partial Public Class CtlPPPImager
                 If TypeOf FuncParameters Is ClsActionCommand Then
                     oItm.Add_Action_ScriptActionBeforeOrAfterChange(FuncParameters, AddAction, ActionDescription)
                 Else
-                    Err.Raise(-1006001, , "Invalid function parameters")
+                    Err.Raise(-1006002, , "Invalid function parameters")
                 End If
             Case HistoryAddActionType.ObjectChangedByActionCommand_Change_A
                 If TypeOf FuncParameters Is ClsActionCommand Then
                     oItm.Add_Action_ScriptActionBeforeOrAfterChange(FuncParameters, AddAction, ActionDescription)
                 Else
-                    Err.Raise(-1006001, , "Invalid function parameters")
+                    Err.Raise(-1006002, , "Invalid function parameters")
                 End If
 
             Case HistoryAddActionType.CustomHistoryScript_A
@@ -246,7 +246,7 @@ Partial Public Class CtlPPPImager
                         oItm.Add_Action_ScriptActionBeforeOrAfterChange(.Script_CommandString, .Script_HistoryAction, ActionDescription)
                     End With
                 Else
-                    Err.Raise(-1006001, , "Invalid function parameters")
+                    Err.Raise(-1006002, , "Invalid function parameters")
                 End If
 
             Case HistoryAddActionType.CustomHistoryScript_B
@@ -255,7 +255,7 @@ Partial Public Class CtlPPPImager
                         oItm.Add_Action_ScriptActionBeforeOrAfterChange(.Script_CommandString, .Script_HistoryAction, ActionDescription)
                     End With
                 Else
-                    Err.Raise(-1006001, , "Invalid function parameters")
+                    Err.Raise(-1006002, , "Invalid function parameters")
                 End If
 
 
@@ -378,9 +378,9 @@ Partial Public Class CtlPPPImager
         End With
 
         If l_AutoRunNextUndoRedoAction Then
-            ' The recursive call always passes RefreshView = True, so the last step of a chain
-            ' redraws even when the caller asked for no refresh.
-            Call RestoreFromHistory(l_RestoreAction, True)
+            ' The recursive call passes RefreshView on, so the last step of a chain redraws only
+            ' when the caller asked for a refresh.
+            Call RestoreFromHistory(l_RestoreAction, RefreshView)
         Else
             ' The selection refresh and the toolbar update run once, after the chain finishes.
             Call RefreshSelectAreaChange(RefreshView)
