@@ -202,7 +202,11 @@ Partial Public Class CtlPPPImager
 
         ' This yields each nonzero RelatedGroupClassID once, however many selected members share
         ' it. ID 0 is left out. For example, selected IDs 5, 0, 5, 7 give two groups, 5 and 7.
-        qres = From t In PPPSelectedObjectsClc Where t.RelatedGroupClassID <> 0 Group By t.RelatedGroupClassID Into GroupItems = Group Select RelatedGroupClassID
+        If PPPSelectedObjectsClc IsNot Nothing Then
+            qres = From t In PPPSelectedObjectsClc Where t.RelatedGroupClassID <> 0 Group By t.RelatedGroupClassID Into GroupItems = Group Select RelatedGroupClassID
+        Else
+            qres = New Object() {}
+        End If
 
         ' The query is deferred. This Count, the one below and the For Each each run it again over
         ' PPPSelectedObjectsClc, so the selection must not change in between.
