@@ -35,8 +35,8 @@ Partial Public Class CtlPPPImager
                 S1 = DataCol.Item("PPPSelectedObjectsClc.(" & CStr(iloop2) & ").VobjInnerCollection_KeyID").FieldValue
                 l_VectObj2 = PPPImgActiveFrame.GetLayerRef(S1)
                 ' The first object seeds TotalRect, and each later one is unioned into it. The
-                ' rectangle is taken before the properties change, so the redraw covers where the
-                ' objects were before the undo.
+                ' rectangle is taken before the properties change and again after rendering, so
+                ' the redraw covers where the objects were before and after the undo.
                 If Not IsOneRefeshed Then
                     IsOneRefeshed = True
                     TotalRect = l_VectObj2.Get_bmScreenRect()
@@ -96,6 +96,7 @@ Partial Public Class CtlPPPImager
                     ' This renders only after every property is set, so the inner buffers reflect
                     ' the restored state as a whole.
                     .RenderObjectToInnerBuffers(VObj_RenderState.Passive, True, Nothing, False, False, False)
+                    TotalRect = GetTotalRect(TotalRect, .Get_bmScreenRect(), AdditionalFrameBorderToRefresh)
                 End With
 
                 l_VectObj2 = Nothing
@@ -172,6 +173,7 @@ Partial Public Class CtlPPPImager
 
 
                     .RenderObjectToInnerBuffers(VObj_RenderState.Passive, True, Nothing, False, False, False)
+                    TotalRect = GetTotalRect(TotalRect, .Get_bmScreenRect(), AdditionalFrameBorderToRefresh)
 
                 End With
                 Exit For
@@ -213,7 +215,7 @@ Partial Public Class CtlPPPImager
                 PicImgV.Image = PicImgV_Image_Buffer.Clone()
 
 
-                ' Only the union of the old object areas, clipped to the view, is redrawn. If no
+                ' Only the union of the object areas, clipped to the view, is redrawn. If no
                 ' object was found, TotalRect is still the default empty Rectangle.
                 RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(TotalRect), False, 0)
             End If
