@@ -242,8 +242,9 @@ Partial Public Class CtlPPPImager
                 End If
 
                 VectorObj.FillStyle.SetClassDataFromString(ob("PPPSelectedObjectsClc.(" & ix & ").FillStyle").FieldValue(), True)
-                ' The mask key is read for every listed object, so a script without it fails here.
-                VectorObj.VectBitmapMaskStyle.SetClassDataFromString(ob("PPPSelectedObjectsClc.(" & ix & ").VectBitmapMaskStyle").FieldValue(), True)
+                ' The mask key is read for every listed object that has a mask style, so a script
+                ' without it fails here.
+                If VectorObj.VectBitmapMaskStyle IsNot Nothing Then VectorObj.VectBitmapMaskStyle.SetClassDataFromString(ob("PPPSelectedObjectsClc.(" & ix & ").VectBitmapMaskStyle").FieldValue(), True)
 
                 VectorObj.RenderObjectToInnerBuffers(Nothing, True, Nothing, False, False, False)
 
@@ -266,7 +267,7 @@ Partial Public Class CtlPPPImager
 
                 If Not ob("PPPImgActiveFrame_ActiveObject.RestoreProperties").FieldValue = "Yes" Then Exit For
                 ACO.FillStyle.SetClassDataFromString(ob("PPPImgActiveFrame_ActiveObject.FillStyle").FieldValue(), True)
-                ACO.VectBitmapMaskStyle.SetClassDataFromString(ob("PPPImgActiveFrame_ActiveObject.VectBitmapMaskStyle").FieldValue(), True)
+                If ACO.VectBitmapMaskStyle IsNot Nothing Then ACO.VectBitmapMaskStyle.SetClassDataFromString(ob("PPPImgActiveFrame_ActiveObject.VectBitmapMaskStyle").FieldValue(), True)
 
                 ACO.RenderObjectToInnerBuffers(Nothing, True, Nothing, False, False, False)
 
@@ -318,7 +319,11 @@ Partial Public Class CtlPPPImager
         ' nothing is selected or the flag is True.
         If GetSelectedObjectsCount() = 0 Or GetONLYActiveSelectedObject_OutlineStyleScript = True Then
             StrUtf = StrUtf & "PPPImgActiveFrame_ActiveObject.RestoreProperties" & HistoryInfoStringValueSplitter & "Yes" & HistoryInfoStringItemSplitter
-            StrUtf = StrUtf & "PPPImgActiveFrame_ActiveObject.ShapeOutlineStyle" & HistoryInfoStringValueSplitter & PPPImgActiveFrame_ActiveObject.ShapeOutlineStyle.GetClassDataToString(False, True, False, False, False) & HistoryInfoStringItemSplitter
+            If PPPImgActiveFrame_ActiveObject.ShapeOutlineStyle IsNot Nothing Then
+                StrUtf = StrUtf & "PPPImgActiveFrame_ActiveObject.ShapeOutlineStyle" & HistoryInfoStringValueSplitter & PPPImgActiveFrame_ActiveObject.ShapeOutlineStyle.GetClassDataToString(False, True, False, False, False) & HistoryInfoStringItemSplitter
+            Else
+                StrUtf = StrUtf & "PPPImgActiveFrame_ActiveObject.ShapeOutlineStyle" & HistoryInfoStringValueSplitter & HistoryInfoStringItemSplitter
+            End If
         Else
             StrUtf = StrUtf & "PPPImgActiveFrame_ActiveObject.RestoreProperties" & HistoryInfoStringValueSplitter & "No" & HistoryInfoStringItemSplitter
 
