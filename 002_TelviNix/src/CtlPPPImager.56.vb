@@ -390,7 +390,7 @@ Partial Public Class CtlPPPImager
                             l_Result = l_Result & "PPPSelectedObjectsClc.(" & i & ").FillStyle_Area" & HistoryInfoStringValueSplitter & "" & HistoryInfoStringItemSplitter
                         End If
 
-                        If SaveMaskArea = True Then
+                        If SaveMaskArea = True And Not l_RefObj.VectBitmapMaskStyle Is Nothing Then
                             l_Result = l_Result & "PPPSelectedObjectsClc.(" & i & ").VectBitmapMaskStyle_Area" & HistoryInfoStringValueSplitter & l_RefObj.VectBitmapMaskStyle.GetCustomImageAreaStringData(l_ObjAreaRect) & HistoryInfoStringItemSplitter
                         Else
                             l_Result = l_Result & "PPPSelectedObjectsClc.(" & i & ").VectBitmapMaskStyle_Area" & HistoryInfoStringValueSplitter & "" & HistoryInfoStringItemSplitter
@@ -452,7 +452,7 @@ Partial Public Class CtlPPPImager
                 End If
 
                 l_tmpVobj.FillStyle.SetCustomImageAreaFromStringData(L_TempPPPInfoHolder.Item("PPPSelectedObjectsClc.(" & J & ").FillStyle_Area").FieldValue)
-                l_tmpVobj.VectBitmapMaskStyle.SetCustomImageAreaFromStringData(L_TempPPPInfoHolder.Item("PPPSelectedObjectsClc.(" & J & ").VectBitmapMaskStyle_Area").FieldValue)
+                If Not l_tmpVobj.VectBitmapMaskStyle Is Nothing Then l_tmpVobj.VectBitmapMaskStyle.SetCustomImageAreaFromStringData(L_TempPPPInfoHolder.Item("PPPSelectedObjectsClc.(" & J & ").VectBitmapMaskStyle_Area").FieldValue)
 
                 ' Inner buffers are rebuilt after the areas are patched so the repaint shows the
                 ' restored pixels.
@@ -485,7 +485,7 @@ Partial Public Class CtlPPPImager
 
 
                 l_FinalResultObject.FillStyle.SetCustomImageAreaFromStringData(L_TempPPPInfoHolder.Item("PPPImgActiveFrame_ActiveObject.FillStyle_Area").FieldValue)
-                l_FinalResultObject.VectBitmapMaskStyle.SetCustomImageAreaFromStringData(L_TempPPPInfoHolder.Item("PPPImgActiveFrame_ActiveObject.VectBitmapMaskStyle_Area").FieldValue)
+                If Not l_FinalResultObject.VectBitmapMaskStyle Is Nothing Then l_FinalResultObject.VectBitmapMaskStyle.SetCustomImageAreaFromStringData(L_TempPPPInfoHolder.Item("PPPImgActiveFrame_ActiveObject.VectBitmapMaskStyle_Area").FieldValue)
 
 
                 l_FinalResultObject.RenderObjectToInnerBuffers()
