@@ -213,6 +213,14 @@ Partial Public Class CtlPPPImager
         Call PPPImgActiveFrame.ArrangeCollectionFromKesyStr(l_PPPImgActionScriptData("InnerCollectionObjectsOrder").FieldValue)
 
         Dim l_ScreenRectForUpdating As Rectangle
+        Dim i As Integer
+        For i = 1 To PPPImgActiveFrame.GetLayersCount
+            If i = 1 Then
+                l_ScreenRectForUpdating = PPPImgActiveFrame.GetLayerRef(i).Get_bmScreenRect
+            Else
+                l_ScreenRectForUpdating = GetTotalRect(l_ScreenRectForUpdating, PPPImgActiveFrame.GetLayerRef(i).Get_bmScreenRect, AdditionalFrameBorderToRefresh)
+            End If
+        Next
         '------------------------------------------------------------------------
         'Refresh Screen Rect
         '------------------------------------------------------------------------
