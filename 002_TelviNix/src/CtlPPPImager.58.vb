@@ -775,7 +775,7 @@ Partial Public Class CtlPPPImager
 
     ''' <summary>
     ''' Same interpolation as the overload above, but every dab goes to the given object. There are
-    ''' no mask-visibility or multi-layer options.
+    ''' no mask-visibility or multi-layer options. The points are the dabs' top-left corners.
     ''' </summary>
     Private Sub PaintBrushPreformPaintStrokes(ByRef l_VObj As Cls2010VectorialObject, ByRef BrushPic As Bitmap, ByRef BrushMsk As Bitmap _
                                     , ByVal BrushRealX As Integer, ByVal BrushRealY As Integer _
@@ -919,6 +919,7 @@ Partial Public Class CtlPPPImager
                             Dim l_Graphics As Graphics = Graphics.FromImage(CtlBrushPicBfr)
 
                             l_Graphics.FillRectangle(l_PaintBrush.CanavasGdiPpattenrBrush, 0, 0, CtlBrushPicBfr.Width, CtlBrushPicBfr.Height)
+                            l_Graphics.Dispose()
 
                         End If
                     End If
