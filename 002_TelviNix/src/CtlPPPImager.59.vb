@@ -406,7 +406,9 @@ Partial Public Class CtlPPPImager
                     ' BitBltMultValue. The result then stands in for the brush mask in everything
                     ' that follows.
                     Dim TmpPic As New Bitmap(BrushMsk.Width, BrushMsk.Height, PixelFormat.Format24bppRgb)
-                    Graphics.FromImage(TmpPic).FillRectangle(l_TextureBrush, 0, 0, TmpPic.Width, TmpPic.Height)
+                    Using l_TmpPic_G As Graphics = Graphics.FromImage(TmpPic)
+                        l_TmpPic_G.FillRectangle(l_TextureBrush, 0, 0, TmpPic.Width, TmpPic.Height)
+                    End Using
                     BitBltMultValue(TmpPic, BrushMsk, 0, 0, TmpPic.Width, TmpPic.Height, 0, 0, 0)
 
                     TmpPic_Msk = TmpPic
@@ -435,6 +437,8 @@ Partial Public Class CtlPPPImager
 
                     ''intersect and combine the brush mask with the selection area to the temp brush mask
                     BitBltLowValueFast(TmpMaskedTargetPic, l_MaskBuffer_Bmp, 0, 0, TmpPic_Msk.Width, TmpPic_Msk.Height, 0, 0, 0)
+                    l_MaskBuffer_G.Dispose()
+                    l_MaskBuffer_Bmp.Dispose()
                 Else
                     TmpMaskedTargetPic = TmpPic_Msk
                 End If
@@ -465,6 +469,8 @@ Partial Public Class CtlPPPImager
                                         GET_BlendModePOS24_API_VALUE(BrushBlendMode),
                                         0, 0, LowLeveBltOpacity, 0)
                 End If
+                If TmpMaskedTargetPic IsNot TmpPic_Msk Then TmpMaskedTargetPic.Dispose()
+                If TmpPic_Msk IsNot BrushMsk Then TmpPic_Msk.Dispose()
                 TmpPic_Msk = Nothing
                 TmpMaskedTargetPic = Nothing
             End If
@@ -475,7 +481,9 @@ Partial Public Class CtlPPPImager
             If l_TextureBrush IsNot Nothing Then
 
                 Dim TmpPic As New Bitmap(BrushMsk.Width, BrushMsk.Height, PixelFormat.Format24bppRgb)
-                Graphics.FromImage(TmpPic).FillRectangle(l_TextureBrush, 0, 0, TmpPic.Width, TmpPic.Height)
+                Using l_TmpPic_G As Graphics = Graphics.FromImage(TmpPic)
+                    l_TmpPic_G.FillRectangle(l_TextureBrush, 0, 0, TmpPic.Width, TmpPic.Height)
+                End Using
                 BitBltMultValue(TmpPic, BrushMsk, 0, 0, TmpPic.Width, TmpPic.Height, 0, 0, 0)
 
                 TmpPic_Msk = TmpPic
@@ -501,6 +509,8 @@ Partial Public Class CtlPPPImager
 
                 ''intersect and combine the brush mask with the selection area to the temp brush mask
                 BitBltLowValueFast(TmpMaskedTargetPic, l_MaskBuffer_Bmp, 0, 0, TmpPic_Msk.Width, TmpPic_Msk.Height, 0, 0, 0)
+                l_MaskBuffer_G.Dispose()
+                l_MaskBuffer_Bmp.Dispose()
             Else
                 TmpMaskedTargetPic = TmpPic_Msk
             End If
@@ -509,6 +519,8 @@ Partial Public Class CtlPPPImager
 
             TmpPaint.PosAlphaMaskBlt24_WithZoom(l_VObj.hDIB_PicMsk, l_VObj.hDIB_PicMsk, BrushPic, TmpMaskedTargetPic, BrushRealX - l_VObj.bmScreenLeft, BrushRealY - l_VObj.bmScreenTop, BrushMsk.Width, BrushMsk.Height, 0, 0, 0, 0, 0, 0, 0, LowLeveBltOpacity, 0)
 
+            If TmpMaskedTargetPic IsNot TmpPic_Msk Then TmpMaskedTargetPic.Dispose()
+            If TmpPic_Msk IsNot BrushMsk Then TmpPic_Msk.Dispose()
             TmpPic_Msk = Nothing
             TmpMaskedTargetPic = Nothing
         End If
@@ -550,6 +562,7 @@ Partial Public Class CtlPPPImager
                 ' original value saved above is restored once the mask is rebuilt.
                 l_Vobj.ObjectAlphaMaskEnabled = True
                 l_Vobj.RenderAlphaMask(AlphaMaskBmp, False)
+                l_Vobj.CreateVecBitmap(l_Vobj.hDib_PicBfr, l_Vobj.hDIB_PicMsk, 0, 0, 100, 0, 0, 0, 0, 0, 0, 0, 0, StyleWarpMode.WM_Clamp)
             Else
                 l_Vobj.CreateVecBitmap(l_Vobj.hDib_PicBfr, l_Vobj.hDIB_PicMsk, 0, 0, 100, 0, 0, 0, 0, 0, 0, 0, 0, StyleWarpMode.WM_Clamp)
             End If
@@ -720,7 +733,10 @@ Partial Public Class CtlPPPImager
 
             ' The top-left corner is offset by -5 so the 10x10 ellipse is centred on the source
             ' point.
-            g.DrawEllipse(New Pen(Color.FromArgb(200, 128, 0, 255)), l_ViewAdapter.ViewX - 5, l_ViewAdapter.ViewY - 5, 10, 10)
+            Using l_MarkerPen As New Pen(Color.FromArgb(200, 128, 0, 255))
+                g.DrawEllipse(l_MarkerPen, l_ViewAdapter.ViewX - 5, l_ViewAdapter.ViewY - 5, 10, 10)
+            End Using
+            g.Dispose()
             Me.Refresh()
         End If
     End Sub
