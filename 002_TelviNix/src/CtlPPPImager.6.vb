@@ -160,6 +160,7 @@ Partial Public Class CtlPPPImager
             InterfaceMenuBtnRenderer.DrawBackground(MenuGraphics, MenuRect)
         End If
 
+        MenuGraphics.Dispose()
         MenuGraphics = Nothing
 
         LoadCtlCursors()
@@ -304,11 +305,13 @@ Partial Public Class CtlPPPImager
         Dim CursorBmp As New Bitmap(ImgLstToosIcons.Images("RotateCursor.png"))
         l_RotateCursor = Nothing
         l_RotateCursor = New Cursor(CursorBmp.GetHicon())
+        CursorBmp.Dispose()
         CursorBmp = Nothing
 
         CursorBmp = New Bitmap(ImgLstToosIcons2.Images("MoveStyle2.png"))
         l_StyleTransform_MoveCursor = Nothing
         l_StyleTransform_MoveCursor = New Cursor(CursorBmp.GetHicon())
+        CursorBmp.Dispose()
         CursorBmp = Nothing
 
         CursorBmp = New Bitmap(ImgLstToosIcons.Images("RotateCursor.png"))
@@ -441,7 +444,7 @@ Partial Public Class CtlPPPImager
                     End If
                 ElseIf SelectedArea Then
                     If Shift_Pressed Then
-                        ChangeSelectedAreaGrouByWiHe_ByDelta(DeltaX, DeltaY, False, ObjectResizeAndMoveModeEnum.ResizeObjectSE, DeltaX <> 0, DeltaY <> 0, True)
+                        ChangeSelectedAreaGrouByWiHe_ByDelta(-DeltaX, -DeltaY, False, ObjectResizeAndMoveModeEnum.ResizeObjectSE, DeltaX <> 0, DeltaY <> 0, True)
                     Else
                         MoveSelectedAreaGroupCenterByXY(DeltaX, DeltaY, False)
                     End If
