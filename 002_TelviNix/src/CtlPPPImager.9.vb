@@ -40,18 +40,22 @@ Partial Public Class CtlPPPImager
                 Case "dcm", "dic", "dicom", "v2", "tga", "targa", "vda", "icb", "vst", "pix", "pxm", "ppm", "pgm", "pbm", "wbmp", "jp2", "j2k", "jpc", "j2c", "dcx", "wdp", "hdp", "jxr"
                     ' Rendered to 24-bit RGB, so these formats never keep transparency.
                     Dim l_RederBitmap As New Bitmap(Me.ActiveFrameWidthPx, Me.ActiveFrameHeightPx, Imaging.PixelFormat.Format24bppRgb)
-                    Me.PPPImgActiveFrame.RenderImageIntoBitmap(l_RederBitmap, 0, 0, ActiveFrameWidthPx, ActiveFrameHeightPx, 1, False, False, False, False)
-                    Dim l_saveImg As New RenviTra.IEvolution.IEImage
-                    l_saveImg.LegacyBitmap = MdlIEvolutionRelateds1.IevLegacyMode
-                    l_saveImg.CopyFromImage(l_RederBitmap)
-                    l_saveImg.IOParams.DpiX = DPI
-                    l_saveImg.IOParams.DpiY = DPI
-                    If FileIO.FileSystem.FileExists((PrevFilePath)) Then l_saveImg.LoadImageInfo(PrevFilePath)
+                    Dim l_saveImg As RenviTra.IEvolution.IEImage = Nothing
+                    Try
+                        Me.PPPImgActiveFrame.RenderImageIntoBitmap(l_RederBitmap, 0, 0, ActiveFrameWidthPx, ActiveFrameHeightPx, 1, False, False, False, False)
+                        l_saveImg = New RenviTra.IEvolution.IEImage
+                        l_saveImg.LegacyBitmap = MdlIEvolutionRelateds1.IevLegacyMode
+                        l_saveImg.CopyFromImage(l_RederBitmap)
+                        l_saveImg.IOParams.DpiX = DPI
+                        l_saveImg.IOParams.DpiY = DPI
+                        If FileIO.FileSystem.FileExists((PrevFilePath)) Then l_saveImg.LoadImageInfo(PrevFilePath)
 
-                    l_saveImg.SaveImage(l_SavePath, CType(-1, RenviTra.IEvolution.IEFileFormats))
-
-                    l_saveImg.Dispose()
-                    l_saveImg = Nothing
+                        l_saveImg.SaveImage(l_SavePath, CType(-1, RenviTra.IEvolution.IEFileFormats))
+                    Finally
+                        If Not l_saveImg Is Nothing Then l_saveImg.Dispose()
+                        l_saveImg = Nothing
+                        l_RederBitmap.Dispose()
+                    End Try
 
                     ' If the library wrote nothing, the picture is saved as a project with ".fpos"
                     ' appended, and that path becomes the active file.
