@@ -363,8 +363,12 @@ Partial Public Class CtlPPPImager
                 ' If no bounds are found, the full-size buffers are kept uncropped. Image and mask
                 ' are cropped with the same rectangle, so they stay aligned.
                 If SelectionRect.Width > 0 And SelectionRect.Height > 0 Then
+                    Dim OldImgBuffer As Bitmap = CmpImgBuffer
+                    Dim OldMskBuffer As Bitmap = PosMskBuffer
                     CmpImgBuffer = CmpImgBuffer.Clone(SelectionRect, CmpImgBuffer.PixelFormat)
                     PosMskBuffer = PosMskBuffer.Clone(SelectionRect, PosMskBuffer.PixelFormat)
+                    OldImgBuffer.Dispose()
+                    OldMskBuffer.Dispose()
                 End If
 
                 Glbl_CopyHelpBuffer = Nothing
@@ -397,8 +401,12 @@ Partial Public Class CtlPPPImager
 
 
             If SelectionRect.Width > 0 And SelectionRect.Height > 0 Then
+                Dim OldImgBuffer As Bitmap = CmpImgBuffer
+                Dim OldMskBuffer As Bitmap = PosMskBuffer
                 CmpImgBuffer = CmpImgBuffer.Clone(SelectionRect, CmpImgBuffer.PixelFormat)
                 PosMskBuffer = PosMskBuffer.Clone(SelectionRect, PosMskBuffer.PixelFormat)
+                OldImgBuffer.Dispose()
+                OldMskBuffer.Dispose()
             End If
 
 
