@@ -172,6 +172,7 @@ Partial Public Class CtlPPPImager
             ' BitBltHighValueFast, so small gaps are filled.
             If W_CloseHolesTreshHold > 0 Then
                 '' ''' LO MAS PROBABLE ES QUE EXISTAN HUECOS DENTRO DE LA SELECCION, VAMOS A RELLENARLOS JUGANDO CON EL EFECTO DIFUMINADO
+                W_SelectFromTopBmp = CType(W_SelectFromTopBmp.Clone(), Bitmap)
                 BlurNormalFast(W_SelectFromTopBmp, W_CloseHolesTreshHold, Nothing, ChannelMask.All_Channels)
 
                 Dim W_SelectAreaBmp_CloseHolesTh As New Bitmap(W_SelectFromTopBmp.Width, W_SelectFromTopBmp.Height, PixelFormat.Format24bppRgb)
@@ -567,6 +568,7 @@ SelectAreaOn_ImageFrame:
         ' Draws the current mask at its stored place on a frame-sized bitmap, so the inversion
         ' covers the whole frame, not just the mask's rectangle.
         Gph_SelectionAreaMskBmpArea.DrawImage(SelAreaMsk_RealMaskBuffer, SelAreaMsk_RealMaskSizeLocation.X, SelAreaMsk_RealMaskSizeLocation.Y)
+        Gph_SelectionAreaMskBmpArea.Dispose()
 
         Dim ClBmpFunctionPixelChange As New ClassBitmapFunctions1
 
