@@ -53,7 +53,7 @@ Partial Public Class CtlPPPImager
         End If
 
         'save groups info
-        Dim groups = From t In PPPSelectedObjectsClc
+        Dim groups = From t In If(PPPSelectedObjectsClc, New Collection)
                    Where t.RelatedGroupClassID <> 0
                    Group By RelatedGroupClassID = t.RelatedGroupClassID Into GroupItems = Group
                    Select RelatedGroupClassID
@@ -104,8 +104,8 @@ Partial Public Class CtlPPPImager
                 clc1 = PPPImgActiveFrame.GetLayerRef(sclcKeyString)
 
                 ' The first screen rect seeds the redraw area, and later rects are merged into it
-                ' with an extra border. Each rect is read before the object's properties are
-                ' restored.
+                ' with an extra border. Each rect is read both before and after the object's
+                ' properties are restored.
                 If (HasChange = False) Then
                     HasChange = True
                     ChangefullRect = clc1.Get_bmScreenRect
@@ -120,6 +120,7 @@ Partial Public Class CtlPPPImager
                 clc1.MaskLockMode = HistoryInfoCollection("PPPSelectedObjectsClc" & ".(" & i & ").MaskLockMode").FieldValue
                 clc1.BlendMode = HistoryInfoCollection("PPPSelectedObjectsClc" & ".(" & i & ").BlendMode").FieldValue
                 clc1.LinkVObjToStylePicker = HistoryInfoCollection("PPPSelectedObjectsClc" & ".(" & i & ").LinkVObjToStylePicker").FieldValue
+                ChangefullRect = GetTotalRect(ChangefullRect, clc1.Get_bmScreenRect, AdditionalFrameBorderToRefresh)
 
                 clc1 = Nothing
             Next i
@@ -147,6 +148,7 @@ Partial Public Class CtlPPPImager
                     ActiveObj.MaskLockMode = HistoryInfoCollection("PPPImgActiveFrame_ActiveObject.MaskLockMode").FieldValue
                     ActiveObj.BlendMode = HistoryInfoCollection("PPPImgActiveFrame_ActiveObject.BlendMode").FieldValue
                     ActiveObj.LinkVObjToStylePicker = HistoryInfoCollection("PPPImgActiveFrame_ActiveObject.LinkVObjToStylePicker").FieldValue
+                    ChangefullRect = GetTotalRect(ChangefullRect, ActiveObj.Get_bmScreenRect, AdditionalFrameBorderToRefresh)
                     ActiveObj = Nothing
                 End If
                 Exit For
