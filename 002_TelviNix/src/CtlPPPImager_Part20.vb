@@ -331,6 +331,7 @@ Partial Public Class CtlPPPImager
         ' These events are raised on every call, even when no object changed.
         RaiseEvent VectorialEffectsChangedViaUserInterface()
         RaiseEvent CurvesPanelNeedsRefresh()
+        SetObjectStyle = ActionResult
     End Function
 
 #Region "Vobject Visibility"
