@@ -191,7 +191,17 @@ Partial Public Class CtlPPPPStarterInterface
             ' The view is hidden before Pages.Clear so removing and rebuilding the pages does not
             ' repaint each step.
             RadPageView1.Visible = False 'To Avoid Flickering
+            Dim OldPages As New System.Collections.Generic.List(Of Telerik.WinControls.UI.RadPageViewPage)
+            For Each OldPage As Telerik.WinControls.UI.RadPageViewPage In RadPageView1.Pages
+                OldPages.Add(OldPage)
+            Next
             RadPageView1.Pages.Clear()
+            For Each OldPage As Telerik.WinControls.UI.RadPageViewPage In OldPages
+                Dim OldImage As System.Drawing.Image = OldPage.Image
+                OldPage.Image = Nothing
+                OldPage.Dispose()
+                If Not OldImage Is Nothing Then OldImage.Dispose()
+            Next
 
             BtnAccept.Visible = False
             BtnCancel.Visible = False
