@@ -65,6 +65,7 @@ Partial Public Class CtlPPPPStarterInterface
                     Case MsgBoxResult.No
                         'do nothing
                     Case MsgBoxResult.Yes
+                        If FreewareFileSizeLimitExceed() Then Exit Sub
                         SaveImage()
                 End Select
             End If
@@ -155,6 +156,7 @@ Partial Public Class CtlPPPPStarterInterface
                     ' Cancel leaves the image open in this interface with nothing saved.
                     Case MsgBoxResult.Cancel
                     Case MsgBoxResult.Yes
+                        If FreewareFileSizeLimitExceed() Then Exit Sub
                         SaveImage()
                         ' The path is read from CurImage, so the event has to be raised before
                         ' the viewer is disposed below.
