@@ -17,6 +17,15 @@ Public Class CtlPopUpColorPicker
 
     Dim l_SelectedColor As System.Drawing.Color
     Dim l_InSamleColorMode As Boolean = False
+    Dim l_SamplerCursor As Cursor = Nothing
+
+    Private Sub ReleaseSamplerCursor()
+        Me.Cursor = Cursors.Default
+        If l_SamplerCursor IsNot Nothing Then
+            l_SamplerCursor.Dispose()
+            l_SamplerCursor = Nothing
+        End If
+    End Sub
 
     Sub New()
 
@@ -103,9 +112,12 @@ Public Class CtlPopUpColorPicker
 
     Private Sub l_CtlColorPicker_ColorSamplerBurronClick() Handles l_CtlColorPicker.ColorSamplerBurronClick
 
-        Dim l_Bitmap = New Bitmap(ImageList1.Images("Color Picker.png"))
+        ReleaseSamplerCursor()
+        Using l_Bitmap As New Bitmap(ImageList1.Images("Color Picker.png"))
+            l_SamplerCursor = New Cursor(l_Bitmap.GetHicon())
+        End Using
 
-        Me.Cursor = New Cursor(l_Bitmap.GetHicon())
+        Me.Cursor = l_SamplerCursor
 
         l_InSamleColorMode = True
         Glbl_BlobalColorSamplerActive = True
@@ -115,8 +127,9 @@ Public Class CtlPopUpColorPicker
     End Sub
 
     Private Sub TimerColorSample_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles TimerColorSample.Tick
-        If Control.MousePosition.X >= Me.Left And Control.MousePosition.X <= Me.Left + Me.Width And _
-            Control.MousePosition.Y >= Me.Top And Control.MousePosition.Y <= Me.Top + Me.Height Then
+        Dim l_ScreenOrigin As Point = Me.PointToScreen(Point.Empty)
+        If Control.MousePosition.X >= l_ScreenOrigin.X And Control.MousePosition.X <= l_ScreenOrigin.X + Me.Width And _
+            Control.MousePosition.Y >= l_ScreenOrigin.Y And Control.MousePosition.Y <= l_ScreenOrigin.Y + Me.Height Then
         Else
             If l_InSamleColorMode = True Then
                 ' Outside that rectangle the sampler cursor is forced on each tick.
@@ -128,7 +141,7 @@ Public Class CtlPopUpColorPicker
             Else
                 'Color selected or cancelled
                 If l_InSamleColorMode = True Then
-                    Me.Cursor = Cursors.Default
+                    ReleaseSamplerCursor()
                     ' Stopped first so the 1 ms timer does not sample again while the button is
                     ' still held.
                     TimerColorSample.Enabled = False
@@ -140,6 +153,7 @@ Public Class CtlPopUpColorPicker
                     SelectedColor = l_Bitmap.GetPixel(0, 0)
 
                     RaiseEvent UserSelectedNewColor_DoubleClick(l_Bitmap.GetPixel(0, 0))
+                    l_Bitmap.Dispose()
                 End If
             End If
         End If
