@@ -54,7 +54,7 @@ Public Class CtlPopupTextureSelector
         '================================================================================================
         'STEP 1 - Get Cloned Texture
         '================================================================================================
-        If Not l_CtlTextureHolder Is Nothing Then
+        If Not l_InitTexture Is Nothing Then
             ' The control keeps its own copy, so later edits to the caller's texture do not reach
             ' the preview.
             l_InitTexture.ClonePattenTextureTo(l_CtlTextureHolder)
@@ -100,6 +100,7 @@ Public Class CtlPopupTextureSelector
         '================================================================================================
         'STEP 2 - Loading POPUP
         '================================================================================================
+        Dim l_OldPopUp As FrmPosPopup = Me.BrowserPopUp
         Me.BrowserPopUp = Nothing
         ' Every opening builds a new popup around the same browser control, so the browser's path
         ' and state carry over from one opening to the next.
@@ -108,6 +109,7 @@ Public Class CtlPopupTextureSelector
                                           FormBorderStyle.SizableToolWindow)
 
         Me.BrowserPopUp.Show()
+        If Not l_OldPopUp Is Nothing Then l_OldPopUp.Dispose()
     End Sub
 
     Private Sub l_TextureEditorSelector_OpenPatternTexurte(ByRef l_NewTexture As Cls2010PatternTexture) Handles l_TextureEditorSelector.OpenPatternTexurte
@@ -146,7 +148,9 @@ Public Class CtlPopupTextureSelector
 
         ' The bitmap matches the preview's current size, so a preview with zero width or height
         ' makes the Bitmap constructor throw.
+        Dim l_OldImage As Image = Me.Pic1.Image
         Me.Pic1.Image = New Bitmap(Me.Pic1.Width, Me.Pic1.Height, Imaging.PixelFormat.Format24bppRgb)
+        If Not l_OldImage Is Nothing Then l_OldImage.Dispose()
         l_StyleHolder.SetPosStyler_Style_To_Bitmap(Me.Pic1.Image, 0, 0, Me.Pic1.Image.Width, Me.Pic1.Image.Height, CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full, False, False, False, 0, -1, -1, Drawing2D.InterpolationMode.Default, False)
         Me.Pic1.Refresh()
 
@@ -241,11 +245,11 @@ Public Class CtlPopupTextureSelector
         l_BrowseFolderHolder.SelectedPath = l_TextureEditorSelector.CurrentPath
         If l_BrowseFolderHolder.ShowDialog(Me) = Windows.Forms.DialogResult.OK Then
             l_TextureDefBrowseDir = l_BrowseFolderHolder.SelectedPath
-            ' The chosen folder becomes both the browse folder and the root, and the popup is then
-            ' rebuilt on it.
+            ' The chosen folder becomes both the browse folder and the root.
             l_TextureDefRoot = l_TextureDefBrowseDir
-            ShowBrowseTexturePatternDialog()
         End If
+        ' The popup is rebuilt after a cancel too, as the hidden one is disposed.
+        ShowBrowseTexturePatternDialog()
         l_BrowseFolderHolder = Nothing
     End Sub
 #End Region
