@@ -207,6 +207,7 @@ Public Class CtlSingleLayerLine
             Me.SelectedLayer = True
             Me.ActiveLayer = True
         ElseIf l_VObj.Selected Then
+            Me.ActiveLayer = False
             Me.SelectedLayer = True
         Else
             Me.ActiveLayer = False
@@ -290,9 +291,11 @@ Public Class CtlSingleLayerLine
                 Dim g As Graphics = Graphics.FromImage(l_GraphicLayerPreview)
                 g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBilinear
                 g.DrawImage(l_BmpPreview, CInt((l_GraphicLayerPreview.Width - l_NewWidth) / 2), CInt((l_GraphicLayerPreview.Height - l_NewHeight) / 2), l_NewWidth, l_NewHeight)
+                g.Dispose()
 
-
+                Dim l_OldLayerPreview As Image = Me.PicLayerImagePreview.Image
                 Me.PicLayerImagePreview.Image = l_GraphicLayerPreview
+                If Not (l_OldLayerPreview Is Nothing) Then l_OldLayerPreview.Dispose()
 
                 l_GraphicLayerPreview = Nothing
             End If
@@ -322,9 +325,11 @@ Public Class CtlSingleLayerLine
                 Dim g As Graphics = Graphics.FromImage(l_AlphaMaskPreview)
                 g.InterpolationMode = Drawing2D.InterpolationMode.HighQualityBilinear
                 g.DrawImage(l_BmpAuxPrevMask, CInt((l_AlphaMaskPreview.Width - l_NewWidth) / 2), CInt((l_AlphaMaskPreview.Height - l_NewHeight) / 2), l_NewWidth, l_NewHeight)
+                g.Dispose()
 
-
+                Dim l_OldMaskPreview As Image = Me.PicLayerAlphaMaskPreview.Image
                 Me.PicLayerAlphaMaskPreview.Image = l_AlphaMaskPreview
+                If Not (l_OldMaskPreview Is Nothing) Then l_OldMaskPreview.Dispose()
                 l_AlphaMaskPreview = Nothing
 
                 ' The mask box sits at the bottom-right of the available area, inset 2 pixels, and
