@@ -79,7 +79,9 @@ Public Class CtlStageTitle
         ' Overwritten in the loop for every stage.
         Dim l_Circle_Height As Integer = CInt(CInt(Me.Height / 2))
 
-        g.FillRectangle(New SolidBrush(Me.BackColor), 0, 0, Me.Width, Me.Height)
+        Using backBrush As New SolidBrush(Me.BackColor)
+            g.FillRectangle(backBrush, 0, 0, Me.Width, Me.Height)
+        End Using
 
         For i = 1 To l_Stages
             ' An ActiveStage outside 1..Stages leaves every circle at the reduced size.
@@ -128,9 +130,13 @@ Public Class CtlStageTitle
                       brsh, _
                       CInt(CSng(CenterLine - tpFontSize.Width / 2)) + 1, _
                       CInt(Me.Height / 2 - tpFontSize.Height / 2) + 1)
+            tpFont.Dispose()
 
         Next i
 
+        brsh.Dispose()
+        pen.Dispose()
+        g.Dispose()
     End Sub
 
 End Class
