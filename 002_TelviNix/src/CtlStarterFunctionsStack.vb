@@ -121,6 +121,9 @@ Public Class CtlStarterFunctionsStack
         ' the final default selection can reach a thumb from the previous stack.
         PrevSelectdThumb = Nothing
         DefSelectedThumb = Nothing
+        For OldIdx As Integer = Me.Controls.Count - 1 To 0 Step -1
+            Me.Controls(OldIdx).Dispose()
+        Next
         Me.Controls.Clear()
         ' TopIdx and MeHeight restart at 0 so the new stack is laid out from the top.
         TopIdx = 0
@@ -493,7 +496,7 @@ Public Class CtlStarterFunctionsStack
         l_StackFunctionCtl = Nothing
 
         l_StackFunctionCtl = New CtlStarterFunctionThumb
-        l_StackFunctionCtl.InitControl(l_PrevImage, CtlPPPImager.RasterActionType.icAdjustContrast, Nothing, "Contrast ++", Nothing, VObj_BlendMode.icNormal, False, 255, 20, 20, 0, 0, 0, 0, Nothing, Nothing, True, True, 0, 0, 0, 0, 1, 1, 1, 1, 1, 1)
+        l_StackFunctionCtl.InitControl(l_PrevImage, CtlPPPImager.RasterActionType.icAdjustContrast, Nothing, "Contrast ++", Nothing, VObj_BlendMode.icNormal, False, 255, -20, 20, 0, 0, 0, 0, Nothing, Nothing, True, True, 0, 0, 0, 0, 1, 1, 1, 1, 1, 1)
         AddFuncControlToStack(l_StackFunctionCtl)
         l_StackFunctionCtl = Nothing
 
