@@ -34,7 +34,9 @@ Partial Public Class CtlStyleHolder
         SampleBmp = New Bitmap(PicStylePreview.Width, PicStylePreview.Height, Imaging.PixelFormat.Format32bppArgb)
         l_GDIDraw.SetImageBitmap(SampleBmp)
         l_GDIDraw.DrawTransparentBG_Bmp(0, 0, SampleBmp.Width, SampleBmp.Height, 1, 10, 10, Nothing, Nothing, 0, 0)
+        Dim OldBackground As Image = PicStylePreview.BackgroundImage
         PicStylePreview.BackgroundImage = SampleBmp
+        If OldBackground IsNot Nothing Then OldBackground.Dispose()
         SampleBmp = Nothing
 
         ' A style must have been set first, since only the Set methods create the buffer.
@@ -42,13 +44,20 @@ Partial Public Class CtlStyleHolder
 
         ' A new 32bpp ARGB image starts transparent, so the checkered background shows wherever
         ' the preview leaves pixels uncovered.
+        Dim OldImage As Image = PicStylePreview.Image
         PicStylePreview.Image = New Bitmap(PicStylePreview.Width, PicStylePreview.Height, Imaging.PixelFormat.Format32bppArgb)
+        If OldImage IsNot Nothing Then OldImage.Dispose()
         Dim NewG As Graphics
         NewG = Graphics.FromImage(PicStylePreview.Image)
         NewG.DrawImage(SampleBmp, 0, 0, PicStylePreview.Width, PicStylePreview.Height)
+        NewG.Dispose()
         PicStylePreview.Refresh()
 
         SampleBmp = Nothing
+        If l_Selected Then
+            l_Selected = False
+            Selected = True
+        End If
     End Sub
     Public Property Selected() As Boolean
         Get
@@ -62,10 +71,14 @@ Partial Public Class CtlStyleHolder
                 NewG = Graphics.FromImage(PicStylePreview.Image)
                 ' Starting at 1,1 with a 2-pixel pen keeps the frame inside the tile; a 92x86 tile
                 ' gives a 90x84 rectangle.
-                NewG.DrawRectangle(New System.Drawing.Pen(HighlightRectangleColor, 2), 1, 1, PicStylePreview.Width - 2, PicStylePreview.Height - 2)
+                Using FramePen As New System.Drawing.Pen(HighlightRectangleColor, 2)
+                    NewG.DrawRectangle(FramePen, 1, 1, PicStylePreview.Width - 2, PicStylePreview.Height - 2)
+                End Using
+                NewG.Dispose()
                 PicStylePreview.Refresh()
             ElseIf l_Selected = True And value = False Then
                 ' Rebuilding the preview is the only way the painted frame is removed.
+                l_Selected = False
                 Call RefreshStylePreview()
             End If
             l_Selected = value
