@@ -66,13 +66,17 @@ Public Class CtlStylePicker
         ' The background image holds the transparency backdrop, and Image holds the style preview
         ' drawn over it.
         l_GdiPlusDraw.DrawTransparentBG_Bmp(0, 0, l_Img.Width, l_Img.Height, 1, 20, 20, Nothing, Nothing, 0, 0)
+        Dim l_OldBgImg As Image = PicStylePrev.BackgroundImage
         PicStylePrev.BackgroundImage = l_Img
+        If l_OldBgImg IsNot Nothing AndAlso l_OldBgImg IsNot l_Img Then l_OldBgImg.Dispose()
         l_Img = Nothing
         ' The preview size must be set before GetStylePreview so the preview is drawn at the box
         ' size.
         l_ActiveStylePointer.PrevImageW = PicStylePrev.Width
         l_ActiveStylePointer.PrevImageH = PicStylePrev.Height
+        Dim l_OldPrevImg As Image = PicStylePrev.Image
         PicStylePrev.Image = l_ActiveStylePointer.GetStylePreview(True, True)
+        If l_OldPrevImg IsNot Nothing AndAlso l_OldPrevImg IsNot PicStylePrev.Image Then l_OldPrevImg.Dispose()
         PicStylePrev.Refresh()
         Me.Refresh()
 
@@ -140,7 +144,7 @@ Public Class CtlStylePicker
     Public Sub HookToPPPImager(ByRef l_PPPImageControl As CtlPPPImager, Optional HookToStyle As HookStyleMode = HookStyleMode.HookToFillStyle, Optional RefreshControlPreview As Boolean = True)
         l_ActivePPPImageControlPoiner = l_PPPImageControl
         l_HookStyleMode = HookToStyle
-        LinkToPPPImagerActiveSelectedStyle(True)
+        LinkToPPPImagerActiveSelectedStyle(False)
         If RefreshControlPreview Then RefreshStylePreview()
     End Sub
 
@@ -184,7 +188,7 @@ Public Class CtlStylePicker
                 Else
                     ' With no selection, or an active object not linked to the picker, the idle
                     ' style is shown.
-                    RelaseStyleClass(True)
+                    RelaseStyleClass(False)
                 End If
             Else
                 Me.l_ActiveStylePointer = Me.DefaultIdleStyle
