@@ -174,6 +174,8 @@ Public Class CtlVistaPreviewDialog
                         arr(i) = shellView.Path & IO.Path.DirectorySeparatorChar & shellView.SelectedFiles.Item(i)
                     Next
                     RaiseEvent OpenFiles(arr)
+                ElseIf FileIO.FileSystem.FileExists(shellView.Path + IO.Path.DirectorySeparatorChar + TextBoxFileName.Text) Then
+                    OnFileSelected(shellView.Path + IO.Path.DirectorySeparatorChar + TextBoxFileName.Text)
                 ElseIf FileIO.FileSystem.FileExists(TextBoxFileName.Text) Then
                     OnFileSelected(TextBoxFileName.Text)
                 End If
