@@ -36,6 +36,7 @@ Public Class DlgMiniPreviewOnlyAction1
                 Me.Text = "Rotate"
                 RotetedImagePreview(SolmeBexMultiAnglePicker1.AngleValue)
         End Select
+        RemoveHandler CmbFuncMode.SelectedIndexChanged, AddressOf CmbFuncMode_SelectedIndexChanged
         AddHandler CmbFuncMode.SelectedIndexChanged, AddressOf CmbFuncMode_SelectedIndexChanged
         Me.ShowDialog()
     End Sub
@@ -52,9 +53,11 @@ Public Class DlgMiniPreviewOnlyAction1
             Case 2
                 l_ExecuteMode = RenderPreviewImageMode.ModeSelectedArea
         End Select
+        If PrevBfr IsNot Nothing Then PrevBfr.Dispose()
         PrevBfr = l_RelatedPPPImage.GetPreviewBitmap(l_ExecuteMode, False, -1, -1)
         If PrevBfr IsNot Nothing Then
             MdlBitmapFunctions.ResizeBitmap_ForThumb(PrevBfr, PicPrev1.Image, PicPrev1.Width, PicPrev1.Height, System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic)
+            PrevBfr.Dispose()
             PrevBfr = Nothing
             ' PrevBfr becomes a copy of the thumbnail, so later angle changes rotate this small
             ' copy instead of a new full-size render.
@@ -116,8 +119,10 @@ Public Class DlgMiniPreviewOnlyAction1
         grDraw.RotateTransform(360 - NewAngleValue, Drawing2D.MatrixOrder.Append)
         grDraw.TranslateTransform(rW / 2, rH / 2, Drawing2D.MatrixOrder.Append)
         grDraw.DrawImage(PrevBfr, 0, 0)
+        grDraw.Dispose()
 
         MdlBitmapFunctions.ResizeBitmap_ForThumb(T_Bmp, PicPrev1.Image, PicPrev1.Width, PicPrev1.Height, System.Drawing.Drawing2D.InterpolationMode.HighQualityBicubic)
+        T_Bmp.Dispose()
     End Sub
     Private Sub BtnOK_Click(sender As Object, e As EventArgs) Handles BtnOK.Click
         Select Case l_ActionType
