@@ -1329,6 +1329,7 @@ Partial Public Class DlgRasterActions1
                 ' The sampler cursor is made from an image in ImageList2 through its icon handle.
                 Dim aaa As New Bitmap(ImageList2.Images("ColorSampler1.png"))
                 Pic.Cursor = New Cursor(aaa.GetHicon)
+                aaa.Dispose()
 
 
 
@@ -1685,7 +1686,7 @@ Partial Public Class DlgRasterActions1
                 CommonColorPicker.Left = CtlCombSilderParam1.Left + CtlCombSilderParam1.Width + 10
                 CommonColorPicker.Top = CtlCombSilderParam1.Top + 2
                 CommonColorPicker.Anchor = AnchorStyles.Top Or AnchorStyles.Right
-                CommonColorPicker.SelectedColor = Color.FromArgb(255, CtlCombSilderParam1.Value, CtlCombSilderParam2.Value, CtlCombSilderParam3.Value)
+                CommonColorPicker.SelectedColor = Color.FromArgb(255, CtlCombSilderParam4.Value, CtlCombSilderParam5.Value, CtlCombSilderParam6.Value)
 
                 PreformRasterActionPreview() '================================
                 '================================
@@ -2960,8 +2961,12 @@ Partial Public Class DlgRasterActions1
         '=========================================================================
         Me.ShowDialog(l_ActivePPPImageControlPoiner.ParentForm)
 
-        ' Only the field is cleared after the dialog closes. The picker control itself stays in
-        ' GBTexture.Controls, and a picker passed in by the caller is not disposed here.
+        ' After the dialog closes, a picker created here is removed from GBTexture.Controls and
+        ' disposed. A picker passed in by the caller is not disposed here.
+        If l_CtlMaskStylePicker1 Is Nothing AndAlso CtlMaskStylePicker1 IsNot Nothing Then
+            GBTexture.Controls.Remove(CtlMaskStylePicker1)
+            CtlMaskStylePicker1.Dispose()
+        End If
         CtlMaskStylePicker1 = Nothing
 
     End Function
