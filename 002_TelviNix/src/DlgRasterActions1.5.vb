@@ -574,8 +574,9 @@ Partial Public Class DlgRasterActions1
         If CmbExtraMode1.Items.Count > 0 Then l_FuncExtraParm1 = CType(CmbExtraMode1.SelectedItem, ClsPPPComboItem).Value
         If CmbExtraMode2.Items.Count > 0 Then l_FuncExtraParm2 = CType(CmbExtraMode2.SelectedItem, ClsPPPComboItem).Value
         If ChkHQ.Checked Then l_HQ = 1
-        ' Unlike the preview, this call passes no invert value and always sends 0 as the third
-        ' extra parameter.
+        ' As in the preview, a hidden invert box counts as not inverted.
+        If ChkInvert.Visible AndAlso ChkInvert.Checked Then l_FuncExtraParm3 = 1
+        ' The invert state goes in as the third extra parameter, as in the preview.
         l_ActivePPPImageControlPoiner.ApplyRasterAction(l_UserInterfaceRasterAction, True, Me.Text, False,
                                                         IIf(ChkUseMaskStyle.Checked, l_TextureOrMask, Nothing),
                                                         CType(CmbBlendMode.SelectedItem, ClsBlendModeItem).Value, False,
@@ -604,6 +605,9 @@ Partial Public Class DlgRasterActions1
             l_GraphGraphics.DrawLine(Pens.Gray, 0, i, GammaGraphPic.Image.Width, i)
         Next i
         Dim l_Ystep = 5
+        Dim l_RPen As New Pen(Color.FromArgb(192, 255, 0, 0), 2)
+        Dim l_GPen As New Pen(Color.FromArgb(192, 0, 255, 0), 2)
+        Dim l_BPen As New Pen(Color.FromArgb(192, 0, 0, 255), 2)
         ' In 51 segments of 5, the input level runs from bottom to top and the LUT output runs
         ' left to right; indices 0 to 255 are read, so each table needs at least 256 entries.
         ' Example with a 100 by 100 image: i = 5 gives vertical positions 100 and CInt(100 - 1.96)
@@ -619,15 +623,19 @@ Partial Public Class DlgRasterActions1
             l_Yto = CInt((GammaLUTtbl.RLUT_tbl(i) / 255 * GammaGraphPic.Image.Height))
             ' The LUT output is the x argument and the input position is the y argument, which is
             ' the reverse of the variable names.
-            l_GraphGraphics.DrawLine(New Pen(Color.FromArgb(192, 255, 0, 0), 2), l_YfRom, l_XfRom, l_Yto, l_Xto)
+            l_GraphGraphics.DrawLine(l_RPen, l_YfRom, l_XfRom, l_Yto, l_Xto)
             l_YfRom = CInt((GammaLUTtbl.GLUT_tbl(i - l_Ystep) / 255 * GammaGraphPic.Image.Height))
             l_Yto = CInt((GammaLUTtbl.GLUT_tbl(i) / 255 * GammaGraphPic.Image.Height))
-            l_GraphGraphics.DrawLine(New Pen(Color.FromArgb(192, 0, 255, 0), 2), l_YfRom, l_XfRom, l_Yto, l_Xto)
+            l_GraphGraphics.DrawLine(l_GPen, l_YfRom, l_XfRom, l_Yto, l_Xto)
             l_YfRom = CInt((GammaLUTtbl.BLUT_tbl(i - l_Ystep) / 255 * GammaGraphPic.Image.Height))
             l_Yto = CInt((GammaLUTtbl.BLUT_tbl(i) / 255 * GammaGraphPic.Image.Height))
-            l_GraphGraphics.DrawLine(New Pen(Color.FromArgb(192, 0, 0, 255), 2), l_YfRom, l_XfRom, l_Yto, l_Xto)
+            l_GraphGraphics.DrawLine(l_BPen, l_YfRom, l_XfRom, l_Yto, l_Xto)
 
         Next i
+        l_RPen.Dispose()
+        l_GPen.Dispose()
+        l_BPen.Dispose()
+        l_GraphGraphics.Dispose()
         GammaGraphPic.Refresh()
     End Sub
 
