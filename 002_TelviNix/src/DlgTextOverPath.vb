@@ -18,7 +18,7 @@ Public Class DlgTextOverPath
             ' wherever the user moved it.
             If FormLoaded = False Then
                 'locate the form at the left front position of the ppp img control
-                Me.Location = l_ActivePPPImgCtlPtr.PointToScreen(l_ActivePPPImgCtlPtr.Location)
+                Me.Location = l_ActivePPPImgCtlPtr.PointToScreen(System.Drawing.Point.Empty)
             End If
 
             EditPathText()
