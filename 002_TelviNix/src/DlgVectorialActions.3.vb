@@ -110,7 +110,7 @@ Partial Public Class DlgVectorialActions
                     CtlCombinedForeStylePicker1.InitCustomStyle(l_RelatedEffectsClass.Inline_StyleHolder, True)
                     CtlCombDensity.Value = l_RelatedEffectsClass.Inline_Density
                     SetBlendModeComboValue(l_RelatedEffectsClass.Inline_BlendMode)
-                    EnableEffectContourCurve(l_RelatedEffectsClass.Inline_ContourCurvesSet, l_RelatedEffectsClass.Outline_ContourCurvesSet_Enabled)
+                    EnableEffectContourCurve(l_RelatedEffectsClass.Inline_ContourCurvesSet, l_RelatedEffectsClass.Inline_ContourCurvesSet_Enabled)
                 ' Perspective sets no density or blend mode and adds no contour page, so the curve
                 ' editor stays unlinked and l_RelatedContourControlCurves stays Nothing.
                 Case VectorialEffectTypes.Prespective
