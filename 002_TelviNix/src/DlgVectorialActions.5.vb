@@ -23,6 +23,7 @@ Partial Public Class DlgVectorialActions
     Public Sub New()
         Dim lPPPProgressControl As New ClsHourGlass
         InitializeComponent()
+        lPPPProgressControl.Dispose()
     End Sub
 
     ''' <summary>
