@@ -27,8 +27,10 @@ Public Class FileOpenDialogWP
     ''' </summary>
     Private Sub FileOpenDialogWP_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
         If Me.Modal Then Exit Sub
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
 #End Region
@@ -280,7 +282,7 @@ Public Class FileOpenDialogWP
     Private Sub SaveDialogSettings()
         ' Without a key, nothing is written.
         If SaveSettingsKey <> "" Then
-            SaveSetting(RegKeyBrandUser, "FileOpenDialogWP." & SaveSettingsKey, "StartDir", My.Computer.FileSystem.SpecialDirectories.MyPictures)
+            SaveSetting(RegKeyBrandUser, "FileOpenDialogWP." & SaveSettingsKey, "StartDir", Path.GetDirectoryName(SelectedFilesList(0)))
             SaveSetting(RegKeyBrandUser, "FileOpenDialogWP." & SaveSettingsKey, "Me.Width", Me.Width)
             SaveSetting(RegKeyBrandUser, "FileOpenDialogWP." & SaveSettingsKey, "Me.Height", Me.Height)
             SaveSetting(RegKeyBrandUser, "FileOpenDialogWP." & SaveSettingsKey, "Me.Left", Me.Left)
