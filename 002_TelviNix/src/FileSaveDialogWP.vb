@@ -13,13 +13,15 @@ Public Class FileSaveDialogWP
         LoadDialogSettings()
     End Sub
     ''' <summary>
-    ''' Closing is cancelled and the form is only hidden, so the same instance and its preview
+    ''' Closing by the user is cancelled and the form is only hidden, so the same instance and its preview
     ''' control can be shown again. Shown modally it closes, which ends ShowDialog and keeps it too.
     ''' </summary>
     Private Sub FileOpenDialogWP_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If Me.Modal Then Exit Sub
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason = CloseReason.UserClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
     ''' <summary>
     ''' Does nothing without a settings key. Errors are swallowed, including when the section was
@@ -39,6 +41,7 @@ Public Class FileSaveDialogWP
     ''' </summary>
     Public Function OpenSaveFileDialog(Optional ByVal l_StartDir As String = "", Optional ByVal FilterType As FileOpenDialogWP_GraphicFilterType = FileOpenDialogWP_GraphicFilterType.All_SupportedGraphicsAndProjects, Optional ByVal l_SaveSettingsKey As String = "", Optional ByRef RetJpegQuality As Integer = 80) As String
         StartDir = l_StartDir
+        SelectedFile = ""
         SaveSettingsKey = l_SaveSettingsKey
         CurDialogFilterType = FilterType
         ' The designer sets OpenDialog, so save mode must be forced on every call.
@@ -237,7 +240,7 @@ Public Class FileSaveDialogWP
     End Sub
     Private Sub SaveDialogSettings()
         If SaveSettingsKey = "" Then Exit Sub
-        SaveSetting(RegKeyBrandUser, "FileSaveDialogWP." & SaveSettingsKey, "StartDir", My.Computer.FileSystem.SpecialDirectories.MyPictures)
+        SaveSetting(RegKeyBrandUser, "FileSaveDialogWP." & SaveSettingsKey, "StartDir", CtlPreviewDialog1.CurrentFolder)
         SaveSetting(RegKeyBrandUser, "FileSaveDialogWP." & SaveSettingsKey, "Me.Width", Me.Width)
         SaveSetting(RegKeyBrandUser, "FileSaveDialogWP." & SaveSettingsKey, "Me.Height", Me.Height)
         SaveSetting(RegKeyBrandUser, "FileSaveDialogWP." & SaveSettingsKey, "Me.Left", Me.Left)
