@@ -24,6 +24,7 @@ Public Class FrmAddNewLayer
 
         ' Attached only after the index is set to 0, so that initial set does not run the handler
         ' and the dimensions panel stays enabled.
+        RemoveHandler CmbSizeMode.SelectedIndexChanged, AddressOf CmbSizeMode_SelectedIndexChanged
         AddHandler CmbSizeMode.SelectedIndexChanged, AddressOf CmbSizeMode_SelectedIndexChanged
 
         ' A failing read, such as a stored index out of range, skips the remaining reads in this
@@ -60,6 +61,7 @@ Public Class FrmAddNewLayer
 
         ' Attached only after the starting sizes are loaded; the width and height boxes are filled
         ' directly above instead.
+        RemoveHandler CtlUnitsCombo1.UpdateRelatedControls, AddressOf CtlUnitsCombo1_UpdateRelatedControls
         AddHandler CtlUnitsCombo1.UpdateRelatedControls, AddressOf CtlUnitsCombo1_UpdateRelatedControls
 
         CtlCombinedPicker1.SetControlInfoFromDataStr(GetSetting(RegKeyBrandUser, Me.Name, "CtlCombinedPicker1", ""))
@@ -70,7 +72,9 @@ Public Class FrmAddNewLayer
         Me.ShowDialog()
 
         If l_OKPressed = True Then
-            outNewImageParamas.Dimenstions = CtlUnitsCombo1.UnitsClassRef
+            Dim l_OutUnits As New ClsGeometricUnits
+            CtlUnitsCombo1.UnitsClassRef.ClonClsGeometricUnitsTo(l_OutUnits)
+            outNewImageParamas.Dimenstions = l_OutUnits
 
             ' With a file path chosen, the style is not cloned and the Style passed in is left as
             ' it was.
@@ -198,6 +202,7 @@ Public Class FrmAddNewLayer
         l_TempVal = CtlWiVal.Text
         CtlWiVal.Text = CtlHeVal.Text
         CtlHeVal.Text = l_TempVal
+        If ChkPreserveAspectRatio.Checked = True Then l_AspectRatio = 1 / l_AspectRatio
 
         CtlUnitsCombo1.WiInDefUnits = CtlWiVal.Text
         CtlUnitsCombo1.HeInDefUnits = CtlHeVal.Text
