@@ -240,6 +240,7 @@ Public Class FrmBatchScripts
 			GBOutput.Visible = False
 			SplitPanelSettings.Visible = False
 
+			TxtErrLog.Text = ""
 			Dim l_NewFolderStr As String
 			'Create output folder
 			Dim l_NewFolderCouter As Integer = 0
@@ -266,7 +267,6 @@ Public Class FrmBatchScripts
 			' designer's item order must keep that entry first.
 			If CmbOutputFormat.SelectedIndex > 0 Then l_iEFileFormat = Mid(Split(CmbOutputFormat.Text, " ")(0), 3)
 
-			TxtErrLog.Text = ""
 			'--Run thru the Images list
 			ProgressBar1.Minimum = 0
 			' Maximum is the last index because Value is set to the index, so with one image the
@@ -331,7 +331,7 @@ Public Class FrmBatchScripts
 						Dim l_DotIndex As Long = InStrRev(l_FileName, ".")
 						' Only the text after the last dot is replaced, so "photo.v2.png" becomes
 						' "photo.v2.jpg".
-						If l_DotIndex > 0 Then l_iEFileNew = Mid(l_FileName, 1, CInt(l_DotIndex)) & l_iEFileFormat
+						If l_DotIndex > 0 Then l_iEFileNew = Mid(l_FileName, 1, CInt(l_DotIndex)) & l_iEFileFormat Else l_iEFileNew = l_FileName & "." & l_iEFileFormat
 						l_IEFileNewPath = l_NewFolderStr & IO.Path.DirectorySeparatorChar & l_iEFileNew
 					End If
 					'-- Solve a file exist problem
@@ -352,6 +352,7 @@ Public Class FrmBatchScripts
 					End Try
 
 					PanelPreviewImage.Controls.Remove(l_PPPImgCTLActiveScript)
+					l_PPPImgCTLActiveScript.Dispose()
 					l_PPPImgCTLActiveScript = Nothing
 					l_itemSel = Nothing
 				Else
@@ -378,7 +379,7 @@ Public Class FrmBatchScripts
 
 			End If
 			' The output folder is opened even after a stop.
-			System.Diagnostics.Process.Start(l_NewFolderStr)
+			If FileIO.FileSystem.DirectoryExists(l_NewFolderStr) Then System.Diagnostics.Process.Start(l_NewFolderStr)
 			If l_ReturnToSetup Then Me.Hide()
 		Else
 			' Reached only when there are no images; the scripts message comes first when both
