@@ -67,6 +67,7 @@ Public Class FrmBoardSize
         l_SrcWiPx = outNewBoardSize.SrcWiPx
         l_SrcHePx = outNewBoardSize.SrcHePx
         ' The preview draws from this copy, not from the caller's bitmap.
+        If l_PrevSrcImage IsNot Nothing Then l_PrevSrcImage.Dispose()
         l_PrevSrcImage = PrevSrcImage.Clone
         ' Height over width, e.g. 800 x 600 gives 0.75. The source width must be nonzero.
         l_AspectRatio = l_SrcHePx / l_SrcWiPx
@@ -395,7 +396,9 @@ Public Class FrmBoardSize
 
             ' A canvas that scales to zero width or height fails here and ends through the On
             ' Error jump.
+            Dim l_OldPrevImage As Image = PicPreview.Image
             PicPreview.Image = New Bitmap(CType(l_DispW, Integer), CType(l_DispH, Integer), System.Drawing.Imaging.PixelFormat.Format24bppRgb)
+            If l_OldPrevImage IsNot Nothing Then l_OldPrevImage.Dispose()
 
             Dim main2010Draw As New Cls2010GdiPlusDraw
             main2010Draw.SetImageBitmap(PicPreview.Image)
@@ -432,6 +435,10 @@ Public Class FrmBoardSize
             ' dark backgrounds.
             l_GFX.DrawRectangle(l_PenBlk, ToArea)
             l_GFX.DrawRectangle(l_PenWht, ToArea)
+
+            l_PenBlk.Dispose()
+            l_PenWht.Dispose()
+            l_GFX.Dispose()
 
             PicPreview.Refresh()
 
@@ -561,7 +568,7 @@ Canceled:
     ''' Any manual offset change switches the alignment to Custom, so AutoCalcOffest leaves the new
     ''' values alone.
     ''' </summary>
-    Private Sub CtlOffsetXY_UserSelectedNewValue(ByVal l_NewSelectedValue As Single) Handles CtlOffsetY.UserSelectedNewValue, CtlOffsetY.UserScrollsValuesStable, CtlOffsetY.UserScrollsValues, CtlOffsetX.UserSelectedNewValue, CtlOffsetX.UserSelectedNewValue, CtlOffsetX.UserScrollsValues
+    Private Sub CtlOffsetXY_UserSelectedNewValue(ByVal l_NewSelectedValue As Single) Handles CtlOffsetY.UserSelectedNewValue, CtlOffsetY.UserScrollsValuesStable, CtlOffsetY.UserScrollsValues, CtlOffsetX.UserSelectedNewValue, CtlOffsetX.UserScrollsValuesStable, CtlOffsetX.UserScrollsValues
 
         SolmeBexAlignSelect1.AlignmentValue = PPPContentAlignment.Custom
         RefreshSizeMode(False)
