@@ -80,7 +80,7 @@ Partial Class FrmBrushDynamics
         '
         'BtnResetAll
         '
-        Me.BtnResetAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
+        Me.BtnResetAll.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.BtnResetAll.Image = CType(resources.GetObject("BtnResetAll.Image"), System.Drawing.Image)
         Me.BtnResetAll.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.BtnResetAll.Location = New System.Drawing.Point(720, 502)
