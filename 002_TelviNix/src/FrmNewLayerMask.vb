@@ -97,8 +97,12 @@ Public Class FrmNewLayerMask
         End If
 
         If RadioButtonFromImage.Checked = True Then
-            l_MaskStyleHolder.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Image
-            l_MaskStyleHolder.StyleCustomImage = LoadImageFromFileToBimap(SolmeBexImageSelector1.LoadedImagePath)
+            Try
+                l_MaskStyleHolder.StyleCustomImage = LoadImageFromFileToBimap(SolmeBexImageSelector1.LoadedImagePath)
+                l_MaskStyleHolder.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Image
+            Catch ex As Exception
+
+            End Try
             ' The image is placed once at 100% scale, with no rotation or offset. Clamp keeps it
             ' from tiling.
             l_MaskStyleHolder.StyleCustomImageWrapMode = System.Drawing.Drawing2D.WrapMode.Clamp
@@ -190,6 +194,10 @@ Public Class FrmNewLayerMask
 
     Private Sub BtnOK_Click(sender As Object, e As EventArgs) Handles BtnOK.Click
         CtlStylePicker1.CloseStylePopupDialog()
+
+        If TimerUpdate.Enabled = True Then
+            Call TimerUpdate_Tick(Nothing, Nothing)
+        End If
 
         Dim l_HourGlass As New ClsHourGlass
 
