@@ -120,7 +120,9 @@ Public Class FrmPosPopup : Inherits Form
     ''' </summary>
     Protected Overrides Sub OnPaintBackground(ByVal e As System.Windows.Forms.PaintEventArgs)
         'draw a border
-        e.Graphics.DrawRectangle(New Pen(mBorderColor), 0, 0, Width - 1, Height - 1)
+        Using BorderPen As New Pen(mBorderColor)
+            e.Graphics.DrawRectangle(BorderPen, 0, 0, Width - 1, Height - 1)
+        End Using
 
     End Sub
 
@@ -187,6 +189,14 @@ Public Class FrmPosPopup : Inherits Form
             ' form. Dispose waits for the message under way, as the title bar's close button is
             ' still handling its click.
             Me.Controls.Remove(l_MainCtl)
+            If TypeOf l_MainCtl Is CtlColorPicker Then
+                RemoveHandler CType(l_MainCtl, CtlColorPicker).UserInteractPickerPopupStarted, AddressOf Me.UserInteractStarted
+                RemoveHandler CType(l_MainCtl, CtlColorPicker).UserInteractPickerPopupEnded, AddressOf Me.UserInteractEnded
+            End If
+            If TypeOf l_MainCtl Is CtlTexturePatternBrowser Then
+                RemoveHandler CType(l_MainCtl, CtlTexturePatternBrowser).UserInteractTexturePatternStarted, AddressOf Me.UserInteractStarted
+                RemoveHandler CType(l_MainCtl, CtlTexturePatternBrowser).UserInteractTexturePatternEnded, AddressOf Me.UserInteractEnded
+            End If
             l_MainCtl = Nothing
             Me.BeginInvoke(New MethodInvoker(AddressOf Me.Dispose))
 
