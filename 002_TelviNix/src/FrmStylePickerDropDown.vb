@@ -52,6 +52,7 @@ Public Class FrmStylePickerDropDown
     Private l_CallerSrcStyle As Cls2010Styles 'Defines the backcolor etc...
     Private l_RelatedStylePPPImageCtl As CtlPPPImager
     Private l_EditAsMaskStylePicker As Boolean = False
+    Private l_SamplerCursor As Cursor
 
 
     Public Sub New()
@@ -148,6 +149,7 @@ Public Class FrmStylePickerDropDown
         If RelatedStylePickerControl Is Nothing Then
 
             '==================SHOW IN DIALOG MODE================================
+            If OpenColorPickerDirectly Then PickColorFromPosCutsomDialog()
             If DialogOwnerForm Is Nothing Then
                 Me.ShowDialog()
             Else
@@ -194,14 +196,14 @@ Public Class FrmStylePickerDropDown
             End If
             ' Cleared after every modal session, so each EditStyle call supplies it anew.
             l_InEditStylePointer = Nothing
-            Me.DialogDefGradientsDir = Me.CtlStyleBrowser1.CurrentPath
+            If BrowseLibraryType = DialogBrowseStylesLibType.BrowseGradients Then Me.DialogDefGradientsDir = Me.CtlStyleBrowser1.CurrentPath
             EditStyle = EditRetResule
         End If
 
         '#####################################################
         '----------------------------------
-        If OpenColorPickerDirectly Then
-            ' In dialog mode this runs only after ShowDialog has returned; in floating mode it
+        If OpenColorPickerDirectly AndAlso RelatedStylePickerControl IsNot Nothing Then
+            ' In dialog mode the picker was opened before ShowDialog; in floating mode this
             ' runs while the window is shown.
             PickColorFromPosCutsomDialog()
         End If
@@ -361,9 +363,9 @@ Public Class FrmStylePickerDropDown
 
         l_NewFiles.Clear()
         ' Mask or normal categories follow the related picker control's
-        ' UseControlAsMaskStylePicker, not l_EditAsMaskStylePicker. The control is read here, so
-        ' it must be set when the load runs.
-        If l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
+        ' UseControlAsMaskStylePicker, not l_EditAsMaskStylePicker. Without a related control
+        ' the normal categories load.
+        If l_RelatedStylePickerControl IsNot Nothing AndAlso l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
             '--------------------------
             l_NewFiles = PPPWebTypesMisc.GetPPPSubCategoriesItemsList(PPPWebTypesMisc.PPPWebMainItemConst.Categor_GradientMasks, Glbl_ProductRootURL, "Gradient Masks")
             '----------------------------
@@ -428,7 +430,7 @@ Public Class FrmStylePickerDropDown
 
         '=================================LOAD PATTERNS=======================================
         l_NewFiles.Clear()
-        If l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
+        If l_RelatedStylePickerControl IsNot Nothing AndAlso l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
             '--------------------------
             l_NewFiles = PPPWebTypesMisc.GetPPPSubCategoriesItemsList(PPPWebTypesMisc.PPPWebMainItemConst.Categor_GradientMasks, Glbl_ProductRootURL, "Pattern Masks")
             '----------------------------
@@ -475,7 +477,7 @@ Public Class FrmStylePickerDropDown
 
         '=================================LOAD STYLES=======================================
         l_NewFiles.Clear()
-        If l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
+        If l_RelatedStylePickerControl IsNot Nothing AndAlso l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
             '--------------------------
             l_NewFiles = PPPWebTypesMisc.GetPPPSubCategoriesItemsList(PPPWebTypesMisc.PPPWebMainItemConst.Categor_GradientMasks, Glbl_ProductRootURL, "Misc Masks")
             '----------------------------
@@ -1019,11 +1021,14 @@ Public Class FrmStylePickerDropDown
 
 
     Private Sub FrmStylePickerDropDown_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
-        ' Closing is always cancelled and turned into Hide. The instance is reused across
+        ' Closing by the user is cancelled and turned into Hide. The instance is reused across
         ' EditStyle calls, so its grids are built only once. In dialog mode, hiding ends
         ' ShowDialog.
-        e.Cancel = True
-        Me.Hide()
+        If e.CloseReason <> CloseReason.FormOwnerClosing AndAlso e.CloseReason <> CloseReason.ApplicationExitCall AndAlso
+           e.CloseReason <> CloseReason.WindowsShutDown AndAlso e.CloseReason <> CloseReason.TaskManagerClosing Then
+            e.Cancel = True
+            Me.Hide()
+        End If
     End Sub
 
     Private Sub FrmStylePickerDropDown_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -1203,12 +1208,13 @@ Public Class FrmStylePickerDropDown
     Private Sub CtlStyleBrowser1_PreviewStyle(ByRef l_StylePath As String) Handles CtlStyleBrowser1.PreviewStyle
 
         Try
-            ' Load errors are swallowed, and the newly created style is still applied below.
-            l_InEditStylePointer = New Cls2010Styles(True)
-            l_InEditStylePointer.LoadStyleFromFile(l_StylePath, True)
+            ' Load errors are swallowed, and nothing is applied then.
+            Dim l_PreviewStyle As New Cls2010Styles(True)
+            l_PreviewStyle.LoadStyleFromFile(l_StylePath, True)
+            l_InEditStylePointer = l_PreviewStyle
 
         Catch ex As Exception
-
+            Exit Sub
         End Try
 
         '-----------------------------------------------------
@@ -1368,8 +1374,12 @@ Public Class FrmStylePickerDropDown
         If ChkColorPicker.Checked = True Then
             ' The cursor comes from the image list key "Color Picker.png" set in the designer.
             ' Renaming that key breaks this lookup.
-            Dim l_newBMP As New Bitmap(Me.ImageList1.Images("Color Picker.png"))
-            Me.Cursor = New Cursor(l_newBMP.GetHicon)
+            If l_SamplerCursor Is Nothing Then
+                Using l_newBMP As New Bitmap(Me.ImageList1.Images("Color Picker.png"))
+                    l_SamplerCursor = New Cursor(l_newBMP.GetHicon)
+                End Using
+            End If
+            Me.Cursor = l_SamplerCursor
             ' 1 ms makes the tick loop catch an outside click as soon as possible. Windows Forms
             ' timers cannot tick faster than the system timer resolution.
             Timer1.Interval = 1
@@ -1479,7 +1489,7 @@ Public Class FrmStylePickerDropDown
         GBoxStyleBrowser.Refresh()
         Try
             '---------------------------
-            If l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
+            If l_RelatedStylePickerControl IsNot Nothing AndAlso l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
                 ' The related control's mask flag decides the category, and all three mask
                 ' variants browse Categor_GradientMasks. The empty Catch also swallows failures of
                 ' the browse itself.
@@ -1505,7 +1515,7 @@ Public Class FrmStylePickerDropDown
         GBoxStyleBrowser.Refresh()
         Try
             '--------------------------------------
-            If l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
+            If l_RelatedStylePickerControl IsNot Nothing AndAlso l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
                 CtlStyleBrowser1.BrowsePPPCloudDir(PPPWebTypesMisc.PPPWebMainItemConst.Categor_GradientMasks, MdlMain.Glbl_ProductRootURL)
             Else
                 CtlStyleBrowser1.BrowsePPPCloudDir(PPPWebTypesMisc.PPPWebMainItemConst.Categor_Patterns, MdlMain.Glbl_ProductRootURL)
@@ -1527,7 +1537,7 @@ Public Class FrmStylePickerDropDown
         GBoxStyleBrowser.Refresh()
         Try
             '-------------------------------------------
-            If l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
+            If l_RelatedStylePickerControl IsNot Nothing AndAlso l_RelatedStylePickerControl.UseControlAsMaskStylePicker Then
                 CtlStyleBrowser1.BrowsePPPCloudDir(PPPWebTypesMisc.PPPWebMainItemConst.Categor_GradientMasks, MdlMain.Glbl_ProductRootURL)
             Else
                 CtlStyleBrowser1.BrowsePPPCloudDir(PPPWebTypesMisc.PPPWebMainItemConst.Categor_Styles, MdlMain.Glbl_ProductRootURL)
