@@ -71,12 +71,12 @@ Public Module GdiPlusAPI
     ''' The four cid values carry the effect's GUID.
     ''' </summary>
     Public Declare Function GdipCreateEffect _
-       Lib "gdiplus.dll" (ByVal cid1 As Long, _
-              ByVal cid2 As Long, ByVal cid3 As Long, _
-              ByVal cid4 As Long, ByVal Effect As Long) As GpStatus
+       Lib "gdiplus.dll" (ByVal cid1 As Integer, _
+              ByVal cid2 As Integer, ByVal cid3 As Integer, _
+              ByVal cid4 As Integer, ByRef Effect As Long) As GpStatus
     Public Declare Function GdipSetEffectParameters _
        Lib "gdiplus.dll" (ByVal Effect As Long, _
-              ByVal params As Object, _
+              <MarshalAs(UnmanagedType.AsAny)> ByVal params As Object, _
               ByVal Size As Long) As GpStatus
     Public Declare Function GdipBitmapApplyEffect _
        Lib "gdiplus.dll" (ByVal image As HandleRef, _
@@ -112,8 +112,8 @@ Public Module GdiPlusAPI
     ''' GDI+ accepts brightness from -255 to 255 and contrast from -100 to 100.
     ''' </summary>
     Public Structure BrightnessContrastParameters
-        Public brightnessLevel As Long
-        Public contrastLevel As Long
+        Public brightnessLevel As Integer
+        Public contrastLevel As Integer
     End Structure
     Public Structure HueSaturationLightnessParameters
         Public hueLevel As Long
@@ -124,10 +124,10 @@ Public Module GdiPlusAPI
     ''' GDI+ expects 256 entries per channel, one per input level.
     ''' </summary>
     Public Structure ColorLUTParameters
-        Public lutB() As Byte
-        Public lutG() As Byte
-        Public lutR() As Byte
-        Public lutA() As Byte
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=256)> Public lutB() As Byte
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=256)> Public lutG() As Byte
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=256)> Public lutR() As Byte
+        <MarshalAs(UnmanagedType.ByValArray, SizeConst:=256)> Public lutA() As Byte
     End Structure
     Public Structure TintParams
         Public hue As Long, amount As Long
