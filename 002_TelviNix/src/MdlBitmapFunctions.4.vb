@@ -257,6 +257,7 @@ Partial Module MdlBitmapFunctions
             ' cleared.
             BCls(l_Bmp)
             QualCtl.Matrix_RenderToOutputBMP(MBl, l_Bmp, xSrcPtr, ySrcPtr, l_Bmp.Width, l_Bmp.Height, TransformationHighQualityEnabled)
+            MBl.Dispose()
             MBl = Nothing
         Else
             ' Blend path: the render goes into a cleared clone, so l_Bmp stays the original for
@@ -500,11 +501,15 @@ Partial Module MdlBitmapFunctions
                 ' The median result is blended onto l_Bmp with the edge map as the mask, at zero
                 ' offsets over the whole bitmap.
                 QualCtl.PosAlphaMaskBlt24_WithZoom(l_Bmp, l_Bmp, EdgeTmp, Tmp, 0, 0, l_Bmp.Width, l_Bmp.Height, 0, 0, 0, 0, 0, 0, 0)
+                Tmp.Dispose()
+                BlTmp.Dispose()
+                EdgeTmp.Dispose()
             Case PPPNoiseReduceAlgorithm.DirectReduce_AutoSuper1
                 Tmp = l_Bmp.Clone
                 MdlIEvolutionRelateds1.IEvMorhpingFilter(Tmp, IEMorhpingFilterType.Filter_Opening, 1)
                 ' The opened copy is the median input. The output goes into l_Bmp.
                 QualCtl.AppalyMedianFilter(Tmp, l_Bmp, 3, 3)
+                Tmp.Dispose()
 
             Case PPPNoiseReduceAlgorithm.DirectReduce_PPPMedian
                 Tmp = l_Bmp.Clone
@@ -513,6 +518,7 @@ Partial Module MdlBitmapFunctions
                 Else
                     QualCtl.AppalyMedianFilterWithTH(Tmp, l_Bmp, WindowsSize, WindowsSize, MinTH, HighTH)
                 End If
+                Tmp.Dispose()
             Case PPPNoiseReduceAlgorithm.DirectReduce_MaskedPPPMedian
                 Tmp = l_Bmp.Clone
                 QualCtl.GrayScale(Tmp)
@@ -533,6 +539,9 @@ Partial Module MdlBitmapFunctions
                 End If
                 ' The median result is blended onto l_Bmp through the combined edge mask.
                 QualCtl.PosAlphaMaskBlt24_WithZoom(l_Bmp, l_Bmp, BlTmp2, Tmp, 0, 0, l_Bmp.Width, l_Bmp.Height, 0, 0, 0, 0, 0, 0, 0)
+                Tmp.Dispose()
+                BlTmp.Dispose()
+                BlTmp2.Dispose()
             Case Else
                 ' No filters applied
         End Select
