@@ -44,7 +44,7 @@ Partial Public Module MdlBitmapFunctions
 
                 Dim l_Mosiacker As New Bitmap(mWi, mHe, l_Bmp.PixelFormat)
                 Dim gr_Mosiacker As Graphics = Graphics.FromImage(l_Mosiacker)
-                gr_Dest.InterpolationMode = InterpolationMode.HighQualityBicubic
+                gr_Mosiacker.InterpolationMode = InterpolationMode.HighQualityBicubic
                 ' The whole image is shrunk into a single mWi by mHe tile, and that tile is
                 ' stamped into every cell.
                 gr_Mosiacker.DrawImage(l_Bmp, 0, 0, l_Mosiacker.Width, l_Mosiacker.Height)
@@ -64,14 +64,19 @@ Partial Public Module MdlBitmapFunctions
                         cVal = l_Bmp.GetPixel(x * mWi + (0.5 * mWi), y * mHe + (0.5 * mHe))
                         grB_Dest.DrawImage(l_Mosiacker, CInt(x * mWi - (rX / 2)), CInt(y * mHe - (rY / 2)), CInt(mWi + rX), CInt(mHe + rY))
                         ' Alpha 128 tints each stamp halfway toward its cell's colour.
-                        grB_Dest.FillRectangle(New SolidBrush(Color.FromArgb(128, cVal)), CInt(x * mWi - (rX / 2)), CInt(y * mHe - (rY / 2)), CInt(mWi + rX), CInt(mHe + rY))
+                        Using br_Tint As New SolidBrush(Color.FromArgb(128, cVal))
+                            grB_Dest.FillRectangle(br_Tint, CInt(x * mWi - (rX / 2)), CInt(y * mHe - (rY / 2)), CInt(mWi + rX), CInt(mHe + rY))
+                        End Using
 
                     Next x
                 Next y
+                gr_Mosiacker.Dispose()
                 If Not l_Mosiacker Is Nothing Then l_Mosiacker.Dispose() : l_Mosiacker = Nothing
 
         End Select
 
+        gr_Dest.Dispose()
+        grB_Dest.Dispose()
         If Not l_TmpRedX Is Nothing Then l_TmpRedX.Dispose() : l_TmpRedX = Nothing
     End Function
     ''' <summary>
@@ -207,6 +212,7 @@ Partial Public Module MdlBitmapFunctions
         M_Ty = -Msk_Y
 
         gr_Msk.DrawImage(l_Bmp, New Rectangle(0, 0, l_CloneSrcBmp.Width, l_CloneSrcBmp.Height), New Rectangle(M_Lx, M_Ty, l_CloneSrcBmp.Width, l_CloneSrcBmp.Height), GraphicsUnit.Pixel)
+        gr_Msk.Dispose()
 
         Select Case RasterAction
 
