@@ -157,9 +157,12 @@ Partial Public Module MdlBitmapFunctions
         Dim l_bmp_X As Long = 0
         Dim l_bmp_Y As Long = 0
 
-        po24LocPtr = Marshal.UnsafeAddrOfPinnedArrayElement(Rlut, 0)
-        p24LocPtr = Marshal.UnsafeAddrOfPinnedArrayElement(Glut, 0)
-        p24LocPtrB = Marshal.UnsafeAddrOfPinnedArrayElement(Blut, 0)
+        Dim hRlut As GCHandle = GCHandle.Alloc(Rlut, GCHandleType.Pinned)
+        Dim hGlut As GCHandle = GCHandle.Alloc(Glut, GCHandleType.Pinned)
+        Dim hBlut As GCHandle = GCHandle.Alloc(Blut, GCHandleType.Pinned)
+        po24LocPtr = hRlut.AddrOfPinnedObject()
+        p24LocPtr = hGlut.AddrOfPinnedObject()
+        p24LocPtrB = hBlut.AddrOfPinnedObject()
 
         ' The direct path runs only with no mask, Normal blend and full opacity. Any other blend
         ' mode or an opacity below 255 takes the masked path, even when no mask is given.
@@ -223,6 +226,7 @@ Partial Public Module MdlBitmapFunctions
                         New Rectangle(0, 0, l_bmp3.Width, l_bmp3.Height),
                         New Rectangle(l_bmp_X, l_bmp_Y, l_bmp3.Width, l_bmp3.Height),
                         GraphicsUnit.Pixel)
+            l_Gfx.Dispose()
 
             If ApplyGrayScaleBeforeLUT Then
                 CF.GrayScale(l_bmp3)
@@ -261,6 +265,9 @@ Partial Public Module MdlBitmapFunctions
 
         End If
 
+        hRlut.Free()
+        hGlut.Free()
+        hBlut.Free()
         CF = Nothing
         ' The returned structure holds the same arrays that were passed in, not copies. Changing
         ' them afterwards also changes the caller's tables.
