@@ -285,6 +285,7 @@ Partial Public Module MdlBitmapFunctions
             End If
             'Draw the new image onto the current one
             ApplyImageOverlay(l_Bmp, lWorkBmp, Nothing, 0, 0, Nothing, 0, 0, VObj_BlendMode.VObj_Blend_Normal, EffectLevel, 1)
+            lWorkBmp.Dispose()
         Else
             Dim Msk_XDummy As Long = 0
             Dim Msk_YDummy As Long = 0
@@ -303,6 +304,7 @@ Partial Public Module MdlBitmapFunctions
             Msk_YDummy = -Msk_Y
             'Copia da l_Bmp a lImgWorkBmp
             lGraphWorkBmpBmp.DrawImage(l_Bmp, New Rectangle(0, 0, lImgWorkBmp.Width, lImgWorkBmp.Height), New Rectangle(CInt(Msk_XDummy), CInt(Msk_YDummy), lImgWorkBmp.Width, lImgWorkBmp.Height), GraphicsUnit.Pixel)
+            lGraphWorkBmpBmp.Dispose()
             ' The gray copy is processed apart from lImgWorkBmp so the overlay below can lay it
             ' back over the unprocessed colour region before the mask blend. Mask and Opacity then
             ' act on the already faded result.
@@ -319,6 +321,7 @@ Partial Public Module MdlBitmapFunctions
             End If
             'Draw the new image onto the current one
             ApplyImageOverlay(lImgWorkBmp, lWorkBmp, Nothing, 0, 0, Nothing, 0, 0, VObj_BlendMode.VObj_Blend_Normal, EffectLevel, 1)
+            lWorkBmp.Dispose()
             'Passa lImgWorkBmp allo stretch blt
             lBitBltFX.PosAlphaMaskBlt24_WithZoom(l_Bmp, l_Bmp, lImgWorkBmp, l_Msk, CShort(Msk_XDummy), CShort(Msk_YDummy), CShort(lImgWorkBmp.Width), CShort(lImgWorkBmp.Height), CShort(0), CShort(0), CShort(0), CShort(0), GET_BlendModePOS24_API_VALUE(BlendMode), 0, 0, CInt(Opacity), 0)
             lImgWorkBmp.Dispose()
@@ -680,6 +683,7 @@ Partial Public Module MdlBitmapFunctions
             Msk_YDummy = -Msk_Y
             'Copia da l_Bmp a lImgWorkBmp
             lGraphWorkBmpBmp.DrawImage(l_Bmp, New Rectangle(0, 0, lImgWorkBmp.Width, lImgWorkBmp.Height), New Rectangle(CInt(Msk_XDummy), CInt(Msk_YDummy), lImgWorkBmp.Width, lImgWorkBmp.Height), GraphicsUnit.Pixel)
+            lGraphWorkBmpBmp.Dispose()
             l_CurvesSetClass.RenderSet(lImgWorkBmp, Nothing, CurveRenderMode.RenderAlways)
             'Passa lImgWorkBmp allo stretch blt
             lBitBltFX.PosAlphaMaskBlt24_WithZoom(l_Bmp, l_Bmp, lImgWorkBmp, l_Msk, CShort(Msk_XDummy), CShort(Msk_YDummy), CShort(lImgWorkBmp.Width), CShort(lImgWorkBmp.Height), CShort(0), CShort(0), CShort(0), CShort(0), GET_BlendModePOS24_API_VALUE(BlendMode), 0, 0, CInt(Opacity), 0)
