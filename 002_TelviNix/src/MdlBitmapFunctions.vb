@@ -110,12 +110,14 @@ Public Partial Module MdlBitmapFunctions
             ' overflow. For example, B=100, G=200, R=50 gives 17.6 + 162.6 + 0.55 = 180.75, stored
             ' as 181.
             Case CommonBitmapFunctionName.GrayScale
-                For I As Integer = 2 To p.Length - 1 Step PixelStep
-                    GrayScale = CByte(0.176 * p(I - 2) + 0.813 * p(I - 1) + 0.011 * p(I))
-                    p(I - 2) = GrayScale
-                    p(I - 1) = GrayScale
-                    p(I) = GrayScale
-                Next I
+                For Row As Integer = 0 To l_Bmp.Height - 1
+                    For I As Integer = Row * bmData.Stride + 2 To Row * bmData.Stride + Math.Min(l_Bmp.Width * PixelStep, bmData.Stride) - 1 Step PixelStep
+                        GrayScale = CByte(0.176 * p(I - 2) + 0.813 * p(I - 1) + 0.011 * p(I))
+                        p(I - 2) = GrayScale
+                        p(I - 1) = GrayScale
+                        p(I) = GrayScale
+                    Next I
+                Next Row
             ' 255 is an Integer literal, so the subtraction is done in Integer and always lands in
             ' 0..255. In 32bpp the alpha byte at I+1 is left as it was.
             Case CommonBitmapFunctionName.Negative
@@ -169,11 +171,13 @@ Public Partial Module MdlBitmapFunctions
             ' which is blue in B,G,R(,A) order.
             Case CommonBitmapFunctionName.ApplyTmpAnuRlOpacity
                 If ByteVal1 <> 255 Then
-                    For I As Integer = 0 To p.Length - 1 Step PixelStep
-                        TmpAlpha = p(I)
-                        p(I) = CLng(p(I)) * ByteVal1 / 255
-                        If p(I) < 1 And TmpAlpha > 0 Then p(I) = 1
-                    Next
+                    For Row As Integer = 0 To l_Bmp.Height - 1
+                        For I As Integer = Row * bmData.Stride To Row * bmData.Stride + Math.Min(l_Bmp.Width * PixelStep, bmData.Stride) - 1 Step PixelStep
+                            TmpAlpha = p(I)
+                            p(I) = CLng(p(I)) * ByteVal1 / 255
+                            If p(I) < 1 And TmpAlpha > 0 Then p(I) = 1
+                        Next
+                    Next Row
                 End If
         End Select
         '=== Copy Again The Bitmap Data Bytes ===
@@ -200,6 +204,7 @@ Public Partial Module MdlBitmapFunctions
         Gp.FillRectangle(Br, 0, 0, l_Bmp.Width, l_Bmp.Height)
         Br.Dispose()
         Br = Nothing
+        Gp.Dispose()
     End Sub
     ''' <summary>
     ''' Copies one byte per pixel of bmpSrc into the alpha byte of bmpDes. Source pixel (sx, sy)
@@ -246,7 +251,9 @@ Public Partial Module MdlBitmapFunctions
                  Imaging.PixelFormat.Format16bppRgb565,
                  Imaging.PixelFormat.Format16bppGrayScale : ChPixelStep_Src = 2
             Case Imaging.PixelFormat.Format24bppRgb : ChPixelStep_Src = 3
-            Case Imaging.PixelFormat.Format32bppArgb : ChPixelStep_Src = 4
+            Case Imaging.PixelFormat.Format32bppArgb,
+                 Imaging.PixelFormat.Format32bppRgb,
+                 Imaging.PixelFormat.Format32bppPArgb : ChPixelStep_Src = 4
         End Select
         '============================================================================================
         '                        == Load Src Bitmap ==
@@ -551,7 +558,9 @@ Public Partial Module MdlBitmapFunctions
         Dim Pic_Gp As Graphics = Graphics.FromImage(l_Pic)
         ' Drawing at -FilterSize crops the margin away.
         Pic_Gp.DrawImage(FullBlur_Bmp, -FilterSize, -FilterSize, FullBlur_Bmp.Width, FullBlur_Bmp.Height)
-
+        Pic_Gp.Dispose()
+        FullBlur_Gp.Dispose()
+        If FullBlur_Br IsNot Nothing Then FullBlur_Br.Dispose()
 
         If FullBlur_Bmp IsNot Nothing Then FullBlur_Bmp.Dispose() : FullBlur_Bmp = Nothing
     End Sub
@@ -595,10 +604,15 @@ Public Partial Module MdlBitmapFunctions
                 ClsBitmapCLS.FastRegularBlurImage(FullBlur_Bmp, 0, 0, FullBlur_Bmp.Width, FullBlur_Bmp.Height, FilterSize, BlurChannelMask)
             End If
             '=== Cut l_Pic And Paste To FullBlur_Bmp ===
+            Dim PrevPic As Bitmap = l_Pic
             l_Pic = New Bitmap(Pic_Hgt, Pic_Wid, Pic_Xpr)
             Dim Pic_Gp As Graphics = Graphics.FromImage(l_Pic)
             Pic_Gp.DrawImage(FullBlur_Bmp, -FilterSize, -FilterSize, FullBlur_Bmp.Width, FullBlur_Bmp.Height)
+            Pic_Gp.Dispose()
+            If i > 1 Then PrevPic.Dispose()
         Next
+        FullBlur_Gp.Dispose()
+        If FullBlur_Br IsNot Nothing Then FullBlur_Br.Dispose()
         If FullBlur_Bmp IsNot Nothing Then FullBlur_Bmp.Dispose() : FullBlur_Bmp = Nothing
     End Sub
 
@@ -637,7 +651,9 @@ Public Partial Module MdlBitmapFunctions
         '=== Start Filter ===
         For i = 0 To UBound(FilterBoxsSize)
             ' Each size is raised to at least 3, and BlurNormalFast then makes even sizes odd.
+            Dim PrevPic As Bitmap = l_Pic
             BlurNormalFast(l_Pic, CInt(Math.Max(FilterBoxsSize(i), 3)), BorderColor, BlurChannelMask:=BlurChannelMask)
+            If i > 0 Then PrevPic.Dispose()
         Next
     End Sub
     ''' <summary>
@@ -680,9 +696,9 @@ Public Partial Module MdlBitmapFunctions
         FilterSize = CType((FilterLevel / FilterPasses), Integer)
         FilterSize = CType(Int(FilterSize / 2) * 2 + 1, Integer)
         ' In a single-line If, both statements after Then are conditional. When the size is
-        ' clamped to 3, the pass count becomes at most 1. Level 1 gives 1/3, which rounds to 0
-        ' passes, so no blur.
-        If FilterSize < 3 Then FilterSize = 3 : FilterPasses = CType(Math.Min(FilterLevel / FilterSize, 1), Integer)
+        ' clamped to 3, the pass count becomes at least 1. Level 1 gives 1/3, which is raised to
+        ' 1 pass.
+        If FilterSize < 3 Then FilterSize = 3 : FilterPasses = CType(Math.Max(FilterLevel / FilterSize, 1), Integer)
         BlurGaussianFast(l_Pic, FilterSize, FilterPasses, BorderColor, BlurChannelMask)
     End Sub
 
