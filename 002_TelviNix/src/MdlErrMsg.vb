@@ -20,7 +20,7 @@ Public Module MdlErrMsg
     Public Const PPP_ERR_FILE_PSDSAVE_NOTSUPPORTED As Int32 = -1001005
     Public Const PPP_ERR_FILE_PSDSAVE_NOTSUPPORTED_MSG As String = "Currenly PPP supports only export (open) PSD/PSB files. Please select anothe save format"
 
-    Public Const PPP_ERR_FILE_OLDVERSION_WRONGFPOSPASSWROD As Int32 = -1001005
+    Public Const PPP_ERR_FILE_OLDVERSION_WRONGFPOSPASSWROD As Int32 = -1001006
     Public Const PPP_ERR_FILE_OLDVERSION_WRONGFPOSPASSWROD_MSG As String = "Wrong Password"
 
     'strings processing  - 1002XXX
@@ -54,7 +54,7 @@ Public Module MdlErrMsg
     Public Const PPP_ERR_STRING_HISTORY_ALRAEDY_INIT_MSG As String = "This history item was already init and can not be init again"
 
     'this Const should never be used on retail builds, included as a debugging const (used when using the generic init function to pass the generic)
-    Public Const PPP_ERR_STRING_HISTORY_INVALID_FUNCTION_PARAMETERS As Int32 = -1006001
+    Public Const PPP_ERR_STRING_HISTORY_INVALID_FUNCTION_PARAMETERS As Int32 = -1006002
     Public Const PPP_ERR_STRING_HISTORY_INVALID_FUNCTION_PARAMETERS_MSG As String = "Invalid function parameters"
 
     ''' <summary>
