@@ -264,12 +264,14 @@ Public Module MdlIEvolutionRelateds1
                     ' pixels it has already written.
                     TmpBitmap = l_Bmp.Clone
                     .AppalyMinimunFilter(TmpBitmap, l_Bmp, FilterSize, FilterSize)
+                    TmpBitmap.Dispose()
                 End With
             Case IEMorhpingFilterType.Filter_Maximum
                 With pNewBitmapFunc
                     Dim TmpBitmap As Bitmap
                     TmpBitmap = l_Bmp.Clone
                     .AppalyMaximunFilter(TmpBitmap, l_Bmp, FilterSize, FilterSize)
+                    TmpBitmap.Dispose()
                 End With
             Case IEMorhpingFilterType.Filter_Opening
                 With pNewBitmapFunc
@@ -278,12 +280,14 @@ Public Module MdlIEvolutionRelateds1
                     Dim DisBmp As New Bitmap(l_Bmp.Width, l_Bmp.Height, l_Bmp.PixelFormat)
                     .AppalyMinimunFilter(l_Bmp, DisBmp, FilterSize, FilterSize)
                     .AppalyMaximunFilter(DisBmp, l_Bmp, FilterSize, FilterSize)
+                    DisBmp.Dispose()
                 End With
             Case IEMorhpingFilterType.Filter_Closing
                 With pNewBitmapFunc
                     Dim DisBmp As New Bitmap(l_Bmp.Width, l_Bmp.Height, l_Bmp.PixelFormat)
                     .AppalyMaximunFilter(l_Bmp, DisBmp, FilterSize, FilterSize)
                     .AppalyMinimunFilter(DisBmp, l_Bmp, FilterSize, FilterSize)
+                    DisBmp.Dispose()
                 End With
         End Select
         pNewBitmapFunc = Nothing
@@ -323,7 +327,8 @@ Public Module MdlIEvolutionRelateds1
         l_Viewer.Image.IOParams.GetThumbnail = True
 
         l_Viewer.Image.LoadImage(FromFilePath)
-        Return l_Viewer.Image.GetNetImage
+        GetImageThumbnail = l_Viewer.Image.CreateBitmap
+        l_Viewer.Dispose()
     End Function
 
 
@@ -332,7 +337,8 @@ Public Module MdlIEvolutionRelateds1
         l_Viewer.Image.LegacyBitmap = IevLegacyMode
 
         l_Viewer.Image.LoadImage(FromFilePath)
-        Return l_Viewer.Image.GetNetImage
+        IELoadImageToBitmap = l_Viewer.Image.CreateBitmap
+        l_Viewer.Dispose()
     End Function
 
 
@@ -380,7 +386,7 @@ Public Module MdlIEvolutionRelateds1
                     cStyles.PosStyleType_m_SolidColor = Color.FromArgb(255, 255, 255, 255)
                 End If
 
-                cVobj.ObjectName = IIf(i = 10, "Background", "Layer " & i)
+                cVobj.ObjectName = IIf(i = 0, "Background", "Layer " & i)
 
                 If Not useMask Then
                     ' IEvolution opacity is a fraction, so 0.5 is passed as 50.
@@ -411,8 +417,10 @@ Public Module MdlIEvolutionRelateds1
             Next
             ' The canvas uses the file's overall size and DPI, not the size of any single layer.
             pPPPImageHolder.SetCanvasSizeAndDPI(l_Viewer.Image.IOParams.Width, l_Viewer.Image.IOParams.Height, l_Viewer.Image.IOParams.DpiX, l_Viewer.Image.IOParams.DpiY)
+            l_Viewer.Dispose()
             Return True
         End If
+        l_Viewer.Dispose()
 
     End Function
 
