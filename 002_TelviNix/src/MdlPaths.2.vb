@@ -1417,10 +1417,10 @@ Partial Public Module MdlPaths
             For CurInd = 2 To UBOUNDS1
                 IsNumerick = False
                 If (IsNumeric(s1(CurInd))) Then
-                    ' With Option Strict Off the string is converted to a number before the
-                    ' multiply. Negatives are scaled too: -2.25 gives -450. CLng rounds to the
-                    ' nearest whole number, and exact halves go to the even neighbour.
-                    PathGeoStr = PathGeoStr & "," & CLng(PimaryCoeffMul * s1(CurInd))
+                    ' Val reads the dot as the decimal point in every culture. Negatives are
+                    ' scaled too: -2.25 gives -450. CLng rounds to the nearest whole number,
+                    ' and exact halves go to the even neighbour.
+                    PathGeoStr = PathGeoStr & "," & CLng(PimaryCoeffMul * Val(s1(CurInd)))
                     IsNumerick = True
                 Else
                     ' A token longer than one character is split into everything but its last
@@ -1456,6 +1456,7 @@ Partial Public Module MdlPaths
             PathStr = ObjTransCoord.GetPathPointsDataInOldGdipStringFormat(cPath)
             LoadPath(PathArr, PathStr)
             ObjTransCoord = Nothing
+            cPath.Dispose()
             cPath = Nothing
 
         End If
