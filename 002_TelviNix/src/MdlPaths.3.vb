@@ -330,13 +330,13 @@ Partial Public Module MdlPaths
                     Dim XSquare As Double = Math.Pow(PathArr(l).X, 2)
                     Dim YSquare As Double = Math.Pow(PathArr(l).Y, 2)
                     Dim Radius As Double = Math.Sqrt(XSquare + YSquare)
-                    ' Radius is checked first so that Y/Radius never divides 0 by 0.
-                    If Radius = 0 Or PathArr(l).Y = 0 Then
+                    ' A point at the origin has no direction, so its angle is taken as 0.
+                    If Radius = 0 Then
                         theta1 = 0
                     Else
-                        ' Asin returns only -90°..90°, so the recovered angle holds only for
-                        ' points with X ≥ 0.
-                        theta1 = Math.Asin(PathArr(l).Y / Radius)
+                        ' Atan2 uses the signs of both X and Y, so the angle holds in every
+                        ' quadrant.
+                        theta1 = Math.Atan2(PathArr(l).Y, PathArr(l).X)
                     End If
                     PathArr(l).X = Radius * Math.Cos(theta1 + theta)
                     PathArr(l).Y = Radius * Math.Sin(theta1 + theta)
@@ -359,8 +359,11 @@ Partial Public Module MdlPaths
         Else
             ' File number 1 is fixed, so this must not run while number 1 is open elsewhere.
             FileOpen(1, FilePath, OpenMode.Input)
-            LoadPathStringFromFile = LineInput(1)
-            FileClose(1)
+            Try
+                LoadPathStringFromFile = LineInput(1)
+            Finally
+                FileClose(1)
+            End Try
         End If
     End Function
     ''' <summary>
