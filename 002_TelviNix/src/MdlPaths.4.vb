@@ -26,9 +26,9 @@ Partial Public Module MdlPaths
         l_Array(1) = TmpCh
 
         l_Width_Height = l_Array(3)
-        ' Fields 3 and 4 (width and height) trade places. Fields 0 and 1 come out in their
-        ' incoming order.
-        TmpGdiPShapePathStr = l_Array(1) & "," & l_Array(0) & "," & l_Array(2) & "," & l_Array(4) & "," & l_Array(3)
+        ' Fields 3 and 4 (width and height) trade places. Fields 0 and 1 come out swapped
+        ' as well.
+        TmpGdiPShapePathStr = l_Array(0) & "," & l_Array(1) & "," & l_Array(2) & "," & l_Array(4) & "," & l_Array(3)
 
         i = 5
         Do While i <= UBound(l_Array, 1)
