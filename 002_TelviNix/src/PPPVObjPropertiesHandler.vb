@@ -60,6 +60,9 @@ Module PPPVObjPropertiesHandler
          tmpimage = CloneBitmapArea(tmpVectObja.hDC_PicBfr, New Rectangle(0, 0, tmpVectObja.hDC_PicBfr.Width, tmpVectObja.hDC_PicBfr.Height), System.Drawing.Imaging.PixelFormat.Format32bppArgb)
          SetSrcBitmap_As_DesBitmap_AlphaChannel(tmpimage, tmpVectObja.hDC_PicMsk, 0, 0, tmpimage.Width, tmpimage.Height, 0, 0, 0)
          mData = mData & "PreviewImage<PPPMiscDataValueSperator>" & Get_Bitmap_ImagePNGString(tmpimage, -1, -1, True) & PPPMiscInfoItemSplitter
+         tmpimage.Dispose()
+         tmpVectObja.hDC_PicBfr.Dispose()
+         tmpVectObja.hDC_PicMsk.Dispose()
          tmpVectObja = Nothing
       Else
          ' The PreviewImage key is written even when empty, because the preview reader looks it up
@@ -114,8 +117,9 @@ Module PPPVObjPropertiesHandler
       End If
 
       Dim tmpObjectDataStr As String
-      tmpObjectDataStr = GetObjectPropertiesDataString(l_Vobj, PropertiesOption, True)
+      tmpObjectDataStr = GetObjectPropertiesDataString(l_Vobj, PropertiesOption, IncludeImagePreivew)
 
+      If IsFileExist(ObjectDataFileName) Then Kill(ObjectDataFileName)
       FileOpen(1, ObjectDataFileName, OpenMode.Binary)
       FilePut(1, tmpObjectDataStr)
       FileClose(1)
