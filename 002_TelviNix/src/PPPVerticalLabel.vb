@@ -26,10 +26,14 @@ Public Class PPPVerticalLabel
         ' Text runs top to bottom, turned sideways, from the 2,2 offset.
         stringFormat1.FormatFlags = StringFormatFlags.DirectionVertical
         ' Background is filled first so the caption stays on top.
-        e.Graphics.FillRectangle(New SolidBrush(BackColor), 0, 0, Width, Height)
+        Using back_Brush As New SolidBrush(BackColor)
+            e.Graphics.FillRectangle(back_Brush, 0, 0, Width, Height)
+        End Using
         e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.AntiAlias
         ' Draw string to screen.
         e.Graphics.DrawString(l_Text, Font, rot_Brush, loc, stringFormat1)
+        rot_Brush.Dispose()
+        stringFormat1.Dispose()
 
     End Sub
 
