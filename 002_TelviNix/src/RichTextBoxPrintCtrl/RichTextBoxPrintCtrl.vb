@@ -86,6 +86,9 @@ Public Class RichTextBoxPrintCtrl
         ' free allocated memory
         Runtime.InteropServices.Marshal.FreeCoTaskMem(lParam)
 
+        ' free cached formatting data in the control
+        SendMessage(Handle, EM_FORMATRANGE, IntPtr.Zero, IntPtr.Zero)
+
         ' release the device context
         pGraph2D.ReleaseHdc(hdc)
 
@@ -102,6 +105,7 @@ Public Class RichTextBoxPrintCtrl
             pGraph2D.DrawString(Text, If(SelectionFont, Font), New SolidBrush(SelectionColor), New RectangleF(x, y, Wi, He), lSF)
             lResult = New IntPtr(Len(Text))
         End If
+        pGraph2D.Dispose()
 
         ' return the last printed character
         If Environment.Is64BitProcess Then
