@@ -8,6 +8,7 @@ Public Class SolmeBexAlignSelect
     ''' AlignmentChanged.
     ''' </summary>
     Private Sub SolmeBexAlignSelect_Load(sender As Object, e As EventArgs) Handles Me.Load
+        RemoveCheckBoxsHandlers()
         AddCheckBoxsHandlers()
     End Sub
     Private Sub AddCheckBoxsHandlers()
