@@ -69,15 +69,20 @@ Public Class SolmeBexAngleSelect
 
         l_VobjBG.RenderObjectTobitmap(TmpBmp, TmpMaskBmp, VObj_RenderState.Render_Perfect, True, Nothing, False, False, False)
 
+        Dim oldImage As Image = PicMain.Image
         PicMain.Image = Nothing
+        If oldImage IsNot Nothing Then oldImage.Dispose()
         ' Filled with the control colour so the area outside the circle matches the surrounding
         ' form.
         PicMain.Image = New Bitmap(PicMain.Width, PicMain.Height, Imaging.PixelFormat.Format24bppRgb)
-        Dim g As Graphics = Graphics.FromImage(PicMain.Image)
-        g.FillRectangle(New SolidBrush(SystemColors.Control), 0, 0, PicMain.Image.Width, PicMain.Image.Height)
+        Using g As Graphics = Graphics.FromImage(PicMain.Image), bgBrush As New SolidBrush(SystemColors.Control)
+            g.FillRectangle(bgBrush, 0, 0, PicMain.Image.Width, PicMain.Image.Height)
+        End Using
 
         Dim myBitmapFun As New BelviVex.ClassBitmapFunctions1
         myBitmapFun.PosAlphaMaskBlt24(PicMain.Image, PicMain.Image, TmpBmp, TmpMaskBmp, 0, 0, TmpBmp.Width, TmpBmp.Height, 0, 0, 0, 0, 0, 0, 0)
+        TmpBmp.Dispose()
+        If TmpMaskBmp IsNot Nothing Then TmpMaskBmp.Dispose()
         TmpBmp = Nothing
         TmpMaskBmp = Nothing
 
@@ -101,12 +106,13 @@ Public Class SolmeBexAngleSelect
         l_PickerY = Me.Height / 2 - pickRy * Math.Sin(alpha)
 
         If PicMain.Image IsNot Nothing Then
-            Dim g As Graphics = Graphics.FromImage(PicMain.Image)
-            g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
+            Using g As Graphics = Graphics.FromImage(PicMain.Image), linePen As New Pen(SystemColors.Highlight), centreBrush As New SolidBrush(SystemColors.ControlDarkDark)
+                g.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
 
-            g.DrawLine(New Pen(SystemColors.Highlight), CSng(CInt(Me.Width / 2)), CSng(CInt(Me.Height / 2)), l_PickerX, l_PickerY)
-            g.FillEllipse(New SolidBrush(SystemColors.ControlDarkDark), CInt(Me.Width / 2) - 2, CInt(Me.Height / 2) - 2, 4, 4)
-            g.DrawEllipse(Pens.Black, l_PickerX - PickerPointRad, l_PickerY - PickerPointRad, PickerPointRad * 2, PickerPointRad * 2)
+                g.DrawLine(linePen, CSng(CInt(Me.Width / 2)), CSng(CInt(Me.Height / 2)), l_PickerX, l_PickerY)
+                g.FillEllipse(centreBrush, CInt(Me.Width / 2) - 2, CInt(Me.Height / 2) - 2, 4, 4)
+                g.DrawEllipse(Pens.Black, l_PickerX - PickerPointRad, l_PickerY - PickerPointRad, PickerPointRad * 2, PickerPointRad * 2)
+            End Using
         End If
 
 
