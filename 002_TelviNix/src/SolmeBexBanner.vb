@@ -75,7 +75,8 @@ Public Class SolmeBexBanner
                 'in any other case the HTML= tag or not existing , then show the HTML text (if there is any)
                 WebBrowser1.Navigate("about:blank")
                 If WebBrowser1.Document IsNot Nothing Then WebBrowser1.Document.Write(String.Empty)
-                Dim HTML As String = Mid(BannersInfo.BannerHTML_or_URL, 6)
+                Dim HTML As String = BannersInfo.BannerHTML_or_URL
+                If LCase(Mid(HTML, 1, 5)) = LCase("html=") Then HTML = Mid(HTML, 6)
                 WebBrowser1.DocumentText = HTML
             End If
         End If
