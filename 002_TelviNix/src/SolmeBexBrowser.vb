@@ -83,7 +83,7 @@ Public Class SolmeBexBrowser
         ' RefreshThumbList reads this for every later tab change.
         m_ProductRootURL = l_ProductRootURL
 
-        Dim l_records As List(Of ClsVObjDataField) = PPPWebTypesMisc.GetPPPWebTypeSubCategories(PPPWebTypesMisc.PPPWebType.PPPTemplateFile, m_ProductRootURL)
+        Dim l_records As List(Of ClsVObjDataField) = PPPWebTypesMisc.GetPPPWebTypeSubCategories(l_PPPWebTypeID, m_ProductRootURL)
         OnLoadDialog = True
         WebBrowser1.Visible = False
         LblNavigate.Visible = False
@@ -148,7 +148,7 @@ Public Class SolmeBexBrowser
     Private Sub TabControl1_SelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TabControl1.SelectedIndexChanged
         ' The download tab does not load thumbnails. The label stays up until the Navigated event
         ' swaps in the browser.
-        If TabControl1.SelectedTab.Tag = "DownloadTab" Then
+        If TabControl1.SelectedTab IsNot Nothing AndAlso TabControl1.SelectedTab.Tag = "DownloadTab" Then
             LblNavigate.Visible = True
             WebBrowser1.Navigate(DonwlodTabURL)
         Else
@@ -231,7 +231,7 @@ Public Class SolmeBexBrowser
     Public Sub ResetDialogSavedSettings()
         If SaveSettingsKey <> "" Then
             Try
-                DeleteSetting(Application.ProductName, "FileOpenDialogWP." & SaveSettingsKey)
+                DeleteSetting(RegKeyBrandUser, "SolmeBexTemplatesBrowser." & SaveSettingsKey)
             Catch ex As Exception
 
             End Try
