@@ -45,7 +45,7 @@ Public Class SolmeBexFilesExplorer
         Me.SolmeBexThumbMultiView1.EnableDownloadMore = False
         m_ProductRootURL = l_ProductRootURL
         m_WebItemsSubCategoryID = WebItemsSubCategoryID
-        PPPWebDirList.Clear()
+        If PPPWebDirList IsNot Nothing Then PPPWebDirList.Clear()
         PPPWebDirList = PPPWebTypesMisc.GetExtraSubSubCategoriesListForSubCategory(WebItemsSubCategoryID, l_ProductRootURL)
         ' Nothing means the list could not be fetched. The firewall message is shown and the
         ' previous cloud tree and visibility are left as they were.
@@ -91,10 +91,16 @@ Public Class SolmeBexFilesExplorer
         RefreseDirectory()
     End Sub
     ''' <summary>
-    ''' This always reloads the shell tree's folder, even while the cloud tree is showing.
+    ''' This reloads the selected cloud folder while the cloud tree is showing, and the shell tree's folder otherwise.
     ''' </summary>
     Public Sub RefreseDirectory()
-        Me.SolmeBexThumbMultiView1.ViewDirThubms(Me.ShellTreeView1.SelectedFolder, Me.l_BrowserFilter, -1, -1)
+        If Me.TreeViewPPPCloudDir.Visible Then
+            If Not Me.TreeViewPPPCloudDir.SelectedNode Is Nothing AndAlso Me.TreeViewPPPCloudDir.SelectedNode.Tag = "WebDirItem" Then
+                Me.SolmeBexThumbMultiView1.ViewPPPWebItemsDirThubms(m_WebItemsSubCategoryID, m_ProductRootURL, -1, -1, Me.TreeViewPPPCloudDir.SelectedNode.Text)
+            End If
+        Else
+            Me.SolmeBexThumbMultiView1.ViewDirThubms(Me.ShellTreeView1.SelectedFolder, Me.l_BrowserFilter, -1, -1)
+        End If
     End Sub
     Private Sub TSBtnSmallThumb_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBtnSmallThumb.Click
         Me.ViewThumbSize = FixedThumbSize.Thumb_Small60
