@@ -33,12 +33,14 @@ Public Class SolmeBexHatchStyleCombo
             ' and index 53 draws style 52. If the brush throws, only the background is drawn.
             If e.Index > 0 Then
                 Try
-                    e.Graphics.FillRectangle(New System.Drawing.Drawing2D.HatchBrush(CType(e.Index - 1, System.Drawing.Drawing2D.HatchStyle), SystemColors.ControlText, System.Drawing.Color.Transparent), e.Bounds.Left, e.Bounds.Top, ImageWi, ImageHe)
+                    Using hb As New System.Drawing.Drawing2D.HatchBrush(CType(e.Index - 1, System.Drawing.Drawing2D.HatchStyle), SystemColors.ControlText, System.Drawing.Color.Transparent)
+                        e.Graphics.FillRectangle(hb, e.Bounds.Left, e.Bounds.Top, ImageWi, ImageHe)
+                    End Using
                 Catch ex As Exception
 
                 End Try
             Else
-                e.Graphics.DrawString("No Grid", Me.Font, New SolidBrush(SystemColors.ControlText), New System.Drawing.PointF(e.Bounds.Left, e.Bounds.Top))
+                e.Graphics.DrawString("No Grid", Me.Font, SystemBrushes.ControlText, New System.Drawing.PointF(e.Bounds.Left, e.Bounds.Top))
             End If
         End If
     End Sub
