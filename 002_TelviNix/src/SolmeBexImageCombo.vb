@@ -19,7 +19,7 @@ Public Class SolmeBexImageCombo
             End If
             ' The text is offset by the image width even when no image is drawn, so texts stay
             ' aligned. Each item must convert with CStr.
-            e.Graphics.DrawString(CStr(Me.Items(e.Index)), Me.Font, New SolidBrush(Color.Black), New System.Drawing.PointF(e.Bounds.Left + ItemsImages.ImageSize.Width, e.Bounds.Top))
+            e.Graphics.DrawString(CStr(Me.Items(e.Index)), Me.Font, Brushes.Black, New System.Drawing.PointF(e.Bounds.Left + ItemsImages.ImageSize.Width, e.Bounds.Top))
         End If
     End Sub
 
