@@ -77,6 +77,7 @@ Public Class SolmeBexPathSelect
                 If FSo.ShowDialog = DialogResult.OK Then
                     PathWithRaiseEvent = FSo.SelectedPath
                 End If
+                FSo.Dispose()
                 FSo = Nothing
             Else
                 RaiseEvent SelectPathBtnClicked()
@@ -98,7 +99,7 @@ Public Class SolmeBexPathSelect
                 ' Only the first returned entry is used. Nothing or an empty first entry counts as
                 ' cancelled.
                 If Not FSo Is Nothing AndAlso FSo(0) <> "" Then
-                    PathWithRaiseEvent = FSo(0)
+                    Path = FSo(0)
                     RaiseEvent PathChanged(Path)
                 End If
 
