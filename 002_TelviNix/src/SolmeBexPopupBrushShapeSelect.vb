@@ -172,6 +172,7 @@ Public Class SolmeBexPopupBrushShapeSelect : Inherits UserControl
 
         Dim l_Graph As Graphics = Graphics.FromImage(BgrBmp)
         l_Graph.DrawImage(l_Bmp, 0, 0)
+        l_Graph.Dispose()
 
         SetPreviewBitmapAlpha(BgrBmp)
         ChkSelect.Image = BgrBmp
@@ -200,6 +201,7 @@ Public Class SolmeBexPopupBrushShapeSelect : Inherits UserControl
 
         Dim l_Graph As Graphics = Graphics.FromImage(BgrBmp)
         l_Graph.DrawImage(l_Bmp, 0, 0)
+        l_Graph.Dispose()
 
         SetPreviewBitmapAlpha(BgrBmp)
         ChkSelect.Image = BgrBmp
