@@ -439,7 +439,7 @@ Public Class SolmeBexPopupCombSlider
                 Me.LblInfo.Font = New Font(LblInfo.Font.Name, LblInfo.Font.Size * l_IconSizeScaler, LblInfo.Font.Style)
                 Me.LblInfo.Top = LblInfo.Top + 1
 
-                Me.ClsPosNumTBox1.Font = New Font(LblInfo.Font.Name, LblInfo.Font.Size * l_IconSizeScaler, LblInfo.Font.Style)
+                Me.ClsPosNumTBox1.Font = New Font(LblInfo.Font.Name, LblInfo.Font.Size, LblInfo.Font.Style)
                 Me.BtnPopUp.Top = Me.ClsPosNumTBox1.Top - 2
 
             ' Size 16, like any other size, leaves the layout unchanged.
