@@ -152,7 +152,9 @@ Public Class SolmeBexPopupVectorPathSelect
         ' The gray border is drawn only in gradient mode, where the flat button has no border of
         ' its own.
         If Me.BtnSelect.Visible = True Then
-            Graphics.FromImage(l_ResBitmap).DrawRectangle(Pens.Gray, 0, 0, l_ResBitmap.Width - 1, l_ResBitmap.Height - 1)
+            Using l_Gr As Graphics = Graphics.FromImage(l_ResBitmap)
+                l_Gr.DrawRectangle(Pens.Gray, 0, 0, l_ResBitmap.Width - 1, l_ResBitmap.Height - 1)
+            End Using
         End If
 
         Me.BtnSelect.Image = l_ResBitmap
@@ -182,7 +184,9 @@ Public Class SolmeBexPopupVectorPathSelect
 
         ResizeBitmap(SelectedPathPrevImage, l_ResBitmap, Me.BtnPrevImageWiHe / SelectedPathPrevImage.Width * 100, Drawing2D.InterpolationMode.Bilinear)
         If Me.BtnSelect.Visible = True Then
-            Graphics.FromImage(l_ResBitmap).DrawRectangle(Pens.Gray, 0, 0, l_ResBitmap.Width - 1, l_ResBitmap.Height - 1)
+            Using l_Gr As Graphics = Graphics.FromImage(l_ResBitmap)
+                l_Gr.DrawRectangle(Pens.Gray, 0, 0, l_ResBitmap.Width - 1, l_ResBitmap.Height - 1)
+            End Using
         End If
         If Me.ChkSelect.Visible = True Then
             Me.ChkSelect.Image = l_ResBitmap
