@@ -52,13 +52,13 @@ Public Class SolmeBexThubmView
         FileClose(1)
 
         l_PrivewedImageInfo.OptionalRelatedPPPWebItem = l_PPPWebItemInfo
-        l_PrivewedImageInfo.SourceType = SolmeBexThubmViewSourceType.ImagaePreviewForRelatedPPPWebItem
         Try
             PreviewFile(l_DownloadedFilePath, BGcolor, DrawTransBG)
             ' The temporary file is deleted only if PreviewFile did not throw.
             DeleteFile(l_DownloadedFilePath)
         Catch ex As Exception
         End Try
+        l_PrivewedImageInfo.SourceType = SolmeBexThubmViewSourceType.ImagaePreviewForRelatedPPPWebItem
         ' This runs after PreviewFile, which hides the label at its start.
         LblPremiumContent.Visible = l_PrivewedImageInfo.OptionalRelatedPPPWebItem.PPPWebItemForPremiumOnly
     End Sub
@@ -186,12 +186,15 @@ Public Class SolmeBexThubmView
                 Case FPOS_ThumbLoad_Err.LoadFailed_IvalidFileFormat
                     LblLoadInfo.Text = "Ivalid Image File"
                     LblLoadInfo.Visible = True
+                    l_ValidImage = False
                 Case FPOS_ThumbLoad_Err.LoadFailed_FileAccessDenied
                     LblLoadInfo.Text = "File Access Denied"
                     LblLoadInfo.Visible = True
+                    l_ValidImage = False
                 Case FPOS_ThumbLoad_Err.LoadFailed_PasswordProtected
                     LblLoadInfo.Text = "Password Protected File"
                     LblLoadInfo.Visible = True
+                    l_ValidImage = False
             End Select
         Else
             PicPreview.SizeMode = PictureBoxSizeMode.Zoom
@@ -295,6 +298,8 @@ Public Class SolmeBexThubmView
                                 ' Drawing with an explicit width and height keeps the image's DPI
                                 ' from rescaling it.
                                 l_G24.DrawImage(l_Bmp, 0, 0, l_Bmp.Width, l_Bmp.Height)
+                                l_G24.Dispose()
+                                l_Bmp.Dispose()
                                 l_Bmp = l_Bmp24
                             End If
                             CloneBitmapUsingGraphics(l_Bmp, PicPreview.Image, PicPreview.Width, PicPreview.Height, True, Drawing2D.InterpolationMode.HighQualityBicubic)
@@ -444,12 +449,11 @@ Public Class SolmeBexThubmView
             ThumbInfoStr = Mid(ThumbInfoStr, 1, InfoLocation1 - 1)
 
             ' A length mismatch is reported as access denied. A non-empty fifth "~" field means
-            ' password protected. Fewer than five fields makes Split(...)(4) throw, and
-            ' PreviewFile's fpos branch has no Try around this call.
+            ' password protected. Fewer than five fields is treated as not password protected.
             If l_StrThambTblFlen <> CStr(Len(ThumbInfoStr)) Then
                 LoadProjectThumbNail_FPOSver_1XX = FPOS_ThumbLoad_Err.LoadFailed_FileAccessDenied
                 LoadRes = False
-            ElseIf Split(ThumbInfoStr, "~")(4) <> "" Then
+            ElseIf UBound(Split(ThumbInfoStr, "~")) >= 4 AndAlso Split(ThumbInfoStr, "~")(4) <> "" Then
                 ' not Implimented in later versions
                 LoadProjectThumbNail_FPOSver_1XX = FPOS_ThumbLoad_Err.LoadFailed_PasswordProtected
                 LoadRes = False
@@ -546,6 +550,7 @@ Public Class SolmeBexThubmView
                     OutBmp = New Bitmap(CInt(FileDataLen), CInt(StrFileDataLenth), Imaging.PixelFormat.Format24bppRgb)
                     Dim gPicClear As Graphics = Graphics.FromImage(OutBmp)
                     gPicClear.FillRectangle(Brushes.White, 0, 0, OutBmp.Width, OutBmp.Height)
+                    gPicClear.Dispose()
 
                     'Draw the picture on the ThumbPicBox (picture box) for preview............................
                     Dim pRawBMP As New ClassBitmapFunctions1
@@ -595,7 +600,10 @@ L0:
         GetScriptPrevImage = New Bitmap(200, 200, Imaging.PixelFormat.Format24bppRgb)
         ClsBmp(GetScriptPrevImage, Color.White)
         Dim g As Graphics = Graphics.FromImage(GetScriptPrevImage)
-        g.DrawString("PPP Script", New Font("Arial", 12), Brushes.Black, 10, 10)
+        Using l_Font As New Font("Arial", 12)
+            g.DrawString("PPP Script", l_Font, Brushes.Black, 10, 10)
+        End Using
+        g.Dispose()
     End Function
 
     Public ReadOnly Property PrivewedImageInfo() As SolmeBexThubmView_FileInfo
