@@ -160,10 +160,11 @@ Public Class SolmeBexThubmViewExtended
             Return l_Selected
         End Get
         Set(ByVal Value As Boolean)
+            Dim l_WasSelected As Boolean = l_Selected
             l_Selected = Value
             If l_Selected Then
                 ' The current background is saved so that deselecting can restore it.
-                BeforeSelectBGColor = BGColor
+                If Not l_WasSelected Then BeforeSelectBGColor = BGColor
                 HighlightColor = SystemColors.Highlight
                 TextColor = SystemColors.HighlightText
             Else
