@@ -77,7 +77,6 @@ Public Class SolmeBexThumbMultiView
             l_BreakBrowse = False
             CurFileLoadIndex = 0
             CurSolmeBexThubmViewExtended = Nothing
-            If l_SelectedIndex > (FileListBox1.Items.Count - 1) Then l_SelectedIndex = -1
 
             ' Values of 1 or less, including the -1 default, keep the previous size.
             If sThumbWi > 1 Then l_ThumbWi = sThumbWi
@@ -102,6 +101,10 @@ Public Class SolmeBexThumbMultiView
                 FileListBox1.Pattern = CurFilterStrin
             Catch ex As Exception
             End Try
+            If l_SelectedIndex > (FileListBox1.Items.Count - 1) Then l_SelectedIndex = -1
+            For i As Int32 = (FlowLayoutPanel1.Controls.Count - 1) To 0 Step -1
+                FlowLayoutPanel1.Controls(i).Dispose()
+            Next
             FlowLayoutPanel1.Controls.Clear()
 
             If FileListBox1.Items.Count > 0 Then
@@ -171,6 +174,9 @@ Public Class SolmeBexThumbMultiView
             If sThumbWi > 1 Then l_ThumbWi = sThumbWi
             If sThumbHe > 1 Then l_ThumbeHe = sThumbHe
 
+            For i As Int32 = (FlowLayoutPanel1.Controls.Count - 1) To 0 Step -1
+                FlowLayoutPanel1.Controls(i).Dispose()
+            Next
             FlowLayoutPanel1.Controls.Clear()
 
             If PPPWebDirItemList.Count > 0 Then
@@ -228,6 +234,7 @@ Public Class SolmeBexThumbMultiView
 
 
         Dim CurSolmeBexThubmViewExtended As SolmeBexThubmViewExtended
+        Dim BatchStartIndex As Int32 = CurFileLoadIndex
 
 
         Do While True
@@ -249,6 +256,7 @@ Public Class SolmeBexThumbMultiView
                 BmpDownloadMoreOrg = My.Resources.DownloadMore_Smallx250_B
 
                 ResizeBitmap_ForThumb(BmpDownloadMoreOrg, CurThumb, CurThumb.Width, CurThumb.Height, System.Drawing.Drawing2D.InterpolationMode.HighQualityBilinear)
+                BmpDownloadMoreOrg.Dispose()
 
                 CurSolmeBexThubmViewExtended.PrviewImageBmp = CurThumb
                 CurSolmeBexThubmViewExtended.LblFileName.Text = "Download More..."
@@ -282,12 +290,12 @@ Public Class SolmeBexThumbMultiView
             CurSolmeBexThubmViewExtended = Nothing
         Loop
 
-        ' Only the thumbnail handled last in this tick is compared with l_SelectedIndex.
+        ' Every thumbnail handled in this tick is compared with l_SelectedIndex.
         If l_SelectedIndex >= 0 Then
-            If l_SelectedIndex = CurFileLoadIndex Then
-                ' Me. targets the field. The unqualified name is the local thumbnail just loaded.
+            If l_SelectedIndex >= BatchStartIndex AndAlso l_SelectedIndex <= CurFileLoadIndex Then
+                ' Me. targets the field.
                 If Not Me.CurSolmeBexThubmViewExtended Is Nothing Then Me.CurSolmeBexThubmViewExtended.Selected = False
-                Me.CurSolmeBexThubmViewExtended = CurSolmeBexThubmViewExtended
+                Me.CurSolmeBexThubmViewExtended = FlowLayoutPanel1.Controls(l_SelectedIndex)
                 Me.CurSolmeBexThubmViewExtended.Selected = True
                 ' During loading, SelectedIndexChanged is raised only for filter lists.
                 If l_FileTypes = ThumbMultiView_GraphicFilterType.FiltersOnly Then
@@ -389,6 +397,7 @@ Public Class SolmeBexThumbMultiView
         If Not CurSolmeBexThubmViewExtended Is Nothing Then CurSolmeBexThubmViewExtended.Selected = False
         CurSolmeBexThubmViewExtended = sender
         CurSolmeBexThubmViewExtended.Selected = True
+        l_SelectedIndex = FlowLayoutPanel1.Controls.IndexOf(CurSolmeBexThubmViewExtended)
         RaiseEvent SelectedIndexChanged(SelectedIndex)
     End Sub
 
@@ -538,6 +547,7 @@ Public Class SolmeBexThumbMultiView
 
         Get
 
+            If CurSolmeBexThubmViewExtended Is Nothing Then Return Nothing
             Return CurSolmeBexThubmViewExtended.PrivewedImageInfo
 
 
