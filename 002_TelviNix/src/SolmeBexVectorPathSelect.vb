@@ -214,7 +214,7 @@ Public Class SolmeBexVectorPathSelect
                 ' drawn with its alpha.
                 If ShapeBackColor <> Nothing Then
                     If Bmp1.PixelFormat = Imaging.PixelFormat.Format24bppRgb Then
-                        bmp = Bmp1.Clone
+                        bmp = Bmp1
                         Bmp1 = New System.Drawing.Bitmap(Bmp1.Width, Bmp1.Height, Bmp1.PixelFormat)
                         If l_GradShapePathPicker_ColorSet IsNot Nothing Then
                             Dim l_Graphic_Draw As New Cls2010GdiPlusDraw
@@ -230,13 +230,16 @@ Public Class SolmeBexVectorPathSelect
                         End If
                         ClsBM1.PosAlphaMaskBlt24(Bmp1, Bmp1, bmp, NewPathPrevImgMsk,
                             0, 0, Bmp1.Width, Bmp1.Height, 0, 0, 0, 0, 0, 0, 0)
+                        bmp.Dispose()
                     End If
                     If Bmp1.PixelFormat = Imaging.PixelFormat.Format32bppArgb Then
-                        bmp = Bmp1.Clone
+                        bmp = Bmp1
                         Bmp1 = New System.Drawing.Bitmap(Bmp1.Width, Bmp1.Height, Bmp1.PixelFormat)
                         ClsBmp(Bmp1, ShapeBackColor)
                         Dim g1 As Graphics = Graphics.FromImage(Bmp1)
                         g1.DrawImage(bmp, 0, 0, bmp.Width, bmp.Height)
+                        g1.Dispose()
+                        bmp.Dispose()
                     End If
                 End If
 
@@ -295,14 +298,17 @@ Public Class SolmeBexVectorPathSelect
     End Sub
 
     ''' <summary>
-    ''' LoadPathLib sets l_CurPathLibrary, while l_CurPathID changes only in
-    ''' LVPathID_SelectedIndexChanged. Selecting item 0 with that handler attached updates the ID
-    ''' before SelectNewPath reports it.
+    ''' LoadPathLib sets l_CurPathLibrary, while l_CurPathID is set here from item 0.
+    ''' Item 0 is selected with LVPathID_SelectedIndexChanged detached, so SelectNewPath reports
+    ''' the new ID once.
     ''' </summary>
     Private Sub CmbPathLib_SelectedIndexChanged(sender As Object, e As EventArgs)
         LoadPathLib(CmbPathLib.SelectedItem)
         If LVPathID.Items.Count > 0 Then
+            RemoveHandler LVPathID.SelectedIndexChanged, AddressOf LVPathID_SelectedIndexChanged
             LVPathID.Items(0).Selected = True
+            l_CurPathID = LVPathID.Items(0).Tag
+            AddHandler LVPathID.SelectedIndexChanged, AddressOf LVPathID_SelectedIndexChanged
             SelectNewPath(False, True, False)
         End If
     End Sub
@@ -310,7 +316,10 @@ Public Class SolmeBexVectorPathSelect
     Private Sub ChkRadialGradient_CheckedChanged(sender As Object, e As EventArgs)
         LoadPathLib(CmbPathLib.SelectedItem)
         If LVPathID.Items.Count > 0 Then
+            RemoveHandler LVPathID.SelectedIndexChanged, AddressOf LVPathID_SelectedIndexChanged
             LVPathID.Items(0).Selected = True
+            l_CurPathID = LVPathID.Items(0).Tag
+            AddHandler LVPathID.SelectedIndexChanged, AddressOf LVPathID_SelectedIndexChanged
             SelectNewPath(False, True, False)
         End If
     End Sub
@@ -356,7 +365,7 @@ Public Class SolmeBexVectorPathSelect
         NewPath.ShapeOutlineStyle.PosStyleType_m_SolidColor = RetPrevImageOutLineColor
         NewPath.ShapeLibrary = l_CurPathLibrary
         NewPath.ShapeID = l_CurPathID
-        NewPath.DrawStyle = OutlineDrawDashStyle
+        NewPath.DrawStyle = RetPrevImageDrawStyle
         NewPath.OutlineDashStyle = OutlineDrawDashStyle
         NewPath.OutlineW = OutlineDrawWidth
 
