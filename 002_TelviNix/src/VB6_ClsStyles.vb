@@ -177,7 +177,8 @@ Public Class VB6_ClsStyles
         ' Ty1 are then zeroed, so every draw call below works in local coordinates starting at
         ' 0,0.
         GdiPDraw.RotateFlipOnCustomAxis(x1, y1, x1 + W1, y1 + H1, AngDeg, FlipH, FlipV)
-        AngDeg = 0
+        Dim Angx As Double
+        Angx = AngDeg : AngDeg = 0
         GdiPDraw.GraphicsTranslateTransform(Tx1, Ty1)
         Tx1 = 0
         Ty1 = 0
@@ -289,9 +290,9 @@ Public Class VB6_ClsStyles
                 GdiPDraw.RotateFlipOnCustomAxis(Tx1, Ty1, Tx1 + W1, Ty1 + H1, AngDeg, FlipH, FlipV)
                 GdiPDraw.GraphicsTranslateTransform(Tx1, Ty1)
                 ScaleStyleCustomImage()
-                ' AngDeg is always 0 here because it was reset after the transform, so this branch
-                ' always turns smoothing off.
-                If AngDeg Mod 90 = 0 Then GdiPDraw.SmoothMode = SmoothingMode.None
+                ' Angx keeps the angle from before the reset, so smoothing is turned off only for
+                ' right-angle rotations.
+                If Angx Mod 90 = 0 Then GdiPDraw.SmoothMode = SmoothingMode.None
                 If StyleCustomImageScaled Is Nothing Then
                     ' Offsets are percentages of the unscaled image size, even when the scaled
                     ' copy is drawn.
@@ -319,6 +320,8 @@ Public Class VB6_ClsStyles
             '______________________________________________________________________
             Graphs.DrawImage(DesBmp, SrcImgRct, DesImgRct, GraphicsUnit.Pixel)
 
+            Graphs.Dispose()
+            DesBmp.Dispose()
         End If
         GdiPDraw = Nothing
         DesBmp = Nothing
@@ -410,14 +413,13 @@ Public Class VB6_ClsStyles
         Ty1 = 0
         Select Case PosStyleType_SelectedStyle
 
-            ' A transparent style gives a black mask and returns at once, before the texture,
-            ' hatch and copy-back steps.
+            ' A transparent style gives a black mask and skips the texture and hatch steps.
             Case PosStyleType_Transparent
                 GdiPDraw.DrawRectangle(Tx1, Ty1, InW, InH, 1, , Color.FromArgb(255, 0, 0, 0), False, True)
-                Exit Sub
+                GoTo CopyBack
             Case PosStyleType_Custom_Gradient
-                ' With DrawOnlyGradMask, the gradient is masked at full opacity and the method
-                ' returns before texture and hatch. Otherwise the style alpha is used.
+                ' With DrawOnlyGradMask, the gradient is masked at full opacity and texture and
+                ' hatch are skipped. Otherwise the style alpha is used.
                 If DrawOnlyGradMask = True Then
                     AlphaChosed = 255
                 Else
@@ -484,7 +486,7 @@ Public Class VB6_ClsStyles
                             HQGdiP_ShapePath_Str, HQGdiP_GradRadialPath_Str)
                 End Select
                 If DrawOnlyGradMask = True Then
-                    Exit Sub
+                    GoTo CopyBack
                 End If
             Case PosStyleType_Custom_Image
                 GdiPDraw.RotateFlipOnCustomAxis(x1, y1, x1 + W1, y1 + H1, AngDeg, FlipH, FlipV)
@@ -547,6 +549,7 @@ Public Class VB6_ClsStyles
             End If
             MdlBitmapMemoryBltFunctions.BitBltMultValue(DesBitTmp, nou, 0, 0, DesBitTmp.Width, DesBitTmp.Height, 0, 0, 0)
         End If
+CopyBack:
 
         If ResizeBackNow Then
             Dim Graphs As Graphics
@@ -563,9 +566,12 @@ Public Class VB6_ClsStyles
             '______________________________________________________________________
             Graphs.DrawImage(DesBmp, SrcImgRct, DesImgRct, GraphicsUnit.Pixel)
 
+            Graphs.Dispose()
+            DesBmp.Dispose()
         End If
         DesBmp = Nothing
         GdiPDraw = Nothing
+        If nou IsNot Nothing Then nou.Dispose()
         nou = Nothing
     End Sub
 
@@ -586,7 +592,7 @@ Public Class VB6_ClsStyles
 
         GetClassDataToString = ""
         'General Information_________________________________________________
-        GetClassDataToString = "PPP_ClsStyles_Data" & InfoSplitterTag & "V" & AnyClassVersion & ClassInfoTagSplitter
+        GetClassDataToString = "PPP_ClsStyles_Data" & InfoSplitterTag & "V" & AnyClassVersion.ToString("0.00", System.Globalization.CultureInfo.InvariantCulture) & ClassInfoTagSplitter
 
         ' The fields of section 1 are read back by position (indexes 0 to 40), so their order must
         ' match SetClassDataFromString.
@@ -715,6 +721,8 @@ Public Class VB6_ClsStyles
                             Case PosStyleType.PosStyleType_Custom_Pattern
                                 If Not (PosStyle_Pattern.lImage Is Nothing) Then
                                     GetClassDataToString = GetClassDataToString & Get_Bitmap_ImagePNGString(PosStyle_Pattern.lImage) & InfoSplitterTag
+                                Else
+                                    GetClassDataToString = GetClassDataToString & InfoSplitterTag
                                 End If
                             Case PosStyleType.PosStyleType_Custom_Image
                                 GetClassDataToString = GetClassDataToString & Get_Bitmap_ImagePNGString(StyleCustomImage) & InfoSplitterTag
@@ -732,6 +740,8 @@ Public Class VB6_ClsStyles
                                     ' JPEG quality is 85 for pattern and texture, 70 for the
                                     ' custom image and 90 for its mask.
                                     GetClassDataToString = GetClassDataToString & Get_Bitmap_ImageJpegString(PosStyle_Pattern.lImage, , , 85) & InfoSplitterTag
+                                Else
+                                    GetClassDataToString = GetClassDataToString & InfoSplitterTag
                                 End If
                             Case PosStyleType.PosStyleType_Custom_Image
                                 GetClassDataToString = GetClassDataToString & Get_Bitmap_ImageJpegString(StyleCustomImage, , , 70) & InfoSplitterTag
@@ -749,8 +759,9 @@ Public Class VB6_ClsStyles
         End If
         Exit Function
 
-' Any error jumps here, and the function returns the text built up to that point.
+' Any error jumps here, and the function returns an empty string.
 hError:
+        GetClassDataToString = ""
     End Function
 
     Public Function SetClassDataFromString(ByVal ClsStylesStringData As String, Optional ByVal SaveStylePrevImageFileName As String = "") As Boolean
@@ -949,7 +960,7 @@ hError:
                                 Select Case PosStyleType_SelectedStyle
                                     Case PosStyleType_Custom_Pattern
                                         tI = tI + 1
-                                        MdlMain.SetImageFromString(PosStyle_Pattern.lImage, FileCompresstionFormat(tI))
+                                        If FileCompresstionFormat(tI) <> "" Then MdlMain.SetImageFromString(PosStyle_Pattern.lImage, FileCompresstionFormat(tI))
                                     Case PosStyleType_Custom_Image
                                         tI = tI + 1
                                         MdlMain.SetImageFromString(StyleCustomImage, FileCompresstionFormat(tI))
@@ -968,7 +979,7 @@ hError:
                                 Select Case PosStyleType_SelectedStyle
                                     Case PosStyleType_Custom_Pattern
                                         tI = tI + 1
-                                        MdlMain.SetImageFromString(PosStyle_Pattern.lImage, FileCompresstionFormat(tI))
+                                        If FileCompresstionFormat(tI) <> "" Then MdlMain.SetImageFromString(PosStyle_Pattern.lImage, FileCompresstionFormat(tI))
                                     Case PosStyleType_Custom_Image
                                         tI = tI + 1
                                         MdlMain.SetImageFromString(StyleCustomImage, FileCompresstionFormat(tI))
@@ -992,10 +1003,9 @@ hError:
             RaiseEvent NewStyleLoaded()
         End If
         Exit Function
-' Resume Next skips any failing step. A bad or missing field keeps its reset value, loading goes
-' on, and the function can still return True.
+' Any failing step ends loading here, and the function returns False.
 hError:
-        Resume Next
+        SetClassDataFromString = False
     End Function
 
     Public Function SaveStyleToFile(ByVal StyleFileName As String, Optional AutoSaveStylePrevImage As Boolean = True) As Boolean
@@ -1008,6 +1018,7 @@ hError:
         Dim StylePrevImageFileName As String
 
         DataFileString = GetClassDataToString(False)
+        If DataFileString = "" Then Exit Function
         ' File number 1 is used directly. The whole serialized string is written in one call, and
         ' LoadStyleFromFile reads it back as one string of the file's length.
         FileOpen(1, StyleFileName, OpenMode.Binary)
@@ -1177,8 +1188,8 @@ hError:
     Public Sub SaveStylePrevImage(ByVal PrevStyleImageFileName As String)
         ' No preview is written for foreground, background, default pattern or default texture
         ' styles.
-        If PosStyleType_SelectedStyle = PosStyleType.PosStyleType_BackGroundColor Or _
-           PosStyleType_SelectedStyle = PosStyleType.PosStyleType_ForeGroundColor Or _
+        If l_PosStyleType_SelectedStyle = PosStyleType.PosStyleType_BackGroundColor Or _
+           l_PosStyleType_SelectedStyle = PosStyleType.PosStyleType_ForeGroundColor Or _
            PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Defualt_Pattern Or _
            PosStyleType_UseTexture = PosStyleTexture_DefaultTexture Then Exit Sub
         Dim tDIB As System.Drawing.Bitmap
@@ -1205,9 +1216,13 @@ hError:
         Dim Graphs As Graphics
         Graphs = Graphics.FromImage(tDIB)
         Graphs.DrawImage(tDIBStyle, 0, 0)
+        Graphs.Dispose()
         ' The image format follows the file extension; GetStylePrevImageFileName always gives
         ' .png.
         tDIB.Save(PrevStyleImageFileName, GetImageFormatFromFileExtension(PrevStyleImageFileName))
+        tDIB.Dispose()
+        tDIBStyle.Dispose()
+        tDIBStyleMask.Dispose()
         tDIB = Nothing
         tDIBStyle = Nothing
         tDIBStyleMask = Nothing
@@ -1223,7 +1238,9 @@ hError:
         SetClassDataFromBasicGradientFile = False
         If (GradientFile = "") Or (Not IsFileExist(GradientFile)) Then Exit Function
         ResetClass()
+        Err.Clear()
         PosStyle_Gradient.LoadGradient(GradientFile)
+        If Err.Number <> 0 Then Exit Function
         PosStyleType_SelectedStyle = PosStyleType_Custom_Gradient
         PosStyleType_m_GradColors = PosStyleGradColorsType_CustomColors
         PosStyleType_m_GradShape = PosStyleGradShapeMode_GradMode_Linear
@@ -1275,6 +1292,16 @@ hError:
         SrcImgRct.Width = StyleCustomImage.Width : SrcImgRct.Height = StyleCustomImage.Height
         Graphs.InterpolationMode = InterpolationMode.Bilinear
         Graphs.DrawImage(StyleCustomImage, DesImgRct, SrcImgRct, GraphicsUnit.Pixel)
+        Graphs.Dispose()
+        StyleCustomImageMaskScaled = Nothing
+        If StyleCustomImageMask IsNot Nothing Then
+            StyleCustomImageMaskScaled = New System.Drawing.Bitmap(DesImgRct.Width, DesImgRct.Height, Imaging.PixelFormat.Format32bppArgb)
+            Graphs = Graphics.FromImage(StyleCustomImageMaskScaled)
+            SrcImgRct.Width = StyleCustomImageMask.Width : SrcImgRct.Height = StyleCustomImageMask.Height
+            Graphs.InterpolationMode = InterpolationMode.Bilinear
+            Graphs.DrawImage(StyleCustomImageMask, DesImgRct, SrcImgRct, GraphicsUnit.Pixel)
+            Graphs.Dispose()
+        End If
     End Sub
 
     Public Function NeedSaveBitmaps() As Boolean
@@ -1318,6 +1345,7 @@ hError:
         Dim Graphs As Graphics
         Graphs = Graphics.FromImage(StyleCustomImage)
         Graphs.DrawImage(b0, 0, 0)
+        Graphs.Dispose()
 
         ' The mask is drawn into the same bitmap after the style has been copied out of it.
         SetPosStyler_Mask_To_Bitmap(b0, 0, 0, b0.Width, b0.Height, , , , , , False)
@@ -1325,6 +1353,7 @@ hError:
         StyleCustomImageMask = New System.Drawing.Bitmap(Wi, He, Imaging.PixelFormat.Format24bppRgb)
         Graphs = Graphics.FromImage(StyleCustomImageMask)
         Graphs.DrawImage(b0, 0, 0)
+        Graphs.Dispose()
 
         PosStyleType_SelectedStyle = PosStyleType_Custom_Image
         ' The flattened image has no file behind it, so the path is cleared.
@@ -1332,6 +1361,7 @@ hError:
         StyleCustomImageWrapMode = WrapMode.Clamp
         StyleCustomImageScale = 100
         StyleCustomImageAngle = 0
+        b0.Dispose()
         b0 = Nothing
     End Sub
 
