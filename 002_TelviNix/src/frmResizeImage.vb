@@ -75,8 +75,17 @@ Public Class FrmResizeImage
                 l_DesHePx = outNewBoardSize.DesHe
 
 
-                CtlUnitsCombo1.WiInPixels = 0
-                CtlUnitsCombo1.HeInPixels = 0
+                CtlUnitsCombo1.WiInDefUnits = outNewBoardSize.DesWi
+                CtlUnitsCombo1.HeInDefUnits = outNewBoardSize.DesHe
+                If l_CurSizeMode = ImageSizingMode.Expand Then
+                    CtlUnitsCombo1.WiInPixels = l_SrcWiPx + CtlUnitsCombo1.WiInPixels
+                    CtlUnitsCombo1.HeInPixels = l_SrcHePx + CtlUnitsCombo1.HeInPixels
+                Else
+                    CtlUnitsCombo1.WiInPixels = l_SrcWiPx - CtlUnitsCombo1.WiInPixels
+                    CtlUnitsCombo1.HeInPixels = l_SrcHePx - CtlUnitsCombo1.HeInPixels
+                End If
+                l_DesWiPx = CtlUnitsCombo1.WiInPixelsDBL
+                l_DesHePx = CtlUnitsCombo1.HeInPixelsDBL
                 CtlDPIVal.Text = CtlUnitsCombo1.DPI
                 CtlWiVal.Text = CtlUnitsCombo1.WiInDefUnits
                 CtlHeVal.Text = CtlUnitsCombo1.HeInDefUnits
@@ -103,6 +112,7 @@ Public Class FrmResizeImage
         ' Offer "Selected Area" when the image has a selection or the stored mode is already
         ' SelectedArea. This keeps index 2, set below, inside the list. Unlike AndAlso, And
         ' evaluates both sides.
+        CmbResizeType.Items.Clear()
         If Not outNewBoardSize.ResizeType = RenderPreviewImageMode.ModeSelectedArea And RelatedPPPImage.SelectedArea = False Then
             CmbResizeType.Items.Add("Selected Layers and Objects")
             CmbResizeType.Items.Add("EntireImage (Canvas)")
