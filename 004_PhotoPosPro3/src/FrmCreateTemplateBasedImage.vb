@@ -173,6 +173,7 @@ Public Class FrmCreateTemplateBasedImage
                     CtlWiVal.Text = CtlUnitsCombo1.UnitsClassRef.x_InCurrentUnits
                     CtlHeVal.Text = CtlUnitsCombo1.UnitsClassRef.y_InCurrentUnits
                     CtlDPIVal.Text = CtlUnitsCombo1.UnitsClassRef.DPI
+                    RemoveHandler CtlUnitsCombo1.UpdateRelatedControls, AddressOf CtlUnitsCombo1_UpdateRelatedControls
                     AddHandler CtlUnitsCombo1.UpdateRelatedControls, AddressOf CtlUnitsCombo1_UpdateRelatedControls
                 Catch ex As Exception
                     MsgBox("You must be online in order to use this feature." & vbCrLf &
