@@ -105,6 +105,10 @@ Public Class FrmPPPStarterInterface
                         ' DeleteSetting throws when the section does not exist; the reset goes on
                         ' regardless.
                         DeleteSetting(AppGlobalRegEntryKey, "FrmSelectSoftwareInterface") 'Delete last user selection of "OnStartSoftware Interface
+                    Catch ex As Exception
+
+                    End Try
+                    Try
                         DeleteSetting(AppGlobalRegEntryKey, "FrmSelectSoftwareTheme") 'Delete last user selection of "OnStartSoftware Theme
                     Catch ex As Exception
 
