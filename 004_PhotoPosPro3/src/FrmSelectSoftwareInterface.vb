@@ -24,6 +24,8 @@ Public Class FrmSelectSoftwareInterface
 
         Me.ShowDialog()
 
+        Result = (GetSetting(AppGlobalRegEntryKey, Me.Name, "SoftwareInterface", "pro") <> "pro")
+
         Return Result
     End Function
     
