@@ -33,11 +33,12 @@ Public Class FrmWelcomeScreen
         ' Gives a string like "(v<version> <extra>,64Bit)". Bitness follows the running process,
         ' not the OS.
         Dim DoVersionString As String = "(" & "v" & CallerAppVersion() & " " & AppAditionalVersionString & "," & IIf(Environment.Is64BitProcess, "64Bit", "32Bit") & ")"
-        Dim gr As Graphics = System.Drawing.Graphics.FromImage(Me.BlendedBackground)
-        gr.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
-        ' The text starts 267 px from the left edge and 48 px above the bottom of the background
-        ' image.
-        gr.DrawString(DoVersionString, New Font("Calibri", 3.2, FontStyle.Bold), New SolidBrush(Color.FromArgb(255, 64, 64, 64)), New Point(267, Me.BlendedBackground.Height - 48))
+        Using gr As Graphics = System.Drawing.Graphics.FromImage(Me.BlendedBackground), fnt As New Font("Calibri", 3.2, FontStyle.Bold), br As New SolidBrush(Color.FromArgb(255, 64, 64, 64))
+            gr.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+            ' The text starts 267 px from the left edge and 48 px above the bottom of the background
+            ' image.
+            gr.DrawString(DoVersionString, fnt, br, New Point(267, Me.BlendedBackground.Height - 48))
+        End Using
         PB1.Visible = True
         PB1.Value = 0
         ' This forces an immediate repaint so the splash shows the text and the empty progress
