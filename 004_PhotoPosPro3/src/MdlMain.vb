@@ -105,7 +105,7 @@ Module MdlMain
     Public Enum AppIconsSize
         IconsSize_16x16 = 16
         IconsSize_24x24 = 24
-        IconsSize_32x32 = 24
+        IconsSize_32x32 = 32
     End Enum
 
     Public Enum AppTypeNoviceProInterface
@@ -174,6 +174,9 @@ Module MdlMain
 
             l_POSDataRegFilePath = TelviNix.MdlMain.AppDataRoot & "\" & appName & "-" & Section & "-" & Key & ".Set.Data.POSData"
             Microsoft.VisualBasic.SaveSetting(appName, Section, Key, "DataSavedToFile")
+            If FileIO.FileSystem.FileExists(l_POSDataRegFilePath) Then
+                Kill(l_POSDataRegFilePath)
+            End If
             FileOpen(1, l_POSDataRegFilePath, OpenMode.Binary)
             FilePut(1, Setting)
             FileClose(1)
@@ -530,14 +533,16 @@ Module MdlMain
             l_imgGraphic.InterpolationMode = Drawing2D.InterpolationMode.Bicubic
 
             l_imgGraphic.DrawImage(l_SrcImg, 0, 0, CInt(AppIconSize), CInt(AppIconSize))
+            l_imgGraphic.Dispose()
+            l_SrcImg.Dispose()
 
             'Make image a little sharper after shrinking
             Dim StrengthVar As Integer = 70
             Dim RadiusVar As Integer = 3
-            Dim DestBmp As Bitmap = Nothing
 
-            TelviNix.MdlBitmapFunctions.ApplyRasterSharp_Standard(l_SrcImg, StrengthVar, RadiusVar, DestBmp)
-            ToolbarGetSizedIcon = l_newImg.Clone
+            ' l_newImg comes back as the sharpened copy.
+            TelviNix.MdlBitmapFunctions.ApplyRasterSharp_Standard(l_newImg, StrengthVar, RadiusVar)
+            ToolbarGetSizedIcon = l_newImg
         End If
 
     End Function
@@ -565,8 +570,8 @@ Module MdlMain
                 Dim RadButtonSubBtn As Telerik.WinControls.RadItem
                 For Each RadButtonSubBtn In DirectCast(l_Control, Telerik.WinControls.UI.CommandBarDropDownButton).Items
 
-                    RadButtonSubBtn.Size = New Size(l_Control.Size.Width * dt, l_Control.Size.Height + dy)
-                    RadButtonSubBtn.Font = New System.Drawing.Font(l_Control.Font.FontFamily, CInt(l_Control.Font.Size * dt), l_Control.Font.Style)
+                    RadButtonSubBtn.Size = New Size(l_Control.Size.Width, l_Control.Size.Height)
+                    RadButtonSubBtn.Font = New System.Drawing.Font(l_Control.Font.FontFamily, l_Control.Font.Size, l_Control.Font.Style)
 
                 Next
 
@@ -600,7 +605,8 @@ Module MdlMain
             Glbl_FrmLogViewer = New FrmLogViewer
         End If
 
-        Glbl_FrmLogViewer.TxtLogInfo.Text = Now() & ": " & l_ErrorInfo
+        If Glbl_FrmLogViewer.TxtLogInfo.Text <> "" Then Glbl_FrmLogViewer.TxtLogInfo.Text &= vbCrLf
+        Glbl_FrmLogViewer.TxtLogInfo.Text &= Now() & ": " & l_ErrorInfo
 
         If OpenErrorLogViewer Then
             Glbl_FrmLogViewer.Show()
