@@ -46,6 +46,7 @@ Public Class FrmCreateNew
             CtlUnitsCombo1.SelectedIndex = GetSetting(AppGlobalRegEntryKey, Me.Name, "CtlUnitsCombo1", "0")
 
             CtlDPIVal.Text = GetSetting(AppGlobalRegEntryKey, Me.Name, "CtlDPIVal", "72")
+            CtlUnitsCombo1.DPI = CtlDPIVal.Text
 
             ' Limits depend on the units chosen above, so they must be set before width and height
             ' are assigned.
@@ -200,6 +201,7 @@ Public Class FrmCreateNew
         TmpWi = CtlWiVal.Text
         CtlWiVal.Text = CtlHeVal.Text
         CtlHeVal.Text = TmpWi
+        If ChkPreserveAspectRatio.Checked Then l_AspectRatio = 1 / l_AspectRatio
 
         CtlUnitsCombo1.WiInDefUnits = CtlWiVal.Text
         CtlUnitsCombo1.HeInDefUnits = CtlHeVal.Text
