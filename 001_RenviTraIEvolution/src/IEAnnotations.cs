@@ -223,8 +223,7 @@ namespace RenviTra.IEvolution
 					}
 					break;
 				}
-				// An unknown type with -10 yields null, and that null is still stored in the cache
-				// under key -10.
+				// An unknown type with -10 yields null, and nothing is cached for it.
 				default:
 				{
 					if (hobj == -10)
@@ -238,11 +237,10 @@ namespace RenviTra.IEvolution
 					break;
 				}
 			}
-			// Caches under the passed hobj, not the wrapper's final handle. For new objects every
-			// wrapper lands under -10, and only the first one is kept.
-			if (!this.objects.Contains(hobj))
+			// Caches under the wrapper's final handle, so a new object is found again by its handle.
+			if (obj != null && !this.objects.Contains(((IEObject) obj).hobj))
 			{
-				this.objects.Add(hobj, obj);
+				this.objects.Add(((IEObject) obj).hobj, obj);
 			}
 			return (IEObject) obj;
 		}
@@ -542,7 +540,7 @@ namespace RenviTra.IEvolution
 		}
 		/// <summary>
 		/// Loading replaces all objects, so the cache is cleared. LoadAll and the stream loaders
-		/// below do not clear it.
+		/// below clear it too.
 		/// </summary>
 		public bool LoadObjects(string fileName)
 		{
@@ -561,6 +559,7 @@ namespace RenviTra.IEvolution
 		}
 		public bool LoadObjects(System.IO.Stream stream)
 		{
+			this.objects.Clear();
 			TIEXStream iexStream = new TIEXStream(stream);
 			bool result = TImageEnViewContainer.TImageEnVectLoadFromStreamIEV(this.hview, iexStream.delphistream);
 			iexStream.Dispose();
@@ -604,11 +603,13 @@ namespace RenviTra.IEvolution
 
 		public bool LoadAll(string fileName)
 		{
+			this.objects.Clear();
 			return TImageEnViewContainer.TImageEnVectLoadFromFileAll(this.hview, fileName);
 		}
 
 		public bool LoadAll(System.IO.Stream stream)
 		{
+			this.objects.Clear();
 			TIEXStream iexStream = new TIEXStream(stream);
 			bool result = TImageEnViewContainer.TImageEnVectLoadFromStreamAll(this.hview, iexStream.delphistream);
 			iexStream.Dispose();
@@ -623,6 +624,7 @@ namespace RenviTra.IEvolution
 
 		public void LoadFromTIFF(string fileName, int pageIndex)
 		{
+			this.objects.Clear();
 			TImageEnViewContainer.TImageEnVectLoadObjectsFromTIFF(this.hview, fileName, pageIndex);
 		}
 		public void RotateObjects(double angle, IERCenter center)
