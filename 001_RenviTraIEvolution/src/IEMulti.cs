@@ -109,9 +109,9 @@ namespace RenviTra.IEvolution
 		/// </summary>
 		protected override bool IsInputKey(Keys keyData)
 		{
-			if ((keyData | 
-				Keys.Left | Keys.Right | Keys.Up | Keys.Down |
-				Keys.PageUp | Keys.PageDown | Keys.Home | Keys.End) == 0)
+			Keys key = keyData & Keys.KeyCode;
+			if (key != Keys.Left && key != Keys.Right && key != Keys.Up && key != Keys.Down &&
+				key != Keys.PageUp && key != Keys.PageDown && key != Keys.Home && key != Keys.End)
 				return false;
 			else
 				return true;
@@ -1216,7 +1216,10 @@ namespace RenviTra.IEvolution
 		private void OnImageDrawFunction(int idx, int Left, int Top, int x1, int y1, int x2, int y2, int hdc)
 		{
 			if (eventTable["DrawImage"] != null)
-				((IEMulti.DrawImageEventHandler)eventTable["DrawImage"])(this, new IEDrawImageEventArgs(idx, Left, Top, x1, y1, x2, y2, Graphics.FromHdc((IntPtr)hdc)));
+			{
+				using (Graphics g = Graphics.FromHdc((IntPtr)hdc))
+					((IEMulti.DrawImageEventHandler)eventTable["DrawImage"])(this, new IEDrawImageEventArgs(idx, Left, Top, x1, y1, x2, y2, g));
+			}
 		}
 
 		/// <summary>This method is used when you must focus the control. Focus is automatically done when the user presses the SPACE key.</summary>
