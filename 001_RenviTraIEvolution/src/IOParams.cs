@@ -79,8 +79,14 @@ namespace RenviTra.IEvolution
 		public void Save(Stream stream)
 		{
 			TIEXStream ws = new TIEXStream(stream);
-			TImageEnViewContainer.TIOParamsValsSaveToStream(hview, ws.delphistream);
-			ws.Dispose();
+			try
+			{
+				TImageEnViewContainer.TIOParamsValsSaveToStream(hview, ws.delphistream);
+			}
+			finally
+			{
+				ws.Dispose();
+			}
 		}
 
 		/// <summary>
@@ -98,8 +104,14 @@ namespace RenviTra.IEvolution
 		public void Load(Stream stream)
 		{
 			TIEXStream ws = new TIEXStream(stream);
-			TImageEnViewContainer.TIOParamsValsLoadFromStream(hview, ws.delphistream);
-			ws.Dispose();
+			try
+			{
+				TImageEnViewContainer.TIOParamsValsLoadFromStream(hview, ws.delphistream);
+			}
+			finally
+			{
+				ws.Dispose();
+			}
 		}
 
 		/// <summary>
