@@ -173,7 +173,7 @@ namespace BelviVex
             // branch the arithmetic is integer, so the division by 256 truncates before the
             // conversion to float.
             if ((uint)clr1 > 128)
-                tmp = (float)(255 - (255 - ((double)(Int32)clr1 - 128) * 2 * (255 - (int)(Byte)clr2)) / 256);
+                tmp = (float)(255 - (255 - ((double)(Int32)clr1 - 128) * 2) * (255 - (int)(Byte)clr2) / 256);
             else
                 tmp = (float)(((int)(Byte)clr1 * 2 * (int)(Byte)(clr2)) / 256);
 
@@ -509,8 +509,7 @@ namespace BelviVex
             //Rectangular Wave
             if (WaveMode == 2000)
             {
-                // The eighth thresholds step by 0.785, but the last one is 5.945 instead of 5.495,
-                // so the final band is narrower.
+                // The eighth thresholds step by 0.785, so every band has the same width.
                 if (CurXPointRadian < 0.785)
                     return WaveAmplitude;
                 else
@@ -529,7 +528,7 @@ namespace BelviVex
                                     if (CurXPointRadian < 4.71)
                                         return -WaveAmplitude / (float)2.0;
                                     else
-                                        if (CurXPointRadian < 5.945)
+                                        if (CurXPointRadian < 5.495)
                                             return 0;
                         else
                             return WaveAmplitude / (float)2.0;
