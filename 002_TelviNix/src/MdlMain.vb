@@ -2177,6 +2177,7 @@ L0:
             ' characters valid in a file name.
             Dim t_File As String = AppDataRoot & "\" & appName & "-" & Section & "-" & Key & ".Set.Data.POSData"
             Interaction.SaveSetting(appName, Section, Key, "DataSavedToFile")
+            If FileIO.FileSystem.FileExists(t_File) Then Kill(t_File)
             FileOpen(1, t_File, OpenMode.Binary)
             FilePut(1, Setting)
             FileClose(1)
