@@ -15,4 +15,14 @@ Public Class ErrorLogTests
         Glbl_FrmLogViewer.Close()
     End Sub
 
+    ''' <summary>While the viewer stays open, a second error is added below the first.</summary>
+    <Fact>
+    Public Sub ASecondErrorKeepsTheFirstInTheLog()
+        AddErrorToLog("first failure", False)
+        AddErrorToLog("second failure", False)
+        Assert.Contains(": first failure" & vbCrLf, Glbl_FrmLogViewer.TxtLogInfo.Text)
+        Assert.EndsWith(": second failure", Glbl_FrmLogViewer.TxtLogInfo.Text)
+        Glbl_FrmLogViewer.Dispose()
+    End Sub
+
 End Class
