@@ -56,6 +56,26 @@ Public Class FileJobTests
         End Using
     End Sub
 
+    ''' <summary>With the aspect ratio kept, swapping width and height swaps the ratio as well.</summary>
+    <Fact>
+    Public Sub NewImageDialogKeepsTheSwappedAspectRatio()
+        Using l_Main As FrmMain = StartMain()
+            WhenShown(Of Photo_Torbenix_Pro_3.FrmCreateNew)(Sub(f)
+                                                                 Field(f, "CtlUnitsCombo1").SelectedIndex = 0
+                                                                 Field(f, "ChkPreserveAspectRatio").Checked = False
+                                                                 TypeInto(Field(f, "CtlWiVal"), "120")
+                                                                 TypeInto(Field(f, "CtlHeVal"), "80")
+                                                                 Field(f, "ChkPreserveAspectRatio").Checked = True
+                                                                 Press(f, "PicReplace_Click")
+                                                                 TypeInto(Field(f, "CtlWiVal"), "40")
+                                                                 Press(f, "BtnOK_Click")
+                                                             End Sub)
+            Menu(l_Main, "MenuNew_Click")
+            Assert.Equal(40, l_Main.ActiveCtlPPPImage.ActiveFrameWidthPx)
+            Assert.Equal(60, l_Main.ActiveCtlPPPImage.ActiveFrameHeightPx)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub SwitchToProHidesTheNoviceWindowAndOpensItsImageInThePro()
         Dim l_Path As String = BlocksFile()
