@@ -166,6 +166,13 @@ namespace BelviVex.Tests
         }
 
         [Fact]
+        public void HardLightOverALightTopAndTheRectangularWavesLastBand()
+        {
+            Assert.Equal(187, f.HardLightBlendMode(200, 100));
+            Assert.Equal(5f, f.GetWaveValue(2000, 90, 100, 1, 10));
+        }
+
+        [Fact]
         public void MaskBlendsTheSpriteByMaskOpacityModeAndZoom()
         {
             Bitmap des = Bmp(4, 1, Color.FromArgb(100, 100, 100));
