@@ -57,4 +57,19 @@ Public Class StartupChoicesTests
         Assert.Equal("", GetSetting(Key, "FrmSelectSoftwareTheme", "ShowOnStartup"))
     End Sub
 
+    ''' <summary>Reset view forgets the theme choice also when no interface was chosen yet.</summary>
+    <Fact>
+    Public Sub ResetViewForgetsTheThemeWhenNoInterfaceWasChosen()
+        Try
+            DeleteSetting(Key, "FrmSelectSoftwareInterface")
+        Catch
+        End Try
+        SaveSetting(Key, "FrmSelectSoftwareTheme", "ShowOnStartup", "False")
+        Using l_Frm As New FrmPPPStarterInterface
+            FileJobsTests.AnswerMessages("Yes", "OK")
+            FileJobsTests.Press(Field(l_Frm, "CtlPPPPStarterInterface1"), "TSBtnResetView")
+        End Using
+        Assert.Equal("", GetSetting(Key, "FrmSelectSoftwareTheme", "ShowOnStartup"))
+    End Sub
+
 End Class
