@@ -146,7 +146,7 @@ Partial Public Class CtlPPPImager
 
                     Dim BiFn1In As New BelviVex.ClassBitmapFunctions1
                     ' A threshold of zero or below skips the blur.
-                    If W_CloseHolesTreshHold > 0 Then BlurNormalFast(PicBfr, W_CloseHolesTreshHold, Nothing, MdlBitmapFunctions.ChannelMask.All_Channels)
+                    If W_CloseHolesTreshHold > 0 Then PicBfr = CType(PicBfr.Clone(), Bitmap) : BlurNormalFast(PicBfr, W_CloseHolesTreshHold, Nothing, MdlBitmapFunctions.ChannelMask.All_Channels)
 
                     Select Case W_SelectMethod
 
@@ -512,7 +512,7 @@ SkipMagicWandSelect:
                 If (ImgPntX >= 0 And ImgPntY >= 0 And ImgPntX < TmpVobjRef.bmScreenWidth And ImgPntY < TmpVobjRef.bmScreenHeight) Then
 
                     Dim BiFn1In As New BelviVex.ClassBitmapFunctions1
-                    If W_CloseHolesTreshHold > 0 Then BlurNormalFast(PicBfr, W_CloseHolesTreshHold, Nothing, MdlBitmapFunctions.ChannelMask.All_Channels)
+                    If W_CloseHolesTreshHold > 0 Then PicBfr = CType(PicBfr.Clone(), Bitmap) : BlurNormalFast(PicBfr, W_CloseHolesTreshHold, Nothing, MdlBitmapFunctions.ChannelMask.All_Channels)
 
                     Select Case W_SelectMethod
 
