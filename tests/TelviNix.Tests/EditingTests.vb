@@ -195,6 +195,36 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub BrushStrokeOnTheFirstLayerUnderThePointIsCentredOnTheDrag()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            l_Ctl.BrushToolProperties.DrawOnInputSource = CtlPPPImager.BurhSorceInputMode.SelectAndDrawOnFirstVisibleLayer
+            PaintWhiteStroke(l_Ctl, 20, 180, 50)
+            Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+            Assert.Equal(Color.White.ToArgb, l_Flat.GetPixel(60, 54).ToArgb)
+            Assert.Equal(Color.Red.ToArgb, l_Flat.GetPixel(60, 43).ToArgb)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShiftArrowResizesASelectedAreaAlikeWithTheSelectionAndThePointerTool()
+        Dim l_Rects As New List(Of Rectangle)
+        For Each l_Tool As CtlPPPImager.EditingToolType In {CtlPPPImager.EditingToolType.ToolStandardAreaSelection, CtlPPPImager.EditingToolType.ToolPointer}
+            Dim l_Ctl As CtlPPPImager = Nothing
+            Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+                l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolStandardAreaSelection
+                Drag(l_Ctl, 20, 20, 80, 70)
+                l_Ctl.ActiveEditingTool = l_Tool
+                l_Ctl.Shift_Pressed = True
+                GetType(CtlPPPImager).GetMethod("CtlPPPImager_KeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(l_Ctl, New Object() {l_Ctl, New KeyEventArgs(Keys.Right)})
+                l_Ctl.RefreshSelectedAreaRealMask()
+                l_Rects.Add(l_Ctl.GetCopy_SelAreaMskRealRect())
+            End Using
+        Next
+        Assert.Equal(l_Rects(0), l_Rects(1))
+    End Sub
+
+    <Fact>
     Public Sub CloneBrushCopiesFromTheRightClickedSourceAndTheEditorClosesAfterwards()
         Dim l_Ctl As CtlPPPImager = Nothing
         Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
