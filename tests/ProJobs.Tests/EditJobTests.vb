@@ -153,6 +153,19 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>Edit, Paste into Selection of a picture copied in another program: it comes in as a new layer.</summary>
+    <Fact>
+    Public Sub PasteIntoSelectionOfAPictureCopiedInAnotherProgramAddsALayer()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.SelectAllArea()
+            SetClipboardImage(Blocks())
+            Glbl_CopyHelpBuffer = Nothing
+            l_Ctl.PasteIntoCurrentSelectedArea()
+            Assert.Equal(2L, l_Ctl.ImageObjectsCount)
+        End Using
+    End Sub
+
     ''' <summary>
     ''' Effects, EdgeDetect, filter type Horizontal (1) or Vertical (2) Edges: the quarters' edge in
     ''' that direction stays lit, the other edge and the flat red quarter turn black.
