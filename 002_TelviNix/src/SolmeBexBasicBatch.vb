@@ -203,6 +203,7 @@ Public Class SolmeBexBasicBatch
             GBOutput.Visible = False
             SplitContainer1.Visible = False
 
+            TxtErrLog.Text = ""
             Dim l_SaveDirectory As String
             Dim l_cnt As Integer = 0
             Do Until False
@@ -229,7 +230,6 @@ Public Class SolmeBexBasicBatch
             ' first space to give "*.jpg", and Mid from position 3 gives "jpg".
             If CmbOutputFormat.SelectedIndex > 0 Then l_OutputExt = Mid(Split(CmbOutputFormat.Text, " ")(0), 3)
 
-            TxtErrLog.Text = ""
             ProgressBar1.Minimum = 0
             ' Maximum is count - 1 because Value is set to the zero-based index, so the last file
             ' fills the bar.
@@ -275,6 +275,8 @@ Public Class SolmeBexBasicBatch
                         Dim l_Loc As Long = InStrRev(l_NameOnly, ".")
                         If l_Loc > 0 Then
                             l_Repalce = Mid(l_NameOnly, 1, l_Loc) & l_OutputExt
+                        Else
+                            l_Repalce = l_NameOnly & "." & l_OutputExt
                         End If
                         l_Save = l_SaveDirectory & IO.Path.DirectorySeparatorChar & l_Repalce
                     End If
@@ -297,6 +299,7 @@ ReSave:
                     ' The per-file imager is removed from the preview panel before the next file
                     ' adds its own.
                     PanelPreviewImage.Controls.Remove(CtlPPPImager1)
+                    CtlPPPImager1.Dispose()
                     CtlPPPImager1 = Nothing
                     lv_file = Nothing
                 Else
@@ -322,7 +325,7 @@ ReSave:
             End If
 
             ' The output folder is opened even after a stop.
-            System.Diagnostics.Process.Start(l_SaveDirectory)
+            If FileIO.FileSystem.DirectoryExists(l_SaveDirectory) Then System.Diagnostics.Process.Start(l_SaveDirectory)
 
             If l_ClearAfterBatch Then
                 LVImageFilesList.Clear()
