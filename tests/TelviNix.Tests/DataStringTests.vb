@@ -130,4 +130,20 @@ Public Class DataStringTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub CurvedShapeIsTheSameWhereTheDecimalSeparatorIsAComma()
+        Dim l_Culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Dim l_Dot() As POINTAPI = Nothing
+        Dim l_Comma() As POINTAPI = Nothing
+        Try
+            Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.InvariantCulture
+            MdlPaths.CreatePath(l_Dot, MdlPaths.pathType.CommonShapes, 39)
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+            MdlPaths.CreatePath(l_Comma, MdlPaths.pathType.CommonShapes, 39)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = l_Culture
+        End Try
+        Assert.Equal(l_Dot, l_Comma)
+    End Sub
+
 End Class

@@ -62,4 +62,11 @@ Public Class RasterActionTests
         Assert.Equal(c.G, c.B)
     End Sub
 
+    <Fact>
+    Public Sub GaussianBlurAtLevelEightReachesPastTheNextPixel()
+        Dim l_Bmp As Bitmap = EdgeBitmap(0, 255)
+        Apply(l_Bmp, CtlPPPImager.RasterActionType.Blur_Gaussian, 8)
+        Assert.True(l_Bmp.GetPixel(22, 10).R < 255)
+    End Sub
+
 End Class
