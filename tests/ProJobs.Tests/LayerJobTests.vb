@@ -63,4 +63,18 @@ Public Class LayerJobTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub NewAlphaMaskHideAllTakesEffectOnAnImmediateOK()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of FrmNewLayerMask)(Sub(f)
+                                              Field(f, "RadioButtonHideAll").Checked = True
+                                              Press(f, "RadioButton_Click")
+                                              Press(f, "BtnOK_Click")
+                                          End Sub)
+            l_Ctl.CreateNewMask()
+            Assert.NotEqual(Color.Red.ToArgb(), Flat(l_Ctl).GetPixel(10, 10).ToArgb())
+        End Using
+    End Sub
+
 End Class

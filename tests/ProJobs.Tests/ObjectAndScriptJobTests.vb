@@ -123,4 +123,35 @@ Public Class ObjectAndScriptJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub BatchGivesAnImageWithoutExtensionTheOutputFormatsOne()
+        Dim l_Dir As String = TempPath("")
+        Directory.CreateDirectory(Path.Combine(l_Dir, "out"))
+        Dim l_Image As String = TempPath("")
+        File.Move(BlocksFile(), l_Image)
+        Try
+            Dim l_Script As String = RecordNegativeScript(l_Dir)
+            WhenShown(Of FrmBatchScripts)(Sub(f)
+                                              f.GetType().GetMethod("AddImageFile", Flags).Invoke(f, New Object() {l_Image})
+                                              Field(f, "SolmeBexOutputPath").Path = Path.Combine(l_Dir, "out")
+                                              Field(f, "CmbOutputFormat").SelectedIndex = 3
+                                              CloseMessageBoxes(New List(Of String), 1)
+                                              Try
+                                                  Press(f, "BtnOK_Click")
+                                              Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is System.ComponentModel.Win32Exception
+                                                  ' The output folder is shown last; here no file browser is installed.
+                                              End Try
+                                              Press(f, "BtnCancel_Click")
+                                          End Sub)
+            Using l_Batch As New FrmBatchScripts
+                l_Batch.LoadBatchAndScripts(l_Script)
+            End Using
+            Dim l_Out As String = Assert.Single(Directory.GetFiles(Assert.Single(Directory.GetDirectories(Path.Combine(l_Dir, "out"), "PPPScript_*"))))
+            Assert.Equal(Path.GetFileName(l_Image) & ".png", Path.GetFileName(l_Out))
+        Finally
+            Directory.Delete(l_Dir, True)
+            File.Delete(l_Image)
+        End Try
+    End Sub
+
 End Class
