@@ -113,6 +113,7 @@ Partial Public Class Cls2010Styles
         ' is then zeroed, and InX and InY become 0, so every later draw uses coordinates local to
         ' the inner block.
         GdiP_EffectsDrawing.RotateFlipOnCustomAxis(x1, y1, x1 + W1, y1 + H1, AngDeg, FlipH, FlipV)
+        Dim AngDegBK As Double = AngDeg
         AngDeg = 0
         GdiP_EffectsDrawing.GraphicsTranslateTransform(InX, InY)
         InX = 0
@@ -226,7 +227,7 @@ BlackFill:      GdiP_EffectsDrawing.DrawRectangle(InX, InY, InW, InH, 1, Nothing
                 GdiP_EffectsDrawing.GraphicsTranslateTransform(InX, InY)
                 ' The StyleCustomImageScaled test below is read after this call.
                 ScaleStyleCustomImage(W1, H1, DraftQuality)
-                If AngDeg Mod 90 = 0 Then GdiP_EffectsDrawing.SmoothMode = SmoothingMode.None
+                If AngDegBK Mod 90 = 0 Then GdiP_EffectsDrawing.SmoothMode = SmoothingMode.None
 
                 ' 1000 and 1001 are not WrapMode members. For them, the back color is painted
                 ' first, and the image is drawn with no angle, no offset and a 100/100 scale.
