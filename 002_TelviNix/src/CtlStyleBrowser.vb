@@ -154,8 +154,7 @@ Public Class CtlStyleBrowser
     End Sub
 
     Private Sub TSBtnRefresh_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TSBtnRefresh.Click
-        ' The reload always uses the local tree's selected folder.
-        SolmeBexThumbMultiView1.ViewDirThubms(ShellTreeView1.SelectedFolder, SolmeBexThumbMultiView.ThumbMultiView_GraphicFilterType.StylesOnly, -1, -1)
+        RefreseDirectory()
     End Sub
 
 
@@ -338,8 +337,17 @@ Public Class CtlStyleBrowser
 
     End Sub
 
+    ''' <summary>
+    ''' This reloads the selected cloud folder while the cloud tree is showing, and the local tree's folder otherwise.
+    ''' </summary>
     Public Sub RefreseDirectory()
-        SolmeBexThumbMultiView1.ViewDirThubms(ShellTreeView1.SelectedFolder, SolmeBexThumbMultiView.ThumbMultiView_GraphicFilterType.StylesOnly, -1, -1)
+        If TreeViewPPPCloudDir.Visible Then
+            If TreeViewPPPCloudDir.SelectedNode IsNot Nothing AndAlso TreeViewPPPCloudDir.SelectedNode.Tag = "WebDirItem" Then
+                SolmeBexThumbMultiView1.ViewPPPWebItemsDirThubms(m_WebItemsSubCategoryID, m_ProductRootURL, -1, -1, TreeViewPPPCloudDir.SelectedNode.Text)
+            End If
+        Else
+            SolmeBexThumbMultiView1.ViewDirThubms(ShellTreeView1.SelectedFolder, SolmeBexThumbMultiView.ThumbMultiView_GraphicFilterType.StylesOnly, -1, -1)
+        End If
     End Sub
 
     Public ReadOnly Property SelectedFilePath() As String
