@@ -206,6 +206,37 @@ Public Class ClsPPPImageHolderTests
     End Sub
 
     <Fact>
+    Public Sub ProjectWithPassword_IsNoValidImageInTheThumbnailView()
+        Dim l_Holder As ClsPPPImageHolder = RedImageWithBlueSquare()
+        l_Holder.FPOSImageFilePW = "secret"
+        Dim l_Path As String = IO.Path.Combine(TestDir, "locked.fpos")
+        l_Holder.SaveProject(l_Path)
+        Using l_View As New SolmeBexThubmView
+            l_View.PreviewFile(l_Path)
+            Assert.False(l_View.ValidImage)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ThumbnailList_DropsASelectionPastTheEndOfTheNextFolder()
+        For Each l_Name As String In {"a.png", "b.png", "c.png", IO.Path.Combine("one", "d.png")}
+            IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(IO.Path.Combine(TestDir, l_Name)))
+            SolidBitmap(4, 4, Color.Red).Save(IO.Path.Combine(TestDir, l_Name), ImageFormat.Png)
+        Next
+        MdlMain.Glgl_ViewDirThubms_Enabled = True
+        Try
+            Using l_View As New SolmeBexThumbMultiView
+                l_View.ViewDirThubms(TestDir)
+                l_View.SelectedIndex = 2
+                l_View.ViewDirThubms(IO.Path.Combine(TestDir, "one"))
+                Assert.Equal(-1, l_View.SelectedIndex)
+            End Using
+        Finally
+            MdlMain.Glgl_ViewDirThubms_Enabled = False
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Project_KeepsGroups()
         Dim l_Holder As ClsPPPImageHolder = RedImageWithBlueSquare()
         Dim l_Members As New Collection
