@@ -20,11 +20,12 @@ Public Class FrmImage
     Private Sub FrmImage_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' Asks about unsaved changes only in MDI mode. The "~" in the prompt is replaced by the
         ' edited file's name. Cancel keeps the form open. Yes and No both let the shutdown
-        ' continue, and Yes saves first.
+        ' continue, and Yes saves first; a save refused or called off keeps the form open.
         If AppInterfaceType = AppInterfacesType.MDIForms AndAlso CtlPPPImager1 IsNot Nothing AndAlso CtlPPPImager1.ImageChangedSinceLastSave Then
             Select Case MsgBox(Replace("~ has been modified" & vbNewLine & "Save changes?", "~", FileIO.FileSystem.GetName(CtlPPPImager1.InEditFilePath)), MsgBoxStyle.YesNoCancel)
                 Case MsgBoxResult.Yes
                     MyParentForm.SaveImage()
+                    If CtlPPPImager1.ImageChangedSinceLastSave Then e.Cancel = True
                     MyParentForm.ContinueShutDown = True
                 Case MsgBoxResult.No
                     MyParentForm.ContinueShutDown = True
