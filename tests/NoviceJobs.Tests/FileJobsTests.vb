@@ -206,6 +206,45 @@ Public Class FileJobsTests
         File.Delete(l_Path)
     End Sub
 
+    ''' <summary>Opening another file with unsaved changes: Yes to saving, but the picture is over the freeware limit, so it stays open.</summary>
+    <Fact>
+    Public Sub OpeningAnotherFileIsCalledOffWhenTheSaveIsOverTheFreewareLimit()
+        Dim l_Path As String = BlocksFile(1200, 40)
+        Dim l_Other As String = BlocksFile()
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            l_Nov.LimitSavedFileSize = True
+            l_Nov.OpenSingleImage(l_Path)
+            Press(l_Nov, "TSBtnFlipH")
+            AnswerMessages("Yes", "OK")
+            l_Nov.OpenSingleImage(l_Other)
+            Assert.Equal(1200, CurImage(l_Nov).ActiveFrameWidthPx)
+            Assert.True(CurImage(l_Nov).ImageChangedSinceLastSave)
+        End Using
+        File.Delete(l_Path)
+        File.Delete(l_Other)
+    End Sub
+
+    ''' <summary>A file name typed into the open dialog's box, with nothing picked in the list, opens with the Open button.</summary>
+    <Fact>
+    Public Sub TypedFileNameOpensWithTheOpenButton()
+        Dim l_Path As String = BlocksFile(60, 40)
+        Dim l_Nov As CtlPPPPStarterInterface = Nothing
+        Using l_Form As Form = NewNovice(l_Nov)
+            Answer(Of FileOpenDialogWP)(Sub(l_Dlg)
+                                            Dim l_Ctl As CtlVistaPreviewDialog = Field(l_Dlg, "CtlPreviewDialog1")
+                                            l_Ctl.CurrentFolder = Path.GetDirectoryName(l_Path)
+                                            Field(l_Ctl, "TextBoxFileName").Text = Path.GetFileName(l_Path)
+                                            Field(l_Ctl, "openButton").PerformClick()
+                                            If l_Dlg.GetType().GetField("SelectedFilesList", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(l_Dlg) Is Nothing Then Field(l_Ctl, "cancelButton").PerformClick()
+                                        End Sub)
+            Press(l_Nov, "TSBtnOpen")
+            Assert.NotNull(CurImage(l_Nov))
+            Assert.Equal(60, CurImage(l_Nov).ActiveFrameWidthPx)
+        End Using
+        File.Delete(l_Path)
+    End Sub
+
     ''' <summary>Closing the novice window with unsaved changes: No to saving ends the program's message loop.</summary>
     <Fact>
     Public Sub ClosingWithoutSavingEndsTheProgram()
