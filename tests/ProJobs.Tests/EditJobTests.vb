@@ -41,6 +41,27 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>Layer Effects, Inline: its contour curves turned off show as off when the dialog is opened on it again.</summary>
+    <Fact>
+    Public Sub InlineContourTurnedOffShowsOffWhenItsDialogOpensAgain()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of DlgVectorialActions)(Sub(f)
+                                                  Field(Field(f, "CtlEditCurvesSet1"), "ChkEnableCurvesSet").Checked = False
+                                                  Press(f, "BtnOK_Click")
+                                              End Sub)
+            l_Ctl.ApplyVectorialActionViaUserInterface(VectorialEffectTypes.InlineEffect)
+            Assert.False(l_Ctl.ActiveVObjRef.VObjEffects.Inline_ContourCurvesSet_Enabled)
+            Dim l_ShownOn As Boolean = True
+            WhenShown(Of DlgVectorialActions)(Sub(f)
+                                                  l_ShownOn = CType(Field(f, "CtlEditCurvesSet1"), CtlEditCurvesSet).EnableCurvesSet
+                                                  Press(f, "BtnOK_Click")
+                                              End Sub)
+            l_Ctl.ApplyVectorialActionViaUserInterface(VectorialEffectTypes.InlineEffect)
+            Assert.False(l_ShownOn)
+        End Using
+    End Sub
+
     ''' <summary>A new level picked in the shadow dialog, opened on a layer's shadow, keeps its blur and opacity.</summary>
     <Fact>
     Public Sub ShadowDialogLevelKeepsTheShadowsBlurAndOpacity()
@@ -185,6 +206,20 @@ Public Class EditJobTests
             Assert.NotEqual(Color.Black.ToArgb(), l_Bmp.GetPixel(l_KeptX, l_KeptY).ToArgb())
             Assert.Equal(Color.Black.ToArgb(), l_Bmp.GetPixel(l_DroppedX, l_DroppedY).ToArgb())
             Assert.Equal(Color.Black.ToArgb(), l_Bmp.GetPixel(30, 30).ToArgb())
+        End Using
+    End Sub
+
+    ''' <summary>Effects, Solarize with Invert ticked, OK: the red quarter keeps its red and its dark channels turn light, as previewed.</summary>
+    <Fact>
+    Public Sub SolarizeAppliesTheInvertTickedInTheDialog()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            WhenShown(Of DlgRasterActions1)(Sub(f)
+                                                Field(f, "ChkInvert").Checked = True
+                                                Press(f, "BtnOK_Click")
+                                            End Sub)
+            l_Ctl.ApplyRasterActionViaUserInterface(CtlPPPImager.RasterActionType.Solarize)
+            Assert.Equal(Color.White.ToArgb(), Flat(l_Ctl).GetPixel(10, 10).ToArgb())
         End Using
     End Sub
 
