@@ -562,10 +562,8 @@ Partial Public Class CtlPPPImager
                 ' original value saved above is restored once the mask is rebuilt.
                 l_Vobj.ObjectAlphaMaskEnabled = True
                 l_Vobj.RenderAlphaMask(AlphaMaskBmp, False)
-                l_Vobj.CreateVecBitmap(l_Vobj.hDib_PicBfr, l_Vobj.hDIB_PicMsk, 0, 0, 100, 0, 0, 0, 0, 0, 0, 0, 0, StyleWarpMode.WM_Clamp)
-            Else
-                l_Vobj.CreateVecBitmap(l_Vobj.hDib_PicBfr, l_Vobj.hDIB_PicMsk, 0, 0, 100, 0, 0, 0, 0, 0, 0, 0, 0, StyleWarpMode.WM_Clamp)
             End If
+            l_Vobj.CreateVecBitmap(l_Vobj.hDib_PicBfr, l_Vobj.hDIB_PicMsk, 0, 0, 100, 0, 0, 0, 0, 0, 0, 0, 0, StyleWarpMode.WM_Clamp)
 
             l_Vobj.RenderObjectToInnerBuffers(False, True, Nothing, False, False, False)
 
