@@ -11,12 +11,12 @@ namespace RenviTra.IEvolution
             internal IEObjectArc(IEAnnotations Annotations, int Hobj) :
                 base(Annotations, Hobj)
             {
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, 4);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, (int)IEObjectType.Arc);
             }
             public IEObjectArc(IEAnnotations Annotations) :
                 base(Annotations, -1)
             {
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, 4);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, (int)IEObjectType.Arc);
                 this.hobj = TImageEnViewContainer.TImageEnVectAddNewObject(this.annotations.hview);
             }
         }

@@ -11,12 +11,12 @@ namespace RenviTra.IEvolution
             internal IEObjectBox(IEAnnotations Annotations, int Hobj) :
                 base(Annotations, Hobj)
             {
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, 2);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, (int)IEObjectType.Box);
             }
             public IEObjectBox(IEAnnotations Annotations) :
                 base(Annotations, -1)
             {
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, 2);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, (int)IEObjectType.Box);
                 this.hobj = TImageEnViewContainer.TImageEnVectAddNewObject(this.annotations.hview);
             }
 

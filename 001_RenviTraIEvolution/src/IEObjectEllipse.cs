@@ -11,12 +11,12 @@ namespace RenviTra.IEvolution
             internal IEObjectEllipse(IEAnnotations Annotations, int Hobj) :
                 base(Annotations, Hobj)
             {
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, 3);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, (int)IEObjectType.Ellipse);
             }
             public IEObjectEllipse(IEAnnotations Annotations) :
                 base(Annotations, -1)
             {
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, 3);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, (int)IEObjectType.Ellipse);
                 this.hobj = TImageEnViewContainer.TImageEnVectAddNewObject(this.annotations.hview);
             }
         }

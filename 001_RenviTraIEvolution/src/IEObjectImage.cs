@@ -12,12 +12,12 @@ namespace RenviTra.IEvolution
             internal IEObjectImage(IEAnnotations Annotations, int Hobj) :
                 base(Annotations, Hobj)
             {
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, 5);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, (int)IEObjectType.Bitmap);
             }
 			public IEObjectImage(IEAnnotations Annotations) : 
 				base(Annotations,-1)
 			{
-				TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, 5);
+				TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, (int)IEObjectType.Bitmap);
 				this.hobj = TImageEnViewContainer.TImageEnVectAddNewObject(this.annotations.hview);
 			}
 			public IEObjectImage(IEAnnotations Annotations,bool fromSelectedArea) : 
@@ -31,7 +31,7 @@ namespace RenviTra.IEvolution
 				}
 				else
 				{
-					TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, 5);
+					TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, (int)IEObjectType.Bitmap);
 					this.hobj = TImageEnViewContainer.TImageEnVectAddNewObject(this.annotations.hview);
 				}
 			}

@@ -13,7 +13,7 @@ namespace RenviTra.IEvolution
             {
                 // Wrapping an existing handle also writes kind 1 onto it, so a handle of another
                 // kind is changed into a line.
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, 1);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, Hobj, (int)IEObjectType.Line);
             }
             public IEObjectLine(IEAnnotations Annotations) :
                 base(Annotations, -1)
@@ -21,7 +21,7 @@ namespace RenviTra.IEvolution
                 // Sets the kind on the template handle -1 first, so that the object added next is
                 // created as a line. Swapping these two steps would add an object of whatever kind
                 // the template held.
-                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, 1);
+                TImageEnViewContainer.TImageEnVectSetObjKind(this.annotations.hview, -1, (int)IEObjectType.Line);
                 this.hobj = TImageEnViewContainer.TImageEnVectAddNewObject(this.annotations.hview);
             }
 
