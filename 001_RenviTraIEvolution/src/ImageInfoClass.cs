@@ -112,8 +112,7 @@ namespace RenviTra.IEvolution
 			  TImageEnMultiContainer.TImageEnMultiGetImageParamsStr(hmulti,idx,0,buffer);
 			  // The buffer is turned into a string by the shared byte helper, the same way as for
 			  // the three caption properties.
-			  string str=IEUtils.CreateStringFromByte(buffer);
-			  return str;
+			  return IEUtils.CreateStringFromByte(buffer);
 		   } 
 		   
 		   set
@@ -142,8 +141,7 @@ namespace RenviTra.IEvolution
 		   get
 		   {  byte[] buffer=new byte[256];
 			  TImageEnMultiContainer.TImageEnMultiGetImageTextCaption(hmulti,idx,0,buffer);
-			  string str=IEUtils.CreateStringFromByte(buffer);
-			  return str;
+			  return IEUtils.CreateStringFromByte(buffer);
 		   } 
 		   
 		   set
@@ -155,8 +153,7 @@ namespace RenviTra.IEvolution
 		   get
 		   {  byte[] buffer=new byte[256];
 			  TImageEnMultiContainer.TImageEnMultiGetImageTextCaption(hmulti,idx,1,buffer);
-			  string str=IEUtils.CreateStringFromByte(buffer);
-			  return str;
+			  return IEUtils.CreateStringFromByte(buffer);
 		   } 
 		   
 		   set
@@ -168,8 +165,7 @@ namespace RenviTra.IEvolution
 		   get
 		   {  byte[] buffer=new byte[256];
 			  TImageEnMultiContainer.TImageEnMultiGetImageTextCaption(hmulti,idx,2,buffer);
-			  string str=IEUtils.CreateStringFromByte(buffer);
-			  return str;
+			  return IEUtils.CreateStringFromByte(buffer);
 		   } 
 		   
 		   set
