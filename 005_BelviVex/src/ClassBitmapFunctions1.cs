@@ -48,7 +48,7 @@ namespace BelviVex
             while (i < bitData.Length)
             {
                 bitData[i] = 255; //Max
-                i = (Int32)(i + 3);
+                i = i + 3;
             }
             // The edited copy has to be written back before UnlockBits, since the managed array is
             // a copy of the locked pixels and not a view of them.
@@ -69,8 +69,7 @@ namespace BelviVex
         {
             // This is a screen-style blend that divides by 256 through a shift instead of by 255.
             // For example, clr1 = 128 and clr2 = 128 give 255 - (127*127 >> 8) = 255 - 63 = 192.
-            Byte retV = (Byte)((Int32)255 - ((Int32)(255 - (Int32)clr1) * (Int32)(255 - (Int32)clr2) >> 8));
-            return retV;
+            return (Byte)(255 - ((255 - (Int32)clr1) * (255 - (Int32)clr2) >> 8));
         }
 
 
@@ -83,7 +82,7 @@ namespace BelviVex
 
         public Byte NegativeBlendMode(Byte clr1, Byte clr2)
         {
-            return (Byte)((Int32)255 - System.Math.Abs((Int32)clr1 - (Int32)clr2));
+            return (Byte)(255 - System.Math.Abs((Int32)clr1 - (Int32)clr2));
         }
 
         public Byte ExceptionalBlendMode(Byte clr1, Byte clr2)
@@ -101,7 +100,7 @@ namespace BelviVex
             switch (clr1 / 128)
             {
                 case 0: return (Byte)(((Int32)clr1 * (Int32)clr2) >> 7);
-                case 1: return (Byte)((Int32)255 - (((Int32)((Int32)(255 - (Int32)clr1) * (Int32)(255 - (Int32)clr2)) >> 7)));
+                case 1: return (Byte)(255 - (((255 - (Int32)clr1) * (255 - (Int32)clr2)) >> 7));
             }
             return 0;
         }
@@ -112,7 +111,7 @@ namespace BelviVex
             switch (clr2 / 128)
             {
                 case 0: return (Byte)(((Int32)clr1 * (Int32)clr2) >> 7);
-                case 1: return (Byte)((Int32)255 - (((Int32)((Int32)(255 - (Int32)clr1) * (Int32)(255 - (Int32)clr2)) >> 7)));
+                case 1: return (Byte)(255 - (((255 - (Int32)clr1) * (255 - (Int32)clr2)) >> 7));
             }
             return 0;
         }
@@ -121,7 +120,7 @@ namespace BelviVex
         {
             // The +1 in the divisor keeps clr2 = 0 from dividing by zero. For example, 100 and 0
             // give 25600, which is clamped to 255.
-            float T = (((int)(Byte)clr1) * 256.0f / (((int)((Byte)clr2)) + 1));
+            float T = (((int)clr1) * 256.0f / (((int)clr2) + 1));
             // The clamp keeps the value in 0..255 before the cast, so the & 0xff mask never
             // changes the result.
             if (T < 0.0f) T = 0.0f; if (T > 255.0f) T = 255.0f;
@@ -131,7 +130,7 @@ namespace BelviVex
         public Byte ScreenBlendMode(Byte clr1, Byte clr2)
         {
             float tmp;
-            tmp = (float)(((double)255 - (((double)255 - ((int)((Byte)clr1))) * ((double)255 - ((int)((Byte)clr2))) / 255)));
+            tmp = (float)(((double)255 - (((double)255 - ((int)clr1)) * ((double)255 - ((int)clr2)) / 255)));
             if (tmp < 0.0) tmp = 0; if (tmp > 255) tmp = 255;
             return ((byte)((int)((uint)(int)tmp) & 0xff));
         }
@@ -140,10 +139,10 @@ namespace BelviVex
         public Byte OverlayBlendMode(Byte clr1, Byte clr2)
         {
             float T;
-            double low = ((uint)(Byte)clr2);
+            double low = ((uint)clr2);
             // This computes (2*a/255*(255-b) + b) * b/255. For example, a = 255 and b = 128 give
             // (2*127 + 128) * 128/255 ≈ 191.7, so the result is 191.
-            T = (float)(((uint)(Byte)clr1 * 2.0 / 255 * (255 - ((int)((Byte)clr2))) + low) * (low / 255));
+            T = (float)(((uint)clr1 * 2.0 / 255 * (255 - ((int)clr2)) + low) * (low / 255));
             if (T < 0.0f) T = 0.0f; if (T > 255.0f) T = 255.0f;
             return ((byte)((int)((uint)(int)T) & 0xff));
         }
@@ -152,7 +151,7 @@ namespace BelviVex
         {
             // The +1 in the divisor keeps clr1 = 255 from dividing by zero. In that case the
             // result is clr2*256, which is clamped to 255 unless clr2 is 0.
-            float T = (((int)(Byte)clr2) * 256.0f / (255 - ((int)((Byte)clr1)) + 1));
+            float T = (((int)clr2) * 256.0f / (255 - ((int)clr1) + 1));
             if (T < 0.0f) T = 0.0f; if (T > 255.0f) T = 255.0f;
             return ((byte)((uint)(int)T & 0xff));
         }
@@ -161,7 +160,7 @@ namespace BelviVex
         {
             // The +1 in the divisor keeps clr1 = 0 from dividing by zero. In that case the result
             // is clamped to 0 unless clr2 is 255.
-            float T = 255 - (255 - ((int)((Byte)clr2))) * 256.0f / (((Int32)(Byte)clr1) + 1);
+            float T = 255 - (255 - ((int)clr2)) * 256.0f / (((Int32)clr1) + 1);
             if (T < 0.0f) T = 0.0f; if (T > 255.0f) T = 255.0f;
             return ((Byte)((uint)((int)T) & 0xff));
         }
@@ -173,9 +172,9 @@ namespace BelviVex
             // branch the arithmetic is integer, so the division by 256 truncates before the
             // conversion to float.
             if ((uint)clr1 > 128)
-                tmp = (float)(255 - (255 - ((double)(Int32)clr1 - 128) * 2) * (255 - (int)(Byte)clr2) / 256);
+                tmp = (float)(255 - (255 - ((double)(Int32)clr1 - 128) * 2) * (255 - (int)clr2) / 256);
             else
-                tmp = (float)(((int)(Byte)clr1 * 2 * (int)(Byte)(clr2)) / 256);
+                tmp = (float)(((int)clr1 * 2 * (int)(clr2)) / 256);
 
             if (tmp < 0.0f) tmp = 0.0f; if (tmp > 255.0f) tmp = 255.0f;
             return (Byte)((int)((uint)(int)tmp) & 0xff);
@@ -185,8 +184,8 @@ namespace BelviVex
         {
             float T;
             double high, ll;
-            high = (uint)(Byte)clr1;
-            ll = (uint)(Byte)clr2;
+            high = (uint)clr1;
+            ll = (uint)clr2;
             double l = 255 - ll;
             // Some intermediate values can reach tens of thousands, so the clamp below is what
             // keeps the result in 0..255.
@@ -199,20 +198,17 @@ namespace BelviVex
         public int ApplayRgb3Lut(Bitmap bmp, IntPtr pRlut, IntPtr pGlut, IntPtr pBlut)
         {
             // A null progress callback is passed on to the full overload.
-            FuncProgress pProgress = null;
-            return ApplayRgb3Lut(bmp, pRlut, pGlut, pBlut, pProgress);
+            return ApplayRgb3Lut(bmp, pRlut, pGlut, pBlut, null);
         }
 
         public int ApplayHSL(Bitmap bmp, int phue, int psat, int plum)
         {
-            FuncProgress pProgress = null;
-            return ApplayHSL(bmp, phue, psat, plum, pProgress);
+            return ApplayHSL(bmp, phue, psat, plum, null);
         }
 
         public int ApplayHSLabs(Bitmap bmp, int phue, int psat, int plum)
         {
-            FuncProgress pProgress = null;
-            return ApplayHSLabs(bmp, phue, psat, plum, pProgress);
+            return ApplayHSLabs(bmp, phue, psat, plum, null);
         }
 
         public unsafe int SetSrcBitmap_As_DesBitmap_AlphaChannel(ref Bitmap bmpDes, ref Bitmap bmpSrc, int x, int y, int wid, int hgt, int sx, int sy, int RGBChannel)
@@ -248,7 +244,7 @@ namespace BelviVex
             Vplusmin = (float)(Min + V);
             // This scales (max+min) into the HSL range with rounding: adding RGBMAX before
             // dividing by RGBMAX_Mul_2 rounds to the nearest value.
-            Lf = (float)(((float)Module1.HSLMAX * Vplusmin + Module1.RGBMAX) / Module1.RGBMAX_Mul_2);
+            Lf = (float)((Module1.HSLMAX * Vplusmin + Module1.RGBMAX) / Module1.RGBMAX_Mul_2);
             *L = Lf;
 
             // For a grey pixel, hue is set to UNDEFINED and saturation to 0. The final scaling to
@@ -265,11 +261,11 @@ namespace BelviVex
                 // two saturation formulas.
                 if (Lf <= Module1.HSLMAX_Div_2)
                 {
-                    *S = (float)(((float)Module1.HSLMAX * delta + 0.5f) / (Vplusmin));
+                    *S = (float)((Module1.HSLMAX * delta + 0.5f) / (Vplusmin));
                 }
                 else
                 {
-                    *S = (float)(((float)Module1.HSLMAX * delta + 0.5f) / ((float)Module1.RGBMAX_Mul_2 - (float)Vplusmin));
+                    *S = (float)((Module1.HSLMAX * delta + 0.5f) / (Module1.RGBMAX_Mul_2 - (float)Vplusmin));
                 }
 
                 // Delta is non-zero here because the V == Min case is handled above.
@@ -332,7 +328,7 @@ namespace BelviVex
             int V2;
             float Lf;
             Vplusmin = (float)(Min + V);
-            Lf = (float)(((float)Module1.HSLMAX * Vplusmin + Module1.RGBMAX) / Module1.RGBMAX_Mul_2);
+            Lf = (float)((Module1.HSLMAX * Vplusmin + Module1.RGBMAX) / Module1.RGBMAX_Mul_2);
             *L = Lf;
 
             if (V == Min)
@@ -345,11 +341,11 @@ namespace BelviVex
 
                 if (Lf <= Module1.HSLMAX_Div_2)
                 {
-                    *S = (float)(((float)Module1.HSLMAX * delta + 0.5f) / (Vplusmin));
+                    *S = (float)((Module1.HSLMAX * delta + 0.5f) / (Vplusmin));
                 }
                 else
                 {
-                    *S = (float)(((float)Module1.HSLMAX * delta + 0.5f) / ((float)Module1.RGBMAX_Mul_2 - (float)Vplusmin));
+                    *S = (float)((Module1.HSLMAX * delta + 0.5f) / (Module1.RGBMAX_Mul_2 - (float)Vplusmin));
                 }
 
                 del_R = (float)(((V - (float)R) * Module1.HSLMAX_Div_6 + 0.5f) / (delta));
@@ -391,14 +387,14 @@ namespace BelviVex
             // saturation takes the chromatic path.
             if (S == 0)//achromatic
             {
-                *r1 = (int)((float)Module1.RGBMAX * L / Module1.HSLMAX);
+                *r1 = (int)(Module1.RGBMAX * L / Module1.HSLMAX);
                 *g1 = *r1;
                 *b1 = *r1;
             }
             else
             {
                 if (L <= Module1.HSLMAX_Div_2)
-                    magic2 = (int)((((float)Module1.HSLMAX + S) * L + Module1.HSLMAX_Div_2) / (Module1.HSLMAX));
+                    magic2 = (int)(((Module1.HSLMAX + S) * L + Module1.HSLMAX_Div_2) / (Module1.HSLMAX));
                 else
                     magic2 = (int)(S + L - ((S * L) + Module1.HSLMAX_Div_2) / (Module1.HSLMAX));
 
@@ -428,14 +424,14 @@ namespace BelviVex
             int magic1, magic2, red, green, blue;
             if (S == 0)//achromatic
             {
-                *r1 = (int)((float)Module1.RGBMAX * L / Module1.HSLMAX);
+                *r1 = (int)(Module1.RGBMAX * L / Module1.HSLMAX);
                 *g1 = *r1;
                 *b1 = *r1;
             }
             else
             {
                 if (L <= Module1.HSLMAX_Div_2)
-                    magic2 = (int)((((float)Module1.HSLMAX + S) * L + Module1.HSLMAX_Div_2) / (Module1.HSLMAX));
+                    magic2 = (int)(((Module1.HSLMAX + S) * L + Module1.HSLMAX_Div_2) / (Module1.HSLMAX));
                 else
                     magic2 = (int)(S + L - ((S * L) + Module1.HSLMAX_Div_2) / (Module1.HSLMAX));
 
@@ -491,7 +487,7 @@ namespace BelviVex
             if (WaveMode < 1)
                 return 0;
 
-            float resX, CurXPointRadian;
+            float CurXPointRadian;
 
             // subIntervalLen =  TotalWavesLen / TotalWavesCycle; cos 한개를 말하는것  phase
             // CurXPoint = CurXPoint % TotalWavesLen % subInterval : X값을 0~TotalWavesLen /subIntervalLen 사이로 유지
@@ -538,14 +534,12 @@ namespace BelviVex
             if (WaveMode == 1)
             {
 
-                resX = (float)(Module1.sinf(CurXPointRadian) * WaveAmplitude);
-                return resX;
+                return (float)(Module1.sinf(CurXPointRadian) * WaveAmplitude);
             }
 
             if (WaveMode == 2) // trigonometric Wave
             {
-                resX = (float)(Module1.cosf(CurXPointRadian) * WaveAmplitude);
-                return resX;
+                return (float)(Module1.cosf(CurXPointRadian) * WaveAmplitude);
             }
 
             if (WaveMode == 1000)
