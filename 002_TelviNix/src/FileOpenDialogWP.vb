@@ -255,8 +255,7 @@ Public Class FileOpenDialogWP
                 ' A start folder passed by the caller wins over the saved one. If nothing is
                 ' saved, the folder falls back to My Pictures.
                 If StartDir = "" Then
-                    Dim tmpStartDir As String = GetSetting(RegKeyBrandUser, "FileOpenDialogWP." & SaveSettingsKey, "StartDir", My.Computer.FileSystem.SpecialDirectories.MyPictures)
-                    CtlPreviewDialog1.CurrentFolder = tmpStartDir
+                    CtlPreviewDialog1.CurrentFolder = GetSetting(RegKeyBrandUser, "FileOpenDialogWP." & SaveSettingsKey, "StartDir", My.Computer.FileSystem.SpecialDirectories.MyPictures)
                 End If
 
                 ' GetSetting returns a string, and the implicit conversion to Integer throws on

@@ -3,8 +3,7 @@ Public Class FrmObjectsTreeBrowser
 #Region "Form Events"
     Private Sub FrmObjectsTreeBrowser_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Call LoadFormSizeAndLocation(Me, True, True)
-        Dim l_FormObj As Form = Me
-        Call ApplySkin(l_FormObj)
+        Call ApplySkin(Me)
     End Sub
 
     Private Sub FrmObjectsTreeBrowser_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed

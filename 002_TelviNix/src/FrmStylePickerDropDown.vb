@@ -1299,7 +1299,7 @@ Public Class FrmStylePickerDropDown
         l_G = Graphics.FromImage(l_BG_Bmp)
         ' Copies the one screen pixel under the pointer into a 1 x 1 bitmap. Screen coordinates
         ' are used, so this works over any window.
-        l_G.CopyFromScreen(CInt(Control.MousePosition.X), CInt(Control.MousePosition.Y), 0, 0, New Size(1, 1))
+        l_G.CopyFromScreen(Control.MousePosition.X, Control.MousePosition.Y, 0, 0, New Size(1, 1))
         l_G.Dispose()
         '-----------------------------------------------------------------------
         l_InEditStylePointer = New Cls2010Styles(True)

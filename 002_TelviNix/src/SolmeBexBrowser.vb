@@ -270,15 +270,13 @@ Public Class SolmeBexBrowser
     End Property
     Public ReadOnly Property SelectedFilePath() As String
         Get
-            Dim l_path As String = SolmeBexThumbMultiView1.SelectedFilePath
-            Return l_path
+            Return SolmeBexThumbMultiView1.SelectedFilePath
         End Get
     End Property
 
     Public ReadOnly Property SelectedOptionalPPPItemWebInfo() As PPPWebTypesMisc.PPPWebItem
         Get
-            Dim l_path As PPPWebTypesMisc.PPPWebItem = SolmeBexThumbMultiView1.SelectedOptionalPPPItemWebInfo
-            Return l_path
+            Return SolmeBexThumbMultiView1.SelectedOptionalPPPItemWebInfo
         End Get
     End Property
 

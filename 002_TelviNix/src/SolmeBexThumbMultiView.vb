@@ -97,8 +97,7 @@ Public Class SolmeBexThumbMultiView
             'Filter Files type
             Try
                 ' If this throws, the pattern from the previous call stays in effect.
-                Dim CurFilterStrin As String = GraphicFileFormatsFilterStrring(FileTypes)
-                FileListBox1.Pattern = CurFilterStrin
+                FileListBox1.Pattern = GraphicFileFormatsFilterStrring(FileTypes)
             Catch ex As Exception
             End Try
             If l_SelectedIndex > (FileListBox1.Items.Count - 1) Then l_SelectedIndex = -1
