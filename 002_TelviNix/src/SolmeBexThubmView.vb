@@ -30,7 +30,7 @@ Public Class SolmeBexThubmView
     Public Sub PreviewPPPWebItem(l_PPPWebItemInfo As PPPWebTypesMisc.PPPWebItem, Optional BGcolor As Color = Nothing, Optional DrawTransBG As Boolean = True, Optional l_PPPWebItemsRootDir As String = "https://www.imageeditor.example/editor_v3/cgi-bin/WebRelateds/WebTypes/WebTypesData/")
         Dim l_PPPWebItemPreviewThumbFileURL As String = PPPWebTypesMisc.GetPPPWebItemAbsuloteURL(l_PPPWebItemInfo.PPPWebItemPreviewThumbFileRelativeServerPath, l_PPPWebItemsRootDir)
 
-        Dim HURLSrc As New ClsHourGlass()
+        Dim l_HourGlass As New ClsHourGlass()
 
         ' The extension is taken from the URL so that PreviewFile picks the matching loader. The
         ' fixed name is reused by every call.
@@ -66,7 +66,7 @@ Public Class SolmeBexThubmView
     Public Sub PreviewPPPWebItem_OLD1(l_PPPWebItemInfo As PPPWebTypesMisc.PPPWebItem, Optional BGcolor As Color = Nothing, Optional DrawTransBG As Boolean = True, Optional l_PPPWebItemsRootDir As String = "https://www.imageeditor.example/editor_v3/cgi-bin/WebRelateds/WebTypes/WebTypesData/")
         Dim l_PPPWebItemPreviewThumbFileURL As String = PPPWebTypesMisc.GetPPPWebItemAbsuloteURL(l_PPPWebItemInfo.PPPWebItemPreviewThumbFileRelativeServerPath, l_PPPWebItemsRootDir)
 
-        Dim HURLSrc As New ClsHourGlass()
+        Dim l_HourGlass As New ClsHourGlass()
 
         'download file to a temp pth from web
         Dim l_DownloadedFilePath As String = AppDataRoot & "\" & "tDownloadedImg." & GetFileExt(l_PPPWebItemPreviewThumbFileURL)
@@ -361,7 +361,7 @@ Public Class SolmeBexThubmView
     Public Function LoadObjectsFilePreview(ByVal l_LoadPath As String, Optional ByRef p_ImagePreviewBGColor As String = "Transparent") As Bitmap
         If IsFileExist(l_LoadPath) = False Then Return Nothing
 
-        Dim HURLSrc As New ClsHourGlass()
+        Dim l_HourGlass As New ClsHourGlass()
 
         Dim l_Bmp As Bitmap
         Dim l_FileData As String
@@ -396,12 +396,12 @@ Public Class SolmeBexThubmView
         Dim TempStr As String
         Dim InfoLocation1, InfoLocation2 As Integer
         Dim ThumbInfoStr As String
-        Dim StrFileDataLenth As Long
+        Dim ThumbHeight As Long
 
         Dim LoadRes As Boolean = True
 
         Dim FileDataBuffer() As Byte
-        Dim FileDataLen As Long
+        Dim ThumbWidth As Long
         Dim bytTmpSizeBuffer As Byte
 
         Dim FPOSversion As Double
@@ -505,16 +505,16 @@ Public Class SolmeBexThubmView
             ' Two big-endian 16-bit values give the preview's width and height. The older format
             ' uses them as the raw thumbnail's size.
             FileGet(1, bytTmpSizeBuffer, BufferStartLoc)
-            FileDataLen = bytTmpSizeBuffer * 256
+            ThumbWidth = bytTmpSizeBuffer * 256
 
             FileGet(1, bytTmpSizeBuffer, BufferStartLoc + 1)
-            FileDataLen = FileDataLen + bytTmpSizeBuffer
+            ThumbWidth = ThumbWidth + bytTmpSizeBuffer
 
             FileGet(1, bytTmpSizeBuffer, BufferStartLoc + 2)
-            StrFileDataLenth = bytTmpSizeBuffer * 256
+            ThumbHeight = bytTmpSizeBuffer * 256
 
             FileGet(1, bytTmpSizeBuffer, BufferStartLoc + 3)
-            StrFileDataLenth = StrFileDataLenth + bytTmpSizeBuffer
+            ThumbHeight = ThumbHeight + bytTmpSizeBuffer
 
             If FPOSversion >= 1.3 Then
                 ' From version 1.3 the preview is an image string whose length is in header bytes
@@ -536,8 +536,8 @@ Public Class SolmeBexThubmView
             Else
                 ' Raw pixels take 3 bytes each, so 160x120 needs 57600 bytes. Zero or oversized
                 ' lengths leave OutBmp Nothing.
-                Dim l_RawPicLen As Long = FileDataLen * StrFileDataLenth * 3
-                If FileDataLen <= 0 OrElse StrFileDataLenth <= 0 OrElse l_RawPicLen > l_AvailDataLen OrElse l_RawPicLen >= Integer.MaxValue Then
+                Dim l_RawPicLen As Long = ThumbWidth * ThumbHeight * 3
+                If ThumbWidth <= 0 OrElse ThumbHeight <= 0 OrElse l_RawPicLen > l_AvailDataLen OrElse l_RawPicLen >= Integer.MaxValue Then
                     FileClose(1)
                 Else
                     ReDim RawPicData(CInt(l_RawPicLen))
@@ -547,7 +547,7 @@ Public Class SolmeBexThubmView
                     Catch ex As Exception
                         FileClose(1)
                     End Try
-                    OutBmp = New Bitmap(CInt(FileDataLen), CInt(StrFileDataLenth), Imaging.PixelFormat.Format24bppRgb)
+                    OutBmp = New Bitmap(CInt(ThumbWidth), CInt(ThumbHeight), Imaging.PixelFormat.Format24bppRgb)
                     Dim gPicClear As Graphics = Graphics.FromImage(OutBmp)
                     gPicClear.FillRectangle(Brushes.White, 0, 0, OutBmp.Width, OutBmp.Height)
                     gPicClear.Dispose()

@@ -134,7 +134,7 @@ Public Class SolmeBexVectorPathSelect
         Dim CurPathLib As Long, Litm As ListViewItem, CurPath As Integer
         Dim EmptyShape As Cls2010ShapeVectorialObj
         Dim NewPathPrevImgMsk As Bitmap, x As Integer
-        Dim SaveImg As New ClsHourGlass
+        Dim l_HourGlass As New ClsHourGlass
         l_CurPathLibrary = LibInfo.ShapeLib_Id
         RemoveHandler LVPathID.SelectedIndexChanged, AddressOf LVPathID_SelectedIndexChanged
         PathsImageList.Images.Clear()
