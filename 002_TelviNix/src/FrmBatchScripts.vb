@@ -177,16 +177,16 @@ Public Class FrmBatchScripts
 	''' Files with no preview bitmap are left out without a message; the same file can be added more
 	''' than once.
 	''' </summary>
-	Private Sub AddImageFile(ByVal ScriptFilePath As String)
-		If FileIO.FileSystem.FileExists(ScriptFilePath) Then
+	Private Sub AddImageFile(ByVal ImageFilePath As String)
+		If FileIO.FileSystem.FileExists(ImageFilePath) Then
 			ImageFileKeyCouter = ImageFileKeyCouter + 1
 			Dim l_Keystr As String = "Key-" & ImageFileKeyCouter
 			Dim l_LVTHScript As New SolmeBexThubmView
-			l_LVTHScript.PreviewFile(ScriptFilePath, Nothing, True)
+			l_LVTHScript.PreviewFile(ImageFilePath, Nothing, True)
 			Dim l_BMP As Bitmap = l_LVTHScript.PrviewImageBmp
 			If l_BMP IsNot Nothing Then
 				ImgListImagesList.Images.Add(l_Keystr, l_BMP)
-				LVImageFilesList.Items.Add(FileIO.FileSystem.GetName(ScriptFilePath), l_Keystr).SubItems.Add(FileIO.FileSystem.GetParentPath(ScriptFilePath))
+				LVImageFilesList.Items.Add(FileIO.FileSystem.GetName(ImageFilePath), l_Keystr).SubItems.Add(FileIO.FileSystem.GetParentPath(ImageFilePath))
 			End If
 			l_BMP = Nothing
 		End If
@@ -228,7 +228,7 @@ Public Class FrmBatchScripts
 		If LVImageFilesList.Items.Count > 0 Then
 			' Set True when the user answers Yes, which hides the dialog after the output folder
 			' opens.
-			Dim l_ReturnToSetup As Boolean = False
+			Dim l_CloseWhenDone As Boolean = False
 			BtnOK.Visible = False
 			BtnCancel.Visible = False
 			BtnHelp.Enabled = False
@@ -371,7 +371,7 @@ Public Class FrmBatchScripts
 			If StopBatch Then
 				MsgBox("Batch execution has been stopped")
 			Else
-				If MsgBox("The batch execution ended, If you wish to finish and close the Batch & Script Operations screen click Yes, otherwise, to edit or re-execute the batch click No", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then l_ReturnToSetup = True
+				If MsgBox("The batch execution ended, If you wish to finish and close the Batch & Script Operations screen click Yes, otherwise, to edit or re-execute the batch click No", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then l_CloseWhenDone = True
 			End If
 			If TxtErrLog.Text <> "" Then
 				Dim l_ErrorLogView As New FrmScriptErrLog
@@ -380,7 +380,7 @@ Public Class FrmBatchScripts
 			End If
 			' The output folder is opened even after a stop.
 			If FileIO.FileSystem.DirectoryExists(l_NewFolderStr) Then System.Diagnostics.Process.Start(l_NewFolderStr)
-			If l_ReturnToSetup Then Me.Hide()
+			If l_CloseWhenDone Then Me.Hide()
 		Else
 			' Reached only when there are no images; the scripts message comes first when both
 			' lists are empty.

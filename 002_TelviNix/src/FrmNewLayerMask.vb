@@ -53,15 +53,15 @@ Public Class FrmNewLayerMask
 
         Me.CmbAlphaMaskRenderTiming.SelectedIndex = 0
 
-        ' If the image fails to load, l_Path stays Nothing and the selector starts empty.
-        Dim l_Path As Bitmap = Nothing
+        ' If the image fails to load, l_LastImage stays Nothing and the selector starts empty.
+        Dim l_LastImage As Bitmap = Nothing
         Try
-            l_Path = LoadImageFromFileToBimap(SolmeBexImageSelector1.LoadedImagePath)
+            l_LastImage = LoadImageFromFileToBimap(SolmeBexImageSelector1.LoadedImagePath)
         Catch ex As Exception
 
         End Try
 
-        Me.SolmeBexImageSelector1.InitControlForPPPCloud(l_Path, 400L, Glbl_ProductRootURL, "Masks Browser")
+        Me.SolmeBexImageSelector1.InitControlForPPPCloud(l_LastImage, 400L, Glbl_ProductRootURL, "Masks Browser")
 
         Me.CtlStylePicker1.InitControlAsMaskStylePicker()
         Me.CtlStylePicker1.DropDownDefGradientsDir = AppDataRoot & "\Creative Contents\Masks\Mask Styles\Gradient Masks"

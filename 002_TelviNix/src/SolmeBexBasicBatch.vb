@@ -280,14 +280,14 @@ Public Class SolmeBexBasicBatch
                         End If
                         l_Save = l_SaveDirectory & IO.Path.DirectorySeparatorChar & l_Repalce
                     End If
-                    Dim u_cn As Integer = 0
+                    Dim l_SaveSameFileIndex As Integer = 0
                     Dim sPath As String = l_Save
 ReSave:
                     ' Existing outputs are never overwritten. Numbers are prefixed to the original
                     ' name in sPath, so they don't stack: "x.jpg", then "1_x.jpg", then "2_x.jpg".
                     If FileIO.FileSystem.FileExists(l_Save) Then
-                        u_cn += 1
-                        l_Save = FileIO.FileSystem.GetParentPath(sPath) & IO.Path.DirectorySeparatorChar & u_cn & "_" & FileIO.FileSystem.GetName(sPath)
+                        l_SaveSameFileIndex += 1
+                        l_Save = FileIO.FileSystem.GetParentPath(sPath) & IO.Path.DirectorySeparatorChar & l_SaveSameFileIndex & "_" & FileIO.FileSystem.GetName(sPath)
                         GoTo ReSave
                     End If
 
