@@ -101,7 +101,7 @@ Public Class SolmeBexAngleSelect
 
         ' Screen Y grows downward, so the sine is subtracted below; angles run counterclockwise
         ' from the positive X axis, and 90 puts the picker straight above the centre.
-        Dim alpha As Single = 3.1415926535897931 * l_SelectedAngleDeg / 180
+        Dim alpha As Single = Math.PI * l_SelectedAngleDeg / 180
         l_PickerX = Me.Width / 2 + pickRx * Math.Cos(alpha)
         l_PickerY = Me.Height / 2 - pickRy * Math.Sin(alpha)
 
