@@ -1,11 +1,9 @@
 Option Explicit On
 Public Class ClsRotator
     Public Function GetHelpURL(AppName As String, HelpTopicID As String) As String
-        Dim Link As String
         ' Only the text after the first "=" and before any second "=" is kept, trimmed. A
         ' result without "=" raises an error that this method does not catch.
-        Link = Trim(Split(Mdl1.GetHepURL(AppName, HelpTopicID), "=")(1))
-        Return Link
+        Return Trim(Split(Mdl1.GetHepURL(AppName, HelpTopicID), "=")(1))
     End Function
 
     ''' <summary>

@@ -11,7 +11,6 @@ Public Class ClsPPPSettings
     Public RecentFilesClc As New Collection
 
     Public Function GetClassDataToString() As String
-        Dim RetValue As String
         Dim StrCL As String
 
         StrCL = CreatePPPInfoStrHeader("ClsPPPSettingsScriptData", 1.01, ClsInfoSplitter, ClsValueSplitter)
@@ -28,9 +27,7 @@ Public Class ClsPPPSettings
             Next
         End If
 
-        RetValue = StrCL
-
-        Return (RetValue)
+        Return StrCL
     End Function
 
 End Class

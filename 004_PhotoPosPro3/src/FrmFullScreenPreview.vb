@@ -30,7 +30,7 @@ Public Class FrmFullScreenPreview
     Private Function PreviewSelectedImage(ByVal l_ImageIdx As Integer)
         Dim pFrmImg As FrmImage, pDockWindow As Telerik.WinControls.UI.Docking.DockWindow
         Dim ofrmImg As Form
-        Dim ClsCrr As New TelviNix.ClsHourGlass
+        Dim l_HourGlass As New TelviNix.ClsHourGlass
 
         Try
             If TypeOf (pFrmImgArr(l_ViewedImageIdx)) Is FrmImage Then

@@ -3,9 +3,6 @@ Public Class FrmSelectSoftwareInterface
     Public Function SelectNoviceInterface() As Boolean
 
 
-        Dim Result As Boolean = False
-
-
         ' Stored as the text "True" or "False" and converted back to Boolean on assignment;
         ' Me.Name is the section, so renaming the form loses saved settings.
         ChkShowOnStartup.Checked = GetSetting(AppGlobalRegEntryKey, Me.Name, "ChkShowOnStartup", True)
@@ -24,9 +21,7 @@ Public Class FrmSelectSoftwareInterface
 
         Me.ShowDialog()
 
-        Result = (GetSetting(AppGlobalRegEntryKey, Me.Name, "SoftwareInterface", "pro") <> "pro")
-
-        Return Result
+        Return GetSetting(AppGlobalRegEntryKey, Me.Name, "SoftwareInterface", "pro") <> "pro"
     End Function
     
  
