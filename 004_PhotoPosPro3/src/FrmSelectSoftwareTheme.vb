@@ -71,7 +71,6 @@ Public Class FrmSelectSoftwareTheme
         If RDSilverTheme.Checked Then
             RDSilverTheme.Font = New Font(RDSilverTheme.Font.Name, 12, FontStyle.Bold)
         End If
-        Dim PPPEditorForm As Form = l_CallerForm
 
     End Sub
 
@@ -110,13 +109,13 @@ Public Class FrmSelectSoftwareTheme
     Private Sub SaveSelectedTheme()
 
         If RDClassicTheme.Checked Then
-            Call SaveSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", CStr(0))
+            Call SaveSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", CStr(ThemeStyle.Classic))
         End If
         If RDBlackTheme.Checked Then
-            Call SaveSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", CStr(1))
+            Call SaveSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", CStr(ThemeStyle.HighContrast))
         End If
         If RDSilverTheme.Checked Then
-            Call SaveSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", CStr(2))
+            Call SaveSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", CStr(ThemeStyle.Silver))
         End If
 
     End Sub

@@ -5,7 +5,7 @@ Public Class FrmWelcomeScreen
 
         Try
             ' A missing value defaults to 1 and is compared against ThemeStyle members.
-            EditorTheme = GetSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", 1)
+            EditorTheme = GetSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", ThemeStyle.HighContrast)
             Dim CurrSkin As String
             Select Case EditorTheme
                 Case ThemeStyle.Classic
@@ -50,7 +50,7 @@ Public Class FrmWelcomeScreen
     ''' </summary>
     Sub SelectSkin()
         Try
-            EditorTheme = GetSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", 1)
+            EditorTheme = GetSetting(AppGlobalRegEntryKey, "MdlMain", "EditorTheme", ThemeStyle.HighContrast)
             Dim CurrSkin As String
             Select Case EditorTheme
                 Case ThemeStyle.Classic
