@@ -98,7 +98,7 @@ Public Class FrmCreateTemplateBasedImage
         SolmeBexBrowser1.BrowserPPPWebItemsDir(PPPWebType.PPPTemplateFile, ProductRootURL.LinkURL, AppGlobalRegEntryKey & "_FrmCreateTemplateBasedImage")
         SolmeBexBrowser1.ActiveDir = l_ActiveDir
         SolmeBexBrowser1.SelectedIndex = 0
-        SetStage(1)
+        SetStage(TemplateBasedImageWizStage.SelectTemplate)
     End Sub
 
     ''' <summary>
@@ -311,7 +311,7 @@ Public Class FrmCreateTemplateBasedImage
     ''' KeyPreview lets the form see Enter and Escape before child controls. Escape on the first
     ''' stage cancels.
     ''' </summary>
-    Private Sub FrmMain_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmCreateTemplateBasedImage_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
         Select Case e.KeyCode
             Case Keys.Enter
                 SetStage(l_CurStage + 1)
