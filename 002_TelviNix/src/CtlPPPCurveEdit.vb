@@ -203,14 +203,14 @@ Public Class CtlPPPCurveEdit
         If l_HookedCurve IsNot Nothing Then
             ' The clicked item's Tag must hold a ClsPPPComboItem whose Value converts to a channel
             ' number.
-            l_HookedCurve.InputChannel = CInt(CType(CType(sender, Object).tag, ClsPPPComboItem).Value)
+            l_HookedCurve.InputChannel = CInt(CType(sender.tag, ClsPPPComboItem).Value)
             CtlPPPGraph1.LinkToPPPCustomCurve(l_HookedCurve, True)
         End If
     End Sub
 
     Private Sub TSBtnOuputMenuItem_Click(sender As Object, e As EventArgs)
         If l_HookedCurve IsNot Nothing Then
-            l_HookedCurve.OutputChannel = CInt(CType(CType(sender, Object).tag, ClsPPPComboItem).Value)
+            l_HookedCurve.OutputChannel = CInt(CType(sender.tag, ClsPPPComboItem).Value)
             CtlPPPGraph1.LinkToPPPCustomCurve(l_HookedCurve, True)
         End If
     End Sub

@@ -134,7 +134,7 @@ Partial Public Class CtlPPPPStarterInterface
         '   and run any of the proposed function bellow
         '--------------------------------------------------------------------------------------------------
 
-        RaiseEvent ButtonClicked(DirectCast(sender, Object).name)
+        RaiseEvent ButtonClicked(sender.name)
     End Sub
 
 #End Region

@@ -223,7 +223,7 @@ Partial Public Class DlgRasterActions1
         CtlFunctionsBrowser.Left = 10
         ' The browser sits inside the group box, 20 pixels down to clear the caption, with
         ' 10-pixel side margins (width - 20) and height - 35.
-        CtlFunctionsBrowser.Top = CInt(20)
+        CtlFunctionsBrowser.Top = 20
         CtlFunctionsBrowser.Width = GBoxProperties.Width - 20
         CtlFunctionsBrowser.Height = GBoxProperties.Height - 35
         CtlFunctionsBrowser.Anchor = CType(AnchorStyles.Left + AnchorStyles.Right +
@@ -293,7 +293,7 @@ Partial Public Class DlgRasterActions1
 
         CtlFunctionCurvesSetEditor = New CtlEditCurvesSet
         CtlFunctionCurvesSetEditor.Left = 10
-        CtlFunctionCurvesSetEditor.Top = CInt(20)
+        CtlFunctionCurvesSetEditor.Top = 20
         CtlFunctionCurvesSetEditor.Width = CurveSetGB.Width - 20
         CtlFunctionCurvesSetEditor.Height = CurveSetGB.Height - 30
         CtlFunctionCurvesSetEditor.Anchor = CType(AnchorStyles.Left + AnchorStyles.Right +
