@@ -572,8 +572,6 @@ Partial Public Class CtlPPPPStarterInterface
 
         Me.CurrentMainWorkingTool = CtlPPPImager.EditingToolType.ToolCloneBrush
 
-        Dim l_CurrentImage As CtlPPPImager = Me.CurImage
-
     End Sub
 
     Private Sub TSBtnAntiRedEyeBrush_Click(sender As Object, e As EventArgs) Handles TSBtnAntiRedEyeBrush.Click

@@ -161,9 +161,7 @@ Partial Public Class CtlPPPPStarterInterface
         '--------------------------------------------------------
         For Each CurWinCommandBarItem In CommandBarStripLeft.Items
             If TypeOf CurWinCommandBarItem Is CommandBarToggleButton Then
-                Dim XCommandBarToggleButton As CommandBarToggleButton = _
-                       DirectCast(CurWinCommandBarItem, CommandBarToggleButton)
-                XCommandBarToggleButton.ToggleState = ToggleState.Off
+                DirectCast(CurWinCommandBarItem, CommandBarToggleButton).ToggleState = ToggleState.Off
             End If
 
         Next
