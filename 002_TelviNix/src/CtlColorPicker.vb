@@ -193,10 +193,10 @@ Public Class CtlColorPicker
             If Me.ControlFirstShown = True Then
                 Dim bBitmap As New Bitmap(PicSelectedColor.Width, PicSelectedColor.Height, PixelFormat.Format32bppRgb)
 
-                Dim Byero As New Cls2010GdiPlusDraw
-                Byero.SetImageBitmap(bBitmap)
+                Dim l_GdiPlusDraw As New Cls2010GdiPlusDraw
+                l_GdiPlusDraw.SetImageBitmap(bBitmap)
 
-                Byero.DrawTransparentBG_Bmp(0, 0, bBitmap.Width, bBitmap.Height, 1, 10, 10, Nothing, Nothing, 0, 0)
+                l_GdiPlusDraw.DrawTransparentBG_Bmp(0, 0, bBitmap.Width, bBitmap.Height, 1, 10, 10, Nothing, Nothing, 0, 0)
                 ClsBmp(bBitmap, value)
 
                 Dim OldImage As Image = PicSelectedColor.Image

@@ -1327,9 +1327,9 @@ Partial Public Class DlgRasterActions1
                 Pic.BorderStyle = BorderStyle.FixedSingle
 
                 ' The sampler cursor is made from an image in ImageList2 through its icon handle.
-                Dim aaa As New Bitmap(ImageList2.Images("ColorSampler1.png"))
-                Pic.Cursor = New Cursor(aaa.GetHicon)
-                aaa.Dispose()
+                Dim l_SamplerBmp As New Bitmap(ImageList2.Images("ColorSampler1.png"))
+                Pic.Cursor = New Cursor(l_SamplerBmp.GetHicon)
+                l_SamplerBmp.Dispose()
 
 
 

@@ -508,7 +508,7 @@ Public Class VB6_ClsStyles
                 GdiPDraw.DrawRectangle(Tx1, Ty1, InW, InH, 1, , Color.FromArgb(255, PosStyleType_m_Alpha, PosStyleType_m_Alpha, PosStyleType_m_Alpha), False, True)
         End Select
 
-        Dim nou As System.Drawing.Bitmap
+        Dim OverlayBmp As System.Drawing.Bitmap
         Select Case PosStyleType_UseTexture
             Case PosStyleTexture_CustomTexture
                 If Not (PosStyle_Texture Is Nothing) Then
@@ -518,13 +518,13 @@ Public Class VB6_ClsStyles
                             ' rotation and offset saved before zeroing (Angx, Tx01, Ty01) are
                             ' applied again here. The texture is then inverted and multiplied into
                             ' the mask.
-                            nou = New System.Drawing.Bitmap(DesBitTmp.Width, DesBitTmp.Height, DesBitTmp.PixelFormat)
-                            GdiPDraw.SetImageBitmap(nou)
+                            OverlayBmp = New System.Drawing.Bitmap(DesBitTmp.Width, DesBitTmp.Height, DesBitTmp.PixelFormat)
+                            GdiPDraw.SetImageBitmap(OverlayBmp)
                             GdiPDraw.RotateFlipOnCustomAxis(x1, y1, x1 + W1, y1 + H1, Angx, FlipH, FlipV)
                             GdiPDraw.GraphicsTranslateTransform(Tx01, Ty01)
                             GdiPDraw.Draw_Bitmap_AsPattern(PosStyle_Texture.lImage, Tx1, Ty1, InW, InH, PosStyle_Texture.lRotateAngle, WrapMode.Tile)
-                            MdlBitmapFunctions.CommonBitmapFunctions(nou, MdlBitmapFunctions.CommonBitmapFunctionName.Negative, 0)
-                            MdlBitmapMemoryBltFunctions.BitBltMultValue(DesBitTmp, nou, 0, 0, DesBitTmp.Width, DesBitTmp.Height, 0, 0, 0)
+                            MdlBitmapFunctions.CommonBitmapFunctions(OverlayBmp, MdlBitmapFunctions.CommonBitmapFunctionName.Negative, 0)
+                            MdlBitmapMemoryBltFunctions.BitBltMultValue(DesBitTmp, OverlayBmp, 0, 0, DesBitTmp.Width, DesBitTmp.Height, 0, 0, 0)
                         End If
                     End If
                 End If
@@ -536,8 +536,8 @@ Public Class VB6_ClsStyles
         End Select
         If UseGridHatch = True Then
 
-            nou = New System.Drawing.Bitmap(DesBitTmp.Width, DesBitTmp.Height, DesBitTmp.PixelFormat)
-            GdiPDraw.SetImageBitmap(nou)
+            OverlayBmp = New System.Drawing.Bitmap(DesBitTmp.Width, DesBitTmp.Height, DesBitTmp.PixelFormat)
+            GdiPDraw.SetImageBitmap(OverlayBmp)
             GdiPDraw.RotateFlipOnCustomAxis(x1, y1, x1 + W1, y1 + H1, Angx, FlipH, FlipV)
             GdiPDraw.GraphicsTranslateTransform(Tx01, Ty01)
             ' GridHatchInvert = 1 passes explicit hatch colors; any other value uses the defaults
@@ -547,7 +547,7 @@ Public Class VB6_ClsStyles
             Else
                 GdiPDraw.DrawHatchStyleRectangle(Tx1, Ty1, InW, InH, GridHatchStyle, , , GridHatchAngle)
             End If
-            MdlBitmapMemoryBltFunctions.BitBltMultValue(DesBitTmp, nou, 0, 0, DesBitTmp.Width, DesBitTmp.Height, 0, 0, 0)
+            MdlBitmapMemoryBltFunctions.BitBltMultValue(DesBitTmp, OverlayBmp, 0, 0, DesBitTmp.Width, DesBitTmp.Height, 0, 0, 0)
         End If
 CopyBack:
 
@@ -571,8 +571,8 @@ CopyBack:
         End If
         DesBmp = Nothing
         GdiPDraw = Nothing
-        If nou IsNot Nothing Then nou.Dispose()
-        nou = Nothing
+        If OverlayBmp IsNot Nothing Then OverlayBmp.Dispose()
+        OverlayBmp = Nothing
     End Sub
 
     ''' <summary>
