@@ -77,7 +77,7 @@ Public Class CtlStageTitle
         pen.DashCap = Drawing2D.DashCap.Round
         Dim l_Circle_Width As Integer = Full_Sized_Circle_Width
         ' Overwritten in the loop for every stage.
-        Dim l_Circle_Height As Integer = CInt(CInt(Me.Height / 2))
+        Dim l_Circle_Height As Integer = CInt(Me.Height / 2)
 
         Using backBrush As New SolidBrush(Me.BackColor)
             g.FillRectangle(backBrush, 0, 0, Me.Width, Me.Height)

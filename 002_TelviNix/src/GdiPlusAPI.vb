@@ -8,13 +8,10 @@ Public Module GdiPlusAPI
     ''' Color.FromArgb throws on any channel outside 0–255.
     ''' </summary>
     Public Function GetRGB_VB2GDIP(ByVal lColor As Long, Optional ByVal alpha As Byte = 255) As Integer
-        Dim tmpColor As Color
-        tmpColor = New Color
         Dim tmpr As Long, tmpg As Long, tmpb As Long
         GetRGB(lColor, tmpr, tmpg, tmpb)
 
-        tmpColor = Color.FromArgb(alpha, tmpr, tmpg, tmpb)
-        GetRGB_VB2GDIP = tmpColor.ToArgb
+        GetRGB_VB2GDIP = Color.FromArgb(alpha, tmpr, tmpg, tmpb).ToArgb
 
     End Function
 
