@@ -9,15 +9,15 @@ Public Class DlgSelectStretchMode
 
     Public Function SelectImageStretchMode() As SetVobjBitmap_AspectRatioMode
         ' Matches RDBtn1, which the designer checks by default.
-        Dim i As SetVobjBitmap_AspectRatioMode = SetVobjBitmap_AspectRatioMode.AutoFit_MaxFill
+        Dim l_StretchMode As SetVobjBitmap_AspectRatioMode = SetVobjBitmap_AspectRatioMode.AutoFit_MaxFill
 
         Me.ShowDialog()
 
-        If RDBtn1.Checked Then i = SetVobjBitmap_AspectRatioMode.AutoFit_MaxFill
-        If RDBtn2.Checked Then i = SetVobjBitmap_AspectRatioMode.AutoFit
-        If RDBtn3.Checked Then i = SetVobjBitmap_AspectRatioMode.Stretch
+        If RDBtn1.Checked Then l_StretchMode = SetVobjBitmap_AspectRatioMode.AutoFit_MaxFill
+        If RDBtn2.Checked Then l_StretchMode = SetVobjBitmap_AspectRatioMode.AutoFit
+        If RDBtn3.Checked Then l_StretchMode = SetVobjBitmap_AspectRatioMode.Stretch
 
-        Return i
+        Return l_StretchMode
     End Function
 
     Private Sub BtnOK_Click(sender As Object, e As EventArgs) Handles BtnOK.Click
