@@ -127,10 +127,9 @@ Public Class Cls2010ShapeVectorialObj
     Public Function RenderShape_To_Bitmap(ByRef lPic As System.Drawing.Bitmap, Optional ByRef lMsk As System.Drawing.Bitmap = Nothing, Optional ByVal VB6_6ChannelMode As Boolean = True, Optional ByVal FastStyleTransformPreivewMode As Boolean = False) As Double
         Dim l_Alpha As Integer
         Dim l_Color As Integer
-        Dim loutX As Double, loutY As Double
+        Dim loutX As Double
         Dim lShapePathStrAbsoluteRenderedToBmp As String
         Dim lTempBmp As System.Drawing.Bitmap = Nothing
-        Dim LRectTmp As System.Drawing.Rectangle
         Dim LRectMask As System.Drawing.Rectangle
 
         Dim DrawEffectClippingPath As Boolean = False

@@ -16,7 +16,7 @@ Partial Public Class Cls2010VectorialObject
         Dim x1, y1 As Long, x2, y2 As Long
         Dim ZoomedW, ZoomedH As Long, ZoomedOutLineW As Long
         Dim NewWidth As Long, NewHeight As Long
-        Dim offsetX As Double, OffsetY As Double, zoomX As Single, zoomY As Single
+        Dim zoomX As Single, zoomY As Single
 
         ' Zoom is a percentage: Width 200 at Zoom 150 gives 300, and Zoom 100 leaves sizes
         ' unchanged.
@@ -82,7 +82,7 @@ Partial Public Class Cls2010VectorialObject
         Dim x1, y1 As Long, x2, y2 As Long
         Dim ZoomedW, ZoomedH As Long, ZoomedOutLineW As Long
         Dim NewWidth As Long, NewHeight As Long
-        Dim offsetX, OffsetY As Long, zoomX As Single, zoomY As Single
+        Dim zoomX As Single, zoomY As Single
 
         'Zoom only applies to X1,X2,Y1,Y2 and OutLineW
         If l_AbsZoom > 1 Then

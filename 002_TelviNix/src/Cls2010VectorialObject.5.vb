@@ -270,9 +270,7 @@ Partial Public Class Cls2010VectorialObject
 #Region "common features, reserved to vectorial objects"
     Public Sub SetObjPotision(ByVal pLeft As Int64, ByVal pTop As Int64)
         Dim LineLeft As Int64
-        Dim LineRight As Int64
         Dim LineTop As Int64
-        Dim LineBottom As Int64
 
         Dim LineXOffset As Double
         Dim LineYOffset As Double

@@ -564,7 +564,6 @@ L0:
     ''' </summary>
     Public Sub GetOuterBlockRectWH(InnerRectW As Double, InnerRectH As Double, AngleDeg As Double, ByRef OutterRectW As Double, ByRef OutterRectH As Double)
 
-        Dim t_outW As Double, t_outH As Double
         Dim AngleDeg1 As Double
         Dim SubAngle As Double
 
@@ -774,10 +773,8 @@ L0:
         If Abs(x2 - x1) < 1 Then x2 = (x1 + 1)
         If Abs(y2 - y1) < 1 Then y2 = (y1 + 1)
 
-        Dim dX As Long
         Dim w1 As Long
         Dim d1 As Long
-        Dim h1 As Long
 
         Dim SrcPoints() As POINTAPI
 
@@ -795,17 +792,6 @@ L0:
 
 
         Dim tmpl4, tmpl5 As String
-        Dim tmpl6 As Long
-
-        Dim StpPath1(), tmpPath1 As String
-        Dim tmpPathZ As String
-        Dim tmplz1, tmpLz2 As String
-        Dim DrawRectXYOffsetPX, DrawRectXYOffsetPY As Double
-        Dim ReversedDrwRectAreaXstartsAt, ReversedDrwRectAreaYstartsAt As Double
-        Dim DrawRectXOffset, DrawRectYOffset As Double
-        Dim ReversedXarray(), ReversedYarray() As Double
-
-        Dim ReversedHorizonalX, ReversedHorizonalY As Boolean
 
         Dim l_Cls2010GdiPlusDraw As Cls2010GdiPlusDraw
 
@@ -1824,7 +1810,7 @@ L0:
 
         ResizeRtfTextFonts = l_RtfTextIn
 
-        Dim tmpl1, tmpl2, tmpl4 As Integer
+        Dim tmpl1 As Integer
 
         Do
             tL1 = InStr(tL2, ResizeRtfTextFonts, "\fs")
