@@ -186,8 +186,7 @@ Public Class Cls2010BitmapVectorialObj
             ' Item Surfece while not selected. Antialias is only applied in edit mode.
             ' When image is not in Edit mode, there is not security border. Users see blurr
             ' image borders because of this... secure them to avoid this.
-            Dim L_Feather As Double = Me.l_SurfaceSecurityBorder + Me.EffectsSecurityBorder + Me.Feather
-            Return L_Feather
+            Return Me.l_SurfaceSecurityBorder + Me.EffectsSecurityBorder + Me.Feather
         End Get
     End Property
 

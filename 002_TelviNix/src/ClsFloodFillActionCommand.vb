@@ -64,7 +64,6 @@ Public Class ClsFloodFillActionCommand
     ''' here must match what SetClassDataFromString looks up.
     ''' </summary>
     Public Function GetClassDataToString() As String
-        Dim ReturnValue As String
         Dim ClsStrData As String = ""
         Dim ClsItemSplitter As String
         Dim ClsValueSplitter As String
@@ -96,9 +95,7 @@ Public Class ClsFloodFillActionCommand
         ' must change together.
         ClsStrData = ClsStrData & "WHit_Realy" & ClsValueSplitter & WHit_RealY & ClsItemSplitter
 
-        ReturnValue = ClsStrData
-
-        Return ReturnValue
+        Return ClsStrData
     End Function
 
     ''' <summary>

@@ -58,7 +58,6 @@ Public Class ClsSelectBitmapBasedAreaAction
     ''' outside the CommandResources entry.
     ''' </summary>
     Public Function GetClassDataToString() As String
-        Dim ReturnValue As String
         Dim ClsStrData As String = ""
         Dim ClsItemSplitter As String
         Dim ClsValueSplitter As String
@@ -88,9 +87,7 @@ Public Class ClsSelectBitmapBasedAreaAction
         ClsStrData = ClsStrData & "SelX" & ClsValueSplitter & SelX & ClsItemSplitter
         ClsStrData = ClsStrData & "SelY" & ClsValueSplitter & SelY & ClsItemSplitter
 
-        ReturnValue = ClsStrData
-
-        Return ReturnValue
+        Return ClsStrData
     End Function
 
     ''' <summary>
