@@ -296,7 +296,7 @@ Public Module MdlMain
         ' EncoderParameter object in the array.
         Dim myEncoderParameters As System.Drawing.Imaging.EncoderParameters = New System.Drawing.Imaging.EncoderParameters(1)
 
-        Dim myEncoderParameter As System.Drawing.Imaging.EncoderParameter = New System.Drawing.Imaging.EncoderParameter(myEncoder, CType(JpegQuality, Long))
+        Dim myEncoderParameter As System.Drawing.Imaging.EncoderParameter = New System.Drawing.Imaging.EncoderParameter(myEncoder, JpegQuality)
         myEncoderParameters.Param(0) = myEncoderParameter
 
         ' Saved through a stream: GDI+ does not map the backslash path under Mono, System.IO does.
