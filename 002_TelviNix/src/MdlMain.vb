@@ -1044,13 +1044,13 @@ L0:
 
     Public Sub RotateSinglePoint(xAxis As Double, yAxis As Double, xPointIn As Double, yPointIn As Double, AngDeg As Double, ByRef xPointOut As Long, ByRef yPointOut As Long, Optional CircleRadiusExpand As Long = 0, Optional InvertRotateOrder As Boolean = False)
 
-        Dim xxl4 As Double
-        Dim yyl5 As Double
-        RotateSinglePointDBL(xAxis, yAxis, xPointIn, yPointIn, AngDeg, xxl4, yyl5, CircleRadiusExpand, InvertRotateOrder)
+        Dim l_xPointOut As Double
+        Dim l_yPointOut As Double
+        RotateSinglePointDBL(xAxis, yAxis, xPointIn, yPointIn, AngDeg, l_xPointOut, l_yPointOut, CircleRadiusExpand, InvertRotateOrder)
 
         ' CLng rounds halves to the even number, so 2.5 gives 2.
-        xPointOut = CLng(xxl4)
-        yPointOut = CLng(yyl5)
+        xPointOut = CLng(l_xPointOut)
+        yPointOut = CLng(l_yPointOut)
     End Sub
 
     ''' <summary>
