@@ -390,7 +390,7 @@ Partial Public Class Cls2010VectorialObject
             ' overriding an earlier LinkVObjToStylePicker value. Set the type first when both
             ' change.
             Select Case l_ObjectType
-                Case 6, 7
+                Case SelectionObjectType.type_LayerBitmap, SelectionObjectType.type_VectorialBitmap
                     l_LinkVObjToStylePicker = False
                 Case Else
                     l_LinkVObjToStylePicker = True
