@@ -129,7 +129,7 @@ Public Function RenderLine_To_Bitmap(ByRef lPic As Bitmap, Optional _
     '*****************************************************
     
             
-        lMaxLineL = Math.Abs(CDbl(Me.LineLength))
+        lMaxLineL = Math.Abs(Me.LineLength)
         ' Anchor and Square caps extend past both ends, so the style area gets 2 line widths more
         ' length and double width. Round and Triangle caps get 1 line width more length. Example:
         ' length 100, LineW 10, anchor caps and Feather 0 give 100+10+20+6 = 136 by 20+2 = 22.

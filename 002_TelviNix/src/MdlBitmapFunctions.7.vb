@@ -614,14 +614,14 @@ Partial Public Module MdlBitmapFunctions
         If (lContrast <> 0) Then
             For IX = 0 To 255
                 If (lContrast >= 0) Then
-                    R0 = (LutR(IX) - 128) * ((CSng(lContrast) / Intensity2) + 1) + 128
-                    G0 = (LutG(IX) - 128) * ((CSng(lContrast) / Intensity2) + 1) + 128
-                    B0 = (LutB(IX) - 128) * ((CSng(lContrast) / Intensity2) + 1) + 128
+                    R0 = (LutR(IX) - 128) * ((lContrast / Intensity2) + 1) + 128
+                    G0 = (LutG(IX) - 128) * ((lContrast / Intensity2) + 1) + 128
+                    B0 = (LutB(IX) - 128) * ((lContrast / Intensity2) + 1) + 128
                 End If
                 If (lContrast < 0) Then
-                    R0 = (LutR(IX) - 128) / ((Math.Abs(CSng(lContrast)) / Intensity2) + 1) + 128
-                    G0 = (LutG(IX) - 128) / ((Math.Abs(CSng(lContrast)) / Intensity2) + 1) + 128
-                    B0 = (LutB(IX) - 128) / ((Math.Abs(CSng(lContrast)) / Intensity2) + 1) + 128
+                    R0 = (LutR(IX) - 128) / ((Math.Abs(lContrast) / Intensity2) + 1) + 128
+                    G0 = (LutG(IX) - 128) / ((Math.Abs(lContrast) / Intensity2) + 1) + 128
+                    B0 = (LutB(IX) - 128) / ((Math.Abs(lContrast) / Intensity2) + 1) + 128
                 End If
                 If ((R0 >= 0) And (R0 <= 255)) Then
                     LutR(IX) = R0

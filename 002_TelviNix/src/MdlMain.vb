@@ -1915,7 +1915,7 @@ L0:
 
         ' Example: Hue 30, Saturation 100, Luminance 100 gives max 255 and min 0. Green is 30 *
         ' 4.25 = 127.5, which rounds to 128 in a Long, so the result is 128 * 256 + 255 = 33023.
-        Return (CLng(pBlue) * 256 * 256) + (CLng(PGreen) * 256) + CLng(pRed)
+        Return (pBlue * 256 * 256) + (PGreen * 256) + pRed
 
     End Function
 
