@@ -342,10 +342,8 @@ Public Class Cls2010CurveVectorialObj
         'Only valid for positive values of creation:
         Dim w1 As Double
         Dim h1 As Double
-        Dim F1 As Double
         w1 = Math.Abs(l_Width) - 1
         h1 = Math.Abs(l_Height) - 1
-        F1 = Feather
 
         Dim ratioWH As Double
         ratioWH = Math.Abs(Me.Width / Me.Height)
@@ -491,9 +489,6 @@ Public Class Cls2010CurveVectorialObj
         Dim yr As Long
         Dim w1 As Double
         Dim h1 As Double
-
-        Dim F1 As Double
-        F1 = Feather
 
         Dim ratioWH As Double
         ratioWH = Math.Abs(Me.Width / Me.Height)

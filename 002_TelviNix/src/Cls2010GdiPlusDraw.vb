@@ -1259,7 +1259,6 @@ L0:
 
         Dim OmapArray(32) As System.Drawing.Imaging.ColorMap
         Dim ObjNewMatrix As System.Drawing.Imaging.ColorMatrix = New System.Drawing.Imaging.ColorMatrix()
-        Dim ObjOldMatrix As System.Drawing.Imaging.ColorMatrix = New System.Drawing.Imaging.ColorMatrix()
         Dim LightnessTransparents As Integer
         Dim sample_image_attributes As System.Drawing.Imaging.ImageAttributes = New System.Drawing.Imaging.ImageAttributes()
 

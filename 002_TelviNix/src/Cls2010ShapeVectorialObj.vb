@@ -206,8 +206,6 @@ Public Class Cls2010ShapeVectorialObj
                 lShapeOrigWNoEffects = Math.Abs(Me.l_Width) - 1
                 lShapeOrigHNoEffects = Math.Abs(Me.l_Height) - 1
             End If
-            Dim lFeatherBuff As Long
-            lFeatherBuff = Me.Feather
             Dim lShapeRWH As Double
 
             lShapeRWH = Math.Abs(Me.Width / Me.Height)

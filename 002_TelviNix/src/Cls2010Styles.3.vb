@@ -174,7 +174,6 @@ Partial Public Class Cls2010Styles
 
             Case PosStyleType.PosStyleType_Custom_Gradient ' CUSTOM GRADIENT
 
-                Dim lGradMaskColors As PosStyleGradColorsType
                 Dim GradMode As CGdiPDraw_GradMode
                 Dim GradStyleMode As PosStyleGradShapeMode
 
@@ -187,8 +186,6 @@ Partial Public Class Cls2010Styles
                 Else
                     PadOpacity = PosStyleType_m_Alpha ' VOBJ Alpha
                 End If
-
-                lGradMaskColors = PosStyleType_m_GradColors
 
                 GradStyleMode = PosStyleType_m_GradShape
 

@@ -39,9 +39,6 @@ Partial Public Class Cls2010VectorialObject
 
 
 
-        Dim lBmp As Bitmap
-        Dim lMBmp As Bitmap
-
         Dim BkSAngle As Double
 
         Dim pPic1 As New Cls2010GdiPlusDraw
@@ -106,9 +103,6 @@ Partial Public Class Cls2010VectorialObject
 
             Dim lPICBmp As New Bitmap(2, 2, Imaging.PixelFormat.Format24bppRgb)
             Dim lMskBmp As New Bitmap(2, 2, Imaging.PixelFormat.Format24bppRgb)
-
-            lBmp = lPic
-            lMBmp = lMsk
 
             If Not lPic Is Nothing Then lPic.Dispose()
             If Not lMsk Is Nothing Then lMsk.Dispose()

@@ -311,7 +311,6 @@ PicsProcessed:
         DataString = DataString & Itm_Splitter & "EOF" & ItemNameValueStringSplitter & "END OF FILE"
         Return DataString
 ErrHandler:
-        Dim F As Long = Err.Number
         Resume Next
     End Function
 

@@ -385,7 +385,6 @@ L0:
     End Sub
 
     Private Function RenderGeometricDynamics(ByRef l_BrushPic As System.Drawing.Bitmap, ByRef l_BrushMsk As System.Drawing.Bitmap)
-        Dim l_BFH As New ClassBitmapFunctions1
         ' Resets to 100 on every geometric pass, so BrushIntervals in auto mode reflects only the
         ' last dab rendered.
         Me.DynamicIntervalsFactor = 100

@@ -40,7 +40,6 @@ Partial Public Module MdlBitmapFunctions
 
                 ' Reseeds Rnd so tile sizes differ on every run.
                 Randomize()
-                Dim ocls As New BelviVex.ClassBitmapFunctions1
 
                 Dim l_Mosiacker As New Bitmap(mWi, mHe, l_Bmp.PixelFormat)
                 Dim gr_Mosiacker As Graphics = Graphics.FromImage(l_Mosiacker)

@@ -2685,7 +2685,6 @@ L0:
 
     Public Function IsValidFileNameOrPath(ByVal name As String) As Boolean
         ' Determines if the name is valid as a file or path name.
-        Dim Ret As Boolean = False
 
         If name Is Nothing Then
             ' Bad file name.
