@@ -436,49 +436,49 @@ Public Class ClsPPPImageHolder
         Dim xOrgM As Long = RealX + RealWidth - 1 + BorderFix
         Dim yOrgM As Long = RealY + RealHeight - 1 + BorderFix
         For i As Integer = 1 To ClcObjects.Count
-            Dim Ocvh As Cls2010VectorialObject = ClcObjects.Item(i)
-            If Not Ocvh.Visible Then Continue For
-            If RenderSelectedObjectsOnly AndAlso Not (Ocvh.Selected Or Ocvh.ObjectIsInFocusAndActive) Then Continue For
+            Dim l_VObj As Cls2010VectorialObject = ClcObjects.Item(i)
+            If Not l_VObj.Visible Then Continue For
+            If RenderSelectedObjectsOnly AndAlso Not (l_VObj.Selected Or l_VObj.ObjectIsInFocusAndActive) Then Continue For
             If RenderLayersIDXs <> "" AndAlso InStr(RenderLayersIDXs, "," & i & ",") = 0 Then Continue For
-            If Ocvh.bmScreenLeft > xOrgM Or Ocvh.bmScreenRight < xDestM Or Ocvh.bmScreenTop > yOrgM Or Ocvh.bmScreenBottom < yDestM Then Continue For
+            If l_VObj.bmScreenLeft > xOrgM Or l_VObj.bmScreenRight < xDestM Or l_VObj.bmScreenTop > yOrgM Or l_VObj.bmScreenBottom < yDestM Then Continue For
 
             Dim VMscBuffer As Bitmap = Nothing
             Dim VMskBuffer As Bitmap = Nothing
             Dim PopedPicBfr As Boolean = False
             Dim PopedMskBfr As Boolean = False
-            If Ocvh.BuffersAvailable Then
-                If Ocvh.PicBufferPushed Then
-                    Ocvh.Pop_PicBfr(VMscBuffer) : PopedPicBfr = True
+            If l_VObj.BuffersAvailable Then
+                If l_VObj.PicBufferPushed Then
+                    l_VObj.Pop_PicBfr(VMscBuffer) : PopedPicBfr = True
                 Else
-                    VMscBuffer = Ocvh.VObjBufferPic
+                    VMscBuffer = l_VObj.VObjBufferPic
                 End If
-                If Ocvh.MskBufferPushed Then
-                    Ocvh.Pop_MskBfr(VMskBuffer) : PopedMskBfr = True
+                If l_VObj.MskBufferPushed Then
+                    l_VObj.Pop_MskBfr(VMskBuffer) : PopedMskBfr = True
                 Else
-                    VMskBuffer = Ocvh.VObjBufferMsk
+                    VMskBuffer = l_VObj.VObjBufferMsk
                 End If
             End If
             If VMscBuffer Is Nothing Or VMskBuffer Is Nothing Then
                 If PopedPicBfr And VMscBuffer IsNot Nothing Then VMscBuffer.Dispose()
                 If PopedMskBfr And VMskBuffer IsNot Nothing Then VMskBuffer.Dispose()
                 VMscBuffer = Nothing : VMskBuffer = Nothing
-                Ocvh.RenderObjectTobitmap(VMscBuffer, VMskBuffer, VObj_RenderState.VObj_RenderNormal, True, Nothing, False, False, False)
+                l_VObj.RenderObjectTobitmap(VMscBuffer, VMskBuffer, VObj_RenderState.VObj_RenderNormal, True, Nothing, False, False, False)
                 PopedPicBfr = True : PopedMskBfr = True
             End If
 
             ' Map pixel (i, j) of OutBmp shows real pixel (RealX + i * n, RealY + j * n). A layer
             ' that starts inside the rectangle is drawn from the first map pixel at or right of
             ' its edge and read from the real pixel that map pixel shows.
-            Dim xSrcScr As Long = RealX - Ocvh.bmScreenLeft
-            Dim ySrcScr As Long = RealY - Ocvh.bmScreenTop
+            Dim xSrcScr As Long = RealX - l_VObj.bmScreenLeft
+            Dim ySrcScr As Long = RealY - l_VObj.bmScreenTop
             Dim RenderDesX As Long = 0
             Dim RenderDesY As Long = 0
             If xSrcScr < 0 Then RenderDesX = -Int(xSrcScr / l_Shrink) : xSrcScr = xSrcScr + RenderDesX * l_Shrink
             If ySrcScr < 0 Then RenderDesY = -Int(ySrcScr / l_Shrink) : ySrcScr = ySrcScr + RenderDesY * l_Shrink
 
             Dim l_Sprite As Bitmap = VMscBuffer
-            Dim l_BlendMode As Long = Ocvh.BlendModePOS24_API_VALUE
-            Dim l_Highlight As Integer = IIf(RenderTransparentBG, Ocvh.HighlightObject, 0)
+            Dim l_BlendMode As Long = l_VObj.BlendModePOS24_API_VALUE
+            Dim l_Highlight As Integer = IIf(RenderTransparentBG, l_VObj.HighlightObject, 0)
             Dim l_White As Bitmap = Nothing
             If ModeMaskRender Or CoverageBmp IsNot Nothing Then
                 l_White = New Bitmap(VMscBuffer.Width, VMscBuffer.Height, PixelFormat.Format24bppRgb)
@@ -490,7 +490,7 @@ Public Class ClsPPPImageHolder
                 l_Highlight = 0
             End If
             Dim l_Opacity As Long = 255
-            If Not RenderFullOpacity Then l_Opacity = LimitValue(Ocvh.FillOpacity * 255 / 100, 0, 255)
+            If Not RenderFullOpacity Then l_Opacity = LimitValue(l_VObj.FillOpacity * 255 / 100, 0, 255)
 
             If CoverageBmp IsNot Nothing AndAlso l_BlendMode = 0 Then l_BlendMode = 200
             h.PosAlphaMaskBlt24_WithZoom(OutBmp, IIf(CoverageBmp Is Nothing, OutBmp, CoverageBmp), l_Sprite, VMskBuffer, RenderDesX, RenderDesY, OutBmp.Width - RenderDesX, OutBmp.Height - RenderDesY, xSrcScr, ySrcScr, xSrcScr, ySrcScr, l_BlendMode, IIf(l_Shrink > 1, -l_Shrink, 1), False, l_Opacity, l_Highlight)
