@@ -6,7 +6,7 @@ Partial Public Class CtlPPPImager
         ' Composites every visible selected area that overlaps the requested rectangle into l_Bmp.
         ' A bitmap of WiSrc by HeSrc is created when none is passed. The method does nothing when
         ' the collection is Nothing or empty.
-        Dim Ocvh As Cls2010VectorialObject
+        Dim l_SelArea As Cls2010VectorialObject
         Dim VMscBuffer As Bitmap
         Dim VMskBuffer As Bitmap
         Dim PopedPicBfr As Boolean
@@ -57,16 +57,16 @@ Partial Public Class CtlPPPImager
         '
         M_PPPSelectedAreasClc_Count = PPPSelectedAreasClc.Count
         For i = 1 To M_PPPSelectedAreasClc_Count
-            Ocvh = PPPSelectedAreasClc(i)
+            l_SelArea = PPPSelectedAreasClc(i)
             ' The object is skipped unless it is visible and its screen bounds overlap the
             ' inclusive rectangle xDestM..xOrgM, yDestM..yOrgM.
-            If Ocvh.Visible And Ocvh.bmScreenLeft <= xOrgM And Ocvh.bmScreenRight >= xDestM And Ocvh.bmScreenTop <= yOrgM And Ocvh.bmScreenBottom >= yDestM Then
+            If l_SelArea.Visible And l_SelArea.bmScreenLeft <= xOrgM And l_SelArea.bmScreenRight >= xDestM And l_SelArea.bmScreenTop <= yOrgM And l_SelArea.bmScreenBottom >= yDestM Then
                 ' This is the view origin's offset inside the object. When the object starts right
                 ' of or below the view origin, the offset is negative. In that case drawing starts
                 ' that far into the destination and the source offset becomes 0. For example, a
                 ' view x of 100 with an object left of 130 gives RenderSrcX 30 and xSrcScr 0.
-                xSrcScr = xDestM - Ocvh.bmScreenLeft
-                ySrcScr = ySrc - Ocvh.bmScreenTop
+                xSrcScr = xDestM - l_SelArea.bmScreenLeft
+                ySrcScr = ySrc - l_SelArea.bmScreenTop
                 '
                 If xSrcScr >= 0 Then
                     RenderSrcX = 0
@@ -83,23 +83,23 @@ Partial Public Class CtlPPPImager
                 '
                 PopedPicBfr = False
                 PopedMskBfr = False
-                If Ocvh.BuffersAvailable Then
-                    If Ocvh.PicBufferPushed Then
-                        Ocvh.Pop_PicBfr(VMscBuffer) : PopedPicBfr = True
-                    ElseIf Ocvh.VObjBufferPic IsNot Nothing Then
-                        VMscBuffer = Ocvh.VObjBufferPic
+                If l_SelArea.BuffersAvailable Then
+                    If l_SelArea.PicBufferPushed Then
+                        l_SelArea.Pop_PicBfr(VMscBuffer) : PopedPicBfr = True
+                    ElseIf l_SelArea.VObjBufferPic IsNot Nothing Then
+                        VMscBuffer = l_SelArea.VObjBufferPic
                     End If
-                    If Ocvh.MskBufferPushed Then
-                        Ocvh.Pop_MskBfr(VMskBuffer) : PopedMskBfr = True
-                    ElseIf Ocvh.VObjBufferMsk IsNot Nothing Then
-                        VMskBuffer = Ocvh.VObjBufferMsk
+                    If l_SelArea.MskBufferPushed Then
+                        l_SelArea.Pop_MskBfr(VMskBuffer) : PopedMskBfr = True
+                    ElseIf l_SelArea.VObjBufferMsk IsNot Nothing Then
+                        VMskBuffer = l_SelArea.VObjBufferMsk
                     End If
                     If VMscBuffer Is Nothing Or VMskBuffer Is Nothing Then
                         GoTo OEL_LocalReplacements
                     End If
                 Else
 OEL_LocalReplacements:
-                    Ocvh.RenderObjectTobitmap(VMscBuffer, VMskBuffer, VObj_RenderState.Rst_LowResolution, True, Nothing, False, False, False)
+                    l_SelArea.RenderObjectTobitmap(VMscBuffer, VMskBuffer, VObj_RenderState.Rst_LowResolution, True, Nothing, False, False, False)
                     PopedPicBfr = True
                     PopedMskBfr = True
                 End If
@@ -135,12 +135,12 @@ OEL_LocalReplacements:
                     End If
                 End If
                 ' ///////////////////////////////////////////////////////////////////
-                ActiveBlendModeAPI_Value = Ocvh.BlendModePOS24_API_VALUE
+                ActiveBlendModeAPI_Value = l_SelArea.BlendModePOS24_API_VALUE
                 '
-                ActiveOpacityPercent = LimitValue(Ocvh.FillOpacity * 255 / 100, 0, 255)
+                ActiveOpacityPercent = LimitValue(l_SelArea.FillOpacity * 255 / 100, 0, 255)
 
                 ' //////////////////////////////////////////////////////////////
-                h.PosAlphaMaskBlt24_WithZoom(l_Bmp, l_Bmp, VMscBuffer, VMskBuffer, RenderSrcX, RenderSrcY, WiDest, HeDest, xSrcScr, ySrcScr, xSrcScr, ySrcScr, ActiveBlendModeAPI_Value, l_AbsZoom, False, ActiveOpacityPercent, Ocvh.HighlightObject)
+                h.PosAlphaMaskBlt24_WithZoom(l_Bmp, l_Bmp, VMscBuffer, VMskBuffer, RenderSrcX, RenderSrcY, WiDest, HeDest, xSrcScr, ySrcScr, xSrcScr, ySrcScr, ActiveBlendModeAPI_Value, l_AbsZoom, False, ActiveOpacityPercent, l_SelArea.HighlightObject)
             End If
             ' These lines run for every object, including skipped ones. The buffers are cleared to
             ' Nothing at the end of each pass, so a skipped object has nothing left over to
@@ -149,7 +149,7 @@ OEL_LocalReplacements:
             If PopedMskBfr Then If VMskBuffer IsNot Nothing Then VMskBuffer.Dispose()
             VMscBuffer = Nothing
             VMskBuffer = Nothing
-            Ocvh = Nothing
+            l_SelArea = Nothing
         Next i
     End Sub
 
@@ -238,7 +238,7 @@ OEL_LocalReplacements:
         Dim tmpBmp As Bitmap
         Dim gA As ClsGroupVObj
         Dim x As Long
-        Dim Ocvh As Cls2010VectorialObject
+        Dim l_SelArea As Cls2010VectorialObject
         '
         tmpVwport = New ClsViewAdapter
         ViewAdapter.ClonViewAdapterTo(tmpVwport)
@@ -256,18 +256,18 @@ OEL_LocalReplacements:
         gA.yCenter = gA.yCenter + ObjRealYDiff
         '
         For x = 1 To gA.GroupObjectsCount
-            Ocvh = gA.GetGroupedObjectByIdx(x)
+            l_SelArea = gA.GetGroupedObjectByIdx(x)
             '
-            MoveObjectCenterByXY(Ocvh, ObjRealXDiff, ObjRealYDiff, False)
+            MoveObjectCenterByXY(l_SelArea, ObjRealXDiff, ObjRealYDiff, False)
 
-            tmpVwport.RealX = Ocvh.xCenter
-            tmpVwport.RealY = Ocvh.yCenter
-            tmpVwport.RealWidth = Ocvh.Width
-            tmpVwport.RealHeight = Ocvh.Height
+            tmpVwport.RealX = l_SelArea.xCenter
+            tmpVwport.RealY = l_SelArea.yCenter
+            tmpVwport.RealWidth = l_SelArea.Width
+            tmpVwport.RealHeight = l_SelArea.Height
             tmpVwport.ViewX = tmpVwport.ViewX - ViewAdapter.ViewX
             tmpVwport.ViewY = tmpVwport.ViewY - ViewAdapter.ViewY
             '
-            Ocvh.RenderObjectPreivewSemiTransToHDC(tmpBmp, tmpVwport.ViewX, tmpVwport.ViewY, tmpVwport.Zoom, IIf(Ocvh.FillStyle.PosStyleType_m_SolidColor.B > 32, 128, 255), Drawing.Color.FromArgb(255, 0, 0, Ocvh.FillStyle.PosStyleType_m_SolidColor.B), Nothing, False)
+            l_SelArea.RenderObjectPreivewSemiTransToHDC(tmpBmp, tmpVwport.ViewX, tmpVwport.ViewY, tmpVwport.Zoom, IIf(l_SelArea.FillStyle.PosStyleType_m_SolidColor.B > 32, 128, 255), Drawing.Color.FromArgb(255, 0, 0, l_SelArea.FillStyle.PosStyleType_m_SolidColor.B), Nothing, False)
         Next x
         '
         Dim mGDI2 As New Cls2010GdiPlusDraw
@@ -358,7 +358,7 @@ OEL_LocalReplacements:
         Dim tmpBmp As Bitmap
         Dim gA As ClsGroupVObj
         Dim x As Long
-        Dim Ocvh As Cls2010VectorialObject
+        Dim l_SelArea As Cls2010VectorialObject
 
         Dim ActiveObjAngle_Old As Double
         Dim Obj_xCenter_Old As Double
@@ -388,35 +388,35 @@ OEL_LocalReplacements:
         Active_yCenter = gA.yCenter
         '
         For x = 1 To gA.GroupObjectsCount
-            Ocvh = gA.GetGroupedObjectByIdx(x)
+            l_SelArea = gA.GetGroupedObjectByIdx(x)
             ' //////////////////////////////////////////////
-            Obj_xCenter_Old = Ocvh.xCenter
-            Obj_YCenter_Old = Ocvh.yCenter
+            Obj_xCenter_Old = l_SelArea.xCenter
+            Obj_YCenter_Old = l_SelArea.yCenter
             '
-            Obj_AngleOld = Ocvh.Angle
+            Obj_AngleOld = l_SelArea.Angle
             RotateSinglePointDBL(Active_xCenter, Active_yCenter, Obj_xCenter_Old, Obj_YCenter_Old, ObjAngaleDiff, Obj_xCenter, Obj_YCenter, 0, False)
-            Ocvh.xCenter = Obj_xCenter
-            Ocvh.yCenter = Obj_YCenter
+            l_SelArea.xCenter = Obj_xCenter
+            l_SelArea.yCenter = Obj_YCenter
             ' //////////////////////////////////////////////
-            tmpVwport.RealX = Ocvh.xCenter
-            tmpVwport.RealY = Ocvh.yCenter
-            tmpVwport.RealWidth = Ocvh.Width
-            tmpVwport.RealHeight = Ocvh.Height
+            tmpVwport.RealX = l_SelArea.xCenter
+            tmpVwport.RealY = l_SelArea.yCenter
+            tmpVwport.RealWidth = l_SelArea.Width
+            tmpVwport.RealHeight = l_SelArea.Height
             tmpVwport.ViewX = tmpVwport.ViewX - ViewAdapter.ViewX
             tmpVwport.ViewY = tmpVwport.ViewY - ViewAdapter.ViewY
             '
-            Ocvh.Angle = Ocvh.Angle + ObjAngaleDiff
+            l_SelArea.Angle = l_SelArea.Angle + ObjAngaleDiff
             '
-            Ocvh.RenderObjectPreivewSemiTransToHDC(tmpBmp, tmpVwport.ViewX, tmpVwport.ViewY, tmpVwport.Zoom, IIf(Ocvh.FillStyle.PosStyleType_m_SolidColor.B > 32, 128, 255), Drawing.Color.FromArgb(255, 0, 0, Ocvh.FillStyle.PosStyleType_m_SolidColor.B), Nothing, False)
+            l_SelArea.RenderObjectPreivewSemiTransToHDC(tmpBmp, tmpVwport.ViewX, tmpVwport.ViewY, tmpVwport.Zoom, IIf(l_SelArea.FillStyle.PosStyleType_m_SolidColor.B > 32, 128, 255), Drawing.Color.FromArgb(255, 0, 0, l_SelArea.FillStyle.PosStyleType_m_SolidColor.B), Nothing, False)
             ' //////////////////////////////////////////////////////
             If gA.GroupObjectsCount = 1 Then
                 ActiveIntractedObject = InteractObjectType.SelectedArea
                 RefreshActiveObjectText(Nothing, "", False, Nothing, Nothing, Nothing)
             End If
             ' //////////////////////////////////////////////
-            Ocvh.Angle = Obj_AngleOld
-            Ocvh.xCenter = Obj_xCenter_Old
-            Ocvh.yCenter = Obj_YCenter_Old
+            l_SelArea.Angle = Obj_AngleOld
+            l_SelArea.xCenter = Obj_xCenter_Old
+            l_SelArea.yCenter = Obj_YCenter_Old
         Next x
         '
         Dim mGDI2 As New Cls2010GdiPlusDraw
@@ -572,7 +572,7 @@ OEL_LocalReplacements:
         Dim tmpVwport As ClsViewAdapter
         Dim tmpBmp As Bitmap
         Dim gA As ClsGroupVObj
-        Dim Ocvh As Cls2010VectorialObject
+        Dim l_SelArea As Cls2010VectorialObject
         Dim x As Long
         Dim ActiveObjWi_Old(), ActiveObjHe_Old() As Double
         Dim Obj_xCenter_Old() As Double
@@ -615,16 +615,16 @@ OEL_LocalReplacements:
         tmpHeDelta = ObjDelta_He / gA.Height
 
         For x = 1 To gA.GroupObjectsCount
-            Ocvh = gA.GetGroupedObjectByIdx(x)
+            l_SelArea = gA.GetGroupedObjectByIdx(x)
             ' //////////////////////////////////////////////
-            ActiveObjWi_Old(x) = Ocvh.Width
-            ActiveObjHe_Old(x) = Ocvh.Height
+            ActiveObjWi_Old(x) = l_SelArea.Width
+            ActiveObjHe_Old(x) = l_SelArea.Height
 
-            Obj_xCenter_Old(x) = Ocvh.xCenter
-            Obj_YCenter_Old(x) = Ocvh.yCenter
+            Obj_xCenter_Old(x) = l_SelArea.xCenter
+            Obj_YCenter_Old(x) = l_SelArea.yCenter
 
-            Dim tmp_V_SrcObj_NegativeWiOld As Boolean = IIf(Ocvh.Width < 0, True, False)
-            Dim tmp_V_SrcObj_NegativeHeOld As Boolean = IIf(Ocvh.Height < 0, True, False)
+            Dim tmp_V_SrcObj_NegativeWiOld As Boolean = IIf(l_SelArea.Width < 0, True, False)
+            Dim tmp_V_SrcObj_NegativeHeOld As Boolean = IIf(l_SelArea.Height < 0, True, False)
 
             If (tmp_V_SrcObj_NegativeWiOld And Not SrcObj_NegativeWi) Or (Not tmp_V_SrcObj_NegativeWiOld And SrcObj_NegativeWi) Then
                 tmp_V_SrcObj_NegativeWiOld = True
@@ -649,21 +649,21 @@ OEL_LocalReplacements:
                 tmp_V_SrcObj_NegativeHeOld = False
             End If
 
-            ChangeObjectByWiHe_ByDelta(Ocvh, ActiveObjWi_Old(x) * tmpWiDelta, ActiveObjHe_Old(x) * tmpHeDelta, TransformAction, KeepAspectRatio, False, True, tmp_V_SrcObj_NegativeWiOld, tmp_V_SrcObj_NegativeHeOld)
+            ChangeObjectByWiHe_ByDelta(l_SelArea, ActiveObjWi_Old(x) * tmpWiDelta, ActiveObjHe_Old(x) * tmpHeDelta, TransformAction, KeepAspectRatio, False, True, tmp_V_SrcObj_NegativeWiOld, tmp_V_SrcObj_NegativeHeOld)
 
             ' Rotate Obj Center About Group Center
-            ActiveXCenter_Old = Ocvh.xCenter
-            ActiveYCenter_Old = Ocvh.yCenter
+            ActiveXCenter_Old = l_SelArea.xCenter
+            ActiveYCenter_Old = l_SelArea.yCenter
             RotateSinglePointDBL(Active_xCenter, Active_yCenter, ActiveXCenter_Old, ActiveYCenter_Old, -gA.Angle, Obj_xCenter, Obj_YCenter, 0, False)
-            Obj_xCenter = (Obj_xCenter - Active_xCenter) * (Ocvh.Width / ActiveObjWi_Old(x)) + Active_xCenter
-            Obj_YCenter = (Obj_YCenter - Active_yCenter) * (Ocvh.Height / ActiveObjHe_Old(x)) + Active_yCenter
+            Obj_xCenter = (Obj_xCenter - Active_xCenter) * (l_SelArea.Width / ActiveObjWi_Old(x)) + Active_xCenter
+            Obj_YCenter = (Obj_YCenter - Active_yCenter) * (l_SelArea.Height / ActiveObjHe_Old(x)) + Active_yCenter
             ActiveXCenter_Old = Obj_xCenter
             ActiveYCenter_Old = Obj_YCenter
             RotateSinglePointDBL(Active_xCenter, Active_yCenter, ActiveXCenter_Old, ActiveYCenter_Old, gA.Angle, Obj_xCenter, Obj_YCenter, 0, False)
-            Ocvh.xCenter = Obj_xCenter
-            Ocvh.yCenter = Obj_YCenter
+            l_SelArea.xCenter = Obj_xCenter
+            l_SelArea.yCenter = Obj_YCenter
 
-            Ocvh = Nothing
+            l_SelArea = Nothing
         Next x
         '
         ActiveWi_Old = gA.Width
@@ -672,18 +672,18 @@ OEL_LocalReplacements:
         ActiveYCenter_Old = gA.yCenter
         ChangeGroupByWiHe_ByDelta(gA, ObjDelta_Wi, ObjDelta_He, TransformAction, KeepAspectRatio, SrcObj_NegativeWi, SrcObj_NegativeHe)
         For x = 1 To gA.GroupObjectsCount
-            Ocvh = gA.GetGroupedObjectByIdx(x)
+            l_SelArea = gA.GetGroupedObjectByIdx(x)
             ' //////////////////////////////////////////////
-            tmpVwport.RealX = Ocvh.xCenter
-            tmpVwport.RealY = Ocvh.yCenter
-            tmpVwport.RealWidth = Ocvh.Width
-            tmpVwport.RealHeight = Ocvh.Height
+            tmpVwport.RealX = l_SelArea.xCenter
+            tmpVwport.RealY = l_SelArea.yCenter
+            tmpVwport.RealWidth = l_SelArea.Width
+            tmpVwport.RealHeight = l_SelArea.Height
             tmpVwport.ViewX = tmpVwport.ViewX - ViewAdapter.ViewX
             tmpVwport.ViewY = tmpVwport.ViewY - ViewAdapter.ViewY
             '
-            Ocvh.RenderObjectPreivewSemiTransToHDC(tmpBmp, tmpVwport.ViewX, tmpVwport.ViewY, tmpVwport.Zoom, IIf(Ocvh.FillStyle.PosStyleType_m_SolidColor.B > 32, 128, 255), Drawing.Color.FromArgb(255, 0, 0, Ocvh.FillStyle.PosStyleType_m_SolidColor.B), Nothing, False)
+            l_SelArea.RenderObjectPreivewSemiTransToHDC(tmpBmp, tmpVwport.ViewX, tmpVwport.ViewY, tmpVwport.Zoom, IIf(l_SelArea.FillStyle.PosStyleType_m_SolidColor.B > 32, 128, 255), Drawing.Color.FromArgb(255, 0, 0, l_SelArea.FillStyle.PosStyleType_m_SolidColor.B), Nothing, False)
             ' //////////////////////////////////////////////
-            Ocvh = Nothing
+            l_SelArea = Nothing
         Next x
         ' //////////////////////////////////////////////////////
         ActiveIntractedObject = InteractObjectType.SelectedArea
@@ -694,13 +694,13 @@ OEL_LocalReplacements:
         gA.xCenter = ActiveXCenter_Old
         gA.yCenter = ActiveYCenter_Old
         For x = 1 To gA.GroupObjectsCount
-            Ocvh = gA.GetGroupedObjectByIdx(x)
+            l_SelArea = gA.GetGroupedObjectByIdx(x)
             ' //////////////////////////////////////////////
-            Ocvh.Width = ActiveObjWi_Old(x)
-            Ocvh.Height = ActiveObjHe_Old(x)
-            Ocvh.xCenter = Obj_xCenter_Old(x)
-            Ocvh.yCenter = Obj_YCenter_Old(x)
-            Ocvh = Nothing
+            l_SelArea.Width = ActiveObjWi_Old(x)
+            l_SelArea.Height = ActiveObjHe_Old(x)
+            l_SelArea.xCenter = Obj_xCenter_Old(x)
+            l_SelArea.yCenter = Obj_YCenter_Old(x)
+            l_SelArea = Nothing
         Next x
         ' ////////////////////////////////////////////////////////////////////////////
         Dim mGDI2 As New Cls2010GdiPlusDraw
