@@ -100,10 +100,10 @@ Partial Public Class CtlPPPImager
     Private Sub RemoveItemsFromHistory(ByVal RemoveFromIndex As Long, Optional ByVal RemoveToIndex As Long = -1, Optional ByVal AutoRemoveActionPairs As Boolean = True)
         On Error GoTo HistoryAddItemError
         Dim ii As Integer
-        Dim ftc As ClsHistoryItem
+        Dim l_HistItem As ClsHistoryItem
         Dim KyArr(1000) As Object
         Dim KyStP As Integer
-        Dim ftc2 As ClsHistoryItem
+        Dim l_RemovedItem As ClsHistoryItem
 
         If RemoveFromIndex < 1 Or RemoveFromIndex > HistoryClc.Count Then Exit Sub
 
@@ -127,18 +127,18 @@ Partial Public Class CtlPPPImager
         ' Keys are gathered before any removal because removing by index shifts every later item
         ' down, so a second pass by index would skip entries.
         For ii = RemoveFromIndex To RemoveToIndex Step KyStP
-            ftc = HistoryClc.Item(ii)
-            KyArr(ii) = ftc.Key
-            ftc = Nothing
+            l_HistItem = HistoryClc.Item(ii)
+            KyArr(ii) = l_HistItem.Key
+            l_HistItem = Nothing
         Next ii
 
         ' Each removed item is disposed after it leaves the collection, so nothing else should
         ' keep a reference to it.
         For ii = RemoveFromIndex To RemoveToIndex Step KyStP
-            ftc2 = HistoryClc.Item(KyArr(ii))
+            l_RemovedItem = HistoryClc.Item(KyArr(ii))
             HistoryClc.Remove(KyArr(ii))
-            ftc2.Dispose()
-            ftc2 = Nothing
+            l_RemovedItem.Dispose()
+            l_RemovedItem = Nothing
         Next ii
 
 
@@ -184,8 +184,8 @@ HistoryAddItemError:
         Dim RedoBtn As Boolean
         Dim UndoTxt As String
         Dim RedoTxt As String
-        Dim ftc As ClsHistoryItem
-        Dim ftc2 As ClsHistoryItem
+        Dim l_UndoItem As ClsHistoryItem
+        Dim l_RedoItem As ClsHistoryItem
         UndoBtn = False
         RedoBtn = False
         UndoTxt = "Can't Undo"
@@ -195,21 +195,21 @@ HistoryAddItemError:
         If MoneHistory > 0 And MoneHistory <= HistoryClc.Count Then
             If MoneHistory Mod 2 = 0 Then
                 If MoneHistory - 1 > 0 Then
-                    ftc = HistoryClc.Item(CLng((MoneHistory - 1)))
-                    UndoTxt = "Undo " & ftc.Description
+                    l_UndoItem = HistoryClc.Item(CLng((MoneHistory - 1)))
+                    UndoTxt = "Undo " & l_UndoItem.Description
                 End If
                 If MoneHistory + 1 <= HistoryClc.Count Then
-                    ftc2 = HistoryClc.Item(CLng((MoneHistory + 1)))
-                    RedoTxt = "Redo " & ftc2.Description
+                    l_RedoItem = HistoryClc.Item(CLng((MoneHistory + 1)))
+                    RedoTxt = "Redo " & l_RedoItem.Description
                 End If
             Else
                 If MoneHistory - 1 > 0 Then
-                    ftc = HistoryClc.Item(CLng((MoneHistory - 1)))
-                    UndoTxt = "Undo " & ftc.Description
+                    l_UndoItem = HistoryClc.Item(CLng((MoneHistory - 1)))
+                    UndoTxt = "Undo " & l_UndoItem.Description
                 End If
                 If MoneHistory + 1 <= HistoryClc.Count Then
-                    ftc2 = HistoryClc.Item(CLng((MoneHistory + 1)))
-                    RedoTxt = "Redo " & ftc2.Description
+                    l_RedoItem = HistoryClc.Item(CLng((MoneHistory + 1)))
+                    RedoTxt = "Redo " & l_RedoItem.Description
                 End If
             End If
 
@@ -227,8 +227,8 @@ HistoryAddItemError:
         Else
             RedoBtn = False
         End If
-        ftc = Nothing
-        ftc2 = Nothing
+        l_UndoItem = Nothing
+        l_RedoItem = Nothing
 
         RaiseEvent RefreshUndoRedoButtons(UndoBtn, RedoBtn, UndoTxt, RedoTxt)
 
@@ -257,10 +257,10 @@ TbrHistoryEnableError:
 
             If PPPSelectedObjectsClc.Count > 0 Then
                 For I As Integer = 1 To PPPSelectedObjectsClc.Count
-                    Dim ftc As Cls2010VectorialObject = PPPSelectedObjectsClc.Item(I)
+                    Dim l_SelObj As Cls2010VectorialObject = PPPSelectedObjectsClc.Item(I)
                     ' Entries are numbered 1 to Count so the restore loop can rebuild the names
                     ' from the saved count alone.
-                    TmpStr = TmpStr & "PPPSelectedObjectsClc.(" & I & ").VobjInnerCollection_KeyID" & HistoryInfoStringValueSplitter & ftc.VobjInnerCollection_KeyID & HistoryInfoStringItemSplitter
+                    TmpStr = TmpStr & "PPPSelectedObjectsClc.(" & I & ").VobjInnerCollection_KeyID" & HistoryInfoStringValueSplitter & l_SelObj.VobjInnerCollection_KeyID & HistoryInfoStringItemSplitter
                 Next
             End If
         Else
