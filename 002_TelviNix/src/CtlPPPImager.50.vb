@@ -217,9 +217,9 @@ Partial Public Class CtlPPPImager
         If qres.Count > 0 Then
             ' Group numbering starts at 1, matching the 1-based object keys above.
             idx = 0
-            For Each tmptmptmp In qres
+            For Each l_GroupClassID In qres
                 idx = idx + 1
-                ActiveSelectedGroup = PPPImgActiveFrame.GetGroupRef(tmptmptmp)
+                ActiveSelectedGroup = PPPImgActiveFrame.GetGroupRef(l_GroupClassID)
                 ' Groups are stored by key ID plus their own data string, not by the
                 ' RelatedGroupClassID used to find them.
                 NoRenderNeedPropertiesStr &= "Group.(" & idx & ").GroupInnerCollection_KeyID" & HistoryInfoStringValueSplitter & ActiveSelectedGroup.GroupInnerCollection_KeyID & HistoryInfoStringItemSplitter
