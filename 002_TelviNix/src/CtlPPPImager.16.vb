@@ -723,7 +723,6 @@ Partial Public Class CtlPPPImager
                     End If
                 Case Else
                     Dim Tmp_CurActiveVObjOrGroupView As New ClsViewAdapter
-                    Dim Tmp_ActiveObjCurrentWidth As Double, Tmp_ActiveObjCurrentHeight As Double
                     Dim Tmp_CurrentInteractiveObjectAngle As Double = 0
                     Dim Tmp_ActiveObjCurrentIsFlippedHor As Boolean = False, Tmp_ActiveObjCurrentIsFlippedVer As Boolean = False
                     Dim Tmp_VObjRefPnt As Cls2010VectorialObject = VirtualCropRealRect
@@ -1173,8 +1172,6 @@ Partial Public Class CtlPPPImager
                     ' A white fill is blended in through the brush mask using the Xor blend
                     ' mode.
                     Dim TmpBlendMode_VBuff As Long = GET_BlendModePOS24_API_VALUE(VObj_BlendMode.VObj_Blend_Xor)
-
-                    Dim Tmp_ActiveEditingTool As EditingToolType = ActiveEditingTool
 
                     ClsBmp(EraserShadeBuffer, Color.FromArgb(255, 255, 255, 255))
 

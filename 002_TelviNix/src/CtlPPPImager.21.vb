@@ -15,18 +15,10 @@ Partial Public Class CtlPPPImager
         Dim CntX As Double
         Dim CntY As Double
 
-        Dim BuffDelta_Wi As Long
-        Dim BuffDelta_He As Long
         Dim Delta_ObjHypothenuse As Long
 
         Dim l_DestinationSignWi As Long
         Dim l_DestinationSignHe As Long
-
-        Dim OrgGroupX As Double
-        Dim OrgGroupY As Double
-
-        Dim MultiplyerWi As Double
-        Dim MultiplyerHe As Double
 
         Dim l_ObjIDX As Integer
 
@@ -208,14 +200,9 @@ Partial Public Class CtlPPPImager
         Dim CntX As Double
         Dim CntY As Double
 
-        Dim BuffDelta_Wi As Long
-        Dim BuffDelta_He As Long
         Dim Delta_ObjHypothenuse As Long
         Dim l_DestinationSignWi As Long
         Dim l_DestinationSignHe As Long
-
-        Dim MultiplyerWi As Double
-        Dim MultiplyerHe As Double
 
         l_DestinationSignWi = 1
         l_DestinationSignHe = 1
@@ -320,12 +307,6 @@ Partial Public Class CtlPPPImager
     Public Sub ChangeObjectByWiHe_ByDelta(ByRef l_ActionCommand As ClsChangeObjectPropertiesActionCommand, Optional ByVal AddSelectActionToHistory As Boolean = True)
 
         Dim l_VObj As Cls2010VectorialObject
-
-        Dim ObjWi As Double
-        Dim ObjHe As Double
-
-        Dim ObjBef_Cx As Double
-        Dim ObjBef_Cy As Double
 
         Dim ObjDelta_Wi As Long
         Dim ObjDelta_He As Long
@@ -523,9 +504,6 @@ Partial Public Class CtlPPPImager
 
         Dim ObjBef_Cx As Double
         Dim ObjBef_Cy As Double
-
-        Dim Vobj_SrcObj_NegativeWi As Boolean
-        Dim Vobj_SrcObj_NegativeHe As Boolean
 
         Dim tmpObjI As Integer
         Dim ObjIDXs As String

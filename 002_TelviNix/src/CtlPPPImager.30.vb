@@ -437,7 +437,6 @@ case_TransformStyleViaInterfaceMode_Mode_AutoSelectStyle:
         l_ObjCounter = 0
 
         Dim lgroupObj As ClsGroupVObj
-        Dim GroupclcVObj As New Collection
 
         'Count how many groups selected
         Dim l_GroupSelectionArray() As Long = New Long(0) {}

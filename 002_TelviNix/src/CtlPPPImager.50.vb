@@ -22,7 +22,6 @@ Partial Public Class CtlPPPImager
     Private Function GetSelectedObjectsRenderNEEDPropertiesScript(Optional ByVal GetONLYActiveSelectedObject_Script As Boolean = False) As String
 
         Dim NoRenderNeedPropertiesStr As String = ""
-        Dim ItemCountr As Integer
 
 
 

@@ -42,7 +42,6 @@ Partial Public Class CtlPPPImager
 
         Dim VectorObj As Cls2010VectorialObject
         Dim VObjKeyID As String
-        Dim Clc As Collection
         Dim rct As Rectangle
         Dim RefCtlRECT As Boolean
         RefCtlRECT = False
@@ -224,7 +223,6 @@ Partial Public Class CtlPPPImager
 
         Dim VectorObj As Cls2010VectorialObject
         Dim VObjKeyID As String
-        Dim Clc As Collection
         Dim rct As Rectangle
         Dim RefCtlRECT As Boolean
         RefCtlRECT = False
@@ -376,7 +374,6 @@ Partial Public Class CtlPPPImager
 
         Dim VectorObj As Cls2010VectorialObject
         Dim VObjKeyID As String
-        Dim Clc As Collection
         Dim rct As Rectangle
         Dim RefCtlRECT As Boolean
         RefCtlRECT = False
