@@ -255,7 +255,7 @@ Partial Public Class CtlPPPImager
                 Dim PastedBitmap As Bitmap = Nothing
 
                 Dim HelperStoredDataType As CopyHelperDataType = Glbl_CopyHelpBuffer.HelperStoredDataType
-                Select Case CType(HelperStoredDataType, CopyHelperDataType)
+                Select Case HelperStoredDataType
                     Case CopyHelperDataType.ObjectDataString
                         ObjDataStr = Glbl_CopyHelpBuffer.GetObjectStringData(IncomingBmp)
                         If ObjDataStr <> "" Then
@@ -567,7 +567,7 @@ Partial Public Class CtlPPPImager
 
                 If (Glbl_CopyHelpBuffer Is Nothing) = False Then
                     Dim HelperStoredDataType As CopyHelperDataType = Glbl_CopyHelpBuffer.HelperStoredDataType
-                    Select Case CType(HelperStoredDataType, CopyHelperDataType)
+                    Select Case HelperStoredDataType
                         Case CopyHelperDataType.ObjectPropertiesString
                             Dim ObjDataStr As String = Glbl_CopyHelpBuffer.GetObjectStringData(IncomingBmp)
 
