@@ -278,8 +278,7 @@ Partial Public Class CtlPPPImager
             Dim l_NewRect_ScreenPos As System.Drawing.Rectangle
             l_NewRect_ScreenPos = l_Vobj.Get_bmScreenRect
 
-            Dim l_TotlaRect As System.Drawing.Rectangle = GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotlaRect), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)), False, 0)
         End If
     End Sub
 
@@ -357,8 +356,7 @@ Partial Public Class CtlPPPImager
             Dim l_NewRect_ScreenPos As System.Drawing.Rectangle
             l_NewRect_ScreenPos = l_Vobj.Get_bmScreenRect
 
-            Dim l_TotlaRect As System.Drawing.Rectangle = GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotlaRect), True, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)), True, 0)
         End If
     End Sub
     Public Sub MoveObjectCenterByXY(ObjRealXDiff As Double, ObjRealYDiff As Double, Optional AddSelectActionToHistory As Boolean = False, Optional RefreshView As Boolean = True)
@@ -449,8 +447,7 @@ Partial Public Class CtlPPPImager
             Dim l_NewRect_ScreenPos As System.Drawing.Rectangle
             l_NewRect_ScreenPos = l_Vobj.Get_bmScreenRect
 
-            Dim l_TotlaRect As System.Drawing.Rectangle = GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotlaRect), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)), False, 0)
         End If
         If AddSelectActionToHistory Then AddActionToHistory(HistoryAddActionType.Object_SelectedObjects_FULLDATA_RenderNEEDProperties_Changed_A, "Resize Objects", Nothing, False)
 
@@ -508,8 +505,7 @@ Partial Public Class CtlPPPImager
             Dim l_NewRect_ScreenPos As System.Drawing.Rectangle
             l_NewRect_ScreenPos = l_Vobj.Get_bmScreenRect
 
-            Dim l_TotlaRect As System.Drawing.Rectangle = GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotlaRect), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(l_OldRect_ScreenPos, l_NewRect_ScreenPos, AdditionalFrameBorderToRefresh)), False, 0)
 
         End If
     End Sub

@@ -128,8 +128,7 @@ Partial Public Class CtlPPPImager
         If RefreshView Then
             Dim NewObjectRect As Rectangle
             NewObjectRect = l_Vobj.Get_bmScreenRect
-            Dim TotRect As Rectangle = GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(TotRect), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)), False, 0)
 
         End If
     End Sub
@@ -219,8 +218,7 @@ Partial Public Class CtlPPPImager
         If RefreshView Then
             Dim NewObjectRect As Rectangle
             NewObjectRect = l_Vobj.Get_bmScreenRect
-            Dim TotRect As Rectangle = GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(TotRect), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)), False, 0)
 
         End If
     End Sub
@@ -296,8 +294,7 @@ Partial Public Class CtlPPPImager
         If RefreshView Then
             Dim NewObjectRect As Rectangle
             NewObjectRect = l_Vobj.Get_bmScreenRect
-            Dim TotRect As Rectangle = GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(TotRect), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)), False, 0)
 
         End If
     End Sub
@@ -379,8 +376,7 @@ Partial Public Class CtlPPPImager
         If RefreshView Then
             Dim NewObjectRect As Rectangle
             NewObjectRect = l_Vobj.Get_bmScreenRect
-            Dim TotRect As Rectangle = GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(TotRect), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)), False, 0)
         End If
     End Sub
 
@@ -613,8 +609,7 @@ SkipFlip:
 
             Dim NewObjectRect As Rectangle
             NewObjectRect = l_Vobj.Get_bmScreenRect
-            Dim TotRect As Rectangle = GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(TotRect), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(OldRect, NewObjectRect, AdditionalFrameBorderToRefresh)), False, 0)
 
         End If
 

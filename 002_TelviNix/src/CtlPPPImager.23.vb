@@ -180,8 +180,7 @@ Inherits System.Windows.Forms.UserControl
             'texture changement to refresh?
             If RefreshView = True Then
                 Dim l_Rect2 As Rectangle = l_Vobj.Get_bmScreenRect
-                Dim l_TotalRect As Rectangle = GetTotalRect(l_Rect1, l_Rect2, AdditionalFrameBorderToRefresh)
-                Call RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotalRect), False, 0)
+                Call RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(l_Rect1, l_Rect2, AdditionalFrameBorderToRefresh)), False, 0)
             End If
 
         End If
@@ -333,8 +332,7 @@ Inherits System.Windows.Forms.UserControl
             'texture changement to refresh?
             If RefreshView = True Then
                 Dim l_Rect2 As Rectangle = l_Vobj.Get_bmScreenRect
-                Dim l_TotalRect As Rectangle = GetTotalRect(l_Rect1, l_Rect2, AdditionalFrameBorderToRefresh)
-                Call RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotalRect), False, 0)
+                Call RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(l_Rect1, l_Rect2, AdditionalFrameBorderToRefresh)), False, 0)
 
             End If
         End If
@@ -688,8 +686,7 @@ Inherits System.Windows.Forms.UserControl
         Dim l_Rect2 As Rectangle = l_Vobj.Get_bmScreenRect
 
         If RefreshView = True Then
-            Dim l_TotalRect As Rectangle = GetTotalRect(l_Rect1, l_Rect2, AdditionalFrameBorderToRefresh)
-            Call RefresfPartOfViewRect_ViaRealCoards(l_TotalRect, False, 0)
+            Call RefresfPartOfViewRect_ViaRealCoards(GetTotalRect(l_Rect1, l_Rect2, AdditionalFrameBorderToRefresh), False, 0)
         End If
 
     End Sub

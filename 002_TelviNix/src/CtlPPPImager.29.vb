@@ -306,8 +306,7 @@ Partial Public Class CtlPPPImager
 
             If RefreshView = True Then
                 Dim NewVobjRect As System.Drawing.Rectangle = l_Vobj.Get_bmScreenRect
-                Dim l_TotalAreaToRefresh As System.Drawing.Rectangle = GetTotalRect(LastVobjRect, NewVobjRect, AdditionalFrameBorderToRefresh)
-                RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotalAreaToRefresh), False, 0)
+                RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(LastVobjRect, NewVobjRect, AdditionalFrameBorderToRefresh)), False, 0)
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -404,8 +403,7 @@ Partial Public Class CtlPPPImager
         'Note - Must Refresh workspace
         If RefreshView = True Then
             Dim NewVobjRect As System.Drawing.Rectangle = l_Vobj.Get_bmScreenRect
-            Dim l_TotalAreaToRefresh As System.Drawing.Rectangle = GetTotalRect(LastVobjRect, NewVobjRect, AdditionalFrameBorderToRefresh)
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_TotalAreaToRefresh), False, 0)
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(GetTotalRect(LastVobjRect, NewVobjRect, AdditionalFrameBorderToRefresh)), False, 0)
         End If
 
     End Sub

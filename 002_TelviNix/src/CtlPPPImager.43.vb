@@ -370,8 +370,7 @@ Partial Public Class CtlPPPImager
             AddObjectToActiveFrameCollection(l_VObj)
 
             SelectObjectsByIndex(PPPImgActiveFrame.GetObjectIndex(l_VObj))
-            Dim l_Rect As Rectangle = l_VObj.Get_bmScreenRect
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_Rect))
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_VObj.Get_bmScreenRect))
 
             ' History is recorded as a pair: first the Deleted_A snapshot, then the add command
             ' with the layer's index taken after it was selected.
@@ -447,8 +446,7 @@ Partial Public Class CtlPPPImager
             AddObjectToActiveFrameCollection(l_VObj)
 
             SelectObjectsByIndex(PPPImgActiveFrame.GetObjectIndex(l_VObj))
-            Dim l_Rect As Rectangle = l_VObj.Get_bmScreenRect
-            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_Rect))
+            RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_VObj.Get_bmScreenRect))
 
             ' Same history pair as the file overload: Deleted_A snapshot first, then the add
             ' command.

@@ -149,8 +149,7 @@ Partial Public Class CtlPPPImager
                         AddObjectToActiveFrameCollection(l_newObj, True, True, -1)
 
                         SelectObjectsByIndex(Me.PPPImgActiveFrame.GetObjectIndex(l_newObj), False, False, False, False, True)
-                        Dim ClientNewObjRect As Rectangle = l_newObj.Get_bmScreenRect
-                        RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(ClientNewObjRect), False, 0)
+                        RefresfPartOfViewRect_ViaRealCoards(LimitAnyRealRectToViewRect(l_newObj.Get_bmScreenRect), False, 0)
 
 
                         ' Kept so DragDrop can record the addition in history.
