@@ -242,7 +242,7 @@ Partial Public Class CtlPPPImager
 
         ' Both real coordinates must differ from the press point. A drag that keeps the same
         ' real X or the same real Y draws no rectangle.
-        If CurrentMouseAction = MouseActionType.Action_StandardSelection And OptionalMouseMoveOrTransformAction = 0 And (MouseDown_RealX <> MouseRealX And MouseDown_RealY <> MouseRealY) Then
+        If CurrentMouseAction = MouseActionType.Action_StandardSelection And OptionalMouseMoveOrTransformAction = ObjectResizeAndMoveModeEnum.NoResizeOrMoveAction And (MouseDown_RealX <> MouseRealX And MouseDown_RealY <> MouseRealY) Then
             If PicImgV.Image IsNot Nothing Then PicImgV.Image.Dispose()
             PicImgV.Image = Nothing
             PicImgV.Image = PicImgV_Image_Buffer.Clone
@@ -296,7 +296,7 @@ Partial Public Class CtlPPPImager
 
         ' Free selection samples on screen-pixel movement, not image-pixel movement. At high
         ' zoom, several consecutive points can share one image position.
-        If CurrentMouseAction = MouseActionType.Action_FreeAreaSelection And OptionalMouseMoveOrTransformAction = 0 And (Last_MouseMove_ViewX <> e.X Or Last_MouseMove_ViewY <> e.Y) Then
+        If CurrentMouseAction = MouseActionType.Action_FreeAreaSelection And OptionalMouseMoveOrTransformAction = ObjectResizeAndMoveModeEnum.NoResizeOrMoveAction And (Last_MouseMove_ViewX <> e.X Or Last_MouseMove_ViewY <> e.Y) Then
             If PicImgV.Image IsNot Nothing Then PicImgV.Image.Dispose()
             PicImgV.Image = Nothing
             PicImgV.Image = PicImgV_Image_Buffer.Clone
@@ -367,7 +367,7 @@ Partial Public Class CtlPPPImager
             Tmp_CurActiveVObjOrGroupView = Nothing
         End If
 
-        If InPolygonSelection And OptionalMouseMoveOrTransformAction = 0 Then
+        If InPolygonSelection And OptionalMouseMoveOrTransformAction = ObjectResizeAndMoveModeEnum.NoResizeOrMoveAction Then
             If Environment.Is64BitProcess Then
                 ' SetCapture keeps mouse messages coming to PicImgV while the pointer is
                 ' outside it, so the polygon's rubber band keeps following. The handle is
@@ -556,7 +556,7 @@ Partial Public Class CtlPPPImager
             End If
         End If
 
-        If ActiveEditingTool = EditingToolType.ToolBrushAreaSelection And OptionalMouseMoveOrTransformAction = 0 And CurrentMouseAction = MouseActionType.Action_BrushAreaSelection Then
+        If ActiveEditingTool = EditingToolType.ToolBrushAreaSelection And OptionalMouseMoveOrTransformAction = ObjectResizeAndMoveModeEnum.NoResizeOrMoveAction And CurrentMouseAction = MouseActionType.Action_BrushAreaSelection Then
             ' The brush selection only updates when the screen position changes.
             If (Last_MouseMove_ViewX <> Mouse_ViewX Or Last_MouseMove_ViewY <> Mouse_ViewY) Then
                 Dim BrushTintColor As Color = Color.FromArgb(255, 0, 255, 0)

@@ -382,7 +382,7 @@ Partial Public Class CtlPPPImager
 
     Public Sub FlipObject(ByVal FlipAction As FlipMode, Optional ByVal FlipExecMode As ExecuteActionMode = ExecuteActionMode.DefAutoExecute, Optional ByVal AddSelectActionToHistory As Boolean = True)
         ' A mode of 0 is replaced with the default mode from GetDefFunExecMode.
-        If FlipExecMode = 0 Then FlipExecMode = GetDefFunExecMode()
+        If FlipExecMode = ExecuteActionMode.DefAutoExecute Then FlipExecMode = GetDefFunExecMode()
         Dim l_Action As New ClsActionCommand
         ' The flip is stored as a GeneralActionTypes value. Later code casts it back to FlipMode
         ' and compares it with GeneralActionTypes.FilpH, FlipV and FlipHV, so both enums must keep

@@ -448,7 +448,7 @@ FinishHotPoint:
         ' becomes a move. This needs the topmost visible object at that point to be that same
         ' selected object, and it must not be locked.
         If l_ActiveEditingTool = EditingToolType.ToolMoveRotateResize Then
-            If OptionalMouseMoveOrTransformAction = 0 Then
+            If OptionalMouseMoveOrTransformAction = ObjectResizeAndMoveModeEnum.NoResizeOrMoveAction Then
 
                 Dim MouseClickNormalObjectDetectionVirtualMousePosition As ClsViewAdapter
                 ' The clone's view origin is shifted by the mouse view position, and its RealX and

@@ -880,7 +880,7 @@ Partial Public Class CtlPPPImager
         Dim BoundsRect As Rectangle
 
         ' Erasing never requires the point to be on a visible part of the mask.
-        If EraserMode <> 0 Then
+        If EraserMode <> ErasingMode.None Then
             PointMustBeOnMaskVisibleValue = False
         End If
 
