@@ -1355,7 +1355,7 @@ Partial Public Class CtlPPPImager
                 ' A blur of 7 is applied only when SelectionAntiAlias is 1.
                 If Tool_MagicEraser_Propetries.SelectionAntiAlias = 1 Then BlurGaussianFast(7, TmpBrushBMP_BufferMsk_TMP_3)
 
-                PaintBrushPreformPaintStroke(VObjSelectionBrushBuffer.hDC_PicBfr, TmpBrushBMP_BufferMsk_TMP_3, CLng(MouseRealX), CLng(MouseRealY), 0, True, 1)
+                PaintBrushPreformPaintStroke(VObjSelectionBrushBuffer.hDC_PicBfr, TmpBrushBMP_BufferMsk_TMP_3, MouseRealX, MouseRealY, 0, True, 1)
 
                 UpdateBrushesSaveToHistoryRect(VObjSelectionBrushBuffer.hDC_PicBfr.Width, VObjSelectionBrushBuffer.hDC_PicBfr.Height)
                 TmpBrushBMP_BufferPic_TMP_1.Dispose() : TmpBrushBMP_BufferPic_TMP_2.Dispose() : TmpBrushBMP_BufferMsk_TMP_3.Dispose()

@@ -805,7 +805,7 @@ Partial Public Class CtlPPPImager
         l_IeImage.IOParams.DpiX = DPI
         l_IeImage.IOParams.DpiY = DPI
         l_FileName = l_IeImage.ExecuteSaveDialog("", "", False, 0, ReBrandName & " Image|*.fpos", "Save As", "")
-        If CStr(l_FileName) = "" Then
+        If l_FileName = "" Then
         Else
             Me.IEV_SaveImageToFile(l_FileName, l_IeImage)
             ' The active path and the changed flag are updated only after a file name was chosen.

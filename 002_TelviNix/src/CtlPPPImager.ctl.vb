@@ -207,7 +207,7 @@ Partial Public Class CtlPPPImager
                 WandCustomImage_As_StyleCommand.StyleCustomImageWrapMode = WrapMode.Clamp
 
                 Dim WandCustomImage_As_VecObject As New Cls2010VectorialObject(False)
-                WandCustomImage_As_VecObject.CreateVecBitmap(SelectionVectorialStyle, WandCustomImage_As_StyleCommand, CDbl(W_SelectAreaBmp.Width), CDbl(W_SelectAreaBmp.Height), CInt(W_AntiAlias), CLng(W_FeatherLevel), W_SharpFeather)
+                WandCustomImage_As_VecObject.CreateVecBitmap(SelectionVectorialStyle, WandCustomImage_As_StyleCommand, CDbl(W_SelectAreaBmp.Width), CDbl(W_SelectAreaBmp.Height), W_AntiAlias, CLng(W_FeatherLevel), W_SharpFeather)
 
                 ' Layer origin, minus the object's security border, plus the crop offset. Example:
                 ' a layer at 100, a border of 5 and a crop X of 20 give 115.
@@ -315,7 +315,7 @@ SelectAreaOn_ImageFrame:
             WandCustomImage_As_StyleCommand_BmpFr.StyleCustomImageWrapMode = WrapMode.Clamp
 
             Dim WandCustomImage_As_VecObject_BmpFr As New Cls2010VectorialObject(False)
-            WandCustomImage_As_VecObject_BmpFr.CreateVecBitmap(SelectionVectorialStyle, WandCustomImage_As_StyleCommand_BmpFr, CDbl(WholeLevelSelectArea_Bmp.Width), CDbl(WholeLevelSelectArea_Bmp.Height), CInt(W_AntiAlias), CLng(W_FeatherLevel), W_SharpFeather)
+            WandCustomImage_As_VecObject_BmpFr.CreateVecBitmap(SelectionVectorialStyle, WandCustomImage_As_StyleCommand_BmpFr, CDbl(WholeLevelSelectArea_Bmp.Width), CDbl(WholeLevelSelectArea_Bmp.Height), W_AntiAlias, CLng(W_FeatherLevel), W_SharpFeather)
 
             ' The same placement rule as the layer path, with an origin of 0. Example: a border of
             ' 5 and a crop X of 20 give 15.
