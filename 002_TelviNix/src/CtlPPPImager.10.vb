@@ -325,11 +325,11 @@ Partial Public Class CtlPPPImager
         Dim g As Graphics
         g = Graphics.FromImage(PicImgV.Image)
         Dim p As Pen
-        Dim pdo As Pen
+        Dim l_DashPen As Pen
 
         p = New Pen(GridLinesColor1, 1)
-        pdo = New Pen(GridLinesColor2, 1)
-        pdo.DashStyle = Drawing2D.DashStyle.Dash
+        l_DashPen = New Pen(GridLinesColor2, 1)
+        l_DashPen.DashStyle = Drawing2D.DashStyle.Dash
         Dim l_VBrushX As Integer
         Dim l_VBrushY As Integer
 
@@ -353,15 +353,15 @@ Partial Public Class CtlPPPImager
             g.DrawLine(p, 0, Last_MouseMove_ViewY, PicImgV.Image.Width, Last_MouseMove_ViewY)
             g.DrawLine(p, Last_MouseMove_ViewX, 0, Last_MouseMove_ViewX, PicImgV.Image.Height)
 
-            pdo.Dispose()
-            pdo = New Pen(AxisLinesColor2, 1)
-            pdo.DashStyle = Drawing2D.DashStyle.Dash
-            g.DrawLine(pdo, 0, Last_MouseMove_ViewY, PicImgV.Image.Width, Last_MouseMove_ViewY)
-            g.DrawLine(pdo, Last_MouseMove_ViewX, 0, Last_MouseMove_ViewX, PicImgV.Image.Height)
+            l_DashPen.Dispose()
+            l_DashPen = New Pen(AxisLinesColor2, 1)
+            l_DashPen.DashStyle = Drawing2D.DashStyle.Dash
+            g.DrawLine(l_DashPen, 0, Last_MouseMove_ViewY, PicImgV.Image.Width, Last_MouseMove_ViewY)
+            g.DrawLine(l_DashPen, Last_MouseMove_ViewX, 0, Last_MouseMove_ViewX, PicImgV.Image.Height)
         End If
         g.Dispose()
         p.Dispose()
-        pdo.Dispose()
+        l_DashPen.Dispose()
         If l_RefreshGrid_RefreshPicImgV = True Then
             PicImgV.Visible = True
             PicImgV.Refresh()
