@@ -92,28 +92,34 @@ Public Class ObjectAndScriptJobTests
         End Using
     End Sub
 
+    ''' <summary>Runs a recorded negative script over one image into l_Dir\out and returns the one output file.</summary>
+    Private Shared Function RunNegativeBatch(ByVal l_Dir As String, ByVal l_Image As String, ByVal l_OutputFormatIndex As Integer) As String
+        Dim l_Script As String = RecordNegativeScript(l_Dir)
+        WhenShown(Of FrmBatchScripts)(Sub(f)
+                                          f.GetType().GetMethod("AddImageFile", Flags).Invoke(f, New Object() {l_Image})
+                                          Field(f, "SolmeBexOutputPath").Path = Path.Combine(l_Dir, "out")
+                                          If l_OutputFormatIndex >= 0 Then Field(f, "CmbOutputFormat").SelectedIndex = l_OutputFormatIndex
+                                          CloseMessageBoxes(New List(Of String), 1)
+                                          Try
+                                              Press(f, "BtnOK_Click")
+                                          Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is System.ComponentModel.Win32Exception
+                                              ' The output folder is shown last; here no file browser is installed.
+                                          End Try
+                                          Press(f, "BtnCancel_Click")
+                                      End Sub)
+        Using l_Batch As New FrmBatchScripts
+            l_Batch.LoadBatchAndScripts(l_Script)
+        End Using
+        Return Assert.Single(Directory.GetFiles(Assert.Single(Directory.GetDirectories(Path.Combine(l_Dir, "out"), "PPPScript_*"))))
+    End Function
+
     <Fact>
     Public Sub BatchScriptRunsTheScriptOnEachImageIntoANewFolder()
         Dim l_Dir As String = TempPath("")
         Directory.CreateDirectory(Path.Combine(l_Dir, "out"))
         Dim l_Image As String = BlocksFile()
         Try
-            Dim l_Script As String = RecordNegativeScript(l_Dir)
-            WhenShown(Of FrmBatchScripts)(Sub(f)
-                                              f.GetType().GetMethod("AddImageFile", Flags).Invoke(f, New Object() {l_Image})
-                                              Field(f, "SolmeBexOutputPath").Path = Path.Combine(l_Dir, "out")
-                                              CloseMessageBoxes(New List(Of String), 1)
-                                              Try
-                                                  Press(f, "BtnOK_Click")
-                                              Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is System.ComponentModel.Win32Exception
-                                                  ' The output folder is shown last; here no file browser is installed.
-                                              End Try
-                                              Press(f, "BtnCancel_Click")
-                                          End Sub)
-            Using l_Batch As New FrmBatchScripts
-                l_Batch.LoadBatchAndScripts(l_Script)
-            End Using
-            Dim l_Out As String = Assert.Single(Directory.GetFiles(Assert.Single(Directory.GetDirectories(Path.Combine(l_Dir, "out"), "PPPScript_*"))))
+            Dim l_Out As String = RunNegativeBatch(l_Dir, l_Image, -1)
             Using l_Bmp As New Bitmap(l_Out)
                 Assert.Equal(Color.Cyan.ToArgb(), l_Bmp.GetPixel(10, 10).ToArgb())
             End Using
@@ -130,23 +136,7 @@ Public Class ObjectAndScriptJobTests
         Dim l_Image As String = TempPath("")
         File.Move(BlocksFile(), l_Image)
         Try
-            Dim l_Script As String = RecordNegativeScript(l_Dir)
-            WhenShown(Of FrmBatchScripts)(Sub(f)
-                                              f.GetType().GetMethod("AddImageFile", Flags).Invoke(f, New Object() {l_Image})
-                                              Field(f, "SolmeBexOutputPath").Path = Path.Combine(l_Dir, "out")
-                                              Field(f, "CmbOutputFormat").SelectedIndex = 3
-                                              CloseMessageBoxes(New List(Of String), 1)
-                                              Try
-                                                  Press(f, "BtnOK_Click")
-                                              Catch ex As Reflection.TargetInvocationException When TypeOf ex.InnerException Is System.ComponentModel.Win32Exception
-                                                  ' The output folder is shown last; here no file browser is installed.
-                                              End Try
-                                              Press(f, "BtnCancel_Click")
-                                          End Sub)
-            Using l_Batch As New FrmBatchScripts
-                l_Batch.LoadBatchAndScripts(l_Script)
-            End Using
-            Dim l_Out As String = Assert.Single(Directory.GetFiles(Assert.Single(Directory.GetDirectories(Path.Combine(l_Dir, "out"), "PPPScript_*"))))
+            Dim l_Out As String = RunNegativeBatch(l_Dir, l_Image, 3)
             Assert.Equal(Path.GetFileName(l_Image) & ".png", Path.GetFileName(l_Out))
         Finally
             Directory.Delete(l_Dir, True)
