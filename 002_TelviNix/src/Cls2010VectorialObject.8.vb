@@ -96,8 +96,8 @@ Public Function LoadVObj_PrivewStringsOnly_FromFile(ByVal VObjFileName As String
                 l_LastSavePrevObjName = vTVarOname(1)
                 l_LastSavePrevObjDescription = vTVarOdescr(1)
             
-                l_LastSavePrevBGclr1 = vTVarBGclr1(1)
-                l_LastSavePrevBGclr2 = vTVarBGclr2(1)
+                l_LastSavePrevBGclr1 = Color.FromArgb(CInt(vTVarBGclr1(1)))
+                l_LastSavePrevBGclr2 = Color.FromArgb(CInt(vTVarBGclr2(1)))
         
                 GoTo TInt_LoadVObj_PrivewStringsOnly_FromFile
         End If
@@ -114,8 +114,8 @@ Public Function LoadVObj_PrivewStringsOnly_FromFile(ByVal VObjFileName As String
         If vTVar(0) = "ObjectName" Then l_LastSavePrevObjName = vTVar(1)
         If vTVar(0) = "ObjectDescription" Then l_LastSavePrevObjDescription = vTVar(1)
                 
-        If vTVar(0) = "PrevBGclr1" Then l_LastSavePrevBGclr1 = vTVar(1)
-        If vTVar(0) = "PrevBGclr2" Then l_LastSavePrevBGclr2 = vTVar(1)
+        If vTVar(0) = "PrevBGclr1" Then l_LastSavePrevBGclr1 = Color.FromArgb(CInt(vTVar(1)))
+        If vTVar(0) = "PrevBGclr2" Then l_LastSavePrevBGclr2 = Color.FromArgb(CInt(vTVar(1)))
     Next i
 
 TInt_LoadVObj_PrivewStringsOnly_FromFile:

@@ -92,8 +92,8 @@ Partial Public Class Cls2010VectorialObject_Old1
                 l_LastSavePrevMskString = ArrPreviewBitmapMaskBuffer(1)
                 l_LastSavePrevObjName = ArrObjectName(1)
                 l_LastSavePrevObjDescription = ArrObjectDescription(1)
-                l_LastSavePrevBGclr1 = ArrBGcolor1(1)
-                l_LastSavePrevBGclr2 = ArrBGcolor2(1)
+                l_LastSavePrevBGclr1 = Color.FromArgb(CInt(ArrBGcolor1(1)))
+                l_LastSavePrevBGclr2 = Color.FromArgb(CInt(ArrBGcolor2(1)))
 
                 PreviewInfoFound = True
 
@@ -115,8 +115,8 @@ Partial Public Class Cls2010VectorialObject_Old1
                 If ArrTmp2(0) = "ObjectName" Then l_LastSavePrevObjName = ArrTmp2(1)
                 If ArrTmp2(0) = "ObjectDescription" Then l_LastSavePrevObjDescription = ArrTmp2(1)
 
-                If ArrTmp2(0) = "PrevBGclr1" Then l_LastSavePrevBGclr1 = ArrTmp2(1)
-                If ArrTmp2(0) = "PrevBGclr2" Then l_LastSavePrevBGclr2 = ArrTmp2(1)
+                If ArrTmp2(0) = "PrevBGclr1" Then l_LastSavePrevBGclr1 = Color.FromArgb(CInt(ArrTmp2(1)))
+                If ArrTmp2(0) = "PrevBGclr2" Then l_LastSavePrevBGclr2 = Color.FromArgb(CInt(ArrTmp2(1)))
 
             Next I
 

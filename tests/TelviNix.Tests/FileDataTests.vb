@@ -64,4 +64,17 @@ Public Class FileDataTests
         Assert.Equal(New IO.FileInfo(l_Fresh).Length, New IO.FileInfo(l_Path).Length)
     End Sub
 
+    <Fact>
+    Public Sub LayerFilePreviewGivesItsBackgroundColours()
+        Dim l_VObj As New Cls2010VectorialObject(False)
+        l_VObj.CreateVShape(120, 60, 1, 100, 0, 100, 100, 1, ShapeDrawStyle.ShapeDrawStyle_Filled, MdlPaths.pathType.Geometric, "0", New Cls2010Styles(True), Nothing, 30)
+        l_VObj.PrevBGclr1 = Color.FromArgb(255, 10, 20, 30)
+        Dim l_Path As String = IO.Path.GetTempFileName() & ".PObj"
+        l_VObj.SaveVObjToFile(l_Path)
+
+        Dim l_Read As New Cls2010VectorialObject(False)
+        l_Read.LoadVObj_PrivewStringsOnly_FromFile(l_Path)
+        Assert.Equal(Color.FromArgb(255, 10, 20, 30).ToArgb, l_Read.LastSavePrevBGclr1.ToArgb)
+    End Sub
+
 End Class
