@@ -786,10 +786,9 @@ errext:
                     If IsFileExist(Me.ObjectMemory_Pic_BufferFileName) = True Then
 
 
-                        Dim FSr As New System.IO.FileStream(Me.ObjectMemory_Pic_BufferFileName, IO.FileMode.Open)
+                        Dim FSr As New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Me.ObjectMemory_Pic_BufferFileName))
 
                         pOutBmp = New Bitmap(FSr)
-                        FSr.Close()
 
                     End If
 
@@ -833,10 +832,9 @@ errext:
 
                     If IsFileExist(Me.ObjectMemory_Msk_BufferFileName) = True Then
 
-                        Dim FSr As New System.IO.FileStream(Me.ObjectMemory_Msk_BufferFileName, IO.FileMode.Open)
+                        Dim FSr As New System.IO.MemoryStream(System.IO.File.ReadAllBytes(Me.ObjectMemory_Msk_BufferFileName))
 
                         pOutBmp = New Bitmap(FSr)
-                        FSr.Close()
                         DeleteDiskMemory_MskBuffer()
 
                         Exit Sub
