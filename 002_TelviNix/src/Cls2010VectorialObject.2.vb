@@ -173,6 +173,8 @@ Partial Public Class Cls2010VectorialObject
 
 
             CaptionAttachedVObj.RenderObjectTobitmap(lCptPic, lCptMsk, VObj_RenderState.VObj_RenderNormal, True, Nothing, False, False, False)
+            If Not lCptPic Is Nothing Then lCptPic.Dispose()
+            If Not lCptMsk Is Nothing Then lCptMsk.Dispose()
 
         End If
 
