@@ -263,18 +263,22 @@ Public Class Cls2010ShapeVectorialObj
                     lBlender1.PosAlphaMaskBlt24(lDrawBmpL, lDrawBmpL, lTmpFastStyleBmpL, lMsk, 0, 0, lMsk.Width, lMsk.Height, 0, 0, 0, 0, 0, 0, 0)
                     ' lPic is replaced by a copy in its own pixel format, so a 32bpp result stays
                     ' 32bpp.
-                    lPic = CloneBitmapArea(lDrawBmpL, lRectTmpL, lPic.PixelFormat)
+                    Dim lPicFormat As Drawing.Imaging.PixelFormat = lPic.PixelFormat
+                    lPic.Dispose()
+                    lPic = CloneBitmapArea(lDrawBmpL, lRectTmpL, lPicFormat)
 
 
                     ' This builds the combined style mask. The fill-style mask goes inside the
                     ' shape and the outline-style mask goes on the outline. The outline style
                     ' picture is reused as the stencil bitmap.
                     Call BCls(lMsk)
+                    lDrawBmpL.Dispose()
                     lDrawBmpL = lMskLowVal.Clone
                     DrawCustomPolygonByPathGDIPlus(lTmpFastStyleBmpL, ShapePath, x1Out, y1Out, x2Out, y2Out, True, System.Drawing.Color.FromArgb(255, 255, 255, 255), False, 5, Nothing, False, CBool(lAntiAlias), 0, True, System.Drawing.Drawing2D.PenAlignment.Inset, HQGdiPShapePathStr, System.Drawing.Drawing2D.DashStyle.Solid, -1, -1, Nothing, 0, CSng(Angle), DrawEffectClippingPath, System.Drawing.Drawing2D.DashCap.Flat, False, System.Drawing.Drawing2D.LineJoin.Miter)
                     lBlender1.PosAlphaMaskBlt24(lMsk, lMsk, lDrawBmpL, lTmpFastStyleBmpL, 0, 0, lMsk.Width, lMsk.Height, 0, 0, 0, 0, 0, 0, 0)
                     Call DrawCustomPolygonByPathGDIPlus(lTmpFastStyleBmpL, ShapePath, x1Out, y1Out, x2Out, y2Out, True, System.Drawing.Color.FromArgb(255, 0, 0, 0), True, OutlineW, Drawing.Color.FromArgb(255, 255, 255, 255), False, CBool(lAntiAlias), 0, True, System.Drawing.Drawing2D.PenAlignment.Outset, HQGdiPShapePathStr, OutlineDashStyle, -1, -1, Nothing, 0, CSng(Angle), DrawEffectClippingPath, OutlineDashCap, False, Me.OutLinesJoinCornersMode)
                     lBlender1.PosAlphaMaskBlt24(lMsk, lMsk, lMskFill, lTmpFastStyleBmpL, 0, 0, lMsk.Width, lMsk.Height, 0, 0, 0, 0, 0, 0, 0)
+                    lMskFill.Dispose()
                     If lDrawBmpL IsNot Nothing Then lDrawBmpL.Dispose()
                     lDrawBmpL = Nothing
                     If lTmpFastStyleBmpL IsNot Nothing Then lTmpFastStyleBmpL.Dispose()
@@ -282,6 +286,7 @@ Public Class Cls2010ShapeVectorialObj
 
                     ' The combined style mask must be copied out before lMsk is cleared and
                     ' redrawn as the plain shape coverage.
+                    lMskLowVal.Dispose()
                     lMskLowVal = lMsk.Clone()
 
                     Call BCls(lMsk)
@@ -319,7 +324,9 @@ Public Class Cls2010ShapeVectorialObj
             LRectMask.Width = lMsk.Width
             LRectMask.Height = lMsk.Height
             ' This cloning makes the returned mask 24bpp.
-            lMsk = CloneBitmapArea(lMsk, LRectMask, Drawing.Imaging.PixelFormat.Format24bppRgb)
+            Dim lMskSrc As System.Drawing.Bitmap = lMsk
+            lMsk = CloneBitmapArea(lMskSrc, LRectMask, Drawing.Imaging.PixelFormat.Format24bppRgb)
+            lMskSrc.Dispose()
         Else
             ' Without 6-channel mode the mask goes into lPic's alpha channel. Outline-only shapes
             ' merge through BitBltLowValue and the others through the blue-channel routine.
@@ -331,6 +338,7 @@ Public Class Cls2010ShapeVectorialObj
             End Select
             SetSrcBitmap_As_DesBitmap_AlphaChannel_AnyBitmapSlow(lPic, lMsk, 0, 0, lMsk.Width, lMsk.Height, 0, 0, 0)
             ' In this mode the caller gets Nothing back in lMsk.
+            lMsk.Dispose()
             lMsk = Nothing
         End If
 
