@@ -395,7 +395,7 @@ namespace RenviTra.IEvolution
 			}
 			set
 			{
-				TImageEnMultiContainer.TImageEnMultiSetThumbHeight(hmulti, (int)value);
+				TImageEnMultiContainer.TImageEnMultiSetDisplayMode(hmulti, (int)value);
 			}
 		}
 		
