@@ -1032,11 +1032,11 @@ namespace RenviTra.IEvolution
         [DllImport("iecore.dll", EntryPoint = "TImageEnVectCopySelectedObjectsTo")]
         public static extern void TImageEnVectCopySelectedObjectsTo(UInt64 hview, UInt64 Dest);
         /// <summary>
-        /// Distance is a double passed by value, so no change made on the native side returns to
-        /// the caller.
+        /// Distance is a double passed by reference; the native side writes the distance to the
+        /// object found into it.
         /// </summary>
         [DllImport("iecore.dll", EntryPoint = "TImageEnVectFindObjectAt")]
-        public static extern Int32 TImageEnVectFindObjectAt(UInt64 hview, Int32 x, Int32 y, [In, Out, MarshalAs(UnmanagedType.R8)]  Double Distance);
+        public static extern Int32 TImageEnVectFindObjectAt(UInt64 hview, Int32 x, Int32 y, [In, Out, MarshalAs(UnmanagedType.R8)] ref Double Distance);
         [DllImport("iecore.dll", EntryPoint = "TImageEnVectCreatePolygonFromEdge")]
         public static extern Int32 TImageEnVectCreatePolygonFromEdge(UInt64 hview, Int32 x, Int32 y, bool maxfilter, Int32 tolerance);
         [DllImport("iecore.dll", EntryPoint = "TImageEnVectCreateImageFromSelectedArea")]
