@@ -233,7 +233,7 @@ Partial Public Class Cls2010Styles
                 PosStyle_Texture.ScaleY = 100
             End If
 
-            PosStyle_Texture.lRotateAngle = CLng(tmpTextureInfo(7))
+            PosStyle_Texture.lRotateAngle = CLng(tmpTextureInfo(UBound(tmpTextureInfo)))
 
             ' V1.00 has no section 7 to decide how images are stored, so the texture image is
             ' loaded from its file path here.
