@@ -264,7 +264,7 @@ Partial Public Class Cls2010Styles
                 PosStyle_Pattern.ScaleY = 100
             End If
 
-            PosStyle_Pattern.lRotateAngle = CLng(tmpPatternInfo(7))
+            PosStyle_Pattern.lRotateAngle = CLng(tmpPatternInfo(UBound(tmpPatternInfo)))
 
             If VersionData(1) = "V1.00" Then
                 PosStyle_Pattern.LoadClsImageFile()
