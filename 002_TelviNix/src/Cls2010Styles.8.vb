@@ -562,7 +562,7 @@ LoadNoPrev:
         End Set
     End Property
 
-    Public ReadOnly Property StyleCustomImageMaskPath As Integer
+    Public ReadOnly Property StyleCustomImageMaskPath As String
         Get
 
             StyleCustomImageMaskPath = "~Mask" & StyleCustomImagePath

@@ -54,6 +54,13 @@ Public Class DataStringTests
     End Sub
 
     <Fact>
+    Public Sub CustomImageMaskPathIsTheImagePathWithItsMaskPrefix()
+        Dim l_Style As New Cls2010Styles(True)
+        l_Style.StyleCustomImagePath = "Image.png"
+        Assert.Equal("~MaskImage.png", l_Style.StyleCustomImageMaskPath)
+    End Sub
+
+    <Fact>
     Public Sub EffectsReadBackWithTheirStylesAndRenderOrder()
         Dim l_Effects As New Cls2010VObjEffects
         l_Effects.Shadow_Enabled = True
