@@ -1386,7 +1386,7 @@ hError:
         End Set
     End Property
 
-    Public ReadOnly Property StyleCustomImageMaskPath() As Integer
+    Public ReadOnly Property StyleCustomImageMaskPath() As String
         Get
             StyleCustomImageMaskPath = "~Mask" & StyleCustomImagePath
         End Get
