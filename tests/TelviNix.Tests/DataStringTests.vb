@@ -34,23 +34,16 @@ Public Class DataStringTests
     End Sub
 
     <Fact>
-    Public Sub TextureRotateAngleReadsBackFromTheOlderDataString()
+    Public Sub TextureAndPatternRotateAnglesReadBackFromTheOlderDataString()
         Dim l_Style As New Cls2010Styles(True)
         l_Style.PosStyle_Texture.ScaleX = 150
         l_Style.PosStyle_Texture.lRotateAngle = 30
+        l_Style.PosStyle_Pattern.ScaleX = 150
+        l_Style.PosStyle_Pattern.lRotateAngle = 45
         Dim l_Read As New Cls2010Styles(True)
         Assert.True(l_Read.SetClassDataFromString_OLDVB6(l_Style.GetClassDataToString_OLDVB6(False, False)))
         Assert.Equal(30L, l_Read.PosStyle_Texture.lRotateAngle)
-    End Sub
-
-    <Fact>
-    Public Sub PatternRotateAngleReadsBackFromTheOlderDataString()
-        Dim l_Style As New Cls2010Styles(True)
-        l_Style.PosStyle_Pattern.ScaleX = 150
-        l_Style.PosStyle_Pattern.lRotateAngle = 30
-        Dim l_Read As New Cls2010Styles(True)
-        Assert.True(l_Read.SetClassDataFromString_OLDVB6(l_Style.GetClassDataToString_OLDVB6(False, False)))
-        Assert.Equal(30L, l_Read.PosStyle_Pattern.lRotateAngle)
+        Assert.Equal(45L, l_Read.PosStyle_Pattern.lRotateAngle)
     End Sub
 
     <Fact>
