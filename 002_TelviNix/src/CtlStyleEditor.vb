@@ -395,8 +395,13 @@ Public Class CtlStyleEditor
                     CtlZoomX.Visible = True
                     CtlZoomY.Visible = True
 
-                    If CtlPPPImager1.ActiveVObjRef.FillStyle.PosStyleType_m_GradShape = PosStyleGradShapeMode.PosStyleGradShapeMode_GradMode_Radial Then PanelCommon4.Visible = True
-
+                    PanelCommon4.Visible = (CtlPPPImager1.ActiveVObjRef.FillStyle.PosStyleType_m_GradShape = PosStyleGradShapeMode.PosStyleGradShapeMode_GradMode_Radial)
+                Else
+                    PanelCommon3.Visible = False
+                    PanelCommon4.Visible = False
+                    CtlGradCycles.Visible = False
+                    CtlZoomX.Visible = False
+                    CtlZoomY.Visible = False
                 End If
                 CmbWarpMode.Visible = True
                 SolmeBexPopupVectorPathSelect1.ForceRefreshNextPopup()

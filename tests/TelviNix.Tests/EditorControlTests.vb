@@ -1,0 +1,39 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports TelviNix
+
+''' <summary>
+''' Editor controls on a shown form, driven through their own public calls and handlers.
+''' </summary>
+Public Class EditorControlTests
+
+    Private Shared ReadOnly Flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    ''' <summary>A designer member of the control (the designer makes them Friend).</summary>
+    Private Shared Function Member(ByVal l_Ctl As Control, ByVal l_Name As String) As Object
+        Return l_Ctl.GetType().GetProperty(l_Name, Flags).GetValue(l_Ctl)
+    End Function
+
+    Private Shared Function GradientStyle(ByVal l_Shape As PosStyleGradShapeMode) As Cls2010Styles
+        Dim l_Style As New Cls2010Styles(True)
+        l_Style.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Gradient
+        l_Style.PosStyleType_m_GradShape = l_Shape
+        Return l_Style
+    End Function
+
+    <Fact>
+    Public Sub LinearGradientAfterRadialHidesTheRadialControls()
+        Using l_Form As New Form, l_Editor As New CtlStyleEditor
+            l_Form.Size = New Size(400, 700)
+            l_Form.Controls.Add(l_Editor)
+            l_Form.Show()
+            l_Editor.EditStyle(GradientStyle(PosStyleGradShapeMode.PosStyleGradShapeMode_GradMode_Radial))
+            Assert.True(CType(Member(l_Editor, "CtlGradCycles"), Control).Visible)
+            Assert.True(CType(Member(l_Editor, "PanelCommon4"), Control).Visible)
+            l_Editor.EditStyle(GradientStyle(PosStyleGradShapeMode.PosStyleGradShapeMode_GradMode_Linear))
+            Assert.False(CType(Member(l_Editor, "CtlGradCycles"), Control).Visible)
+            Assert.False(CType(Member(l_Editor, "PanelCommon4"), Control).Visible)
+        End Using
+    End Sub
+
+End Class
