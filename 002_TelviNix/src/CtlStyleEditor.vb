@@ -993,7 +993,7 @@ Public Class CtlStyleEditor
         ' the global helper together with that same bitmap.
         Dim lCopiyBMP As New Bitmap(100, 100, Imaging.PixelFormat.Format24bppRgb)
         CtlPPPImager1.ActiveVObjRef.FillStyle.SetPosStyler_Style_To_Bitmap(lCopiyBMP, 0, 0, 100, 100, CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full, False, False, False, 0, -1, -1, InterpolationMode.Default, False)
-        Clipboard.SetImage(lCopiyBMP)
+        SetClipboardImage(lCopiyBMP)
 
 
         Dim l_StyleClassString As String = CtlPPPImager1.ActiveVObjRef.FillStyle.GetClassDataToString(False, True, False, False, False)
@@ -1007,7 +1007,7 @@ Public Class CtlStyleEditor
 
     Private Sub TSBtnPasteStyle_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSBtnPasteStyle.Click
 
-        Dim MyData As IDataObject = Clipboard.GetDataObject()
+        Dim MyData As IDataObject = GetClipboardData()
         Dim m_bmp As Bitmap
 
         ' Paste needs a bitmap on the clipboard and a helper holding a style string. It does

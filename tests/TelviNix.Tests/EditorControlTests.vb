@@ -14,6 +14,10 @@ Public Class EditorControlTests
         Return l_Ctl.GetType().GetProperty(l_Name, Flags).GetValue(l_Ctl)
     End Function
 
+    Private Shared Sub Press(ByVal l_Ctl As Control, ByVal l_Handler As String)
+        l_Ctl.GetType().GetMethod(l_Handler, Flags).Invoke(l_Ctl, New Object() {l_Ctl, EventArgs.Empty})
+    End Sub
+
     Private Shared Function GradientStyle(ByVal l_Shape As PosStyleGradShapeMode) As Cls2010Styles
         Dim l_Style As New Cls2010Styles(True)
         l_Style.PosStyleType_SelectedStyle = PosStyleType.PosStyleType_Custom_Gradient
@@ -33,6 +37,20 @@ Public Class EditorControlTests
             l_Editor.EditStyle(GradientStyle(PosStyleGradShapeMode.PosStyleGradShapeMode_GradMode_Linear))
             Assert.False(CType(Member(l_Editor, "CtlGradCycles"), Control).Visible)
             Assert.False(CType(Member(l_Editor, "PanelCommon4"), Control).Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PastedStyleReplacesTheEditedStyle()
+        Using l_Form As New Form, l_Editor As New CtlStyleEditor
+            l_Form.Size = New Size(400, 700)
+            l_Form.Controls.Add(l_Editor)
+            l_Form.Show()
+            l_Editor.EditStyle(GradientStyle(PosStyleGradShapeMode.PosStyleGradShapeMode_GradMode_Radial))
+            Press(l_Editor, "TSBtnCopyStyle_Click")
+            l_Editor.EditStyle(New Cls2010Styles(True))
+            Press(l_Editor, "TSBtnPasteStyle_Click")
+            Assert.Equal(PosStyleType.PosStyleType_Custom_Gradient, CType(Member(l_Editor, "CtlPPPImager1"), CtlPPPImager).ActiveVObjRef.FillStyle.PosStyleType_SelectedStyle)
         End Using
     End Sub
 
