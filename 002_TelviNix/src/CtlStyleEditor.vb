@@ -1024,6 +1024,7 @@ Public Class CtlStyleEditor
 
                     If l_ObjectBackupXML <> "" Then
                         CtlPPPImager1.ActiveVObjRef.FillStyle.SetClassDataFromString(l_ObjectBackupXML, True)
+                        InitControlsValues()
                         RefreshPreview(True)
 
                     End If

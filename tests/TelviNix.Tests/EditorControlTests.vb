@@ -51,6 +51,7 @@ Public Class EditorControlTests
             l_Editor.EditStyle(New Cls2010Styles(True))
             Press(l_Editor, "TSBtnPasteStyle_Click")
             Assert.Equal(PosStyleType.PosStyleType_Custom_Gradient, CType(Member(l_Editor, "CtlPPPImager1"), CtlPPPImager).ActiveVObjRef.FillStyle.PosStyleType_SelectedStyle)
+            Assert.True(CType(Member(l_Editor, "PanelGradientsMain"), Control).Visible)
         End Using
     End Sub
 
