@@ -28,10 +28,16 @@ Public Class SolmeBexPaintbrushDynamicsManager
 
 
     ''' <summary>
-    ''' The brush reference and the interval controls stay as any earlier call left them.
+    ''' A set alone has no brush, so the interval controls of an earlier brush are hidden and
+    ''' the brush is let go.
     ''' </summary>
     Public Sub EditDynamicPropertiesSet(ByRef l_PropertiesSet As ClsPaintBrushDynamicPropertiesSet)
         If l_PropertiesSet IsNot Nothing Then
+            LblIntervals.Visible = False
+            CmbIntervalsMode.Visible = False
+            SolmeBexBrushIntervals.Visible = False
+            EditBrushMode = False
+            l_InEditBrush = Nothing
             l_InEditSet = l_PropertiesSet
             ResetControlView()
         End If

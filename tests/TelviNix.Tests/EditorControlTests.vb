@@ -55,4 +55,17 @@ Public Class EditorControlTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub PropertySetAfterABrushHidesTheBrushIntervals()
+        Using l_Form As New Form, l_Manager As New SolmeBexPaintbrushDynamicsManager
+            l_Form.Size = New Size(750, 560)
+            l_Form.Controls.Add(l_Manager)
+            l_Form.Show()
+            l_Manager.EditBrushDynamicPropertiesSet(New ClsPaintBrush)
+            Assert.True(CType(Member(l_Manager, "SolmeBexBrushIntervals"), Control).Visible)
+            l_Manager.EditDynamicPropertiesSet(New ClsPaintBrushDynamicPropertiesSet)
+            Assert.False(CType(Member(l_Manager, "SolmeBexBrushIntervals"), Control).Visible)
+        End Using
+    End Sub
+
 End Class
