@@ -135,7 +135,7 @@ Public Class CtlColorHueSatPicker
         l_PickerY = PointY
         GetPointHSL(CType(PointColor.R, UInteger), CType(PointColor.G, UInteger), CType(PointColor.B, UInteger), l_PickerHue, l_PickerSat, 0, False)
         DrawPickerSelectedPoint()
-        ' Hovering also overwrites SelectedColor, not only clicks.
+        ' The wheel raises Move only while a button is held, so a drag also overwrites SelectedColor.
         l_SelectedColor = PointColor
         RaiseEvent ColorPreview(PointColor)
     End Sub
