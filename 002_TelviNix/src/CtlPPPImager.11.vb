@@ -698,7 +698,7 @@ Partial Public Class CtlPPPImager
     End Sub
     Public Sub ApplyCrop(ByRef l_CropRealRectInfo As Cls2010CurveVectorialObj)
         If Not VirtualCropRealRect Is Nothing Then
-            Call ApplyCrop(l_CropRealRectInfo)
+            Call ApplyCrop(VirtualCropRealRect)
         End If
     End Sub
     Private Sub ApplyCrop(ByRef l_CropObjProperties As Cls2010VectorialObject, Optional ByVal AddActionToHistory As Boolean = True, Optional ByVal RefreshView As Boolean = True)

@@ -139,6 +139,17 @@ Public Class EditingTests
     End Sub
 
     <Fact>
+    Public Sub CropCalledWithACurveObjectCropsToTheDraggedFrame()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+            l_Ctl.ActiveEditingTool = CtlPPPImager.EditingToolType.ToolCrop
+            Drag(l_Ctl, 80, 20, 160, 70)
+            l_Ctl.ApplyCrop(New Cls2010CurveVectorialObj)
+            Assert.Equal(New Size(80, 50), New Size(l_Ctl.ActiveFrameWidthPx, l_Ctl.ActiveFrameHeightPx))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub FloodFillClickRepaintsOnlyTheTouchedArea()
         Dim l_Ctl As CtlPPPImager = Nothing
         Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
