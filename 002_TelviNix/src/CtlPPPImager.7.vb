@@ -808,10 +808,6 @@ Partial Public Class CtlPPPImager
         If l_FileName = "" Then
         Else
             Me.IEV_SaveImageToFile(l_FileName, l_IeImage)
-            ' The active path and the changed flag are updated only after a file name was chosen.
-            PPPImgActiveFilePath = l_FileName
-
-            l_ImageChangedSinceLastSave = False
         End If
 
         l_IeImage.Dispose()

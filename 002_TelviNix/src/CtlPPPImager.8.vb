@@ -31,9 +31,7 @@ Partial Public Class CtlPPPImager
         l_IEimage.IOParams.DpiY = DPI
         Dim l_CurrentSavePath As String = l_SavePath
         If l_CurrentSavePath <> "" Then
-            IEV_SaveImageToFile(l_CurrentSavePath, l_IEimage)
-            PPPImgActiveFilePath = l_CurrentSavePath
-            l_ImageChangedSinceLastSave = False
+            IEV_SaveImageToFile = IEV_SaveImageToFile(l_CurrentSavePath, l_IEimage)
         End If
         l_IEimage.Dispose()
         l_IEimage = Nothing
@@ -61,18 +59,14 @@ Partial Public Class CtlPPPImager
         ' is written.
         Dim l_CurrentSavePath As String = l_IEimage.ExecuteSaveDialog(FileIO.FileSystem.GetParentPath(l_SavePath), FileIO.FileSystem.GetName(l_SavePath), False, 0, ReBrandName + " Image|*.fpos", "Save As", "")
         If l_CurrentSavePath <> "" Then
-            IEV_SaveImageToFile(l_CurrentSavePath, l_IEimage)
-            PPPImgActiveFilePath = l_CurrentSavePath
-            l_ImageChangedSinceLastSave = False
-            l_IsFileSaved = True
+            l_IsFileSaved = IEV_SaveImageToFile(l_CurrentSavePath, l_IEimage)
         End If
         l_IEimage.Dispose()
         l_IEimage = Nothing
-        ' True means only that a path was picked. Write errors are shown by the overload's message
-        ' box, not returned here.
+        ' A write error is shown by the overload's message box and gives False here.
         Return l_IsFileSaved
     End Function
-    Public Function IEV_SaveImageToFile(ByVal l_SavePath As String, ByRef RelatedIEviewer As RenviTra.IEvolution.IEImage)
+    Public Function IEV_SaveImageToFile(ByVal l_SavePath As String, ByRef RelatedIEviewer As RenviTra.IEvolution.IEImage) As Boolean
 
         Dim l_BackupsDir As String = AppDataRoot + "\Backups"
         Dim l_BackupsFilePath As String = ""
@@ -125,9 +119,10 @@ Partial Public Class CtlPPPImager
             End Select
             PPPImgActiveFilePath = l_SavePath
             l_ImageChangedSinceLastSave = False
+            IEV_SaveImageToFile = True
         Catch ex As Exception
-            ' Every failure in the save ends here with one message. Nothing is rethrown, so
-            ' callers cannot tell a failed write from a good one.
+            ' Every failure in the save ends here with one message. Nothing is rethrown; the
+            ' False result tells callers that the write failed.
             MsgBox("Path/File access error – Check if you have permissions to write to this file/directory and that the file that you are trying to save to is a not Read Only or a System File. The saveing of the file has failed." + vbNewLine + vbNewLine + "To solve the problem please try to save your photos to My Photos or to My Documents folder")
         End Try
         Try
@@ -185,10 +180,7 @@ Partial Public Class CtlPPPImager
                         End If
                         ' Quality 80 and this image are used only by the Case Else branch of
                         ' SaveImageToFile. Project and PNG/GIF/ICO saves ignore them.
-                        SaveImageToFile(l_CurrentSavePath, 80, l_ImgOnly)
-                        PPPImgActiveFilePath = l_CurrentSavePath
-                        l_ImageChangedSinceLastSave = False
-                        l_IsFileSaved = True
+                        l_IsFileSaved = SaveImageToFile(l_CurrentSavePath, 80, l_ImgOnly)
 
                     End If
                     Exit Do
@@ -203,7 +195,7 @@ Partial Public Class CtlPPPImager
         Return l_IsFileSaved
     End Function
 
-    Public Function SaveImageToFile(ByVal l_SavePath As String, Optional JpegQualityLevel As Long = 80, Optional ByRef l_IEimage As RenviTra.IEvolution.IEImage = Nothing)
+    Public Function SaveImageToFile(ByVal l_SavePath As String, Optional JpegQualityLevel As Long = 80, Optional ByRef l_IEimage As RenviTra.IEvolution.IEImage = Nothing) As Boolean
 
         Dim l_BackupsDir As String = AppDataRoot + "\Backups"
         Dim l_BackupsFilePath As String = ""
@@ -270,6 +262,7 @@ Partial Public Class CtlPPPImager
             End Select
             PPPImgActiveFilePath = l_SavePath
             l_ImageChangedSinceLastSave = False
+            SaveImageToFile = True
         Catch ex As Exception
             MsgBox("Path/File access error – Check if you have permissions to write to this file/directory and that the file that you are trying to save to is a not Read Only or a System File. The saveing of the file has failed." + vbNewLine + vbNewLine + "To solve the problem please try to save your photos to My Photos or to My Documents folder")
         End Try
@@ -287,10 +280,7 @@ Partial Public Class CtlPPPImager
         Dim l_JpgQulaity As Integer = 80
         Dim l_CurrentSavePath As String = l_ShellRelateds.FileSaveWithPreview(l_SavePath, DlgFileFormats, GlblSavePropertiesKey1, "Transparent", l_JpgQulaity)
         If l_CurrentSavePath <> "" Then
-            SaveImageToFile_05022020(l_CurrentSavePath, l_JpgQulaity)
-            PPPImgActiveFilePath = l_CurrentSavePath
-            l_ImageChangedSinceLastSave = False
-            l_IsFileSaved = True
+            l_IsFileSaved = SaveImageToFile_05022020(l_CurrentSavePath, l_JpgQulaity)
         End If
 
         Return l_IsFileSaved

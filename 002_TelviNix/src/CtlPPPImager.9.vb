@@ -10,7 +10,7 @@ Partial Public Class CtlPPPImager
     Inherits System.Windows.Forms.UserControl
 
 
-    Public Function SaveImageToFile_05022020(ByVal l_SavePath As String, Optional ByVal JpegQualityLevel As Long = 80)
+    Public Function SaveImageToFile_05022020(ByVal l_SavePath As String, Optional ByVal JpegQualityLevel As Long = 80) As Boolean
         Dim BackupDirPath As String = MdlMain.AppDataRoot & "\Backups"
         Dim PrevFilePath As String = ""
         Try
@@ -73,6 +73,7 @@ Partial Public Class CtlPPPImager
             ' changed flag stay as they were.
             Me.PPPImgActiveFilePath = l_SavePath
             Me.l_ImageChangedSinceLastSave = False
+            SaveImageToFile_05022020 = True
         Catch ex As Exception
             MsgBox("Path/File access error – Check if you have permissions to write to this file/directory and that the file that you are trying to save to is a not Read Only or a System File. The saveing of the file has failed." & vbCrLf & vbCrLf & "To solve the problem please try to save your photos to My Photos or to My Documents folder")
         End Try

@@ -283,6 +283,28 @@ Public Class FileJobTests
         End Try
     End Sub
 
+    ''' <summary>Save As to a name of no picture format writes a project beside it, and the image then holds the project's path.</summary>
+    <Fact>
+    Public Sub SaveAsToANameOfNoPictureFormatHoldsTheProjectItWrote()
+        Dim l_Path As String = TempPath(".abc")
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Try
+            Using l_Form As Form = NewEditor(l_Ctl)
+                WhenShown(Function(f) f.GetType().Name = "DialogForm",
+                          Sub(f)
+                              Dim l_Dlg As Object = Field(f, "owner")
+                              Field(l_Dlg, "fileNameComboBox").Text = l_Path
+                              GetType(FileDialog).GetMethod("OnClickOpenSaveButton", Flags).Invoke(l_Dlg, New Object() {l_Dlg, EventArgs.Empty})
+                          End Sub)
+                Assert.True(l_Ctl.SaveAsImageToFile(l_Path))
+                Assert.Equal(l_Path & ".fpos", l_Ctl.InEditFilePath)
+                Assert.True(File.Exists(l_Ctl.InEditFilePath))
+            End Using
+        Finally
+            File.Delete(l_Path & ".fpos")
+        End Try
+    End Sub
+
     <Fact>
     Public Sub PasswordSetInTheDialogGuardsTheSavedProject()
         Dim l_Path As String = TempPath(".fpos")
