@@ -226,6 +226,7 @@ Partial Public Class CtlPPPImager
                     SaveFlat(l_SavePath, JpegQualityLevel, l_BackupsFilePath)
                 Case "psd", "psb"
                     MsgBox("Currenly PPP supports only export (open) PSD/PSB files. Please select anothe save format")
+                    Exit Try
                 Case Else
                     Dim l_Bmp As New Bitmap(ActiveFrameWidthPx, ActiveFrameHeightPx, System.Drawing.Imaging.PixelFormat.Format24bppRgb)
                     PPPImgActiveFrame.RenderImageIntoBitmap(l_Bmp, 0, 0, ActiveFrameWidthPx, ActiveFrameHeightPx, 1, False)

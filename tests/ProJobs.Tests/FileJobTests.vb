@@ -305,6 +305,20 @@ Public Class FileJobTests
         End Try
     End Sub
 
+    ''' <summary>Save to a PSD, which the program only opens, writes nothing and leaves the edit unsaved.</summary>
+    <Fact>
+    Public Sub SaveToAPsdLeavesTheEditUnsaved()
+        Dim l_Ctl As CtlPPPImager = Nothing
+        Using l_Form As Form = NewEditor(l_Ctl)
+            l_Ctl.FlipObject(FlipMode.FilpH)
+            Dim l_Messages As New List(Of String)
+            CloseMessageBoxes(l_Messages, 1)
+            Assert.False(l_Ctl.SaveImageToFile(TempPath(".psd")))
+            Assert.Contains("PSD", Assert.Single(l_Messages))
+            Assert.True(l_Ctl.ImageChangedSinceLastSave)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub PasswordSetInTheDialogGuardsTheSavedProject()
         Dim l_Path As String = TempPath(".fpos")
