@@ -497,10 +497,12 @@ Public Class CtlStarterFunctionThumb
 
                 Case StarterFunctionThumb_FunctioMode.FrameFromClonedObject, StarterFunctionThumb_FunctioMode.ClonedObjectOverlayAction
 
-                    ' Width, height, centre, ShapeID and outline are written to the stored object
-                    ' itself, so their values carry over into the next call.
+                    ' Width, height, centre and ShapeID are written to the stored object itself, so
+                    ' their values carry over into the next call. The outline is put back after the
+                    ' apply, so each call divides the stored outline once.
                     If Ratser_AdditionalAdvancedParams IsNot Nothing AndAlso TypeOf Ratser_AdditionalAdvancedParams Is Cls2010VectorialObject Then
                         Dim l_VObj As Cls2010VectorialObject = Ratser_AdditionalAdvancedParams
+                        Dim l_OutlineW As Long = l_VObj.ShapeOutlineW
 
                         l_VObj.Width = l_PPPCtlImg.ActiveFrameWidthPx * IIf(l_PreviewMode, l_PPPCtlImg.AbsZoomRatio, 1)
                         l_VObj.Height = l_PPPCtlImg.ActiveFrameHeightPx * IIf(l_PreviewMode, l_PPPCtlImg.AbsZoomRatio, 1)
@@ -525,6 +527,7 @@ Public Class CtlStarterFunctionThumb
 
                         End If
 
+                        l_VObj.ShapeOutlineW = l_OutlineW
                         l_VObj = Nothing
                     End If
             End Select

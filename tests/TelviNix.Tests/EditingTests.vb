@@ -297,6 +297,27 @@ Public Class EditingTests
         End Using
     End Sub
 
+    ''' <summary>A frame thumb applied at 25% zoom, on one picture and then on another, paints the same border on both.</summary>
+    <Fact>
+    Public Sub ClonedFrameThumbAppliedAgainAtASmallZoomPaintsTheSameBorder()
+        Dim l_Frame As New Cls2010VectorialObject(True)
+        Assert.True(l_Frame.LoadVObjFromFile(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../002_TelviNix/src/PhotoPosPhotographer/FramesObj/Realistic/FrameWood1.PObj")))
+        Dim l_Rows As New List(Of Integer())
+        Using l_Thumb As New CtlStarterFunctionThumb
+            l_Thumb.InitControl(TwoColourBitmap(), l_Frame, "Frame", Nothing, CtlStarterFunctionThumb.StarterFunctionThumb_FunctioMode.FrameFromClonedObject)
+            For i As Integer = 0 To 1
+                Dim l_Ctl As CtlPPPImager = Nothing
+                Using l_Form As Form = NewEditor(TwoColourBitmap(), l_Ctl)
+                    l_Ctl.Zoom = 25
+                    l_Thumb.ExcuteFunction(l_Ctl, False)
+                    Dim l_Flat As Bitmap = l_Ctl.GetEntireImageFlatView
+                    l_Rows.Add(Enumerable.Range(0, 100).Select(Function(x) l_Flat.GetPixel(x, 50).ToArgb).ToArray)
+                End Using
+            Next
+        End Using
+        Assert.Equal(l_Rows(0), l_Rows(1))
+    End Sub
+
     <Fact>
     Public Sub CustomConvolutionFilterBlursTheColourEdge()
         Dim l_Bmp As Bitmap = TwoColourBitmap()
