@@ -222,7 +222,7 @@ Partial Public Module MdlBitmapFunctions
             ' after. Reordering changes the result.
             If ApplyGrayScaleBeforeLUT = True Then BITMAP_FUNC_Class.GrayScale(l_Bmp)
             If ApplyBasicBlurBeforeLUT > 0 Then BlurNormalFast(l_Bmp, ApplyBasicBlurBeforeLUT)
-            If ApplyGaussianBlurBeforeLUT > 0 Then BlurNormalFast(l_Bmp, ApplyBasicBlurBeforeLUT)
+            If ApplyGaussianBlurBeforeLUT > 0 Then BlurNormalFast(l_Bmp, ApplyGaussianBlurBeforeLUT)
             If ApplyHueBeforeLUT <> 0 Or ApplySatBeforeLUT <> 0 Or ApplyLumBeforeLUT <> 0 Then BITMAP_FUNC_Class.ApplayHSL(l_Bmp, ApplyHueBeforeLUT, ApplySatBeforeLUT, ApplyLumBeforeLUT)
             BITMAP_FUNC_Class.ApplayRgb3Lut(l_Bmp, lpR, lpG, lpB)
             If ApplyHueAfterLUT <> 0 Or ApplySatAfterLUT <> 0 Or ApplyLumAfterLUT <> 0 Then BITMAP_FUNC_Class.ApplayHSL(l_Bmp, ApplyHueAfterLUT, ApplySatAfterLUT, ApplyLumAfterLUT)
@@ -231,7 +231,7 @@ Partial Public Module MdlBitmapFunctions
             Dim tmpParamBmap As Bitmap = l_Bmp.Clone
             If ApplyGrayScaleBeforeLUT = True Then BITMAP_FUNC_Class.GrayScale(tmpParamBmap)
             If ApplyBasicBlurBeforeLUT > 0 Then BlurNormalFast(tmpParamBmap, ApplyBasicBlurBeforeLUT)
-            If ApplyGaussianBlurBeforeLUT > 0 Then BlurNormalFast(tmpParamBmap, ApplyBasicBlurBeforeLUT)
+            If ApplyGaussianBlurBeforeLUT > 0 Then BlurNormalFast(tmpParamBmap, ApplyGaussianBlurBeforeLUT)
             If ApplyHueBeforeLUT <> 0 Or ApplySatBeforeLUT <> 0 Or ApplyLumBeforeLUT <> 0 Then BITMAP_FUNC_Class.ApplayHSL(tmpParamBmap, ApplyHueBeforeLUT, ApplySatBeforeLUT, ApplyLumBeforeLUT)
             BITMAP_FUNC_Class.ApplayRgb3Lut(tmpParamBmap, lpR, lpG, lpB)
             If ApplyHueAfterLUT <> 0 Or ApplySatAfterLUT <> 0 Or ApplyLumAfterLUT <> 0 Then BITMAP_FUNC_Class.ApplayHSL(tmpParamBmap, ApplyHueAfterLUT, ApplySatAfterLUT, ApplyLumAfterLUT)

@@ -69,4 +69,15 @@ Public Class RasterActionTests
         Assert.True(l_Bmp.GetPixel(22, 10).R < 255)
     End Sub
 
+    <Fact>
+    Public Sub LutWithOnlyAGaussianBlurBeforeItSoftensAnEdge()
+        Dim l_Bmp As Bitmap = EdgeBitmap(0, 255)
+        Dim l_Lut(255) As Byte
+        For i As Integer = 0 To 255
+            l_Lut(i) = i
+        Next
+        MdlBitmapFunctions.ApplyRGBLutToBitmap_15102014(l_Bmp, l_Lut, l_Lut, l_Lut, ApplyGaussianBlurBeforeLUT:=3)
+        Assert.InRange(CInt(l_Bmp.GetPixel(20, 10).R), 1, 254)
+    End Sub
+
 End Class
