@@ -262,7 +262,11 @@ Public Class SolmeBexBasicBatch
                     System.Windows.Forms.Application.DoEvents()
                     Select Case ControlBatchAction
                         Case SimpleBatchAction.BatchResize
-                            PreformFileResize(CtlPPPImager1)
+                            Try
+                                PreformFileResize(CtlPPPImager1)
+                            Catch ex As Exception
+                                TxtErrLog.Text = TxtErrLog.Text & vbCrLf & vbCrLf & ImgPath & " Resize Error: " & ex.Message & vbCrLf & "============================================="
+                            End Try
                     End Select
 
                     Dim l_Save As String

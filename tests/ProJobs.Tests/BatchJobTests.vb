@@ -55,6 +55,40 @@ Public Class BatchJobTests
     End Sub
 
     <Fact>
+    Public Sub BatchResizeWithAnEmptySizeLogsTheErrorAndEnds()
+        Dim l_Dir As String = TempPath("")
+        Directory.CreateDirectory(l_Dir)
+        Dim l_Batch As SolmeBexBasicBatch = Nothing
+        Try
+            Using l_Form As Form = NewBatch(l_Batch)
+                Drop(l_Batch, {BlocksFile()})
+                Field(l_Batch, "SolmeBexOutputPath").Path = l_Dir
+                Dim l_Params As Object = Field(l_Batch, "l_BatchParmasCtl")
+                Field(l_Params, "RDResizeModeInPercents").Checked = True
+                Field(l_Params, "CmbResizeType").SelectedIndex = 0
+                Field(l_Params, "TxtDesWi").Text = ""
+                Dim l_Msgs As New List(Of String)
+                CloseMessageBoxes(l_Msgs, 1)
+                Dim l_Log As String = ""
+                WhenShown(Of FrmScriptErrLog)(Sub(f)
+                                                  l_Log = Field(f, "TextBox1").Text
+                                                  Press(f, "BtnClose_Click")
+                                              End Sub)
+                Try
+                    l_Batch.ExecuteBatchScript()
+                Catch ex As System.ComponentModel.Win32Exception
+                    ' The output folder is shown last; here no file browser is installed.
+                End Try
+                Assert.StartsWith("The batch execution ended", Assert.Single(l_Msgs))
+                Assert.Contains("Resize Error", l_Log)
+                Assert.False(Field(l_Batch, "GBExecuteBatch").Visible)
+            End Using
+        Finally
+            Directory.Delete(l_Dir, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub FreeVersionBatchTakesTwentyFiles()
         Dim l_Batch As SolmeBexBasicBatch = Nothing
         Dim l_Files(20) As String
