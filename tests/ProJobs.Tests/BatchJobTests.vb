@@ -19,6 +19,24 @@ Public Class BatchJobTests
         GetType(SolmeBexBasicBatch).GetMethod("LVImageFilesList_DragDrop", Flags).Invoke(l_Batch, New Object() {l_Batch, l_Args})
     End Sub
 
+    ''' <summary>Drops the files, asks for l_Width percent of the width, executes the batch into l_Dir and gives its closing message.</summary>
+    Private Shared Function ExecuteResize(ByVal l_Batch As SolmeBexBasicBatch, ByVal l_Files() As String, ByVal l_Dir As String, ByVal l_Width As String) As String
+        Drop(l_Batch, l_Files)
+        Field(l_Batch, "SolmeBexOutputPath").Path = l_Dir
+        Dim l_Params As Object = Field(l_Batch, "l_BatchParmasCtl")
+        Field(l_Params, "RDResizeModeInPercents").Checked = True
+        Field(l_Params, "CmbResizeType").SelectedIndex = 0
+        Field(l_Params, "TxtDesWi").Text = l_Width
+        Dim l_Msgs As New List(Of String)
+        CloseMessageBoxes(l_Msgs, 1)
+        Try
+            l_Batch.ExecuteBatchScript()
+        Catch ex As System.ComponentModel.Win32Exception
+            ' The output folder is shown last; here no file browser is installed.
+        End Try
+        Return Assert.Single(l_Msgs)
+    End Function
+
     <Fact>
     Public Sub BatchResizeWritesEachFileAtHalfSize()
         Dim l_Dir As String = TempPath("")
@@ -26,20 +44,7 @@ Public Class BatchJobTests
         Dim l_Batch As SolmeBexBasicBatch = Nothing
         Try
             Using l_Form As Form = NewBatch(l_Batch)
-                Drop(l_Batch, {BlocksFile(), BlocksFile()})
-                Field(l_Batch, "SolmeBexOutputPath").Path = l_Dir
-                Dim l_Params As Object = Field(l_Batch, "l_BatchParmasCtl")
-                Field(l_Params, "RDResizeModeInPercents").Checked = True
-                Field(l_Params, "CmbResizeType").SelectedIndex = 0
-                Field(l_Params, "TxtDesWi").Text = "50"
-                Dim l_Msgs As New List(Of String)
-                CloseMessageBoxes(l_Msgs, 1)
-                Try
-                    l_Batch.ExecuteBatchScript()
-                Catch ex As System.ComponentModel.Win32Exception
-                    ' The output folder is shown last; here no file browser is installed.
-                End Try
-                Assert.StartsWith("The batch execution ended", Assert.Single(l_Msgs))
+                Assert.StartsWith("The batch execution ended", ExecuteResize(l_Batch, {BlocksFile(), BlocksFile()}, l_Dir, "50"))
             End Using
             Dim l_Out() As String = Directory.GetFiles(Assert.Single(Directory.GetDirectories(l_Dir, "PPPScript_*")))
             Assert.Equal(2, l_Out.Length)
@@ -61,25 +66,12 @@ Public Class BatchJobTests
         Dim l_Batch As SolmeBexBasicBatch = Nothing
         Try
             Using l_Form As Form = NewBatch(l_Batch)
-                Drop(l_Batch, {BlocksFile()})
-                Field(l_Batch, "SolmeBexOutputPath").Path = l_Dir
-                Dim l_Params As Object = Field(l_Batch, "l_BatchParmasCtl")
-                Field(l_Params, "RDResizeModeInPercents").Checked = True
-                Field(l_Params, "CmbResizeType").SelectedIndex = 0
-                Field(l_Params, "TxtDesWi").Text = ""
-                Dim l_Msgs As New List(Of String)
-                CloseMessageBoxes(l_Msgs, 1)
                 Dim l_Log As String = ""
                 WhenShown(Of FrmScriptErrLog)(Sub(f)
                                                   l_Log = Field(f, "TextBox1").Text
                                                   Press(f, "BtnClose_Click")
                                               End Sub)
-                Try
-                    l_Batch.ExecuteBatchScript()
-                Catch ex As System.ComponentModel.Win32Exception
-                    ' The output folder is shown last; here no file browser is installed.
-                End Try
-                Assert.StartsWith("The batch execution ended", Assert.Single(l_Msgs))
+                Assert.StartsWith("The batch execution ended", ExecuteResize(l_Batch, {BlocksFile()}, l_Dir, ""))
                 Assert.Contains("Resize Error", l_Log)
                 Assert.False(Field(l_Batch, "GBExecuteBatch").Visible)
             End Using
