@@ -68,10 +68,10 @@ Partial Public Class Cls2010Styles
             If StyleCustomImageWrapMode = Drawing2D.WrapMode.Clamp Then GoTo EndStep
         End If
 
-        ' This takes the pixel format of the current custom image, so StyleCustomImage must be
-        ' set. Wi and He go through CInt unchanged, unlike the absolute values used in
-        ' FlattenStyle.
-        Dim B As New Bitmap(CInt(Wi), CInt(He), StyleCustomImage.PixelFormat)
+        ' This takes the pixel format of the current custom image, or 24bpp as FlattenStyle uses
+        ' when a style has no custom image. Wi and He go through CInt unchanged, unlike the
+        ' absolute values used in FlattenStyle.
+        Dim B As New Bitmap(CInt(Wi), CInt(He), If(StyleCustomImage Is Nothing, Imaging.PixelFormat.Format24bppRgb, StyleCustomImage.PixelFormat))
 
         SetPosStyler_Style_To_Bitmap(B, 0, 0, B.Width, B.Height, CGdiPDraw_GradStretchMode.CGdiPDraw_GradsStretchMode_Full, False, False, False, 0, -1, -1, Drawing2D.InterpolationMode.Default, False) ''--------bitmap immagine------Chiama le principali routine di settaggio stile
         StyleCustomImage = Nothing

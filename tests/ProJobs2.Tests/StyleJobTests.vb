@@ -13,6 +13,17 @@ Public Class StyleJobTests
         Next
     End Sub
 
+    ''' <summary>A tiled gradient, which holds no custom image, flattens into a picture of the asked size.</summary>
+    <Fact>
+    Public Sub TiledGradientFlattensTheOlderWayIntoAPictureOfTheAskedSize()
+        Dim l_Style As New Cls2010Styles(True)
+        l_Style.PosStyleType_SelectedStyle = MdlPosStyler.PosStyleType.PosStyleType_Custom_Gradient
+        l_Style.StyleCustomImageWrapMode = Drawing2D.WrapMode.Tile
+        l_Style.FlattenStyle_OldVB6(40, 30)
+        Assert.Equal(MdlPosStyler.PosStyleType.PosStyleType_Custom_Image, l_Style.PosStyleType_SelectedStyle)
+        Assert.Equal(New Size(40, 30), l_Style.StyleCustomImage.Size)
+    End Sub
+
     ''' <summary>
     ''' Layer, New Layer: Customize, the style picker's drop-down, a click on its red cell, OK.
     ''' The drop-down fills its colour cells (beside its two buttons) on a timer, offline too.
