@@ -257,6 +257,9 @@ Public Class Cls2010TextOverPathVectorialObj
             Case TextOverPath_PathType.CustomPath_Horse1, TextOverPath_PathType.CustomPath_Horse1_3D
                 l_CustomPath.SmoothFactor = 7
                 l_CustomPath.CreatePathFromPPPpremade(MdlPaths.pathType.pathType_Animals_2, 10, True, TranslateToPathCoords_FixedHeight_Mode.Mode_Ignore)
+            Case TextOverPath_PathType.CustomPath_Horse2, TextOverPath_PathType.CustomPath_Horse2_3D
+                l_CustomPath.SmoothFactor = 7
+                l_CustomPath.CreatePathFromPPPpremade(MdlPaths.pathType.pathType_Animals_2, 11, True, TranslateToPathCoords_FixedHeight_Mode.Mode_Ignore)
             Case TextOverPath_PathType.CustomPath_Star1, TextOverPath_PathType.CustomPath_Star1_3D
                 l_CustomPath.SmoothFactor = 5
                 l_CustomPath.CreatePathFromPPPpremade(MdlPaths.pathType.Stars, 2, True, TranslateToPathCoords_FixedHeight_Mode.Mode_Ignore)

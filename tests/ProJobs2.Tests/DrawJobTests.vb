@@ -120,6 +120,21 @@ Public Class DrawJobTests
         End Using
     End Sub
 
+    ''' <summary>The second horse path is built from its own shape, whatever path was chosen before it.</summary>
+    <Fact>
+    Public Sub TextOverPathOnTheSecondHorseTakesNoOutlineFromThePathBefore()
+        Dim l_Obj As New Cls2010TextOverPathVectorialObj
+        Dim l_Points As New List(Of String)
+        For Each l_Before As Cls2010TextOverPathVectorialObj.TextOverPath_PathType In {Cls2010TextOverPathVectorialObj.TextOverPath_PathType.CustomPath_Star1, Cls2010TextOverPathVectorialObj.TextOverPath_PathType.CustomPath_Star2}
+            l_Obj.pathType = l_Before
+            l_Obj.pathType = Cls2010TextOverPathVectorialObj.TextOverPath_PathType.CustomPath_Horse2
+            Dim x, y As Double
+            CType(Field(l_Obj, "l_CustomPath"), Cls2010PathVectorial).GetCountourPointXY(90, x, y)
+            l_Points.Add(x & "," & y)
+        Next
+        Assert.Equal(l_Points(0), l_Points(1))
+    End Sub
+
     ''' <summary>The rotate handle sits 20 view pixels right of the right edge's middle (zoom 100).</summary>
     <Fact>
     Public Sub MoveToolDragOnTheRotateHandleTurnsTheShapeAndUndoRedoTakeItBackAndForth()
