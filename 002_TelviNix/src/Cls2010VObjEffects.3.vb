@@ -128,7 +128,7 @@ Partial Public Class Cls2010VObjEffects
         End If
 
         ' Emboss runs either here, before the outline, or after it, never both. Which one depends
-        ' on Emboss_RenderIncludeOutline. This path passes the intensity shifted by 128.
+        ' on Emboss_RenderIncludeOutline. Both paths pass the intensity shifted by 128.
         If Emboss_Enabled And Emboss_RenderIncludeOutline = False Then
 
             GeoSpace.ApplyEmbossEffect(lPic, lMsk, Emboss_EffectType, _
@@ -154,10 +154,9 @@ Partial Public Class Cls2010VObjEffects
 
         If Emboss_Enabled And Emboss_RenderIncludeOutline Then
 
-            ' This path passes Emboss_Intensity unshifted, unlike the one before the outline.
             GeoSpace.ApplyEmbossEffect(lPic, lMsk, Emboss_EffectType, _
                                        Emboss_EmbossOverlayStyle, Emboss_SlopeLevel, Emboss_Angle, _
-                                       Emboss_Light, Emboss_Intensity, Emboss_CountoursCount, Emboss_CountoursThicknessONLevel, Emboss_CountoursThicknessOFFLevel, Emboss_Opacity, _
+                                       Emboss_Light, Emboss_Intensity - 128, Emboss_CountoursCount, Emboss_CountoursThicknessONLevel, Emboss_CountoursThicknessOFFLevel, Emboss_Opacity, _
                                        Emboss_Margins, Emboss_BlendMode, Emboss_Density, Emboss_HighQuality, Emboss_MarginSmoothFactor, Emboss_CountourSmoothFactor, Ebmoss_Invert, Nothing, 1, EdgeDetectFilterAlgorithm.AutoSelect, 0)
 
 

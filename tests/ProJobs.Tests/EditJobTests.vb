@@ -41,6 +41,27 @@ Public Class EditJobTests
         End Using
     End Sub
 
+    ''' <summary>With no outline on, the emboss set to render after the outline gives the picture of the one before it.</summary>
+    <Fact>
+    Public Sub EmbossAfterTheOutlineStepMatchesTheEmbossBeforeIt()
+        Dim l_Pics As New List(Of Bitmap)
+        For Each l_AfterOutline As Boolean In {False, True}
+            Dim l_Effects As New Cls2010VObjEffects With {.Emboss_Enabled = True, .Emboss_RenderIncludeOutline = l_AfterOutline}
+            Dim l_Pic As Bitmap = Blocks()
+            Dim l_Msk As New Bitmap(200, 150, Imaging.PixelFormat.Format24bppRgb)
+            Using g As Graphics = Graphics.FromImage(l_Msk)
+                g.FillEllipse(Brushes.White, 40, 30, 120, 90)
+            End Using
+            l_Effects.RenderEffectsChain_14112014(l_Pic, l_Msk)
+            l_Pics.Add(l_Pic)
+        Next
+        For x As Integer = 0 To 199
+            For y As Integer = 0 To 149
+                Assert.Equal(l_Pics(0).GetPixel(x, y), l_Pics(1).GetPixel(x, y))
+            Next
+        Next
+    End Sub
+
     ''' <summary>Layer Effects, Inline: its contour curves turned off show as off when the dialog is opened on it again.</summary>
     <Fact>
     Public Sub InlineContourTurnedOffShowsOffWhenItsDialogOpensAgain()
