@@ -559,7 +559,9 @@ Public Class Cls2010CurveVectorialObj
                 BmpCtor1.PosAlphaMaskBlt24(s1, s1, s3, lMsk, 0, 0, lMsk.Width, lMsk.Height, 0, 0, 0, 0, 0, 0, 0)
                 ' The blended result goes back into lPic in lPic's own pixel format, so a 32bpp
                 ' picture stays 32bpp.
-                lPic = CloneBitmapArea(s1, r1, lPic.PixelFormat)
+                Dim lPicFormat As PixelFormat = lPic.PixelFormat
+                lPic.Dispose()
+                lPic = CloneBitmapArea(s1, r1, lPicFormat)
 
                 ' 2: Copy mask1 to TmpMaskBmp24:
                 BCls(lMsk)
@@ -567,6 +569,7 @@ Public Class Cls2010CurveVectorialObj
                 '  10 ok: TmpBmp24 = gradient with visible, shape trans for shape, and transp gradient for bg or lower layers
                 '                                          
                 '         mask=  copy of Img msek
+                s1.Dispose()
                 s1 = CType(TmpMaskBmp24.Clone, Bitmap)
                 ' From here s1 holds a copy of the fill style mask, and s3 is reused as a drawing
                 ' surface for shape masks.
@@ -583,11 +586,15 @@ Public Class Cls2010CurveVectorialObj
                 BmpCtor1.PosAlphaMaskBlt24(lMsk, lMsk, s2, s3, 0, 0, lMsk.Width, lMsk.Height, 0, 0, 0, 0, 0, 0, 0)
 
                 'Destroy
+                s1.Dispose()
+                s2.Dispose()
+                s3.Dispose()
                 s1 = Nothing
                 s3 = Nothing
 
                 ' This combined mask replaces TmpMaskBmp24, and it is what the channel step after
                 ' this Select reads. lMsk is then rebuilt as plain shape coverage.
+                TmpMaskBmp24.Dispose()
                 TmpMaskBmp24 = CType(lMsk.Clone, Bitmap) 'Mask is now a blue canvas (actually croped by black
 
                 BCls(lMsk)
@@ -628,7 +635,9 @@ Public Class Cls2010CurveVectorialObj
             r1.Width = lMsk.Width
             r1.Height = lMsk.Height
 
-            lMsk = CloneBitmapArea(lMsk, r1, PixelFormat.Format24bppRgb)
+            Dim lMskSrc As Bitmap = lMsk
+            lMsk = CloneBitmapArea(lMskSrc, r1, PixelFormat.Format24bppRgb)
+            lMskSrc.Dispose()
         Else
             'IN NON VB6 INTERNAL FORMAT MODE MSK CHANNELS MUST BE USED AS MASK CONTROL INFO:            
             'Case of transp alpha no need of attrs: we need to desactivela if is not the other:
