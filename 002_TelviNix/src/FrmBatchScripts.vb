@@ -255,6 +255,7 @@ Public Class FrmBatchScripts
 						FileIO.FileSystem.CreateDirectory(l_NewFolderStr)
                     Catch ex As Exception
 						TxtErrLog.Text = TxtErrLog.Text & vbNewLine & vbNewLine & "Script Create Directory Error: " & ex.Message & vbNewLine & "============================================="
+						StopBatch = True
 					End Try
 					Exit Do
 				End If

@@ -209,14 +209,15 @@ Public Class SolmeBexBasicBatch
             Do Until False
                 ' The name comes from Now with "/" removed and spaces and ":" replaced so it is
                 ' valid as a folder name. If the name is taken, "_1", "_2" and so on are added.
-                ' The loop ends at the first free name even if creating the folder fails, and that
-                ' failure is only logged.
+                ' The loop ends at the first free name. If creating the folder fails, the failure is
+                ' logged and the batch stops before the first file.
                 l_SaveDirectory = SolmeBexOutputPath.Path & IO.Path.DirectorySeparatorChar & "PPPScript_" & Replace(Replace((Replace(Now, "/", "")), " ", "_"), ":", ".") & IIf(l_cnt = 0, "", "_" & l_cnt)
                 If Not FileIO.FileSystem.DirectoryExists(l_SaveDirectory) Then
                     Try
                         FileIO.FileSystem.CreateDirectory(l_SaveDirectory)
                     Catch ex As Exception
                         TxtErrLog.Text = TxtErrLog.Text & vbCrLf & vbCrLf & "Script Create Directory Error: " & ex.Message & vbCrLf & "============================================="
+                        StopBatch = True
                     End Try
                     Exit Do
                 End If

@@ -80,6 +80,28 @@ Public Class BatchJobTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Nothing can be made under /proc, so the output folder fails and the batch stops before its
+    ''' first file (here one gone since it was listed, which the batch would log as not found).
+    ''' </summary>
+    <Fact>
+    Public Sub BatchResizeStopsWhenItsOutputFolderCannotBeMade()
+        Dim l_Batch As SolmeBexBasicBatch = Nothing
+        Using l_Form As Form = NewBatch(l_Batch)
+            Dim l_File As String = BlocksFile()
+            Drop(l_Batch, {l_File})
+            File.Delete(l_File)
+            Dim l_Log As String = ""
+            WhenShown(Of FrmScriptErrLog)(Sub(f)
+                                              l_Log = Field(f, "TextBox1").Text
+                                              Press(f, "BtnClose_Click")
+                                          End Sub)
+            Assert.Equal("Batch execution has been stopped", ExecuteResize(l_Batch, {}, "/proc", "50"))
+            Assert.Contains("Create Directory Error", l_Log)
+            Assert.DoesNotContain("Not Found", l_Log)
+        End Using
+    End Sub
+
     <Fact>
     Public Sub FreeVersionBatchTakesTwentyFiles()
         Dim l_Batch As SolmeBexBasicBatch = Nothing

@@ -144,4 +144,39 @@ Public Class ObjectAndScriptJobTests
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Nothing can be made under /proc, so the output folder fails and the batch stops before its
+    ''' first image (here one gone since it was listed, which the batch would log as not found).
+    ''' </summary>
+    <Fact>
+    Public Sub BatchScriptStopsWhenItsOutputFolderCannotBeMade()
+        Dim l_Image As String = BlocksFile()
+        Dim l_Msgs As New List(Of String)
+        Dim l_Log As String = ""
+        WhenShown(Of FrmBatchScripts)(Sub(f)
+                                          f.GetType().GetMethod("AddImageFile", Flags).Invoke(f, New Object() {l_Image})
+                                          File.Delete(l_Image)
+                                          Field(f, "SolmeBexOutputPath").Path = "/proc"
+                                          WhenShown(Of FrmScriptErrLog)(Sub(l_ErrLog)
+                                                                            l_Log = Field(l_ErrLog, "TextBox1").Text
+                                                                            Press(l_ErrLog, "BtnClose_Click")
+                                                                        End Sub)
+                                          CloseMessageBoxes(l_Msgs, 1)
+                                          Press(f, "BtnOK_Click")
+                                          Press(f, "BtnCancel_Click")
+                                      End Sub)
+        Dim l_Dir As String = TempPath("")
+        Directory.CreateDirectory(l_Dir)
+        Try
+            Using l_Batch As New FrmBatchScripts
+                l_Batch.LoadBatchAndScripts(RecordNegativeScript(l_Dir))
+            End Using
+        Finally
+            Directory.Delete(l_Dir, True)
+        End Try
+        Assert.Equal("Batch execution has been stopped", Assert.Single(l_Msgs))
+        Assert.Contains("Create Directory Error", l_Log)
+        Assert.DoesNotContain("Not Found", l_Log)
+    End Sub
+
 End Class
