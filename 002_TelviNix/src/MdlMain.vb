@@ -214,13 +214,13 @@ Public Module MdlMain
         End If
     End Function
 
-    Public Function VarPtr(e As Object) As Integer
+    Public Function VarPtr(e As Object) As Long
 
         Dim GC As GCHandle = System.Runtime.InteropServices.GCHandle.Alloc(e, System.Runtime.InteropServices.GCHandleType.Pinned)
-        Dim res As Integer
+        Dim res As Long
 
         If System.Environment.Is64BitProcess = True Then
-            res = CInt(GC.AddrOfPinnedObject.ToInt64)
+            res = GC.AddrOfPinnedObject.ToInt64
         Else
             res = GC.AddrOfPinnedObject.ToInt32
         End If

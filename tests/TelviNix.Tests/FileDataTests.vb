@@ -77,4 +77,10 @@ Public Class FileDataTests
         Assert.Equal(Color.FromArgb(255, 10, 20, 30).ToArgb, l_Read.LastSavePrevBGclr1.ToArgb)
     End Sub
 
+    <Fact>
+    Public Sub VarPtrGivesTheAddressOfAByteBuffer()
+        Dim l_Buffer(15) As Byte
+        Assert.NotEqual(0L, MdlMain.VarPtr(l_Buffer))
+    End Sub
+
 End Class
