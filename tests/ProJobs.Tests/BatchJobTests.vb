@@ -66,13 +66,10 @@ Public Class BatchJobTests
         Dim l_Batch As SolmeBexBasicBatch = Nothing
         Try
             Using l_Form As Form = NewBatch(l_Batch)
-                Dim l_Log As String = ""
-                WhenShown(Of FrmScriptErrLog)(Sub(f)
-                                                  l_Log = Field(f, "TextBox1").Text
-                                                  Press(f, "BtnClose_Click")
-                                              End Sub)
+                Dim l_Log As New List(Of String)
+                CloseErrorLog(l_Log)
                 Assert.StartsWith("The batch execution ended", ExecuteResize(l_Batch, {BlocksFile()}, l_Dir, ""))
-                Assert.Contains("Resize Error", l_Log)
+                Assert.Contains("Resize Error", Assert.Single(l_Log))
                 Assert.False(Field(l_Batch, "GBExecuteBatch").Visible)
             End Using
         Finally
@@ -91,14 +88,11 @@ Public Class BatchJobTests
             Dim l_File As String = BlocksFile()
             Drop(l_Batch, {l_File})
             File.Delete(l_File)
-            Dim l_Log As String = ""
-            WhenShown(Of FrmScriptErrLog)(Sub(f)
-                                              l_Log = Field(f, "TextBox1").Text
-                                              Press(f, "BtnClose_Click")
-                                          End Sub)
+            Dim l_Log As New List(Of String)
+            CloseErrorLog(l_Log)
             Assert.Equal("Batch execution has been stopped", ExecuteResize(l_Batch, {}, "/proc", "50"))
-            Assert.Contains("Create Directory Error", l_Log)
-            Assert.DoesNotContain("Not Found", l_Log)
+            Assert.Contains("Create Directory Error", Assert.Single(l_Log))
+            Assert.DoesNotContain("Not Found", l_Log(0))
         End Using
     End Sub
 

@@ -152,15 +152,12 @@ Public Class ObjectAndScriptJobTests
     Public Sub BatchScriptStopsWhenItsOutputFolderCannotBeMade()
         Dim l_Image As String = BlocksFile()
         Dim l_Msgs As New List(Of String)
-        Dim l_Log As String = ""
+        Dim l_Log As New List(Of String)
         WhenShown(Of FrmBatchScripts)(Sub(f)
                                           f.GetType().GetMethod("AddImageFile", Flags).Invoke(f, New Object() {l_Image})
                                           File.Delete(l_Image)
                                           Field(f, "SolmeBexOutputPath").Path = "/proc"
-                                          WhenShown(Of FrmScriptErrLog)(Sub(l_ErrLog)
-                                                                            l_Log = Field(l_ErrLog, "TextBox1").Text
-                                                                            Press(l_ErrLog, "BtnClose_Click")
-                                                                        End Sub)
+                                          CloseErrorLog(l_Log)
                                           CloseMessageBoxes(l_Msgs, 1)
                                           Press(f, "BtnOK_Click")
                                           Press(f, "BtnCancel_Click")
@@ -175,8 +172,8 @@ Public Class ObjectAndScriptJobTests
             Directory.Delete(l_Dir, True)
         End Try
         Assert.Equal("Batch execution has been stopped", Assert.Single(l_Msgs))
-        Assert.Contains("Create Directory Error", l_Log)
-        Assert.DoesNotContain("Not Found", l_Log)
+        Assert.Contains("Create Directory Error", Assert.Single(l_Log))
+        Assert.DoesNotContain("Not Found", l_Log(0))
     End Sub
 
 End Class

@@ -79,6 +79,14 @@ Public Module ProHost
                   End Sub)
     End Sub
 
+    ''' <summary>The next script error log closes as soon as it shows; its text goes into l_Logs.</summary>
+    Public Sub CloseErrorLog(ByVal l_Logs As List(Of String))
+        WhenShown(Of FrmScriptErrLog)(Sub(f)
+                                          l_Logs.Add(Field(f, "TextBox1").Text)
+                                          Press(f, "BtnClose_Click")
+                                      End Sub)
+    End Sub
+
     ''' <summary>Runs a button's Click handler of a dialog, as a click on it does.</summary>
     Public Sub Press(ByVal l_Frm As Control, ByVal l_Handler As String)
         l_Frm.GetType().GetMethod(l_Handler, Flags).Invoke(l_Frm, New Object() {l_Frm, EventArgs.Empty})
